@@ -1,0 +1,11 @@
+namespace Ixnovia.Company.Datev.Rewe.Writer
+{
+    public enum AccountingPurpose
+    {
+        IndependentFromAccounting = 0,
+        CommercialLaw = 50,
+        TaxLaw = 30,
+        IFRS = 64,
+        Calculation = 40,
+    }
+}

@@ -1,0 +1,2 @@
+Imports EM3.V2.Base
+Imports Ixnovia.Base.FormulaParser

@@ -1,0 +1,3 @@
+Imports EM3.V2.Base.AccountAssignment
+Imports EM3.V2.Base.EM3Invoice
+Imports EM3.V2.Base.AccountAssignment.MatchCodes
