@@ -1,0 +1,37 @@
+using System;
+using System.IO;
+using System.Linq;
+using Ixnovia.Framework.Archive;
+using Xunit;
+
+namespace EM3.CS.Tests
+{
+    public class VoucherMeta : ImportArchiveVoucherMetadataBase
+    {
+        public string InvoiceNo { get; set; }
+    }
+
+    public class ImportArchiveTests
+    {
+        [Fact]
+        public void ArchivedFileIsExtractedWithItsMetadata()
+        {
+            string root = Path.Combine(Path.GetTempPath(), "em3-archive-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(root);
+            string source = Path.Combine(root, "invoice.pdf");
+            File.WriteAllText(source, "voucher content");
+            string target = Directory.CreateDirectory(Path.Combine(root, "out")).FullName;
+
+            var archive = new FileSystemImportArchive<VoucherMeta>(Directory.CreateDirectory(Path.Combine(root, "archive")).FullName, "1000");
+            string id = archive.ArchiveFile(source);
+            archive.AddVoucherMetadata(id, new VoucherMeta { Id = "V1", InvoiceNo = "R-42" });
+            archive.CloseElement(id, 1, new DateTime(2026, 1, 1), new DateTime(2026, 1, 31), false, "ok");
+            archive.ExtractFile(id, target);
+
+            Assert.Equal("voucher content", File.ReadAllText(Path.Combine(target, "invoice.pdf")));
+            var element = archive.GetElements().Single();
+            Assert.Equal(1, element.VoucherCount);
+            Assert.Equal("R-42", archive.GetVoucherMetadata(id, "V1").InvoiceNo);
+        }
+    }
+}
