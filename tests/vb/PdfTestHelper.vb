@@ -1,0 +1,41 @@
+Imports UglyToad.PdfPig.Content
+Imports UglyToad.PdfPig.Core
+Imports UglyToad.PdfPig.Fonts.Standard14Fonts
+Imports UglyToad.PdfPig.Writer
+
+''' <summary>Writes a made-up invoice as a PDF: words at (x, y) in PDF points, origin top left, y downwards,
+''' as PdfConverter reports them. One call of Page(...) per page.</summary>
+Public Class PdfTestHelper
+
+    Public Structure TextLine
+        Public X As Double
+        Public Y As Double
+        Public Text As String
+        Public Sub New(x As Double, y As Double, text As String)
+            Me.X = x : Me.Y = y : Me.Text = text
+        End Sub
+    End Structure
+
+    Public Shared Function Line(x As Double, y As Double, text As String) As TextLine
+        Return New TextLine(x, y, text)
+    End Function
+
+    ''' <summary>Writes the pages to a new PDF file in a temporary folder and returns its path.</summary>
+    Public Shared Function WritePdf(fileName As String, ParamArray pages As TextLine()()) As String
+        Dim builder As New PdfDocumentBuilder()
+        Dim font = builder.AddStandard14Font(Standard14Font.Helvetica)
+        For Each lines In pages
+            Dim page = builder.AddPage(PageSize.A4)
+            Dim height = page.PageSize.Height
+            For Each l In lines
+                page.AddText(l.Text, 9, New PdfPoint(l.X, height - l.Y), font)
+            Next
+        Next
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim path = IO.Path.Combine(folder, fileName)
+        IO.File.WriteAllBytes(path, builder.Build())
+        Return path
+    End Function
+
+End Class
