@@ -33,5 +33,17 @@ namespace EM3.CS.Tests
             Assert.Equal(1, element.VoucherCount);
             Assert.Equal("R-42", archive.GetVoucherMetadata(id, "V1").InvoiceNo);
         }
+
+        [Fact]
+        public void UnknownElementAndMissingFileAreRefusedWithTheirMessages()
+        {
+            string root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "em3-archive-" + Guid.NewGuid().ToString("N"))).FullName;
+            var archive = new FileSystemImportArchive<VoucherMeta>(root, "1000");
+
+            var unknown = Assert.Throws<ApplicationException>(() => archive.ExtractFile("no-such-id", root));
+            Assert.Contains("no-such-id", unknown.Message);
+            var missing = Assert.Throws<FileNotFoundException>(() => archive.ArchiveFile(Path.Combine(root, "missing.pdf")));
+            Assert.Contains("missing.pdf", missing.Message);
+        }
     }
 }
