@@ -242,9 +242,9 @@ Public Class FtpClient
 
             If Me._Directory.Trim = "" Then
                 ' True lets an existing local file be overwritten.
-                Me._FtpClient.DownloadFile(DestFileName, FileName, True)
+                Me._FtpClient.DownloadFile(DestFileName, FileName, FtpLocalExists.Overwrite)
             Else
-                Me._FtpClient.DownloadFile(DestFileName, "/" & Me._Directory & "/" & FileName, True)
+                Me._FtpClient.DownloadFile(DestFileName, "/" & Me._Directory & "/" & FileName, FtpLocalExists.Overwrite)
             End If
 
         Catch ex As Exception
@@ -383,7 +383,7 @@ Public Class FtpClient
         Try
 
             ' The library exception is replaced with a German message that names the remote path.
-            Me._FtpClient.DownloadFile(DestFileName, File.FullName, True)
+            Me._FtpClient.DownloadFile(DestFileName, File.FullName, FtpLocalExists.Overwrite)
 
         Catch ex As Exception
             Throw New FtpRequestFailedException("Die Datei " & vbNewLine &
@@ -427,9 +427,9 @@ Public Class FtpClient
             If Me._Directory.Trim = "" Then
                 ' An existing remote file is overwritten. False means no remote folders are
                 ' created, so the target folder must already exist.
-                Me._FtpClient.UploadFile(FileToUpLoad, Destfile, FtpExists.Overwrite, False)
+                Me._FtpClient.UploadFile(FileToUpLoad, Destfile, FtpRemoteExists.Overwrite, False)
             Else
-                Me._FtpClient.UploadFile(FileToUpLoad, "/" & Me._Directory & "/" & Destfile, FtpExists.Overwrite, False)
+                Me._FtpClient.UploadFile(FileToUpLoad, "/" & Me._Directory & "/" & Destfile, FtpRemoteExists.Overwrite, False)
             End If
 
         Catch ex As System.Exception
