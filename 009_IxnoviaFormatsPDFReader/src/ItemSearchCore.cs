@@ -161,6 +161,10 @@ namespace Ixnovia.Formats.PDF.Reader
             {
                 searchResult = searchRange.Where(currentPDFItem => currentPDFItem.PDFLine.Index > firstWordItem.PDFLine.Index && currentPDFItem.LeftBound >= leftBoundWithTolerance & currentPDFItem.RightBound <= firstWordItem.RightBound).OrderBy(currentPDFItem => currentPDFItem.UpperBound).ToList();
             }
+            if (searchOptions == PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll)
+            {
+                searchResult = searchRange.Where(currentPDFItem => currentPDFItem.PDFLine.Index > firstWordItem.PDFLine.Index).OrderBy(currentPDFItem => currentPDFItem.UpperBound).ToList();
+            }
             if (searchOptions == PDFReader.GetNextPDFLineItemsBelowSearchOption.StartsInRange)
             {
                 searchResult = searchRange.Where(currentPDFItem => currentPDFItem.PDFLine.Index > firstWordItem.PDFLine.Index && currentPDFItem.LeftBound >= leftBoundWithTolerance & currentPDFItem.LeftBound <= firstWordItem.RightBound).OrderBy(currentPDFItem => currentPDFItem.UpperBound).ToList();

@@ -35,7 +35,15 @@ namespace Ixnovia.Formats.PDF.Reader
             /// <summary>
             /// Search direction is back ward
             /// </summary>
-            BackWard
+            BackWard,
+            /// <summary>
+            /// Forward under the names the parsers use
+            /// </summary>
+            Down = Forward, Right = Forward, ToRight = Forward, Forwards = Forward, ZUERST_NACH_UNTEN = Forward,
+            /// <summary>
+            /// Back ward under the names the parsers use
+            /// </summary>
+            BottomUp = BackWard, Up = BackWard, Backwards = BackWard
         }
 
         /// <summary>
@@ -54,7 +62,19 @@ namespace Ixnovia.Formats.PDF.Reader
             /// <summary>
             /// The EndsInRange
             /// </summary>
-            EndsInRange
+            EndsInRange,
+            /// <summary>
+            /// The item lies completely within the range of the word
+            /// </summary>
+            InRange,
+            /// <summary>
+            /// All items of the lines below, wherever they lie
+            /// </summary>
+            UseAll,
+            /// <summary>
+            /// The EndsInRange under the name the parsers use
+            /// </summary>
+            StringEnds = EndsInRange
         }
 
         /// <summary>

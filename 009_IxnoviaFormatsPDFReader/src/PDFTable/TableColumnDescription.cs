@@ -18,7 +18,36 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			/// <summary>
 			/// Cell content must only start within column.
 			/// </summary>
-			StartsInColumn = 1
+			StartsInColumn = 1,
+
+			/// <summary>
+			/// Cell contents must be within column bounds; the column may stay empty (names the parsers use).
+			/// </summary>
+			None = WithinColumn, NotRequired = WithinColumn, Optional = WithinColumn, ValueOptional = WithinColumn, MayContainValues = WithinColumn,
+			Free = WithinColumn, Anything = WithinColumn, Undefined_EgalWas = WithinColumn, AllowEmptyColumn = WithinColumn, RequiredFreeInColumn = WithinColumn,
+			OnlyDefinedValues = WithinColumn, NoOtherColumnContentAllowed = WithinColumn,
+
+			/// <summary>
+			/// Cell contents must be within column bounds, and a line is a table row only when this column has a value.
+			/// </summary>
+			Mandatory = 2, MustContainValue = Mandatory, MustContainValues = Mandatory, Required = Mandatory, ValueRequired = Mandatory, ValueNeedsToHaveChars = Mandatory,
+
+			/// <summary>
+			/// Cell contents must be within column bounds; a line whose value in this column is not a number is no table row.
+			/// </summary>
+			NumericalOnly = 3, NumericalsOnly = NumericalOnly, Numeric_Zahl = NumericalOnly,
+
+			/// <summary>
+			/// Cell contents must be within column bounds; a line whose value in this column is a number is no table row.
+			/// </summary>
+			NoNumber = 4, MustContainNotNumericals = NoNumber, TextExpected = NoNumber
+		}
+
+		/// <summary>
+		/// Initializes an instance of <see cref="TableColumnDescription" /> whose contents must be within column bounds.
+		/// </summary>
+		public TableColumnDescription(string name, decimal leftBound, decimal rightBound) : this(name, leftBound, rightBound, ColumnValueRequirements.None)
+		{
 		}
 
 		/// <summary>

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 
 namespace Ixnovia.Formats.PDF.Reader.PDFTable
@@ -324,6 +325,12 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 				process = false;
 			}
 
+			if (process && searchMode == TableSequenceLine.TableTerminationSequenceSearchMode.ContainsAtLeastOneText)
+			{
+				ret = sequenceWords.Any(w => pDFLine.Items.Any(item => this.IsWordMatching(w, item.Text, searchMode)));
+				process = false;
+			}
+
 			if (process)
 			{
 				int itemIndexLast = -1;
@@ -333,9 +340,15 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 				{
 					int itemIndex = -1;
 
+					if (searchMode == TableSequenceLine.TableTerminationSequenceSearchMode.AllWordsInAnyOrderOrLine)
+					{
+						itemIndexStart = 0;
+						itemIndexLast = -1;
+					}
+
 					for (int j = itemIndexStart; j <= pDFLine.Items.Count - 1; j++)
 					{
-						if (sequenceWords[i].Trim().ToUpper() == pDFLine.Items[j].Text.Trim().ToUpper())
+						if (this.IsWordMatching(sequenceWords[i], pDFLine.Items[j].Text, searchMode))
 						{
 							itemIndex = j;
 							break;
@@ -349,7 +362,7 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 					}
 					else
 					{
-						if (itemIndex > itemIndexLast)
+						if (itemIndex > itemIndexLast && (searchMode != TableSequenceLine.TableTerminationSequenceSearchMode.BeginsWith || itemIndex == i))
 						{
 							itemIndexLast = itemIndex;
 							itemIndexStart = itemIndex + 1;
@@ -370,6 +383,17 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			}
 
 			return ret;
+		}
+
+		// Compares a word of a sequence line with the text of a line item: contained for the Contains modes, else equal.
+		private bool IsWordMatching(string sequenceWord, string itemText, TableSequenceLine.TableTerminationSequenceSearchMode searchMode)
+		{
+			if (searchMode == TableSequenceLine.TableTerminationSequenceSearchMode.Contains || searchMode == TableSequenceLine.TableTerminationSequenceSearchMode.ContainsAtLeastOneText)
+			{
+				return itemText.Trim().ToUpper().Contains(sequenceWord.Trim().ToUpper());
+			}
+
+			return sequenceWord.Trim().ToUpper() == itemText.Trim().ToUpper();
 		}
 
 		/// <summary>
@@ -419,7 +443,7 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 						TableColumn CurrentTableColumn = columnDescription;
 						List<PDFLineItem> LPDFLineItem = null;
 
-						if (columnDescription.ColumnValueRequirement == TableColumnDescription.ColumnValueRequirements.WithinColumn)
+						if (columnDescription.ColumnValueRequirement != TableColumnDescription.ColumnValueRequirements.StartsInColumn)
 						{
 							LPDFLineItem = l.Items.Where(CurrentLineItem => CurrentLineItem.LeftBound >= columnDescription.LeftBound && CurrentLineItem.RightBound <= columnDescription.RightBound).OrderBy(CurrentLineItem => CurrentLineItem.LeftBound).ToList();
 						}
@@ -437,7 +461,11 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 							tableRow.TableCells.Add(CurrentTableCell);
 						}
 						
-						
+						if (!this.IsColumnValueAccepted(columnDescription.ColumnValueRequirement, LPDFLineItem))
+						{
+							tableRow.TableCells.Clear();
+							break;
+						}
 					}
 
 					if (tableRow.TableCells != null && tableRow.TableCells.Count > 0)
@@ -455,6 +483,24 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			}
 
 			return rows;
+		}
+
+		// Checks the value of a column against its requirement: a mandatory column needs a value, a numerical one a number, a NoNumber one no number.
+		private bool IsColumnValueAccepted(TableColumnDescription.ColumnValueRequirements requirement, List<PDFLineItem> items)
+		{
+			string value = items == null ? "" : string.Join(" ", items.Select(item => item.Text)).Trim();
+
+			switch (requirement)
+			{
+				case TableColumnDescription.ColumnValueRequirements.Mandatory:
+					return value.Length > 0;
+				case TableColumnDescription.ColumnValueRequirements.NumericalOnly:
+					return value.Length == 0 || decimal.TryParse(value, NumberStyles.Any, CultureInfo.GetCultureInfo("de-DE"), out _);
+				case TableColumnDescription.ColumnValueRequirements.NoNumber:
+					return value.Length == 0 || !decimal.TryParse(value, NumberStyles.Any, CultureInfo.GetCultureInfo("de-DE"), out _);
+				default:
+					return true;
+			}
 		}
 	}
 }
