@@ -1,4 +1,5 @@
 using System;
+using System.Configuration;
 using System.IO;
 
 namespace PRIRETRO.PortalSampleApplication.NET.BOM
@@ -31,7 +32,7 @@ namespace PRIRETRO.PortalSampleApplication.NET.BOM
 		/// </summary>
 		private AppSettings()
 		{
-			this._portal_RootURL = new Uri("https://portal.retailer.example", UriKind.Absolute);
+			this._portal_RootURL = new Uri(AppSettings.getConfiguredRootURL("https://portal.retailer.example"), UriKind.Absolute);
 			this._portal_OrderUploadURL = new Uri(this._portal_RootURL, "/irj/servlet/prt/portal/prtroot/com.priretro.nachorderupload.Upload");
 			this._portal_SalesreportUploadURL = new Uri(this._portal_RootURL, "/irj/servlet/prt/portal/prtroot/com.priretro.salesreportupload.Upload");
 			this._portal_InventoryReportUploadURL = new Uri(this._portal_RootURL, "/irj/servlet/prt/portal/prtroot/com.priretro.inventoryreportupload.Upload");
@@ -43,6 +44,20 @@ namespace PRIRETRO.PortalSampleApplication.NET.BOM
 			this._portal_MasterdataRssFile = new Uri(this._portal_RootURL, "/irj/go/km/docs/Stammdaten/Masterdatas.rss.xml");
 			this._portal_Logon_URL = new Uri(this._portal_RootURL, "/irj/servlet/prt/portal/prtroot/com.sap.portal.navigation.portallauncher.default");
 			this._portal_Logoff_URL = new Uri(this._portal_RootURL, "/irj/servlet/prt/portal/prtroot/com.sap.portal.dsm.Terminator");
+		}
+		
+		/// <summary>
+		/// Portal-Root-URL aus der Konfiguration: Umgebungsvariable PRIRETRO_PORTAL_ROOTURL, sonst AppSetting
+		/// "PriretroPortalRootURL" der Anwendung, sonst der übergebene Vorgabewert.
+		/// </summary>
+		private static string getConfiguredRootURL(string defaultURL)
+		{
+			string url = Environment.GetEnvironmentVariable("PRIRETRO_PORTAL_ROOTURL");
+			if (string.IsNullOrEmpty(url))
+			{
+				url = ConfigurationManager.AppSettings["PriretroPortalRootURL"];
+			}
+			return string.IsNullOrEmpty(url) ? defaultURL : url;
 		}
 		#endregion
 		

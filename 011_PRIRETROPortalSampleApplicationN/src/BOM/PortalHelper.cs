@@ -318,7 +318,7 @@ namespace PRIRETRO.PortalSampleApplication.NET.BOM
 			// sende Request an Server
 			HttpWebResponse response = this.sendRequest(propFindRequest);
 			// wenn PROPFIND gelungen ist, "interpretiere Response", ansonsten schließe die Request einfach
-			if (this.isResponseOK(response) && response.StatusCode == System.Net.HttpStatusCode.MultiStatus)
+			if (this.isResponseOK(response) && (int)response.StatusCode == 207)
 			{
 				// "interpretiere Response": extrahiere Dateiliste aus XML-Daten
 				XmlDocument responseXML = new XmlDocument();
