@@ -7,5 +7,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
         TaxLaw = 30,
         IFRS = 64,
         Calculation = 40,
+        _0_Standardauswertung = IndependentFromAccounting,
+        CreditorMasterData = IndependentFromAccounting, // business partners file: not written
     }
 }

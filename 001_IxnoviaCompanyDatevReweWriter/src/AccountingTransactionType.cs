@@ -7,5 +7,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
     {
         RegularAccounting = 1,
         AnnualFinancialStatement = 2,
+        _1_Entwurf = RegularAccounting,
+        Documents = RegularAccounting, // business partners file: not written
     }
 }

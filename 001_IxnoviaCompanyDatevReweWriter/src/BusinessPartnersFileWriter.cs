@@ -729,12 +729,13 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
         /// <param name="fileName">Filename of the file that will be generated</param>
         /// <param name="fileHeader">Required Header for DATEV-Imports</param>
         /// <param name="businessPartners">List of BusinessPartners that will be added</param>
-        /// <returns>Count of that rows that have been written</returns>
+        /// <returns>The written file (the caller expects the list of written files)</returns>
         /// <exception cref="System.ApplicationException">Different Errors</exception>
-        public int WriteFile(string path, string fileName, FileHeader fileHeader, List<Ixnovia.Company.Datev.Rewe.Model.V1.BusinessPartner> businessPartners)
+        public List<string> WriteFile(string path, string fileName, FileHeader fileHeader, List<Ixnovia.Company.Datev.Rewe.Model.V1.BusinessPartner> businessPartners)
         {
             Validate(fileHeader, false); //Validate Input-Parameters
-            return WriteFile<Ixnovia.Company.Datev.Rewe.Model.V1.BusinessPartner>(path, fileName, fileHeader, CSVModelMappings, businessPartners);
+            WriteFile<Ixnovia.Company.Datev.Rewe.Model.V1.BusinessPartner>(path, fileName, fileHeader, CSVModelMappings, businessPartners);
+            return new List<string> { System.IO.Path.Combine(path, fileName) };
         }
 
 

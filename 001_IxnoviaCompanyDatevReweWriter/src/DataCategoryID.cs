@@ -12,5 +12,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
         AccountingSequence = 21,
         AccountsDescriptions = 20,
         Businesspartners = 16,
+        _21_Buchungsstapel = AccountingSequence,
+        creditors = Businesspartners,
     }
 }

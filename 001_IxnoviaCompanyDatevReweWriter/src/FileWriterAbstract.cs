@@ -6,7 +6,6 @@ using System.ComponentModel;
 using System.Text.RegularExpressions;
 using System.Text;
 using Ixnovia.Company.Datev.Rewe.Writer.Properties;
-using Ixnovia.Company.Datev.Rewe.Model.V1.AccountingRecordFile;
 using System.IO;
 
 namespace Ixnovia.Company.Datev.Rewe.Writer
@@ -366,7 +365,9 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
             string pathFilename = path + "\\" + fileName;
 
             //ANSI https://www.datev.de/web/de/m/ueber-datev/partnerprogramm/schnittstellen/schnittstellenbeschreibungen-in-datev-format/csv-format/
+#if !NETFRAMEWORK
             System.Text.Encoding.RegisterProvider(System.Text.CodePagesEncodingProvider.Instance);
+#endif
             using (StreamWriter streamWriter = new StreamWriter(pathFilename, false, Encoding.GetEncoding(1252)))
             {
                 streamWriter.WriteLine(headerLine1);
@@ -513,15 +514,15 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
                 }
                 if (fileHeader.Comitted == null)
                 {
-                    throw new ArgumentException(Resources.errAccountingTransactionTypeMissing);
+                    throw new ArgumentException(Resources.errCommittedMissing);
                 }
                 if (fileHeader.DateFrom == null)
                 {
-                    throw new ArgumentException();
+                    throw new ArgumentException(Resources.errDateFromMissing);
                 }
                 if (fileHeader.DateTo == null)
                 {
-                    throw new ArgumentException(Resources.errDateFromMissing);
+                    throw new ArgumentException(Resources.errDateToMissing);
                 }
                 if (fileHeader.DateFrom > fileHeader.DateTo)
                 {
