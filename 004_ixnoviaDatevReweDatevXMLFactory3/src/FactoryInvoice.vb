@@ -1573,6 +1573,8 @@ Public Class FactoryInvoice
         None = -1
         Incoming = 0
         Outgoing = 1
+        ' The program's name for its supplier invoices (voucher with booking info): incoming.
+        Beleginfo = Incoming
     End Enum
 
     ''' <summary>
@@ -1910,6 +1912,10 @@ Public Class FactoryInvoice
             Gutschrift_Rechnungskorrektur = 5
             Rechnung = 6
             Schlussrechnung = 7
+            ' The program's names for its voucher types: invoice, credit note or correction, other.
+            Bestellung = Rechnung
+            Rechnungskorrektur = Gutschrift_Rechnungskorrektur
+            Unbekannt = None
         End Enum
 
     End Class

@@ -1,4 +1,4 @@
-namespace DatevCore.DatevInvoice {
+namespace DatevCore.DatevDocument {
     using System.Diagnostics;
     
     [System.Xml.Serialization.XmlRootAttribute(Namespace="http://xml.datev.de/bedi/tps/document/v05.0", IsNullable=false)]

@@ -1,4 +1,4 @@
-using DatevCore.DatevBase;
+using File = System.IO.File;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -1,5 +1,5 @@
 using DatevCore.DatevDocument;
-using DatevXMLFactory;
+using DatevXMLValidationFailedException = Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.DatevXMLFactory.DatevXMLValidationFailedException;
 using System;
 using System.Collections.Generic;
 using System.Data.SqlTypes;

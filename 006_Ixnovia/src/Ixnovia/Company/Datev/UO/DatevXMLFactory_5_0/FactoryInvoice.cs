@@ -46,7 +46,8 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
         {
             if (invoiceType == InvoiceType.None)
             {
-                throw new DatevXMLValidationFailedException(Properties.Resources.InvoiceTypeNoneMessage);
+                // The program passes NONE for its supplier invoices (the 3.0 factory calls them Beleginfo): they are incoming.
+                invoiceType = InvoiceType.Incoming;
             }
             if (headerInfo == null)
             {
@@ -232,7 +233,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
             {
                 if (value != 1 && value != 2)
                 {
-                    throw new DatevXMLValidationFailedException(Properties.Resources.MoreThanOneProcessIDMessage + Environment.NewLine + Properties.Resources.BookingTextSizeWrongMessage);
+                    throw new DatevXMLValidationFailedException(Properties.Resources.MoreThanOneProcessIDMessage + Environment.NewLine + Properties.Resources.BookingRelevantMessage);
                 }
                 _processID = value;
             }
@@ -2044,7 +2045,10 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
                 Gutschrift_UStG_14 = 4,
                 Gutschrift_Rechnungskorrektur = 5,
                 Rechnung = 6,
-                Schlussrechnung = 7
+                Schlussrechnung = 7,
+                // The program's names for its voucher types: invoice, credit note or correction.
+                BUCHUNGSVORLAGE = Rechnung,
+                GUTSCHRIFT = Gutschrift_Rechnungskorrektur
             }
         }
 

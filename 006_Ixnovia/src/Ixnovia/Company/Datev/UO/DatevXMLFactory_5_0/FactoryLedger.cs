@@ -1,5 +1,5 @@
 using DatevCore.DatevCashLedger;
-using DatevXMLFactory;
+using DatevXMLValidationFailedException = Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.DatevXMLFactory.DatevXMLValidationFailedException;
 using Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.Properties;
 using System;
 using System.Collections.Generic;
