@@ -1,6 +1,6 @@
-Imports EM3Invoice
+Imports EM3.V2.Base.EM3Invoice
 
-Namespace ELMERO.V2.Base
+Namespace EM3.V2.Base
     ''' <summary>
     ''' Represents an invoice with various properties and related details.
     ''' </summary>

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Namespace ELMERO.V2.Base
+Namespace EM3.V2.Base
 Partial Public Class InvoiceDataSet
     Inherits Global.System.Data.DataSet
     

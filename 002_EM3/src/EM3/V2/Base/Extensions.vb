@@ -1,6 +1,7 @@
 Namespace EM3.V2.Base
 Public Module Extensions
     ' Gibt den String bis zum Trennungszeichen zurück.
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Before(ByVal s As String, ByVal delimiter As String) As String
         Dim Res As String
         Dim Pos As Integer
@@ -17,6 +18,7 @@ Public Module Extensions
     End Function
 
     ' Gibt den String nach dem Trennungszeichen zurück.    
+    <System.Runtime.CompilerServices.Extension()>
     Public Function After(ByVal s As String, ByVal delimiter As String) As String
         Dim Res As String
         Dim Pos As Integer
@@ -44,6 +46,7 @@ Public Module Extensions
     ''' </summary>
     ''' <param name="dr">Zeile des DataSets</param>
     ''' <returns>Liefert false, wenn Zeile Status gelöscht oder losgelöst hat</returns>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function IsValidRow(dr As System.Data.DataRow) As Boolean
 
         ' Field values of a Deleted row cannot be read, so check this before accessing columns.
@@ -60,6 +63,7 @@ Public Module Extensions
     ''' Rounds halves away from zero: 2.345 gives 2.35. Adding 0.00D makes the scale at least two,
     ''' so 5 becomes 5.00.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Normalize(ByVal d As Decimal) As Decimal
         Return Decimal.Round(d, 2, MidpointRounding.AwayFromZero) + 0.00D
     End Function

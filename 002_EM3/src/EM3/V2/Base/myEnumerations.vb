@@ -7,6 +7,29 @@ Public Enum VoucherTypeEnum
     Rechnung = 0
     Gutschrift = 1
     Rechnungskorrektur = 2
+    ' The names the parsers use for the same three kinds of voucher.
+    Invoice = Rechnung
+    Standard = Rechnung
+    Voucher = Rechnung
+    PartialInvoice = Rechnung
+    DebitMemo = Rechnung
+    VoucherType_Invoice = Rechnung
+    Gutschrift_is_Invoice = Rechnung
+    CreditNote = Gutschrift
+    Credit = Gutschrift
+    CreditMemo = Gutschrift
+    CreditVoucher = Gutschrift
+    CreditEntry = Gutschrift
+    Refund = Gutschrift
+    VoucherType_CreditNote = Gutschrift
+    Correction = Rechnungskorrektur
+    CorrectionInvoice = Rechnungskorrektur
+    InvoiceCorrection = Rechnungskorrektur
+    CorrectionVoucher = Rechnungskorrektur
+    InvoiceCreditNote = Rechnungskorrektur
+    Unknown = None
+    Undefined = None
+    NotSet = None
 End Enum
 
 Public Enum AddressTypeEnum
@@ -14,6 +37,39 @@ Public Enum AddressTypeEnum
     SenderAddress = 0
     DeliveryAddress = 1
     InvoiceAddress = 2
+    ' The names the parsers use: the issuer of the invoice is the sender, the receiving store the
+    ' delivery address ("Empfänger"), the party billed the invoice address.
+    Sender = SenderAddress
+    absender = SenderAddress
+    rechnungssteller = SenderAddress
+    Seller = SenderAddress
+    Supplier = SenderAddress
+    SupplierAddress = SenderAddress
+    Issuer = SenderAddress
+    Originator = SenderAddress
+    Consignor = SenderAddress
+    Creditor = SenderAddress
+    Correspondence = SenderAddress
+    PostalAddress = SenderAddress
+    Delivery = DeliveryAddress
+    DeliverAddress = DeliveryAddress
+    DeliveredTo = DeliveryAddress
+    Consignee = DeliveryAddress
+    Lieferadresse = DeliveryAddress
+    Liefereinkaufsstelle = DeliveryAddress
+    Receiver = DeliveryAddress
+    Recipient = DeliveryAddress
+    RecipientAddress = DeliveryAddress
+    empfaenger = DeliveryAddress
+    Invoice = InvoiceAddress
+    Billing = InvoiceAddress
+    BillingAddress = InvoiceAddress
+    BillTo = InvoiceAddress
+    Buyer = InvoiceAddress
+    Rechnungsadresse = InvoiceAddress
+    Debitor = InvoiceAddress
+    CustomerAddress = InvoiceAddress
+    VendeeAddress = InvoiceAddress
 End Enum
 
 ''' <summary>
@@ -38,6 +94,12 @@ Public Enum CurrencyEnum
     CZK = 14
     HUF = 15
     USD = 16
+    Euro = EUR
+    EuroCent = EUR
+    Unknown = None
+    Undefined = None
+    NotSet = None
+    Autodetect = None
 End Enum
 
 Public Enum ArticleNumberTypeEnum
@@ -45,6 +107,19 @@ Public Enum ArticleNumberTypeEnum
     SenderArticleNumber = 0
     ReceiverArticleNumber = 1
     ManufacturerArticleNumber = 2
+    Standard = SenderArticleNumber
+    Supplier = SenderArticleNumber
+    SupplierInventory = SenderArticleNumber
+    SupplierSpecific = SenderArticleNumber
+    Lieferanten_Nr = SenderArticleNumber
+    SellerProductNo = SenderArticleNumber
+    VendorItemNo = SenderArticleNumber
+    VendorNumber = SenderArticleNumber
+    BuyerArticleNo = ReceiverArticleNumber
+    ClientInventory = ReceiverArticleNumber
+    Other = None
+    Undefined = None
+    Unknown = None
 End Enum
 ''' <summary>
 ''' An unset field holds 0, which is Bankeinzug, not None.
@@ -55,6 +130,17 @@ Public Enum PaymentMethodEnum
     Bar = 1
     Kreditkarte = 2
     Ueberweisung = 3
+    Abbuchung = Bankeinzug
+    Autocollect_Lastschriftverfahren = Bankeinzug
+    DebitMandate = Bankeinzug
+    DirectDebit = Bankeinzug
+    PayPerDebitNote = Bankeinzug
+    PayPerCreditCard = Kreditkarte
+    Banktransfer = Ueberweisung
+    Invoice = Ueberweisung
+    NotDefined = None
+    NotSet = None
+    Unknown = None
 End Enum
 
 'Mapping (Scripting)....  konkrete Namen-Liste gehört zusammen mit der Funktion GetVbScript(mapping As clsMappingTable)
@@ -148,5 +234,947 @@ Public Enum EM3MappingType
     SumAmount_TaxRate
     SumAmount_VatType
 
+    ''' <summary>
+    ''' The parsers name the fields they deliver in their own words. These names have values of their
+    ''' own from 10000 on; none of them stands for an entry of EM3Mapping.All.
+    ''' </summary>
+    AbsenderAdresszeileZwei = 10000
+    AbsenderAnsprechpartner
+    AbsenderEinrichtung
+    AbsenderLand
+    AbsenderOrt
+    AbsenderPLZ
+    AbsenderStrasse
+    AbsenderTelefon
+    AbsenderUstId
+    AccountAssignments
+    AccountAssignments_Description_OrderNo
+    AccountAssignments_GoodsDescription
+    AccountAssignments_GrossAmount
+    AccountAssignments_NetAmount
+    AccountAssignments_TaxAccountNumber
+    AccountAssignments_TaxAmount
+    AccountAssignments_TaxRate
+    AccountAssignments_TaxReportNo
+    AccountAssignments_VoucherNo
+    AccountingSuggestion1
+    AdditionalArticle
+    AddressAdditionalInfo
+    AddressBillingAddress
+    addressCity
+    addresscontactEmail
+    addresscontactFirstname
+    addresscontactFunction
+    addresscontactLastname
+    addresscontactPhone
+    addressCountry
+    AddressDeliveryAddress
+    AddressIBAN
+    AddressName
+    addressName1
+    addressName2
+    AddressPlz
+    addressPostalcode
+    addressStreet
+    AddressVatId
+    addressVatnoSender
+    AddressWebsite
+    Address_Delivery_Address
+    Address_Delivery_Address_AdditionalName
+    Address_Delivery_Address_City
+    Address_Delivery_Address_PostalCode
+    Address_Delivery_Name
+    Address_Recipient_AdditionalAddressName
+    Address_Recipient_AddressName
+    Address_Recipient_City
+    Address_Recipient_CountryCode
+    Address_Recipient_CustomerNo
+    Address_Recipient_PostalCode
+    Address_Recipient_StateCode
+    Address_Recipient_Street
+    Address_Recipient_UStID
+    Address_Sender_AdditionalAddressName
+    Address_Sender_Address
+    Address_Sender_AddressName
+    Address_Sender_Address_AdditionalName
+    Address_Sender_Address_City
+    Address_Sender_Address_PostalCode
+    Address_Sender_City
+    Address_Sender_CountryCode
+    Address_Sender_Name
+    Address_Sender_PostalCode
+    Address_Sender_StateCode
+    Address_Sender_Street
+    Address_Sender_VATID
+    amountTotal
+    Anlieferort
+    Article
+    ArticleDescription
+    ArticleDescriptionIsPNOTXT1
+    ArticleDescriptionIsPNOTXT2
+    ArticleDescriptionIsPNOTXT3
+    ArticleDescriptionIsPNOTXT4
+    Artikelbeschreibung
+    Artikelnummer
+    BankDetails
+    Base64
+    BaseValue
+    Belegdatum
+    BelegNummer
+    Belegtyp
+    BelegWaehrung
+    BillingAdditionalAddressName
+    BillingAddress
+    BillingAddressAddon
+    BillingAddressAddress1
+    BillingAddressAddressName
+    BillingAddressAddressNameAdditional
+    BillingAddressBIC
+    BillingAddressCity
+    BillingAddressCountryCode
+    BillingAddressCustomerNumber
+    BillingAddressEMail
+    BillingAddressEmailAddress
+    BillingAddresses
+    BillingAddressIBAN
+    BillingAddressName
+    BillingAddressName1
+    BillingAddressName2
+    BillingAddressName3
+    BillingAddressName4
+    BillingAddressPlace
+    BillingAddressPostalCode
+    BillingAddressStreet
+    BillingAddressTaxNumber
+    BillingAddressVATID
+    BillingAddressVATIdentificationNumber
+    BillingAddressZipCode
+    BillingCity
+    BillingContactEmail
+    BillingContactName
+    BillingCustomerNoEM3
+    BillingFormerPin
+    BillingIdentifier
+    BillingLocalCourt
+    BillingMailAddress
+    BillingName
+    BillingName1
+    BillingPostalCode
+    BillingPostCode
+    BillingStreet
+    BillingVatId
+    Billing_BillingDate
+    Billing_BillingMonth
+    Billing_BillingYear
+    Billing_CurrencyID
+    Billing_CustomerNo
+    Billing_DueDate
+    Billing_FreeAlphaField
+    Billing_Incoterms_City
+    Billing_Incoterms_Clause
+    Billing_Incoterms_Location
+    Billing_Incoterms_ResponisibleParty
+    Billing_PerformancePeriodFromDate
+    Billing_PerformancePeriodFromMonth
+    Billing_PerformancePeriodFromYear
+    Billing_PerformancePeriodString
+    Billing_PerformancePeriodToDate
+    Billing_PerformancePeriodToMonth
+    Billing_PerformancePeriodToYear
+    Bruttobetrag
+    BuyerAdditionalName
+    BuyerAddress
+    BuyerCity
+    BuyerCompanyName
+    BuyerProductDescription
+    BuyerStateOrRegion
+    BuyerTaxNumber
+    BuyerVatNumber
+    BuyerVatNumberCountry
+    BuyerZip
+    CashDiscountPercent1
+    CashDiscountPercent2
+    ChargeExpiryDate
+    ChargeStartDate
+    ClearingExpirydate
+    ClientBillToCity
+    ClientBillToCountry
+    ClientBillToName1
+    ClientBillToNameAdditional
+    ClientBillToPostCode
+    ClientBillToStoreNo
+    ClientBillToStreet
+    ClientRecipientCity
+    ClientRecipientContact
+    ClientRecipientCountry
+    ClientRecipientCustomerNumber
+    ClientRecipientName1
+    ClientRecipientNameAdditional
+    ClientRecipientPostcode
+    ClientRecipientStoreNo
+    ClientRecipientStreet
+    ClientSenderCity
+    ClientSenderContact
+    ClientSenderCountry
+    ClientSenderCustomerNumber
+    ClientSenderName1
+    ClientSenderNameAdditional
+    ClientSenderPostcode
+    ClientSenderStreet
+    CollectiveCopyMark
+    CompanyAccountingCompanyId
+    CompanyAccountingExternalStoreNo
+    CompanyAccountingMatchCode
+    CompanyAccountingStoreNo
+    CompanyAccountingStoreNoAlt
+    CompanyBankAccountHolder
+    CompanyBankAccountNumber
+    CompanyBankBIC
+    CompanyBankBLZ
+    CompanyBankIBAN
+    CompanyCode
+    CompanyDeliveryCompanyId
+    CompanyDeliveryExternalStoreNo
+    CompanyDeliveryMatchCode
+    CompanyDeliveryStoreNo
+    CompanyDeliveryStoreNoAlt
+    CompanyInvoiceCompanyId
+    CompanyInvoiceExternalStoreNo
+    CompanyInvoiceMatchCode
+    CompanyInvoiceStoreNo
+    CompanyInvoiceStoreNoAlt
+    CompanyVatNo
+    CompleteDelivery
+    ConsigneeAdditionalName
+    ConsigneeAddress
+    ConsigneeCity
+    ConsigneeCompanyName
+    ConsigneeTaxNumber
+    ConsigneeVatNumber
+    ConsigneeVatNumberCountry
+    ConsigneeZip
+    ConsignorAddress
+    ConsignorCity
+    ConsignorCompanyName
+    ConsignorTaxNumber
+    ConsignorVatNumber
+    ConsignorVatNumberCountry
+    ConsignorZip
+    CreditDays
+    creditorCity
+    creditorCountry
+    creditorEmail
+    creditorFax
+    creditorName
+    creditorPhone
+    creditorStreet
+    creditorTaxId
+    creditorVatId
+    creditorZipcode
+    currency
+    CurrencyCode
+    CurrencyID
+    Currency_109
+    CustomerInvoiceExternalCompanyId
+    CustomerInvoiceExternalStoreNo
+    CustomerInvoiceMatchCode
+    CustomerInvoiceStoreNo
+    CustomerInvoiceStoreNoAlt
+    customerNo
+    CustomerVatId
+    [Date]
+    dateof
+    dateOfShipping
+    debitorCity
+    debitorName
+    debitorStreet
+    debitorVatId
+    debitorZipcode
+    DeliverNoteNo
+    DeliveryAdditionalAddressName
+    DeliveryAddressAddressName
+    DeliveryAddressAddressNameAdditional
+    deliveryaddressCity
+    DeliveryAddressCustomerNumber
+    DeliveryAddresses
+    deliveryaddressName1
+    deliveryaddressPostalcode
+    deliveryaddressStreet
+    DeliveryAddressTaxNumber
+    DeliveryAddressVATID
+    DeliveryAddress_PostalCodeAndCity
+    DeliveryAdressEMail
+    DeliveryAdressKundenName1
+    DeliveryAdressName2
+    DeliveryAdressName2Strasse
+    DeliveryAdressPLZ
+    DeliveryAdressTelefonnummer
+    DeliveryCity
+    DeliveryContactEmail
+    DeliveryContactName
+    DeliveryDate
+    DeliveryFormerPin
+    DeliveryLocalCourt
+    DeliveryMailAddress
+    DeliveryMarkDateReceipt
+    DeliveryName
+    DeliveryName1
+    DeliveryNoteDate
+    DeliveryNoteNo
+    DeliveryNoteNumber
+    DeliveryPositionNo
+    DeliveryPostalCode
+    DeliveryPostCode
+    DeliveryStreet
+    DeliveryVatId
+    Delivery_AddressCountryName
+    Delivery_Address_AddOn
+    Delivery_Address_Name
+    Delivery_Address_Street
+    DestinationDepartment
+    DestinationDepartmentNo
+    DestinationLocation
+    DestinationLocationNo
+    DestinationProject
+    DestinationProjectNo
+    DocumentNo
+    DueDate
+    EF121
+    EF122
+    EF123
+    EF124
+    EF125
+    EF126
+    EF127
+    EF128
+    EF130
+    EF131
+    EF132
+    EF133
+    EF134
+    EF135
+    EF136
+    EF137
+    EF138
+    EF139
+    EF175
+    EF176
+    EF177
+    EF336
+    EKP1
+    EKP2
+    EKP3
+    EKP4
+    EKP5
+    EKP7
+    Emailadresse
+    EmpfaengerAdresszeileZwei
+    EmpfaengerAnsprechpartner
+    EmpfaengerEinrichtung
+    EmpfaengerLand
+    EmpfaengerOrt
+    EmpfaengerPLZ
+    EmpfaengerStrasse
+    EmploeeCode
+    EmploeeName
+    EndOfCashDiscountPeriod
+    Ersteller
+    ExporterCity
+    ExporterContact
+    ExporterCountry
+    ExporterCustomerNumber
+    ExporterName1
+    ExporterNameAdditional
+    ExporterPostcode
+    ExporterStreet
+    ExternalReference
+    Ext_InvoiceReferences_invoicereference_cdb_partner_id
+    Ext_InvoiceReferences_invoicereference_cost_center
+    Ext_InvoiceReferences_invoicereference_debitor_nr
+    Ext_InvoiceReferences_invoicereference_kreditor_nr
+    Ext_InvoiceReferences_invoicereference_lieferanten_nr
+    Ext_InvoiceReferences_invoicereference_mandants_nr
+    Ext_InvoiceReferences_invoicereference_supplier_id
+    Ext_InvoiceReferences_sender_customer_no
+    Ext_InvoiceReferences_sender_name
+    Ext_TransportVoucher_cdb_partner_id
+    Ext_TransportVoucher_invoicereference_cost_center
+    Ext_TransportVoucher_invoicereference_debitor_nr
+    Ext_TransportVoucher_invoicereference_kreditor_nr
+    Ext_TransportVoucher_invoicereference_lieferanten_nr
+    Ext_TransportVoucher_invoicereference_mandants_nr
+    Ext_TransportVoucher_invoicereference_supplier_id
+    Ext_TransportVoucher_sender_account_bic
+    Ext_TransportVoucher_sender_account_iban
+    Ext_TransportVoucher_sender_customer_no
+    Ext_TransportVoucher_sender_name
+    Ext_TransportVoucher_sender_ustid
+    Ext_TransportVoucher_sender_website
+    Ext_TransportVoucher_status_importprofile_name
+    Ext_VoucherInfo_additional_info
+    Ext_VoucherInfo_amount_invoice_gross
+    Ext_VoucherInfo_amount_invoice_net
+    Ext_VoucherInfo_original_invoice_no
+    Ext_VoucherInfo_sender_invoicetype_additional_info
+    Ext_VoucherInfo_sender_invoicetype_name
+    Ext_VoucherInfo_voucher_external_no
+    Ext_VoucherInfo_voucher_internal_no
+    fileLogicalname
+    FileName
+    filetype
+    Filiale
+    FinalPaymentMark
+    FIN_DUE_DATE
+    FIN_PAYMENT_METHOD
+    General_CurrencyID
+    General_InvoiceCurrencyID
+    General_InvoiceDate
+    General_InvoiceFileName
+    General_InvoiceNo
+    General_InvoiceTypeID
+    General_LanguageID
+    General_PaymentCondition
+    General_PaymentMethodID
+    General_PerformancePeriodFrom
+    General_PerformancePeriodTo
+    General_SenderSubsidiaryExternalKey
+    General_StoreNo
+    General_Summary_GrossAmount
+    General_Summary_NetAmount
+    General_Summary_RoundingAmount
+    General_Summary_VatAmount
+    General_Summary_VatRate
+    General_VoucherType
+    Greenpoint
+    grossAmount
+    GrossAmount_1
+    GrossAmount_Invoice
+    GrossLineTotal
+    GrossUnitPriceAmount
+    GrossUnitPriceVAT
+    GrossWeightKg
+    HauptzahlungskonditionenSkonto
+    HauptzahlungskonditionenZahlungsfrist
+    HauptzahlungskonditionenZahlungskondition
+    Header
+    HeadInformation
+    HeadInformationCurrency
+    HeadInformationInvoiceDate
+    HeadInformationInvoiceNumber
+    HeadInformationLanguage
+    HeadInformationVoucherType
+    HeadInformation_InvoiceDate
+    HeadInformation_InvoiceNo
+    HeadInformation_Language
+    HeadInformation_PaymentCondition
+    HeadInformation_Reference
+    HeadInformation_StoreNo
+    HeadInformation_VoucherTypeID
+    Herkunft
+    IdentifierEAN
+    IdentifierGLN
+    IdentifierNAD
+    importversion
+    INF_INVOICE_CURRENCY
+    INF_INVOICE_DATE
+    INF_INVOICE_NO
+    INF_INVOICE_SUM_TOTAL
+    INF_INVOICE_TOTAL
+    INF_INVOICE_TYPE
+    INF_ORIGINATOR_CITY
+    INF_ORIGINATOR_NAME
+    INF_ORIGINATOR_NO
+    INF_ORIGINATOR_TAX_ID
+    INF_ORIGINATOR_ZIP
+    INF_RECIPIENT_CITY
+    INF_RECIPIENT_NAME
+    INF_RECIPIENT_NO
+    INF_RECIPIENT_TAX_ID
+    INF_RECIPIENT_ZIP
+    INF_RETURN_MEMO
+    INVOFICE_FOOTER_PAYMENT_PERIOD
+    INVOFICE_HEADER_RANGE_FROM
+    INVOFICE_HEADER_RANGE_TO
+    INVOFICE_HEADER_RECIPIENT_ERP_NO
+    InvoiceAdditionalDocumentType
+    InvoiceAdressFaxNr
+    InvoiceAdressLand
+    InvoiceAmountChangingItemsChangingAmountName
+    InvoiceAmountChangingItemsNetValue
+    InvoiceAmountChangingItemsTaxRate
+    InvoiceCity
+    InvoiceCurrency
+    InvoiceDate
+    InvoiceDocumentsVoucherFiles
+    InvoiceDocumentsZipFile
+    InvoiceDueDate
+    InvoiceGross
+    InvoiceItemArticleDescription
+    InvoiceItemArticleNo
+    InvoiceItemCode
+    InvoiceItemDescriptions
+    InvoiceItemGoodsGroup
+    InvoiceItemGrossAmount
+    InvoiceItemNetAmount
+    InvoiceItemPriceUnit
+    InvoiceItemProductDescription
+    InvoiceItemQuantity
+    InvoiceItems
+    InvoiceItemUnitPrice
+    InvoiceItemUnitPriceNet
+    InvoiceItemVatAmount
+    InvoiceItemVatPercent
+    InvoiceItemVATRate
+    InvoiceItem_AlternatePosNr
+    InvoiceItem_Amount
+    InvoiceItem_Description
+    InvoiceItem_GrossAmount
+    InvoiceItem_NetAmount
+    InvoiceItem_PosNr
+    InvoiceItem_QuantityX
+    InvoiceItem_UnitPrice
+    InvoiceItem_VatAmount
+    InvoiceItem_VatID
+    InvoiceItem_VatRate
+    invoiceLanguage
+    InvoiceLineID
+    InvoiceMwst
+    InvoiceName
+    InvoiceNetto
+    invoiceNo
+    InvoiceNr
+    InvoiceNumber
+    InvoiceOrderNumber
+    InvoicePaymentMethod
+    InvoicePostalCode
+    InvoiceQuantity
+    InvoiceRecipientNumber
+    InvoiceReference
+    InvoiceStoreNo
+    InvoiceStreet
+    InvoiceSubTotalAmount
+    InvoiceSubTotalWithTaxAmount
+    InvoiceSumGrossAmount
+    InvoiceSumNetAmount
+    InvoiceSumVatAmount
+    InvoiceTaxRate
+    InvoiceTotalAmount
+    InvoiceTotalTax
+    InvoiceType
+    InvoiceTypeId
+    InvoiceTypeID_104
+    InvoiceTypeName
+    invoiceVoucheramount
+    invoiceVoucherdate
+    invoiceVoucherno
+    invoiceVouchertype
+    INVOICE_BILLING_ADDRESS
+    INVOICE_BILLING_CITY
+    INVOICE_BILLING_NAME
+    INVOICE_BILLING_ZIP
+    Invoice_CashAllowPercent
+    Invoice_Currency
+    Invoice_CurrencyCode
+    Invoice_CustomerNo
+    Invoice_Date
+    INVOICE_DELIVERY_ADDRESS
+    INVOICE_DELIVERY_CITY
+    INVOICE_DELIVERY_CUSTOMER_NO
+    INVOICE_DELIVERY_NAME
+    INVOICE_DELIVERY_ZIP
+    Invoice_DueDate
+    Invoice_ExternalInvoiceNo
+    INVOICE_FOOTER_PAYMENT_DISCOUNT_PERCENT
+    INVOICE_FOOTER_PAYMENT_DUE_DATE
+    INVOICE_FOOTER_PAYMENT_TYPE
+    INVOICE_HEADER_RECIPIENT_CUSTOMER_NO
+    INVOICE_HEADER_RECIPIENT_IBAN
+    INVOICE_HEADER_VOUCHER_DATE
+    INVOICE_HEADER_VOUCHER_FORMAT
+    INVOICE_HEADER_VOUCHER_NO
+    INVOICE_HEADER_VOUCHER_TYPE
+    Invoice_No
+    Invoice_PerformancePeriod
+    Invoice_PerformancePeriodFrom
+    Invoice_PerformancePeriodTo
+    INVOICE_PERIOD_End
+    INVOICE_PERIOD_Start
+    Invoice_RecipientEmail
+    Invoice_RecipientPhoneNo
+    Invoice_RecipientVatId
+    Invoice_SenderEmail
+    Invoice_SenderPhoneNo
+    Invoice_SenderVatId
+    INVOICE_SENDER_ADDRESS
+    INVOICE_SENDER_BIC
+    INVOICE_SENDER_CITY
+    INVOICE_SENDER_EMAIL
+    INVOICE_SENDER_IBAN
+    INVOICE_SENDER_NAME
+    INVOICE_SENDER_UST_ID
+    INVOICE_SENDER_ZIP
+    Invoice_StoreNo
+    INVOICE_SUMMARY_TOTAL_AMOUNT
+    INVOICE_SUMMARY_TOTAL_GROSS
+    INVOICE_SUMMARY_TOTAL_NET
+    INVOICE_SUMMARY_VAT
+    INVOICE_SUMMARY_VAT_RATE
+    Invoice_Total
+    Invoice_TotalAmount
+    Invoice_VoucherType
+    Invoice_VoucherTypeId
+    IsInvoice
+    itemAdditionalArticleDescription
+    itemDescription
+    itemGrossamount
+    itemInvoiceItemStoreNo
+    itemNetamount
+    itemNo
+    ItemNumber
+    itemPosition
+    itemQuantity
+    itemTaxrate
+    itemUnitPriceNet
+    ITM_ITEM_DESCRIPTION
+    ITM_ITEM_PRICE_GROSS
+    ITM_ITEM_PRICE_NET
+    ITM_ITEM_PRICE_TYPE
+    ITM_ITEM_STORE_NO
+    ITM_ITEM_TAX_RATE
+    KontierungSatz
+    Kostenstelle
+    KreditorEM3
+    language
+    Leistungsbeginn
+    Leistungsende
+    LF2
+    Lieferantenartikelnummer
+    LineItemAmount
+    LineItemAmountWithTax
+    LineItem_DeliveryDate
+    LineItem_Description
+    LineItem_EAN
+    LineItem_GoodsGroup
+    LineItem_OrderQuantity
+    LineItem_PriceUnit
+    LineItem_SenderArticleNumber
+    LineItem_Tax
+    LineItem_TotalPriceNet
+    LineItem_TotalPriceNet_PerUnit
+    LineItem_UnitPrice
+    MAMERArticleID
+    MANDANT
+    MANDANTENID
+    ManufactoredByWholesaler
+    Mehrwertsteuer
+    Mengeneinheit
+    MwStBetrag
+    MwStSatz
+    netAmount
+    NetAmount_1
+    NetAmount_x_Rate_1
+    Nettobetrag
+    orderNo
+    OrderReference
+    OriginalFileType
+    OriginalInvoice
+    OTH_ORIGINATOR_EMAIL
+    OTH_ORIGINATOR_IBAN
+    OTH_ORIGINATOR_PHONE
+    OTH_PERFORMANCE_PERIOD
+    PaymentCondition
+    PaymentConditions
+    PaymentConditionsCashDiscountDays
+    PaymentConditionsCashDiscountPercent
+    PCR
+    PerformancePeriod
+    PerformancePeriodEnd
+    PerformancePeriodEndDate
+    PerformancePeriodEndTime
+    PerformancePeriods
+    PerformancePeriodStart
+    PerformancePeriodStartDate
+    PerformancePeriodStartTime
+    PerformancePeriodStop
+    PerformancePeriodType
+    PiecePrice
+    Positioncode
+    PositionDescription
+    Positionsart
+    Positionsartwechsel
+    Positionsbruttobetrag
+    Positionsmenge
+    Positionsnettobetrag
+    Positionsnummer
+    Positionssatz
+    Positionstext
+    Positionswaehrung
+    Positionszahlungskondition
+    Positionszusatztext
+    PostalAddress_Address
+    PostalAddress_Mailbox
+    PostalAddress_Name
+    PostalAddress_PostalCodeAndCity
+    Pos_ArtikelNr_701
+    Pos_Artikel_Name_710
+    Pos_Mwstsatz_716
+    Pos_Mwst_715
+    Pos_Preis_Brutto_714
+    Pos_Preis_Netto_713
+    PriceAmount_Net
+    Program
+    Provider
+    PurchaserAccountNo
+    quantity
+    QuantityTypeUnit
+    QuantityValue
+    Quittungsart
+    ReceiverAddressGLN
+    ReceiverAddressSupplierNumber
+    ReceiverAlternateAddress_ExternalNumber
+    ReceiverAlternateAddress_Name
+    ReceiversVoucherNo
+    Receiver_Address
+    Receiver_AddressDescription
+    Receiver_CountryID
+    Receiver_Name
+    Receiver_PostalCode
+    Receiver_Townname
+    RechnungsBetrag_105
+    RechnungsdatumMonat
+    RechnungsdatumTag
+    RechnungsDatum_101
+    Rechnungsempf
+    RechnungsNummer_100
+    Rechnung_Absender_Land_306
+    Rechnung_Absender_Name_305
+    Rechnung_Absender_Ort_308
+    Rechnung_Absender_PLZ_302
+    Rechnung_Absender_Strasse_301
+    Rechnung_Empf
+    ReferenceArrivalNumber
+    ReferenceDate
+    ReferenceInvoiceVoucherNo
+    ReferenceNo
+    ReferenceOrderNo
+    Releaser
+    Satzart
+    SelfBillingMark
+    SellerAdditionalName
+    SellerAddress
+    SellerCity
+    SellerCompanyName
+    SellerPhoneNumber
+    SellerTaxNumber
+    SellerVatNumber
+    SellerVatNumberCountry
+    SellerZip
+    SenderAdditionalAddressName
+    SenderAddress
+    SenderAddressAddress1
+    SenderAddressCity
+    SenderAddressCountryCode
+    SenderAddresses
+    SenderAddressName
+    SenderAddressName2
+    SenderAddressName3
+    SenderAddressName4
+    SenderAddressStreet
+    SenderAddressTaxCode
+    SenderAddressVATIdentificationNumber
+    SenderAddressZipCode
+    SenderAddress_Email
+    SenderAddress_IBAN
+    SenderAddress_PostalCodeAndCity
+    SenderCity
+    SenderFormerPin
+    SenderGln
+    SenderLocalCourt
+    SenderMailAddress
+    SenderName
+    SenderName1
+    SenderPostalCode
+    SenderPostCode
+    SenderReference
+    SenderStreet
+    SenderVatId
+    SenderVatNo
+    Sender_Abteilung_1
+    Sender_Abteilung_2
+    Sender_AccountNumber
+    Sender_Address
+    Sender_AddressDescription
+    Sender_BIC
+    Sender_BLZ
+    Sender_CountryID
+    Sender_Herr_Frau
+    Sender_IBAN
+    Sender_Name
+    Sender_Ort
+    Sender_PLZ
+    Sender_PostalCode
+    Sender_Strasse
+    Sender_TaxNumber
+    Sender_TownName
+    Sender_VATRegistrationNo
+    Sender_Vorname
+    ServiceProviderCustomerNo
+    shippingOrderNo
+    ShipTo_Address
+    ShipTo_AddressDescription
+    ShipTo_CountryID
+    ShipTo_Name
+    ShipTo_PostalCode
+    ShipTo_TownName
+    SingleFormattedTaxAmount
+    SingleFormattedTaxRate
+    SingleFormattedTotalValueConstantAverageTaxRate
+    SingleUnFormattedConstantTaxRate
+    SingleUnFormattedGrossAmount
+    SingleUnFormattedNetAmount
+    SingleUnFormattedVatAmount
+    STB2Subtype
+    STB2Type
+    STB2_AdditionaInformation
+    STB2_BookingMonth
+    STB2_BookingYear
+    STB2_UsageType
+    STB3SubType
+    STB3_BookingYear
+    STB3_Type
+    STB3_UsageType
+    StockEntryMonth
+    StoredAtCustomerMark
+    storeNo
+    StoreNo_102
+    SU1_INFO_SUM_TAX_RATE
+    SU1_INFO_SUM_VALUE_GROSS
+    SU1_INFO_SUM_VALUE_NET
+    SU1_INFO_SUM_VALUE_VAT
+    SumAmountGross
+    sumAmountGrossamount
+    SumAmountGrossItemSum
+    SumAmountItems_GrossAmount
+    SumAmountItems_NetAmount
+    SumAmountItems_TaxAmount
+    SumAmountItems_TaxRate
+    SumAmountNet
+    SumAmounts
+    SumAmounts_Gross
+    SumAmounts_ItemType
+    SumAmounts_Level
+    SumAmounts_Net
+    SumAmounts_TaxRate
+    SumAmounts_TaxType
+    SumAmounts_VAT
+    SumAmount_GrossAmount
+    SumAmount_Level
+    SumAmount_NetAmount
+    SumAmount_Positions_TaxRate
+    SumAmount_Total_TaxRate
+    SumAmount_VatAmount
+    SumAmount_VatID
+    sumGrossAmount
+    Summenart
+    Summensatz
+    sumNetAmount
+    sumNetAmountTaxFree
+    sumTaxAmount
+    TableDescription1
+    TableDescription2
+    TableDescription3
+    TableDescription4
+    TableDescription5
+    TableGrossAmount
+    TableGroupingDescription
+    TableMeasureUnit
+    TableMultiPartNumber1
+    TableMultiPartNumber2
+    TableMultiPartNumber3
+    TableMultiPartNumber4
+    TableMultiPartNumber5
+    TableNetAmount
+    TableQuantity
+    TableShipToPartyNumber
+    TableTaxRate
+    TableUnitPriceNet
+    TableVatAmount
+    TaxBaseValue
+    taxcode
+    taxRate
+    Tax_1
+    Text
+    TextFreitextAdresse
+    TotalAmount
+    TotalGrossAmount
+    TotalNetAmount
+    TotalNetAmountExcludingTax
+    TotalPriceNet
+    TotalVAT
+    TotalVatAmount
+    unit
+    UnitPrice
+    UnitPriceNet
+    UserDefinedField1
+    UserDefinedField2
+    UserDefinedField3
+    UserDefinedField4
+    UserDefinedField5
+    UserDefinedField6
+    UserDefinedField7
+    UserDefinedField8
+    ValuationMark
+    Variantennummer
+    VAT
+    VatAmount
+    vatrate
+    VatRatePercent
+    VAT_Category
+    Verpackung
+    VoucherDate
+    VoucherFiles
+    VoucherNo
+    voucherType
+    VoucherType_103
+    VOUCHER_ItemArticleGroup
+    VOUCHER_ItemGoodsGroup
+    ZI103
+    ZI104
+    ZI105
+    ZI107
+    ZI1101
+    ZI111
+    ZI112
+    ZI113
+    ZI114
+    ZI120
+    ZI1206
+    ZI1209
+    ZI1210
+    ZI129
+    ZI145
+    PerformancePeriodFrom
+    PerformancePeriodTo
+    InvoiceTotalAmountVAT
+    InvoicePositionTaxAmount
+    SAPCostCenter
+    SenderIBAN
+
+End Enum
+
+''' <summary>
+''' The VAT type written into the rows of the v1 parsers: Taxable18Or20 for amounts with a tax rate,
+''' NullRate for totals over all rates (SumAmountVATTypes.AmountInternal).
+''' </summary>
+Public Enum VATTypeEnum
+    Taxable18Or20 = EM3Invoice.SumAmountVATTypes.Normal
+    NullRate = EM3Invoice.SumAmountVATTypes.None
+End Enum
+
+''' <summary>
+''' Invoice type IDs that a parser takes from here instead of writing the number.
+''' </summary>
+Public Enum InvoiceTypeEnumeration
+    AmazonAdvertising = 112
 End Enum
 End Namespace
