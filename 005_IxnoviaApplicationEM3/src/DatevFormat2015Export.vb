@@ -76,8 +76,8 @@ Public Class DatevFormat2015Export
             If exportRows Is Nothing OrElse exportRows.Count = 0 Then
                 Dim newRow As DataSession.tabDatevFormat2015ExportRow = _session.DataSet.tabDatevFormat2015Export.NewtabDatevFormat2015ExportRow
                 newRow.ExportID = exportID
-                newRow.DocumentLink = DatevDocumentLinkTypes.Export_nothing
-                newRow.ExportModeID = DatevFormatExportModeTypes.Export_file_no_auto_Upload
+                newRow.DocumentLink = DatevDocumentLinkTypes.Nicht_übernehmen
+                newRow.ExportModeID = DatevFormatExportModeTypes.Bereitstellung_der_Dateien_für_Import_nach_Datev
                 newRow.ExportPath = ""
                 newRow.UseDeliveryDate = False
                 newRow.AdjustDeliveryDate = False
@@ -158,7 +158,7 @@ Public Class DatevFormat2015Export
         ' Checked before anything is written, so an auto-upload profile without an upload program
         ' path fails without producing files.
         If _session.Parent.GeneralSettings.GeneralSettingsRow.DatevAutoImportProgrammPath.Trim = "" AndAlso
-            exportRow.ExportModeID = DatevFormatExportModeTypes.Upload_file_auto_via_Datev_SCP Then
+            exportRow.ExportModeID = DatevFormatExportModeTypes.Erzeugte_Dateien_automatisch_nach_Datev_einlesen Then
             Throw New WriteDatevFileFailedException("Der Pfad für den automatischen Upload der Datev-Datei wurde nicht angegeben.")
         End If
 
@@ -183,7 +183,7 @@ Public Class DatevFormat2015Export
         Dim creditorMasterDataFiles As List(Of String) = _session.DatevCreditorMasterDataWriter.Write_DatevRewePro(earliestDate, exportRow.ExportPath)
 
         Select Case exportRow.ExportModeID
-            Case DatevFormatExportModeTypes.Export_file_no_auto_Upload
+            Case DatevFormatExportModeTypes.Bereitstellung_der_Dateien_für_Import_nach_Datev
                 For Each item In zusaRows
                     With item
                         ' Every mode sets the same status and text, which says the invoice is
@@ -196,7 +196,7 @@ Public Class DatevFormat2015Export
                         .AcceptChanges()
                     End With
                 Next
-            Case DatevFormatExportModeTypes.Export_zipped_file_no_auto_Upload
+            Case DatevFormatExportModeTypes.Bereitstellung_der_Dateien_für_Versand_als_Zip_Datei
                 ' Zips the whole export folder into a file in that same folder. For example,
                 ' mandate 1234 with periods March to May 2015 gives "1234_032015_052015.zip".
                 ' CreateFromDirectory throws if a zip of that name already exists.
@@ -211,7 +211,7 @@ Public Class DatevFormat2015Export
                 Next
             ' Master data files are uploaded before the booking files. Only this mode also sets
             ' FibuEntryDate.
-            Case DatevFormatExportModeTypes.Upload_file_auto_via_Datev_SCP
+            Case DatevFormatExportModeTypes.Erzeugte_Dateien_automatisch_nach_Datev_einlesen
                 Threading.Thread.Sleep(5)
                 _session.OnProgressNext("Stammdaten exportieren...Datev-Dateien nach Datev hochladen")
                 _session.DatevLoad.UploadToDatev(creditorMasterDataFiles, exportRow.ExportPath)

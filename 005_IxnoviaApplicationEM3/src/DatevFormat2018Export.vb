@@ -222,7 +222,7 @@ Public Class DatevFormat2018Export
 
         ' Checked before this method writes any file, so a missing upload path in direct mode
         ' aborts with nothing exported.
-        If Me._session.Parent.GeneralSettings.GeneralSettingsRow.DatevAutoImportProgrammPath.Trim() = "" AndAlso exportRow.ExportModeID = CInt(DatevFormatExportModeTypes.direkt_nach_Datev_uebertragen) Then
+        If Me._session.Parent.GeneralSettings.GeneralSettingsRow.DatevAutoImportProgrammPath.Trim() = "" AndAlso exportRow.ExportModeID = CInt(DatevFormatExportModeTypes.Erzeugte_Dateien_automatisch_nach_Datev_einlesen) Then
             Throw New WriteDatevFileFailedException("Der Pfad für den automatischen Upload der Datev-Datei wurde nicht angegeben.")
         End If
 
@@ -251,7 +251,7 @@ Public Class DatevFormat2018Export
         ' An ExportModeID matching none of the cases leaves the invoices untouched, yet the
         ' result is still returned.
         Select Case exportRow.ExportModeID
-            Case CInt(DatevFormatExportModeTypes.nur_Datev_Dateien_erstellen)
+            Case CInt(DatevFormatExportModeTypes.Bereitstellung_der_Dateien_für_Import_nach_Datev)
 
                 For Each currentZusa In zusaRows
                     Dim currentZusaToUpdate = currentZusa
@@ -271,7 +271,7 @@ Public Class DatevFormat2018Export
                     End With
                 Next
 
-            Case CInt(DatevFormatExportModeTypes.nur_Datev_Dateien_pro_Kunde_erstellen)
+            Case CInt(DatevFormatExportModeTypes.Bereitstellung_der_Dateien_für_Versand_als_Zip_Datei)
                 ' The name is the mandate number plus the first and last booking periods. For
                 ' example, mandate 1234 exported for March to May 2018 gives
                 ' 1234_032018_052018.zip inside the export path.
@@ -294,7 +294,7 @@ Public Class DatevFormat2018Export
                     End With
                 Next
 
-            Case CInt(DatevFormatExportModeTypes.direkt_nach_Datev_uebertragen)
+            Case CInt(DatevFormatExportModeTypes.Erzeugte_Dateien_automatisch_nach_Datev_einlesen)
                 Threading.Thread.Sleep(5)
                 Me._session.OnProgressNext("Stammdaten exportieren...Datev-Dateien nach Datev hochladen")
 

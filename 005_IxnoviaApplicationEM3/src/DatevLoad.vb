@@ -43,7 +43,7 @@ Friend Class DatevLoad
 
 		Dim currentProgressbarValue As Integer = 1
 
-		Me._session.OnProgressInit("Datev-Dateien nach Datev hochladen...", 0, currentProgressbarValue)
+		Me._session.OnProgressInit("Datev-Dateien nach Datev hochladen...", 0, currentProgressbarValue, False)
 
 		'-- Testen, ob Datev von einer anderen Anwendung offen ist --
 		Dim datevProcess() As Process = Process.GetProcessesByName("KrStapV")

@@ -185,8 +185,8 @@ Public Class ImapImport
         End Try
 
         'create client
-        Dim oauth2 = New SaslMechanismOAuth2(emailAddress:=account,
-                                     accessToken:=result.AccessToken)
+        Dim oauth2 = New SaslMechanismOAuth2(userName:=account,
+                                     auth_token:=result.AccessToken)
         Using client As New ImapClient
 
             ' SslOnConnect expects a port that uses TLS from the start, e.g. 993.

@@ -29,7 +29,7 @@ Public Class InvoiceInformation
             voucherTypeTable.Columns.Add("ID", GetType(Integer))
             voucherTypeTable.Columns.Add("Name", GetType(String))
             Dim row As DataRow
-            For Each voucherType As Base.VoucherType In {Base.VoucherType.Rechnung, Base.VoucherType.Gutschrift, Base.VoucherType.Rechnungskorrektur}
+            For Each voucherType As Global.EM3.V2.Base.VoucherType In {Global.EM3.V2.Base.VoucherType.Rechnung, Global.EM3.V2.Base.VoucherType.Gutschrift, Global.EM3.V2.Base.VoucherType.Rechnungskorrektur}
                 row = voucherTypeTable.NewRow
                 row.Item("ID") = voucherType.ID
                 row.Item("Name") = voucherType.Name
@@ -48,7 +48,7 @@ Public Class InvoiceInformation
             currencyTable.Columns.Add("Name", GetType(String))
             Dim row As DataRow
             ' ID -1 is left out of the selection list.
-            For Each currencyItem As Base.Currency In (From current As Base.Currency In Base.Currency.All Where CInt(current.ID) <> -1)
+            For Each currencyItem As Global.EM3.V2.Base.Currency In (From current As Global.EM3.V2.Base.Currency In Global.EM3.V2.Base.Currency.All Where CInt(current.ID) <> -1)
                 row = currencyTable.NewRow
                 row.Item("ID") = currencyItem.ID
                 row.Item("Name") = currencyItem.Code
@@ -76,7 +76,7 @@ Public Class InvoiceInformation
             paymentMethodTable.Columns.Add("ID", GetType(Integer))
             paymentMethodTable.Columns.Add("Name", GetType(String))
             Dim row As DataRow
-            For Each paymentMethod As Base.PaymentMethod In {Base.PaymentMethod.Bankeinzug, Base.PaymentMethod.Bar, Base.PaymentMethod.Kreditkarte, Base.PaymentMethod.Ueberweisung}
+            For Each paymentMethod As Global.EM3.V2.Base.PaymentMethod In {Global.EM3.V2.Base.PaymentMethod.Bankeinzug, Global.EM3.V2.Base.PaymentMethod.Bar, Global.EM3.V2.Base.PaymentMethod.Kreditkarte, Global.EM3.V2.Base.PaymentMethod.Ueberweisung}
                 row = paymentMethodTable.NewRow
                 row.Item("ID") = paymentMethod.ID
                 row.Item("Name") = paymentMethod.Name

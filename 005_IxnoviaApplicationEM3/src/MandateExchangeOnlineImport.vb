@@ -35,7 +35,7 @@ Public Class MandateExchangeOnlineImport
             Dim exchangeOnlineImportRows As List(Of DataSession.tabExchangeOnlineImportSettingsRow) =
             (From CurrentRow As DataSession.tabExchangeOnlineImportSettingsRow In _sessionDataSet.tabExchangeOnlineImportSettings Where CurrentRow.IsValidRow AndAlso CurrentRow.ImportID = importID).ToList
 
-            Dim exchangeOnlineImportRow As DataSession.tabExchangeOnlineImportSettingsRow = Nothing
+            ' The property's own return variable holds the row (a local of the same name is not allowed).
 
             ' With no match, a row with defaults is created and added, so the indexer never
             ' returns Nothing.

@@ -81,16 +81,16 @@ Friend Class ProtocolWriter
         Dim vatID As String = ""
 
         'gibt es eine Tabellenzeile in der sonst leeren Adresstabelle?
-        Dim addrTable As Base.InvoiceDataSet.tabAddressesDataTable = _mandateZusa.Parent.InvoiceDataSet.tabAddresses
+        Dim addrTable As Global.EM3.V2.Base.InvoiceDataSet.tabAddressesDataTable = _mandateZusa.Parent.InvoiceDataSet.tabAddresses
         ' Only sender addresses of this one invoice are considered.
-        Dim addresses As EnumerableRowCollection(Of Base.InvoiceDataSet.tabAddressesRow) =
-            From row As Base.InvoiceDataSet.tabAddressesRow In addrTable
+        Dim addresses As EnumerableRowCollection(Of Global.EM3.V2.Base.InvoiceDataSet.tabAddressesRow) =
+            From row As Global.EM3.V2.Base.InvoiceDataSet.tabAddressesRow In addrTable
             Where row.IsValidRow AndAlso
                   row.InvoiceID = invoiceID AndAlso
-                  row.AddressTypeID = Base.AddressType.SenderAddress.ID
+                  row.AddressTypeID = Global.EM3.V2.Base.AddressType.SenderAddress.ID
 
         'evtl. gleiche Einträge auslassen
-        Dim addrList As List(Of String) = (From address As Base.InvoiceDataSet.tabAddressesRow In addresses
+        Dim addrList As List(Of String) = (From address As Global.EM3.V2.Base.InvoiceDataSet.tabAddressesRow In addresses
                                            Select address.VATID.Trim).Distinct.ToList()
         ' After trimming and Distinct there is at most one "", so this single Remove clears
         ' every blank VAT ID.
@@ -142,8 +142,8 @@ Friend Class ProtocolWriter
 
         'in der Debug-Ansicht verwenden wir genauso eine LINQ-Abfrage und sortieren das
         'Ganze nach dem Absender (damit es lesbar wird)
-        Dim invoices As List(Of Base.InvoiceDataSet.tabZUSARow) =
-                (From currentRow As Base.InvoiceDataSet.tabZUSARow In _mandateZusa.Parent.InvoiceDataSet.tabZUSA
+        Dim invoices As List(Of Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow) =
+                (From currentRow As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow In _mandateZusa.Parent.InvoiceDataSet.tabZUSA
                  Where currentRow.IsValidRow AndAlso
                        currentRow.InvoiceID <> -1 AndAlso
                        currentRow.InvoiceDate.Month = timePeriod.Month AndAlso
@@ -157,7 +157,7 @@ Friend Class ProtocolWriter
         stb.AppendLine(String.Format("  Anzahl Rechnungen:  {0,-10:###,###,##0}", invoices.Count))
         ' The control sum adds TotalInvoiceAmount over the listed invoices. An empty list sums
         ' to 0.
-        stb.AppendLine(String.Format("  Kontrollsumme:      {0,-12:###,###,##0.00}", (From currentInvoice As Base.InvoiceDataSet.tabZUSARow In invoices
+        stb.AppendLine(String.Format("  Kontrollsumme:      {0,-12:###,###,##0.00}", (From currentInvoice As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow In invoices
                                                                                       Select currentInvoice.TotalInvoiceAmount).Sum))
 
 
@@ -167,7 +167,7 @@ Friend Class ProtocolWriter
         ' These widths must match the row formats below, or the columns no longer line up.
         stb.AppendLine(String.Format(" {0,-12}   {1,-20}   {2,-14}   {3,-15}   {4,-10}   {5,-12}   {6,-10}   {7,-10}   {8,-20}",
                                      "Kreditor-Nr.", "Kreditorname", "USt-ID", "Re-Nr.", "Re-Datum", "Gesamtbetrag", "BU-Periode", "Status", "Bemerkung"))
-        For Each invoice As Base.InvoiceDataSet.tabZUSARow In invoices
+        For Each invoice As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow In invoices
 
 
             'Welche Meldung soll angezeigt werden
@@ -321,8 +321,8 @@ Friend Class ProtocolWriter
 
         'in der Debug-Ansicht machen wir genauso eine Abfrage und sortieren das
         'Ganze nach dem Absender (damit es lesbar wird)
-        Dim invoices As List(Of Base.InvoiceDataSet.tabZUSARow) =
-                (From currentRow As Base.InvoiceDataSet.tabZUSARow In _mandateZusa.Parent.InvoiceDataSet.tabZUSA
+        Dim invoices As List(Of Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow) =
+                (From currentRow As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow In _mandateZusa.Parent.InvoiceDataSet.tabZUSA
                  Where currentRow.IsValidRow AndAlso
                        currentRow.InvoiceID <> -1 AndAlso
                        currentRow.InvoiceDate.Month = timePeriod.Month AndAlso
@@ -333,7 +333,7 @@ Friend Class ProtocolWriter
 
         With textDoc
             .AddText(String.Format("Anzahl Rechnungen:  {0,-10:###,###,##0}", invoices.Count))
-            .AddText(String.Format("Kontrollsumme:      {0,-12:###,###,##0.00}", (From currentInvoice As Base.InvoiceDataSet.tabZUSARow In invoices
+            .AddText(String.Format("Kontrollsumme:      {0,-12:###,###,##0.00}", (From currentInvoice As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow In invoices
                                                                                   Select currentInvoice.TotalInvoiceAmount).Sum))
 
             .AddText("")
@@ -342,7 +342,7 @@ Friend Class ProtocolWriter
             .AddTableHeader({"Kreditor-Nr.", "Kreditorname", "USt-ID", "Re-Nr.", "Re-Datum", "Gesamtbetrag", "BU-Periode"},
                             {1, 2, 1, 1, 1, 1, 1},
                             {"L", "L", "L", "L", "L", "R", "L"})
-            For Each invoice As Base.InvoiceDataSet.tabZUSARow In invoices
+            For Each invoice As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow In invoices
 
                 'Den Namen des Kreditors ermitteln. Wenn einer festgelegt ist, sollte man den auch
                 'bekommen. Wenn nicht, wird dieser hier im Programm vergebene Name in den Report geschrieben

@@ -43,14 +43,14 @@ Friend Class Session
     Private _errorLog As ErrorLog = Nothing
     Private _invoicesWithoutAccountingBooking As InvoicesWithoutAccountingBooking = Nothing
     Private _bookingSetWriter As BookingSetWriter = Nothing
-    Private _datevFormat2015Writer As DatevFormat2015Writer = Nothing
+    Private _datevFormat2015Writer As DatevFormat2018Writer = Nothing
     Private _datevFormat2018Writer As DatevFormat2018Writer = Nothing
     Private _billing As Billing = Nothing
     Private _datevLoad As DatevLoad = Nothing
     Private _datevDocumentPackageWriter As DatevDocumentPackageWriter = Nothing
     Private _datevDocumentPackage5Writer As DatevDocumentPackage5Writer = Nothing
     Private _showMatchingInvoiceItem As ShowMatchingInvoiceItem = Nothing
-    Private _datevCreditorMasterDataWriter As DatevCreditorMasterDataWriter = Nothing
+    Private _datevCreditorMasterDataWriter As DatevCreditorMasterData2018Writer = Nothing
     Private _datevCreditorMasterData2018Writer As DatevCreditorMasterData2018Writer = Nothing
     Private _importArchivesLogic As ImportArchivesLogic = Nothing
     Private _exportLogLogic As ExportLogLogic = Nothing
@@ -270,9 +270,9 @@ Friend Class Session
             Return _bookingSetWriter
         End Get
     End Property
-    Friend ReadOnly Property DatevFormat2015Writer() As DatevFormat2015Writer
+    Friend ReadOnly Property DatevFormat2015Writer() As DatevFormat2018Writer
         Get
-            If Not _disposedValue AndAlso _datevFormat2015Writer Is Nothing Then _datevFormat2015Writer = New DatevFormat2015Writer(Me)
+            If Not _disposedValue AndAlso _datevFormat2015Writer Is Nothing Then _datevFormat2015Writer = New DatevFormat2018Writer(Me)
 
             Return _datevFormat2015Writer
         End Get
@@ -324,9 +324,9 @@ Friend Class Session
             Return _showMatchingInvoiceItem
         End Get
     End Property
-    Friend ReadOnly Property DatevCreditorMasterDataWriter() As DatevCreditorMasterDataWriter
+    Friend ReadOnly Property DatevCreditorMasterDataWriter() As DatevCreditorMasterData2018Writer
         Get
-            If Not _disposedValue AndAlso _datevCreditorMasterDataWriter Is Nothing Then _datevCreditorMasterDataWriter = New DatevCreditorMasterDataWriter(Me)
+            If Not _disposedValue AndAlso _datevCreditorMasterDataWriter Is Nothing Then _datevCreditorMasterDataWriter = New DatevCreditorMasterData2018Writer(Me)
 
             Return _datevCreditorMasterDataWriter
         End Get
