@@ -272,11 +272,11 @@ namespace Ixnovia.Formats.PDF.Reader
             bool exited = false;
 
             // Prepare the process to run
-            var pdfConverterFilePath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PdfConverter\\PdfConverter.exe");
+            var pdfConverterFilePath = Path.Combine(Path.GetDirectoryName(typeof(PDF).Assembly.Location), "PdfConverter", "PdfConverter.exe");
             var start = new ProcessStartInfo
             {
                 FileName = pdfConverterFilePath,
-                Arguments = "\"" + pdfFilePath + "\" \"" + csvFilePath + "\"",
+                Arguments = "\"" + pdfFilePath + "\" \"" + csvFilePath + "\"" + (string.IsNullOrEmpty(_Password) ? "" : " \"" + _Password + "\""),
                 CreateNoWindow = true,
                 WindowStyle = ProcessWindowStyle.Hidden
             };
@@ -328,7 +328,7 @@ namespace Ixnovia.Formats.PDF.Reader
         /// </summary>
         /// <param name="searchSmooth">Gibt an, ob die Wörter in den PDFLineItems angrenzender Zeilen betrachtet werden, dabei wird der vertikale Versatz der Zeilen mit einbezogen</param>
         /// <param name="searchDirection">Suchrichtung im Dokument</param>
-        public PDFLineItem SearchFirstWordItem(string firstWord, bool searchSmooth, PDFReader.SearchDirection searchDirection)
+        public PDFLineItem SearchFirstWordItem(string firstWord, bool searchSmooth = false, PDFReader.SearchDirection searchDirection = PDFReader.SearchDirection.Forward)
         {
             return _ItemSearchCore.SearchFirstWordItem(firstWord, searchSmooth, -1, -1, searchDirection);
         }
@@ -340,7 +340,7 @@ namespace Ixnovia.Formats.PDF.Reader
         /// <param name="containingString">Der String, den das PDFLineItem enthalten soll</param>
         /// <param name="searchSmooth">Gibt an, ob die Wörter in den PDFLineItems angrenzender Zeilen betrachtet werden, dabei wird der vertikale Versatz der Zeilen mit einbezogen</param>
         /// <param name="searchDirection">Suchrichtung im Dokument</param>
-        public List<PDFLineItem> SearchContainingItems(string containingString, bool searchSmooth, PDFReader.SearchDirection searchDirection)
+        public List<PDFLineItem> SearchContainingItems(string containingString, bool searchSmooth = false, PDFReader.SearchDirection searchDirection = PDFReader.SearchDirection.Forward)
         {
             return _ItemSearchCore.SearchContainingItems(containingString, searchSmooth, -1, -1, searchDirection);
         }

@@ -186,7 +186,7 @@ namespace Ixnovia.Formats.PDF.Reader
         /// </summary>
         /// <param name="searchSmooth">Gibt an, ob die Wörter in den PDFLineItems angrenzender Zeilen betrachtet werden, dabei wird der vertikale Versatz der Zeilen mit einbezogen</param>
         /// <param name="searchDirection">Suchrichtung im Dokument</param>
-        public PDFLineItem SearchFirstWordItem(string firstWord, bool searchSmooth, PDFReader.SearchDirection searchDirection)
+        public PDFLineItem SearchFirstWordItem(string firstWord, bool searchSmooth = false, PDFReader.SearchDirection searchDirection = PDFReader.SearchDirection.Forward)
         {
             return _ItemSearchCore.SearchFirstWordItem(firstWord, searchSmooth, this.PDFPage.PageNo - 1, this.Index, searchDirection);
         }
@@ -198,7 +198,7 @@ namespace Ixnovia.Formats.PDF.Reader
         /// <param name="containingString">Der String, den das PDFLineItem enthalten soll</param>
         /// <param name="searchSmooth">Gibt an, ob die Wörter in den PDFLineItems angrenzender Zeilen betrachtet werden, dabei wird der vertikale Versatz der Zeilen mit einbezogen</param>
         /// <param name="searchDirection">Suchrichtung im Dokument</param>
-        public List<PDFLineItem> SearchContainingItems(string containingString, bool searchSmooth, PDFReader.SearchDirection searchDirection)
+        public List<PDFLineItem> SearchContainingItems(string containingString, bool searchSmooth = false, PDFReader.SearchDirection searchDirection = PDFReader.SearchDirection.Forward)
         {
             return _ItemSearchCore.SearchContainingItems(containingString, searchSmooth, this.PDFPage.PageNo - 1, this.Index, searchDirection);
         }

@@ -277,12 +277,12 @@ namespace Ixnovia.Formats.PDF.Reader
             }
         }
 
-        public PDFLineItem? SearchFirstWordItem(string firstWord, bool searchSmooth, PDFReader.SearchDirection searchDirection)
+        public PDFLineItem? SearchFirstWordItem(string firstWord, bool searchSmooth = false, PDFReader.SearchDirection searchDirection = PDFReader.SearchDirection.Forward)
         {
             return _ItemSearchCore.SearchFirstWordItem(firstWord, searchSmooth, this.PageNo - 1, -1, searchDirection);
         }
 
-        public List<PDFLineItem> SearchContainingItems(string containingString, bool searchSmooth, PDFReader.SearchDirection searchDirection)
+        public List<PDFLineItem> SearchContainingItems(string containingString, bool searchSmooth = false, PDFReader.SearchDirection searchDirection = PDFReader.SearchDirection.Forward)
         {
             return _ItemSearchCore.SearchContainingItems(containingString, searchSmooth, this.PageNo - 1, -1, searchDirection);
         }

@@ -8,7 +8,7 @@ using System.Collections.Generic;
 using System.Drawing.Text;
 using System.Drawing.Printing;
 using System.Linq;
-using Properties = global::Reader.AddOns.Properties;
+using Properties = global::Ixnovia.Formats.PDF.Reader.AddOns.Properties;
 
 namespace Ixnovia.Formats.PDF.Reader.AddOns
 {

@@ -1,0 +1,122 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using Ixnovia.Formats.PDF.Reader;
+using Ixnovia.Formats.PDF.Reader.PDFTable;
+using Xunit;
+
+namespace EM3.CS.Tests
+{
+    /// <summary>009 PDFReader: reads a PDF through PdfConverter into pages, lines and items, and searches them.</summary>
+    public class PdfReaderTests : IDisposable
+    {
+        private readonly string _folder = PdfTestFiles.NewFolder();
+
+        public void Dispose()
+        {
+            Directory.Delete(_folder, true);
+        }
+
+        private static PDF Read(string pdf, string password = "")
+        {
+            var reader = new PDFReader();
+            return reader.AddPDF(pdf, password);
+        }
+
+        [Fact]
+        public void AddPDF_ReadsPagesLinesAndItemsAtTheirPlaces()
+        {
+            var pdf = PdfTestFiles.WriteWords(Path.Combine(_folder, "invoice.pdf"),
+                new[] { (50.0, 100.0, "Rechnung"), (110.0, 100.0, "4711"), (50.0, 200.0, "Summe"), (300.0, 201.0, "12,50") },
+                new[] { (60.0, 50.0, "Seite") });
+
+            var document = Read(pdf);
+
+            Assert.Equal(2, document.Pages.Count);
+            var page = document.Pages[0];
+            Assert.Equal(new[] { "Rechnung 4711", "Summe 12,50" }, page.Lines.Select(l => string.Join(" ", l.Items.Select(i => i.Text))).ToArray());
+            var amount = page.Lines[1].Items[1];
+            Assert.Equal(300m, amount.Left);
+            Assert.True(amount.Top < 201m && amount.Top + amount.Height > 201m && amount.Width > 20m);
+            Assert.Equal("12,50", document.GetNextPDFLineItemsRight("Summe").Single().Text);
+            Assert.Equal("Seite", document.Pages[1].Lines.Single().Items.Single().Text);
+            Assert.False(File.Exists(Path.Combine(Path.GetTempPath(), "invoice.pdf.csv")));
+        }
+
+        [Fact]
+        public void AddPDF_EncryptedPdf_ReadsWithItsPasswordOnly()
+        {
+            var pdf = PdfTestFiles.Encrypt(PdfTestFiles.WriteWords(Path.Combine(_folder, "plain.pdf"), new[] { (50.0, 100.0, "Geheim") }),
+                Path.Combine(_folder, "locked.pdf"), "s3cret");
+
+            var error = Assert.Throws<Exception>(() => Read(pdf));
+            Assert.Contains("Exitcode=2", error.Message);
+            Assert.Equal("Geheim", Read(pdf, "s3cret").Pages[0].Lines[0].Items[0].Text);
+        }
+
+        [Fact]
+        public void GetTable_TakesTheLinesBetweenHeaderAndFooterThatMeetTheColumnRequirements()
+        {
+            var pdf = PdfTestFiles.WriteWords(Path.Combine(_folder, "items.pdf"), new[]
+            {
+                (50.0, 100.0, "Artikel"), (200.0, 100.0, "Menge"), (300.0, 100.0, "Preis"),
+                (50.0, 120.0, "Cola"), (200.0, 120.0, "2"), (300.0, 120.0, "3,80"),
+                (50.0, 140.0, "Pfand"), (300.0, 140.0, "0,50"),
+                (50.0, 160.0, "Fanta"), (200.0, 160.0, "1"), (300.0, 160.0, "frei"),
+                (50.0, 180.0, "Wasser"), (200.0, 180.0, "6"), (300.0, 180.0, "4,20"),
+                (50.0, 200.0, "Summe"), (100.0, 200.0, "netto"), (300.0, 200.0, "8,50")
+            });
+            var header = new TableTerminationSequence(new List<TableSequenceLine>
+            {
+                new TableSequenceLine(new List<string> { "Artikel", "Menge" }, TableSequenceLine.TableTerminationSequenceSearchMode.BeginsWith)
+            }, false);
+            var footer = new TableTerminationSequence(new List<TableSequenceLine>
+            {
+                new TableSequenceLine(new List<string> { "net" }, TableSequenceLine.TableTerminationSequenceSearchMode.Contains)
+            }, false);
+            var description = new TableDescription("Positionen", new List<TableTerminationSequence> { header }, new List<TableTerminationSequence> { footer },
+                new List<TableColumnDescription>
+                {
+                    new TableColumnDescription("Artikel", 40, 190, TableColumnDescription.ColumnValueRequirements.NoNumber),
+                    new TableColumnDescription("Menge", 190, 290, TableColumnDescription.ColumnValueRequirements.Mandatory),
+                    new TableColumnDescription("Preis", 290, 400, TableColumnDescription.ColumnValueRequirements.NumericalOnly)
+                });
+
+            var table = Read(pdf).GetTable(description);
+
+            // "Pfand" has no Menge, "frei" is no number: neither is a row
+            Assert.Equal(new[] { "Cola|2|3,80", "Wasser|6|4,20" },
+                table.Rows.Select(r => string.Join("|", r.TableCells.Select(c => c.CellValue))).ToArray());
+        }
+
+        [Fact]
+        public void TableSequenceLine_SearchModes_MatchTheirLines()
+        {
+            var pdf = PdfTestFiles.WriteWords(Path.Combine(_folder, "modes.pdf"), new[]
+            {
+                (50.0, 100.0, "Pos"), (100.0, 100.0, "Artikel"), (200.0, 100.0, "Preis"),
+                (50.0, 120.0, "Cola"), (300.0, 120.0, "3,80"),
+                (50.0, 140.0, "Zwischen-"), (100.0, 140.0, "summe"), (300.0, 140.0, "3,80"),
+                (50.0, 160.0, "Total"), (300.0, 160.0, "3,80")
+            });
+            var document = Read(pdf);
+            Func<TableSequenceLine.TableTerminationSequenceSearchMode, string[], string> firstRow = (mode, startWords) =>
+            {
+                var start = new TableTerminationSequence(new List<TableSequenceLine> { new TableSequenceLine(startWords.ToList(), mode) }, false);
+                var table = document.GetTable(new TableDescription("t", new List<TableTerminationSequence> { start }, null,
+                    new List<TableColumnDescription> { new TableColumnDescription("Text", 40, 290) }));
+                return table?.Rows.First().TableCells.Single().CellValue;
+            };
+
+            Assert.Equal("Cola", firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.Complete, new[] { "Pos", "Artikel", "Preis" }));
+            Assert.Null(firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.Complete, new[] { "Pos", "Preis" }));
+            Assert.Equal("Cola", firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.Part, new[] { "Pos", "Preis" }));
+            Assert.Null(firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.BeginsWith, new[] { "Artikel", "Preis" }));
+            Assert.Null(firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.Part, new[] { "Preis", "Pos" }));
+            Assert.Equal("Cola", firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.AllWordsInAnyOrderOrLine, new[] { "Preis", "Pos" }));
+            Assert.Equal("Total", firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.Contains, new[] { "summe" }));
+            Assert.Equal("Total", firstRow(TableSequenceLine.TableTerminationSequenceSearchMode.ContainsAtLeastOneText, new[] { "Rabatt", "Zwischen" }));
+        }
+    }
+}
