@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports DatevCore.DatevInvoice
-Imports DataSession
+Imports Ixnovia.Application.EM3.DataSession
 
 ''' <summary>
 ''' Turns each CompressedBooking into one invoice item for export, keeping the input order.

@@ -1,7 +1,7 @@
 Imports ixnoviaUniversal.Converter
 Imports ixnoviaUniversal.Validators
 Imports EM3.V2.Base.InvoiceDataSet
-Imports EM3.V2.DataSession.DataSession
+Imports Ixnovia.Application.EM3.DataSession
 Imports System.Linq
 
 ''' <summary>
@@ -161,7 +161,7 @@ Public Class DatevDocumentPackage5Export
         Dim exportResult As ExportResult = _session.DatevDocumentPackage5Writer.WriteDatevBookings(exportInfo.ExportPath, zusaRows)
 
         'Wenn der Exportbetrag nicht mit der Summe der Rechnungen aus EM3 übereinstimmt, eine Exception werfen, außer wenn abgebrochen wurde
-        If Math.Abs(sumAmount - exportResult.ExportedBookingSetSum) > 0 AndAlso Not exportResult.Cancel Then
+        If System.Math.Abs(sumAmount - exportResult.ExportedBookingSetSum) > 0 AndAlso Not exportResult.Cancel Then
             ' Any difference between the invoice total and the exported booking total, even one
             ' cent, aborts the export. A cancelled export skips the check. The booking files are
             ' already written at this point, and the invoice status is not yet changed.
@@ -194,7 +194,7 @@ Public Class DatevDocumentPackage5Export
         'Status setzen und Exportdatum
         For Each row In zusaRows
             With row
-                .Status = InvoiceState.bookingvoucherExported
+                .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.bookingvoucherExported
                 MandateZusa.SetStatusInfo(row, "Die " & GetVoucherNameByID(row.VoucherTypeID) & " wurde exportiert." & vbNewLine &
                           "Die " & GetVoucherNameByID(row.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")
                 .ExportDate = Now

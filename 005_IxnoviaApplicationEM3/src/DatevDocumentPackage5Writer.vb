@@ -84,9 +84,9 @@ Friend Class DatevDocumentPackage5Writer
                 ' The limit is 52428800 bytes, that is 50 * 1024 * 1024. A file of exactly 50
                 ' MB passes without a prompt.
                 If fi.Length > 52428800 Then
-                    ' Math.Round rounds to even. A file of 52953088 bytes is 50.5 MB and is
+                    ' System.Math.Round rounds to even. A file of 52953088 bytes is 50.5 MB and is
                     ' shown as "50MB" although it is over the limit.
-                    Dim filesize = Math.Round(fi.Length / 1024 / 1024)
+                    Dim filesize = System.Math.Round(fi.Length / 1024 / 1024)
                     ' Cancel deletes the work directory and the zip and sets cancel. The
                     ' result then carries only Cancel = True, with no counts. OK keeps the
                     ' file and reports it.
@@ -682,7 +682,7 @@ Friend Class DatevDocumentPackage5Writer
                     quantity = GetInvoiceItemQuantity(matchingInvoiceItem)
                 End If
                 ' Zwei Stellen nach Komma kürzen
-                quantity = Math.Truncate(quantity * 100) / 100
+                quantity = System.Math.Truncate(quantity * 100) / 100
 
                 ' Quantity darf nicht 0 sein!
                 If quantity = 0 Then

@@ -175,7 +175,7 @@ Public Class DatevDocumentPackageExport
 #End Region
 
 #Region "Export"
-    Friend Function Export(exportId As Integer, zusaRows As List(Of EM3.V2.Base.InvoiceDataSet.tabZUSARow), sumAmount As Decimal) As ExportResult
+    Friend Function Export(exportId As Integer, zusaRows As List(Of Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow), sumAmount As Decimal) As ExportResult
         Dim result = New ExportResult
 
         Dim datevDocumentPackageExportRow = GetRow(exportId)
@@ -189,7 +189,7 @@ Public Class DatevDocumentPackageExport
         ' booking sum of 1,234.49 stops the export. The booking files are already written by
         ' then, but no invoice has been marked exported yet. A cancelled write skips the
         ' check.
-        If Math.Abs(sumAmount - exportResult.ExportedBookingSetSum) > 0 AndAlso Not exportResult.Cancel Then
+        If System.Math.Abs(sumAmount - exportResult.ExportedBookingSetSum) > 0 AndAlso Not exportResult.Cancel Then
             Throw New ApplicationException("Der Gesamtbetrag der Rechnungsliste (" & Format(sumAmount, "#,##0.00") & ") 
                       weicht von der Summe der Beträge der Buchungssätze ab (" & Format(exportResult.ExportedBookingSetSum, "#,##0.00") & ").")
         End If
@@ -222,7 +222,7 @@ Public Class DatevDocumentPackageExport
         ' succeeded.
         For Each zusaRow In zusaRows
             With zusaRow
-                .Status = InvoiceDataSet.VoucherStatusEnum.exportiert
+                .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.exportiert
                 MandateZusa.SetStatusInfo(zusaRow, "Die " & 
                                       GetVoucherNameByID(zusaRow.VoucherTypeID) & " wurde exportiert." & vbNewLine &
                                       "Die " & GetVoucherNameByID(zusaRow.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")

@@ -105,9 +105,9 @@ Friend Class DatevDocumentPackageWriter
                 ' The limit is 1024 * 1024 * 50 = 52,428,800 bytes, and the size must strictly
                 ' exceed it.
                 If datevXLSsize > (1024 * 1024 * 50) Then 'checksize=1024*1024*50=50MB als Long
-                    ' Math.Round rounds halves to even. For example, 52,953,088 bytes is 50.5 MB
+                    ' System.Math.Round rounds halves to even. For example, 52,953,088 bytes is 50.5 MB
                     ' and is shown as "50MB".
-                    Dim size_MB As Double = Math.Round(CType(datevXLSsize / 1024 / 1024, Double))
+                    Dim size_MB As Double = System.Math.Round(CType(datevXLSsize / 1024 / 1024, Double))
                     Dim sizewarning As DialogResult = MessageBox.Show(
                         "Die exportierte Datei ist größer als 50MB. (" & size_MB.ToString & "MB)" & vbCrLf _
                         & "Möglicherweise gibt es Probleme beim Import nach Datev." & vbCrLf _
@@ -687,7 +687,7 @@ Friend Class DatevDocumentPackageWriter
 
                 ' Quantity is truncated to two decimals: 2.567 becomes 2.56, and 0.004 becomes 0,
                 ' which is then replaced by 1.
-                invoiceItemQuantity = Math.Truncate(invoiceItemQuantity * 100) / 100
+                invoiceItemQuantity = System.Math.Truncate(invoiceItemQuantity * 100) / 100
                 If invoiceItemQuantity = 0 Then invoiceItemQuantity = 1
 
                 ' Matched or booking text is cut to 39 characters. The creditor-name fallback

@@ -169,7 +169,7 @@ Public Class DatevFormat2015Export
         ' The totals must match exactly: any difference, even one cent, aborts the export here,
         ' after the booking files are written but before master data is written or any invoice
         ' status changes.
-        If Math.Abs(sumAmount - datevMerger.ExportedBookingSetSum) > 0 Then
+        If System.Math.Abs(sumAmount - datevMerger.ExportedBookingSetSum) > 0 Then
             Throw New ApplicationException("Der Gesamtbetrag der Rechnungsliste (" & Format(sumAmount, "#,##0.00") & ") weicht von der Summe der Beträge der " & vbCrLf &
                                            "                                            Buchungssätze ab (" & Format(datevMerger.ExportedBookingSetSum, "#,##0.00") & ").")
         End If
@@ -188,7 +188,7 @@ Public Class DatevFormat2015Export
                     With item
                         ' Every mode sets the same status and text, which says the invoice is
                         ' exported but not yet imported into the FIBU.
-                        .Status = ZusaStatus.Enum.FibuExport
+                        .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.FibuExport
                         MandateZusa.SetStatusInfo(item, "Die " & Universal.GetVoucherNameByID(item.VoucherTypeID) & " wurde exportiert." & vbCrLf & "Die " & Universal.GetVoucherNameByID(item.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")
                         .ExportDate = Now
                         ' AcceptChanges leaves the row Unchanged, so the dataset does not report
@@ -203,7 +203,7 @@ Public Class DatevFormat2015Export
                 Compression.ZipFile.CreateFromDirectory(exportRow.ExportPath, Path.Combine(exportRow.ExportPath, _session.MandateSettings.MandateSettingsRow.MandateNo.ToString & "_" & Format(datevMerger.FirstBookingPeriod, "MMyyyy") & "_" & Format(datevMerger.LastBookingPeriod, "MMyyyy") & ".zip"))
                 For Each item In zusaRows
                     With item
-                        .Status = ZusaStatus.Enum.FibuExport
+                        .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.FibuExport
                         MandateZusa.SetStatusInfo(item, "Die " & Universal.GetVoucherNameByID(item.VoucherTypeID) & " wurde exportiert." & vbCrLf & "Die " & Universal.GetVoucherNameByID(item.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")
                         .ExportDate = Now
                         .AcceptChanges()
@@ -222,7 +222,7 @@ Public Class DatevFormat2015Export
                 For Each item In zusaRows
                     With item
                         .FibuEntryDate = Now
-                        .Status = ZusaStatus.Enum.FibuExport
+                        .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.FibuExport
                         MandateZusa.SetStatusInfo(item, "Die " & Universal.GetVoucherNameByID(item.VoucherTypeID) & " wurde exportiert." & vbCrLf & "Die " & Universal.GetVoucherNameByID(item.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")
                         .ExportDate = Now
                         .AcceptChanges()

@@ -1,4 +1,4 @@
-Imports DataSession
+Imports Ixnovia.Application.EM3.DataSession
 Imports ixnoviaUniversal
 Imports ixnoviaUniversal.Validators
 Imports EM3.V2.Base
@@ -233,7 +233,7 @@ Public Class DatevFormat2018Export
         ' The booking total must match the invoice list exactly, so one cent off (1,000.00
         ' against 999.99) aborts. The booking files already exist at that point, but no
         ' creditor files are written and no invoice status changes.
-        If Math.Abs(sumAmount - bookingExportResult.ExportedBookingSetSum) > 0 Then
+        If System.Math.Abs(sumAmount - bookingExportResult.ExportedBookingSetSum) > 0 Then
             Throw New ApplicationException("Der Gesamtbetrag der Rechnungsliste (" & Format(sumAmount, "#,##0.00") & ") weicht von der Summe der Beträge der " & vbCrLf &
                                         "                                            Buchungssätze ab (" & Format(bookingExportResult.ExportedBookingSetSum, "#,##0.00") & ").")
         End If
@@ -258,7 +258,7 @@ Public Class DatevFormat2018Export
                     With currentZusaToUpdate
                         ' Every mode sets in_FIBU. Only the status text and FibuEntryDate tell
                         ' file-only exports apart from the upload.
-                        .Status = MandateZusa.MandateInvoiceStates.in_FIBU
+                        .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.in_FIBU
                         MandateZusa.SetStatusInfo(currentZusa, "Die " & Universal.GetVoucherNameByID(currentZusa.VoucherTypeID) & " wurde exportiert." & vbCrLf &
                                                   "Die " & Universal.GetVoucherNameByID(currentZusa.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")
 
@@ -283,7 +283,7 @@ Public Class DatevFormat2018Export
                 For Each currentZusa In zusaRows
                     Dim currentZusaToUpdate = currentZusa
                     With currentZusaToUpdate
-                        .Status = MandateZusa.MandateInvoiceStates.in_FIBU
+                        .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.in_FIBU
                         MandateZusa.SetStatusInfo(currentZusa, "Die " & Universal.GetVoucherNameByID(currentZusa.VoucherTypeID) & " wurde exportiert." & vbCrLf &
                                                   "Die " & Universal.GetVoucherNameByID(currentZusa.VoucherTypeID) & " wurde noch nicht in die FIBU eingespielt.")
 
@@ -310,7 +310,7 @@ Public Class DatevFormat2018Export
                         ' Only the direct upload sets FibuEntryDate, matching the status text
                         ' saying the invoice was imported.
                         .FibuEntryDate = DateAndTime.Now
-                        .Status = MandateZusa.MandateInvoiceStates.in_FIBU
+                        .Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.in_FIBU
                         MandateZusa.SetStatusInfo(currentZusa, "Die " & Universal.GetVoucherNameByID(currentZusa.VoucherTypeID) & " wurde exportiert." & vbCrLf &
                                                   "Die " & Universal.GetVoucherNameByID(currentZusa.VoucherTypeID) & " wurde in die FIBU eingespielt.")
 

@@ -359,7 +359,7 @@ Friend Class DatevFormat2018Writer
                             Dim accountingInfo1Content As String = ""
                             Dim accountingAddInfosCount As Integer = 0
                             'Vorhandene Belege verknüpfen
-                            Dim oneVoucherFileRows As List(Of InvoiceDataSet.tabVoucherFilesRow) = _session.InvoiceDataSet.tabVoucherFiles.Where(Function(currentQueueRow) currentQueueRow.IsValidRow AndAlso currentQueueRow.InvoiceID = currentInvoice.InvoiceID AndAlso currentQueueRow.VoucherFileType = VoucherFileType.Invoice).ToList
+                            Dim oneVoucherFileRows As List(Of InvoiceDataSet.tabVoucherFilesRow) = _session.InvoiceDataSet.tabVoucherFiles.Where(Function(currentQueueRow) currentQueueRow.IsValidRow AndAlso currentQueueRow.InvoiceID = currentInvoice.InvoiceID AndAlso currentQueueRow.VoucherFileType = Global.EM3.V2.Base.EM3Invoice.VoucherFileTypes.VoucherImage).ToList
                             'Wenn Rechnungsscan vorhanden, dann "Info - Originalbeleg"-Buchung vornehmen
                             If oneVoucherFileRows IsNot Nothing AndAlso oneVoucherFileRows.Count > 0 Then
                                 accountingInfo1 = "Info - Originalbeleg"
@@ -486,7 +486,7 @@ Friend Class DatevFormat2018Writer
                             Dim accountingInfo1Content As String = ""
                             Dim accountingAddInfosCount As Integer = 0
                             'Vorhandene Belege verknüpfen
-                            Dim oneVoucherFileRows As List(Of InvoiceDataSet.tabVoucherFilesRow) = _session.InvoiceDataSet.tabVoucherFiles.Where(Function(currentQueueRow) currentQueueRow.IsValidRow AndAlso currentQueueRow.InvoiceID = currentInvoice.InvoiceID AndAlso currentQueueRow.VoucherFileType = VoucherFileType.Invoice).ToList
+                            Dim oneVoucherFileRows As List(Of InvoiceDataSet.tabVoucherFilesRow) = _session.InvoiceDataSet.tabVoucherFiles.Where(Function(currentQueueRow) currentQueueRow.IsValidRow AndAlso currentQueueRow.InvoiceID = currentInvoice.InvoiceID AndAlso currentQueueRow.VoucherFileType = Global.EM3.V2.Base.EM3Invoice.VoucherFileTypes.VoucherImage).ToList
                             'Wenn Rechnungsscan vorhanden, dann "Info - Originalbeleg"-Buchung vornehmen
                             If oneVoucherFileRows IsNot Nothing AndAlso oneVoucherFileRows.Count > 0 Then
                                 accountingInfo1 = "Info - Originalbeleg"

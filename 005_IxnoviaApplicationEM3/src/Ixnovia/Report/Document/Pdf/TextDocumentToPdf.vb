@@ -84,7 +84,7 @@ Namespace Global.Ixnovia.Report.Document.Pdf
                 _graphics = XGraphics.FromPdfPage(_page)
 
                 ' The band: title, then the header lines, cut off at the band's height.
-                Dim bandBottom = Margin + Math.Max(_style.PageHeaderHeightCm, 0) * PointsPerCm
+                Dim bandBottom = Margin + System.Math.Max(_style.PageHeaderHeightCm, 0) * PointsPerCm
                 Dim y = Margin
                 _graphics.DrawString(_document.Title, _titleFont, XBrushes.Black, New XRect(Margin, y, Width, _titleFont.Size * 1.3), XStringFormats.TopLeft)
                 y += _titleFont.Size * 1.4
@@ -94,7 +94,7 @@ Namespace Global.Ixnovia.Report.Document.Pdf
                     _graphics.DrawString(line, _font, XBrushes.Black, New XRect(Margin, y, Width, _lineHeight), XStringFormats.TopLeft)
                     y += _lineHeight
                 Next
-                _y = Math.Max(bandBottom, y)
+                _y = System.Math.Max(bandBottom, y)
                 _graphics.DrawLine(XPens.Gray, Margin, _y, Margin + Width, _y)
                 _y += _lineHeight / 2
             End Sub
@@ -131,12 +131,12 @@ Namespace Global.Ixnovia.Report.Document.Pdf
             End Sub
 
             Private Sub WriteTableRow(table As TableBlock, cells As String(), font As XFont)
-                Dim total = table.Widths.Sum(Function(w) Math.Max(w, 0))
+                Dim total = table.Widths.Sum(Function(w) System.Math.Max(w, 0))
                 If total <= 0 Then total = table.Widths.Length
                 Const padding As Double = 3
                 Dim x = Margin
                 For i = 0 To cells.Length - 1
-                    Dim columnWidth = Width * If(total = table.Widths.Length AndAlso table.Widths.All(Function(w) w <= 0), 1, Math.Max(table.Widths(i), 0)) / total
+                    Dim columnWidth = Width * If(total = table.Widths.Length AndAlso table.Widths.All(Function(w) w <= 0), 1, System.Math.Max(table.Widths(i), 0)) / total
                     Dim text = Fit(cells(i), font, columnWidth - 2 * padding)
                     Dim format As XStringFormat
                     Select Case If(table.Alignments(i), "L").Trim().ToUpperInvariant()
