@@ -48,13 +48,22 @@ Public Class AccountAssignment
 	End Property
 
 	Private _TaxRate As Decimal
-	Public ReadOnly Property TaxRate() As Decimal Implements IAmountAndTaxRate.TaxRate
+	Public ReadOnly Property TaxRate() As Decimal Implements IAmountAndTaxRate.TaxRate, ISumItem.TaxRate
 		Get
 			Return _TaxRate
 		End Get
 	End Property
 
 	Private _NetAmount As Decimal
+	''' <summary>
+	''' The amount a surcharge without tax rate is split by: the net amount.
+	''' </summary>
+	Public ReadOnly Property Amount As Decimal Implements IAmountAndTaxRate.Amount
+		Get
+			Return NetAmount
+		End Get
+	End Property
+
 	Public ReadOnly Property NetAmount() As Decimal Implements ISumItem.NetAmount
 		Get
 			Return _NetAmount
@@ -62,13 +71,13 @@ Public Class AccountAssignment
 	End Property
 
 	Private _VatAmount As Decimal
-	Public ReadOnly Property VatAmount() As Decimal
+	Public ReadOnly Property VatAmount() As Decimal Implements ISumItem.VatAmount
 		Get
 			Return _VatAmount
 		End Get
 	End Property
 
-	Public Property GrossAmount As Decimal
+	Public Property GrossAmount As Decimal Implements ISumItem.GrossAmount
 
 	Private _GoodsTotalNet As Decimal
 	Public ReadOnly Property GoodsTotalNet() As Decimal

@@ -7,5 +7,9 @@ Public Interface IPdfParser
 
     Function ConvertInvoice(fullFileName As String) As ConversionResult
     Function ConvertInvoice(fullFileName As String, parsedPDF As PDF.Reader.PDF) As ConversionResult
+    ''' <summary>
+    ''' Whether the already parsed PDF is an invoice of this format.
+    ''' </summary>
+    Function IsInvoice(parsedPDF As PDF.Reader.PDF) As Boolean
 
 End Interface

@@ -8,6 +8,9 @@ Imports EM3.V2.Base
 Public Interface IZipParser
     Inherits IInvoiceParser
 
+    Function IsInvoice(fullFileName As String) As Boolean
+    Function ConvertInvoice(fullFileName As String) As ConversionResult
+
 End Interface
 
 #End Region

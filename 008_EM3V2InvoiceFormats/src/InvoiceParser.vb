@@ -26,7 +26,7 @@ Partial Public MustInherit Class InvoiceParser
     Protected MustOverride Function GetInvoiceAmountChangingItems() As List(Of ParserAmountChangingItem)
     Protected MustOverride Function GetSumAmounts() As List(Of ParserSumAmount)
 
-    Protected Overridable ReadOnly Property ValidFrom As DateTime
+    Protected Overridable ReadOnly Property ValidFrom As DateTime Implements IInvoiceParser.ValidFrom
         Get
             Return DateTime.MinValue
         End Get

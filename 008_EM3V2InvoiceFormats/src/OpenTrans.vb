@@ -20,7 +20,7 @@ Public Class OpenTrans
     Private _pdfFileName As String = ""
     Private _xMLFileName As String = ""
     Private ReadOnly _creditorID As Integer = -1
-    Private _xmlObject As INVOICE = Nothing
+    Private _xmlObject As OpenTransXml.INVOICE = Nothing
     Private _encoding As System.Text.Encoding = Nothing
     Private _serializer As XmlSerializer = Nothing
     Private _billingAddress As ParserAddress = Nothing
@@ -34,7 +34,7 @@ Public Class OpenTrans
         _xMLFileName = currentFileName
         ' StreamReader still honours a byte order mark; without one the file is read as UTF-8.
         _encoding = System.Text.Encoding.GetEncoding("utf-8")
-        _serializer = New XmlSerializer(GetType(INVOICE))
+        _serializer = New XmlSerializer(GetType(OpenTransXml.INVOICE))
 
         Dim eReader As System.IO.StreamReader = New System.IO.StreamReader(_xMLFileName, _encoding)
         Dim readerSettings As XmlReaderSettings = New XmlReaderSettings()
@@ -43,7 +43,7 @@ Public Class OpenTrans
         readerSettings.DtdProcessing = DtdProcessing.Ignore
         readerSettings.XmlResolver = Nothing
         Using invoiceReader As XmlReader = XmlReader.Create(eReader, readerSettings)
-            _xmlObject = DirectCast(_serializer.Deserialize(invoiceReader), INVOICE)
+            _xmlObject = DirectCast(_serializer.Deserialize(invoiceReader), OpenTransXml.INVOICE)
         End Using
         If _xmlObject Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_XMLNotDeserializedMessage)
 

@@ -46,6 +46,8 @@ Public MustInherit Class PdfParser
 
     Protected MustOverride Function GetPdfSenderAddresses(currentInvoicePDF As PDF.Reader.PDF) As List(Of ParserAddress)
 
+    Protected MustOverride Function IsInvoice(parsedPDF As PDF.Reader.PDF) As Boolean Implements IPdfParser.IsInvoice
+
     ''' <summary>
     ''' This returns Nothing, not an empty list, so callers must handle Nothing.
     ''' </summary>

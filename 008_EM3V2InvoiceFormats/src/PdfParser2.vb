@@ -17,7 +17,13 @@ Public MustInherit Class PdfParser2
 
     Public Property InvoiceData As InvoiceDataSet Implements IPdfParser.InvoiceData
 
-    Protected Overridable ReadOnly Property ValidFrom As Date
+    Public MustOverride ReadOnly Property InvoiceTypeId As Integer Implements IPdfParser.InvoiceTypeId
+
+    Public MustOverride ReadOnly Property InvoiceTypeName As String Implements IPdfParser.InvoiceTypeName
+
+    Protected MustOverride ReadOnly Property Mappings As List(Of EM3MappingType) Implements IPdfParser.Mappings
+
+    Protected Overridable ReadOnly Property ValidFrom As Date Implements IPdfParser.ValidFrom
         Get
             Return Date.MinValue
         End Get
@@ -26,6 +32,8 @@ Public MustInherit Class PdfParser2
 #End Region
 
 #Region "Methods"
+
+    Public MustOverride Function IsInvoice(parsedPDF As PDF.Reader.PDF) As Boolean Implements IPdfParser.IsInvoice
 
     Protected MustOverride Function ConvertParsedPdf(parsedPDF As PDF.Reader.PDF, configuration As Dictionary(Of String, String)) As Invoice
 

@@ -13,6 +13,15 @@ Public Class PerformancePeriod
     Private _PerformancePeriod As String
 
     ''' <summary>
+    ''' The same text as PerformancePeriod, under the name the conversion reads.
+    ''' </summary>
+    Public ReadOnly Property PerformancePeriodText As String
+        Get
+            Return _PerformancePeriod
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Datum, an dem die Leistungsperiode beginnt
     ''' </summary>
     ''' <value></value>

@@ -50,7 +50,7 @@ Public Class ZUGFeRD2
         ' Only attachments whose root declares the rsm namespace are converted. The prefix
         ' does not matter, and a default namespace declaration also matches. Each matching
         ' attachment becomes its own invoice.
-        For Each xml In xmls
+        For Each xml As XDocument In xmls
             'Das richtige Dokument rausfischen (immer zweites?)
             If xml.Root.Attributes().Where(Function(a) a.IsNamespaceDeclaration AndAlso
                                                 CType(a.Value, XNamespace) = _nsRsm).Select(Function(a) a).Any Then
@@ -334,13 +334,13 @@ Public Class ZUGFeRD2
         Parser2Helper.CreateTotals(invoice, True, 0D)
     End Sub
 
-    Public ReadOnly Property InvoiceTypeName As String
+    Public ReadOnly Property InvoiceTypeName As String Implements IInvoiceParser.InvoiceTypeName
         Get
             Return "ZUGFeRD2"
         End Get
     End Property
 
-    Public ReadOnly Property InvoiceTypeId As Integer
+    Public ReadOnly Property InvoiceTypeId As Integer Implements IInvoiceParser.InvoiceTypeId
         Get
             Return 106
         End Get
@@ -348,52 +348,52 @@ Public Class ZUGFeRD2
 
     Public Property InvoiceData As InvoiceDataSet Implements IInvoiceParser.InvoiceData
 
-    Public ReadOnly Property ValidFrom As Date
+    Public ReadOnly Property ValidFrom As Date Implements IInvoiceParser.ValidFrom
         Get
             Return Nothing
         End Get
     End Property
 
-    Public ReadOnly Property Mappings As List(Of EM3MappingType)
+    Public ReadOnly Property Mappings As List(Of EM3MappingType) Implements IInvoiceParser.Mappings
         Get
             Return New List(Of EM3MappingType) From {
-                EM3MappingTypeEnum.Sender_Abteilung_1,
-                EM3MappingTypeEnum.Sender_Abteilung_2,
-                EM3MappingTypeEnum.Sender_Herr_Frau,
-                EM3MappingTypeEnum.Sender_Vorname,
-                EM3MappingTypeEnum.Sender_PLZ,
-                EM3MappingTypeEnum.Sender_Strasse,
-                EM3MappingTypeEnum.TextFreitextAdresse,
-                EM3MappingTypeEnum.Sender_Ort,
-                EM3MappingTypeEnum.Rechnungsempfänger_Abteilung_1,
-                EM3MappingTypeEnum.Rechnungsempfänger_Abteilung_2,
-                EM3MappingTypeEnum.Rechnungsempfänger_Herr_Frau,
-                EM3MappingTypeEnum.Rechnungsempfänger_Vorname,
-                EM3MappingTypeEnum.Rechnungsempfänger_PLZ,
-                EM3MappingTypeEnum.Rechnungsempfänger_Abteilung_Strasse,
-                EM3MappingTypeEnum.Rechnungsempfänger_Ort,
-                EM3MappingTypeEnum.Quittungsart,
-                EM3MappingTypeEnum.Summenart,
-                EM3MappingTypeEnum.Summensatz,
-                EM3MappingTypeEnum.Positionsart,
-                EM3MappingTypeEnum.Positionssatz,
-                EM3MappingTypeEnum.KontierungSatz,
-                EM3MappingTypeEnum.Satzart,
-                EM3MappingTypeEnum.Header,
-                EM3MappingTypeEnum.Text,
-                EM3MappingTypeEnum.Herkunft,
-                EM3MappingTypeEnum.Positioncode,
-                EM3MappingTypeEnum.Positionsartwechsel,
-                EM3MappingTypeEnum.Mengeneinheit,
-                EM3MappingTypeEnum.Artikelnummer,
-                EM3MappingTypeEnum.Artikelbeschreibung,
-                EM3MappingTypeEnum.Lieferantenartikelnummer,
-                EM3MappingTypeEnum.Variantennummer,
-                EM3MappingTypeEnum.Mehrwertsteuer,
-                EM3MappingTypeEnum.Verpackung,
-                EM3MappingTypeEnum.Greenpoint,
-                EM3MappingTypeEnum.Anlieferort,
-                EM3MappingTypeEnum.PCR
+                EM3MappingType.Sender_Abteilung_1,
+                EM3MappingType.Sender_Abteilung_2,
+                EM3MappingType.Sender_Herr_Frau,
+                EM3MappingType.Sender_Vorname,
+                EM3MappingType.Sender_PLZ,
+                EM3MappingType.Sender_Strasse,
+                EM3MappingType.TextFreitextAdresse,
+                EM3MappingType.Sender_Ort,
+                EM3MappingType.Rechnungsempfänger_Abteilung_1,
+                EM3MappingType.Rechnungsempfänger_Abteilung_2,
+                EM3MappingType.Rechnungsempfänger_Herr_Frau,
+                EM3MappingType.Rechnungsempfänger_Vorname,
+                EM3MappingType.Rechnungsempfänger_PLZ,
+                EM3MappingType.Rechnungsempfänger_Abteilung_Strasse,
+                EM3MappingType.Rechnungsempfänger_Ort,
+                EM3MappingType.Quittungsart,
+                EM3MappingType.Summenart,
+                EM3MappingType.Summensatz,
+                EM3MappingType.Positionsart,
+                EM3MappingType.Positionssatz,
+                EM3MappingType.KontierungSatz,
+                EM3MappingType.Satzart,
+                EM3MappingType.Header,
+                EM3MappingType.Text,
+                EM3MappingType.Herkunft,
+                EM3MappingType.Positioncode,
+                EM3MappingType.Positionsartwechsel,
+                EM3MappingType.Mengeneinheit,
+                EM3MappingType.Artikelnummer,
+                EM3MappingType.Artikelbeschreibung,
+                EM3MappingType.Lieferantenartikelnummer,
+                EM3MappingType.Variantennummer,
+                EM3MappingType.Mehrwertsteuer,
+                EM3MappingType.Verpackung,
+                EM3MappingType.Greenpoint,
+                EM3MappingType.Anlieferort,
+                EM3MappingType.PCR
             }
         End Get
     End Property
@@ -410,7 +410,7 @@ Public Class ZUGFeRD2
             If Not xmls.Any() Then
                 Return False
             End If
-            For Each xml In xmls
+            For Each xml As XDocument In xmls
                 If xml.Root.Attributes().Where(Function(a) a.IsNamespaceDeclaration AndAlso
                                                     CType(a.Value, XNamespace) = _nsRsm).Select(Function(a) a).Any Then
                     Return True

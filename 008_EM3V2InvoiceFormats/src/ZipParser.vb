@@ -7,6 +7,10 @@ Public MustInherit Class ZipParser
 
 #Region "IZipParser"
 
+    Protected MustOverride Function IsInvoice(fullFileName As String) As Boolean Implements IZipParser.IsInvoice
+
+    Protected MustOverride Function ConvertInvoice(fullFileName As String) As ConversionResult Implements IZipParser.ConvertInvoice
+
     Protected Overloads Overrides Function GetAccountAssignments() As List(Of AccountAssignment)
         Return Nothing
     End Function

@@ -14,7 +14,13 @@ Public MustInherit Class ZipParser2
 
     Public Property InvoiceData As InvoiceDataSet Implements IZipParser.InvoiceData
 
-    Protected Overridable ReadOnly Property ValidFrom As Date
+    Public MustOverride ReadOnly Property InvoiceTypeId As Integer Implements IZipParser.InvoiceTypeId
+
+    Public MustOverride ReadOnly Property InvoiceTypeName As String Implements IZipParser.InvoiceTypeName
+
+    Protected MustOverride ReadOnly Property Mappings As List(Of EM3MappingType) Implements IZipParser.Mappings
+
+    Protected Overridable ReadOnly Property ValidFrom As Date Implements IZipParser.ValidFrom
         Get
             Return Date.MinValue
         End Get
@@ -24,9 +30,11 @@ Public MustInherit Class ZipParser2
 
 #Region "Methods"
 
+    Public MustOverride Function IsInvoice(fullFileName As String) As Boolean Implements IZipParser.IsInvoice
+
     Public MustOverride Function ConvertZipFile(fullFileName As String) As List(Of Invoice)
 
-    Public Function ConvertInvoice(fullFileName As String) As ConversionResult
+    Public Function ConvertInvoice(fullFileName As String) As ConversionResult Implements IZipParser.ConvertInvoice
 
         ' ConvertZipFile runs even when InvoiceData is Nothing. In that case nothing is saved
         ' and Empty is returned.

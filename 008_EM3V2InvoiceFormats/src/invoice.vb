@@ -3,6 +3,7 @@ Option Explicit On
 
 Imports System.Xml.Serialization
 
+Namespace OpenTransXml
 ''' <summary>
 ''' Root element of the document. The Namespace here must match the namespace of the incoming root
 ''' element exactly, or reading fails before any field is filled.
@@ -11,8 +12,8 @@ Imports System.Xml.Serialization
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0"),  _
- System.Xml.Serialization.XmlRootAttribute([Namespace]:="'http://www.opentrans.org/XMLSchema/2.0", IsNullable:=false)>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0"),  _
+ System.Xml.Serialization.XmlRootAttribute([Namespace]:="http://www.opentrans.org/XMLSchema/2.0", IsNullable:=false)>  _
 Public Class INVOICE
     
     ''' <summary>
@@ -79,7 +80,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_HEADERINVOICE_INFO
     
     Private iNVOICE_IDField As String
@@ -190,7 +191,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_HEADERINVOICE_INFODELIVERY_DATE
     
     Private dELIVERY_START_DATEField As Date
@@ -241,7 +242,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_HEADERINVOICE_INFOPARTY
     
     Private pARTY_IDField As PARTY_ID
@@ -287,7 +288,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_HEADERINVOICE_INFOPARTYADDRESS
     
     Private nAMEField As String
@@ -383,7 +384,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_ITEM
     
     ''' <summary>
@@ -507,7 +508,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_ITEMPRODUCT_ID
     
     Private sUPPLIER_PIDField As String
@@ -543,7 +544,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_ITEMDELIVERY_REFERENCEDELIVERY_DATE
     
     Private dELIVERY_START_DATEField As Date
@@ -587,7 +588,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_ITEMITEM_UDX
     
     ''' <summary>
@@ -660,7 +661,7 @@ End Class
  System.SerializableAttribute(),  _
  System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.ComponentModel.DesignerCategoryAttribute("code"),  _
- System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="'http://www.opentrans.org/XMLSchema/2.0")>  _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=true, [Namespace]:="http://www.opentrans.org/XMLSchema/2.0")>  _
 Public Class INVOICEINVOICE_SUMMARY
     
     ''' <summary>
@@ -715,3 +716,4 @@ Public Class INVOICEINVOICE_SUMMARY
         End Set
     End Property
 End Class
+End Namespace

@@ -944,14 +944,12 @@ Public Enum EM3MappingType
     RechnungsdatumMonat
     RechnungsdatumTag
     RechnungsDatum_101
-    Rechnungsempf
     RechnungsNummer_100
     Rechnung_Absender_Land_306
     Rechnung_Absender_Name_305
     Rechnung_Absender_Ort_308
     Rechnung_Absender_PLZ_302
     Rechnung_Absender_Strasse_301
-    Rechnung_Empf
     ReferenceArrivalNumber
     ReferenceDate
     ReferenceInvoiceVoucherNo
@@ -1159,6 +1157,15 @@ Public Enum EM3MappingType
     InvoicePositionTaxAmount
     SAPCostCenter
     SenderIBAN
+    Rechnung_Empfänger_Name_803
+    Rechnung_Empfänger_Strasse_800
+    Rechnungsempfänger_Abteilung_1
+    Rechnungsempfänger_Abteilung_2
+    Rechnungsempfänger_Abteilung_Strasse
+    Rechnungsempfänger_Herr_Frau
+    Rechnungsempfänger_Ort
+    Rechnungsempfänger_PLZ
+    Rechnungsempfänger_Vorname
 
 End Enum
 
