@@ -117,8 +117,8 @@ namespace GdPicture14
 
         /// <summary>
         /// One line a word (no line break after the last): the corners top left, top right, bottom right, bottom left (x and y each), the word, the font
-        /// name, the font box height, the text mode and the text size, divided by the separator. PDF points with the
-        /// origin at the top left of the page and y pointing down.
+        /// name, the font box height, the text mode and the text size, divided by the separator. PDF points in the page's
+        /// unrotated space with the origin at its top left and y pointing down.
         /// </summary>
         public string GetPageTextWithCoords(string separator)
         {
@@ -130,7 +130,7 @@ namespace GdPicture14
 
             try
             {
-                var pageTop = page.MediaBox.Bounds.Top;
+                var rotation = page.Rotation.Value;
                 var lines = new List<string>();
                 foreach (var word in page.GetWords())
                 {
@@ -144,8 +144,9 @@ namespace GdPicture14
                     var fields = new List<string>();
                     foreach (var corner in new[] { box.TopLeft, box.TopRight, box.BottomRight, box.BottomLeft })
                     {
-                        fields.Add(Number(corner.X));
-                        fields.Add(Number(pageTop - corner.Y));
+                        var point = Unrotated(corner.X, page.Height - corner.Y, rotation, page.Width, page.Height);
+                        fields.Add(Number(point.X));
+                        fields.Add(Number(point.Y));
                     }
 
                     fields.Add(word.Text);
@@ -282,6 +283,23 @@ namespace GdPicture14
 
             var boxes = word.Letters.Select(l => l.GlyphRectangleLoose).ToList();
             return new PdfRectangle(boxes.Min(b => b.Left), boxes.Min(b => b.Bottom), boxes.Max(b => b.Right), boxes.Max(b => b.Top));
+        }
+
+        // PdfPig gives a rotated page as it is shown; the words are reported in the page's own (unrotated) space, origin top
+        // left, as 009 expects them with the page rotation of the header.
+        private static PdfPoint Unrotated(double x, double y, int rotation, double shownWidth, double shownHeight)
+        {
+            switch (rotation)
+            {
+                case 90:
+                    return new PdfPoint(y, shownWidth - x);
+                case 180:
+                    return new PdfPoint(shownWidth - x, shownHeight - y);
+                case 270:
+                    return new PdfPoint(shownHeight - y, x);
+                default:
+                    return new PdfPoint(x, y);
+            }
         }
 
         // Fixed point with a dot, never an exponent.

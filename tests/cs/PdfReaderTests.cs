@@ -45,6 +45,19 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
+        public void AddPDF_PageRotatedBy90_ReadsTheLinesAsShown()
+        {
+            var pdf = PdfTestFiles.WriteRotatedPage(Path.Combine(_folder, "rotated.pdf"), (100.0, 100.0, "Hello World"), (120.0, 100.0, "Second"));
+
+            var page = Read(pdf).Pages.Single();
+
+            Assert.Equal(90, page.Rotation);
+            Assert.Equal(new[] { "Hello World", "Second" }, page.Lines.Select(l => string.Join(" ", l.Items.Select(i => i.Text))).ToArray());
+            var hello = page.Lines[0].Items[0];
+            Assert.True(hello.Top < 100m && hello.Top + hello.Height > 100m && hello.Width > 20m && hello.Width < 30m);
+        }
+
+        [Fact]
         public void AddPDF_EncryptedPdf_ReadsWithItsPasswordOnly()
         {
             var pdf = PdfTestFiles.Encrypt(PdfTestFiles.WriteWords(Path.Combine(_folder, "plain.pdf"), new[] { (50.0, 100.0, "Geheim") }),

@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Text;
 using PdfSharp.Pdf.IO;
 using UglyToad.PdfPig.Content;
@@ -66,6 +67,24 @@ namespace EM3.CS.Tests
                 "<< /Type /EmbeddedFile /Length " + content.Length + " >>\nstream\n" + Encoding.GetEncoding(28591).GetString(content) + "\nendstream",
                 "<< /Type /Filespec /F (" + fileName + ") /UF (" + fileName + ") /EF << /F 5 0 R >> >>"
             };
+            return WriteObjects(path, objects);
+        }
+
+        /// <summary>A page rotated by 90 degrees whose lines run upwards on the unrotated page, so they read left to right as shown.</summary>
+        public static string WriteRotatedPage(string path, params (double X, double Y, string Text)[] lines)
+        {
+            var content = string.Concat(lines.Select(l => FormattableString.Invariant($"BT /F1 10 Tf 0 1 -1 0 {l.X} {l.Y} Tm ({l.Text}) Tj ET\n")));
+            return WriteObjects(path,
+                "<< /Type /Catalog /Pages 2 0 R >>",
+                "<< /Type /Pages /Kids [3 0 R] /Count 1 >>",
+                "<< /Type /Page /Parent 2 0 R /MediaBox [0 0 595 842] /Rotate 90 /Contents 4 0 R /Resources << /Font << /F1 5 0 R >> >> >>",
+                "<< /Length " + content.Length + " >>\nstream\n" + content + "\nendstream",
+                "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>");
+        }
+
+        // Writes the objects (numbered from 1, the first the catalog) with their cross-reference table.
+        private static string WriteObjects(string path, params string[] objects)
+        {
             var pdf = new StringBuilder("%PDF-1.7\n");
             var offsets = new int[objects.Length];
             for (int i = 0; i < objects.Length; i++)
