@@ -91,12 +91,12 @@ Public Class BaekoBWOst
         _sumPageIndex = parsedPDF.Pages.Count - 1
         ' Only an invoice uses the "Rechnungssumme" label. Corrections and credit notes both
         ' search for "Gutschriftssumme".
-        Dim pdfLines As List(Of PDFLineItem) = GetItemsRight(parsedPDF.Pages(_sumPageIndex), totalAmount, PDFReader.SearchDirection.ZUERST_NACH_UNTEN)
+        Dim pdfLines As List(Of PDFLineItem) = GetItemsRight(parsedPDF.Pages(_sumPageIndex), totalAmount, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.ZUERST_NACH_UNTEN)
 
         If Not pdfLines.Any Then
             If parsedPDF.Pages.Count > 1 Then
                 _sumPageIndex -= 1
-                pdfLines = GetItemsRight(parsedPDF.Pages(_sumPageIndex), totalAmount, PDFReader.SearchDirection.ZUERST_NACH_UNTEN)
+                pdfLines = GetItemsRight(parsedPDF.Pages(_sumPageIndex), totalAmount, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.ZUERST_NACH_UNTEN)
             End If
             If Not pdfLines.Any Then
                 Throw New ReadInvoiceFailedException(My.Resources.General_GrossAmountNotFoundMessage)
@@ -135,7 +135,7 @@ Public Class BaekoBWOst
                 Throw New ReadInvoiceFailedException(My.Resources.General_NoSenderAddressMessage)
             End If
 
-            Dim UmsLines As List(Of PDFLineItem) = GetItemsRight(parsedPDF.Pages(0), "UST-ID:", PDFReader.SearchDirection.ZUERST_NACH_UNTEN)
+            Dim UmsLines As List(Of PDFLineItem) = GetItemsRight(parsedPDF.Pages(0), "UST-ID:", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.ZUERST_NACH_UNTEN)
             Dim UmsStr = String.Join("", UmsLines)
 
             invoice.SenderAddress = New Address() With {
@@ -175,7 +175,7 @@ Public Class BaekoBWOst
             Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceAddressNotFoundMessage)
         End If
 
-        Dim tupleResParse = ParseAddress(AddressLines)
+        Dim tupleResParse = Parser2Helper.ParseAddress(AddressLines)
 
         invoice.InvoiceAddress = New Address() With {
             .Address = tupleResParse.Item4,
@@ -208,7 +208,7 @@ Public Class BaekoBWOst
             Dim addressLineArray As String() = addresslineList.Select(Function(l) l.ToString()).ToArray()
             addressLineArray(0) = After(addressLineArray(0), "Lieferanschrift:").Before("Kd.-Nr.:")
 
-            Dim tupleResParse = ParseAddress(addressLineArray)
+            Dim tupleResParse = Parser2Helper.ParseAddress(addressLineArray)
 
             invoice.DeliveryAddress = New Address() With {
                 .Address = tupleResParse.Item4,
@@ -451,7 +451,7 @@ Public Class BaekoBWOst
 
         Next
 
-        CreateTotals(invoice, True, 0D)
+        Parser2Helper.CreateTotals(invoice, True, 0D)
 
     End Sub
 

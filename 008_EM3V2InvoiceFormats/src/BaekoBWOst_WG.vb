@@ -145,15 +145,15 @@ Public Class BaekoBWOst_WG
         ' "1.234,56" depend on it.
         invoice.TotalAmount = Decimal.Parse(itms(1).Text)
 
-        itms = parsedPDF.Pages(0).GetNextPDFLineItemsRight(searchText:="Belegnummer:")
+        itms = parsedPDF.Pages(0).GetNextPDFLineItemsRight(firstWord:="Belegnummer:")
         ' First throws when the label is missing, so the voucher number, date and customer number
         ' are all required.
         invoice.No = itms.First.Text
 
-        itms = parsedPDF.Pages(0).GetNextPDFLineItemsRight(searchText:="Belegdatum:")
+        itms = parsedPDF.Pages(0).GetNextPDFLineItemsRight(firstWord:="Belegdatum:")
         invoice.Date = Date.Parse(itms.First.Text)
 
-        itms = parsedPDF.Pages(0).GetNextPDFLineItemsRight(searchText:="Kundennummer:")
+        itms = parsedPDF.Pages(0).GetNextPDFLineItemsRight(firstWord:="Kundennummer:")
         invoice.StoreNo = itms.First.Text
 
         invoice.Currency = "EUR"

@@ -88,7 +88,7 @@ Public Class BaekoSW_WG
     Private Sub ConvertPerformancePeriod(invoice As Invoice, parsedPdf As Ixnovia.Formats.PDF.Reader.PDF)
         Dim datesToSearch As New List(Of DateTime)
 
-        Dim matches = parsedPdf.SearchContainingItems("Lieferdatum:", False, PDFReader.SearchDirection.ToRight)
+        Dim matches = parsedPdf.SearchContainingItems("Lieferdatum:", False, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.ToRight)
         If matches IsNot Nothing AndAlso matches.Any Then
             For Each foundItem In matches
                 Try

@@ -82,12 +82,12 @@ Public Class FirstData
         'Rechnung_Betrag_Brutto:
         Try
             ' Searched bottom-up so the last occurrence on the page is used.
-            lineItems = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Gesamtbetrag", 0.5D, 2D, False, PDFReader.SearchDirection.BottomUp)
+            lineItems = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Gesamtbetrag", 0.5D, 2D, False, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
         Catch ex As System.Exception
             ' The total was not found on the last page, so the second-to-last page is
             ' searched. If that search also fails, its exception propagates unwrapped.
             If parsedPDF.Pages.Count > 1 Then
-                lineItems = parsedPDF.Pages(parsedPDF.Pages.Count - 2).GetNextPDFLineItemsRight("Gesamtbetrag", 0.5D, 2D, False, PDFReader.SearchDirection.BottomUp)
+                lineItems = parsedPDF.Pages(parsedPDF.Pages.Count - 2).GetNextPDFLineItemsRight("Gesamtbetrag", 0.5D, 2D, False, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
             Else
                 Throw New ReadInvoiceFailedException(My.Resources.General_GrossAmountNotFoundMessage)
             End If
@@ -129,11 +129,11 @@ Public Class FirstData
         End If
 
         ' USt ID
-        Dim lineItems = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Umsatzsteuer-ID:", PDFReader.SearchDirection.BottomUp)
+        Dim lineItems = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Umsatzsteuer-ID:", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
         Dim uStId = lineItems.First.Text
 
         ' Iban
-        lineItems = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("IBAN:", PDFReader.SearchDirection.BottomUp)
+        lineItems = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("IBAN:", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
         ' Joins the items' string forms without separators and keeps the first 22 characters,
         ' the length of a German IBAN. Substring throws if fewer than 22 characters are found.
         Dim iban = String.Join("", lineItems).Substring(0, 22)

@@ -121,10 +121,10 @@ Public Class Fressnapf
         Try
             ' The gross total is searched bottom-up on the last page. If that search throws, the
             ' second-to-last page is tried. A single-page document without the label fails.
-            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Rechnungsbetrag", PDFReader.SearchDirection.BottomUp)
+            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Rechnungsbetrag", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
         Catch ex As Exception
             If parsedPDF.Pages.Count > 1 Then
-                items = parsedPDF.Pages(parsedPDF.Pages.Count - 2).GetNextPDFLineItemsRight("Rechnungsbetrag", PDFReader.SearchDirection.BottomUp)
+                items = parsedPDF.Pages(parsedPDF.Pages.Count - 2).GetNextPDFLineItemsRight("Rechnungsbetrag", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
             Else
                 Throw New EM3.V2.Base.ReadInvoiceFailedException(My.Resources.General_GrossAmountNotFoundMessage)
             End If
@@ -188,19 +188,19 @@ Public Class Fressnapf
         ' which case the ID is the item after "Nummer". If neither form matches, the VAT ID stays
         ' empty.
         Try
-            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("UStID", PDFReader.SearchDirection.BottomUp)
+            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("UStID", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
             vatid = items.First.Text
         Catch ex As Exception
-            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Ust-Id", PDFReader.SearchDirection.BottomUp)
+            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("Ust-Id", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
             If items(0).Text = "Nummer" Then
                 vatid = items(1).Text
             End If
         End Try
 
         Try
-            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("IBAN", PDFReader.SearchDirection.BottomUp)
+            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("IBAN", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
         Catch ex As Exception
-            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("IBAN-Nummer", PDFReader.SearchDirection.BottomUp)
+            items = parsedPDF.Pages.Last.GetNextPDFLineItemsRight("IBAN-Nummer", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
         End Try
         ' Every item right of the IBAN label is joined with no separator, so an IBAN printed in
         ' groups ends up as one string.
@@ -519,7 +519,7 @@ Public Class Fressnapf
     Private Function FindTaxLines(parsedPdf As PDF) As List(Of PDFLine)
         Dim lines As New List(Of PDFLine)
         Try
-            Dim list = parsedPdf.Pages.Last.GetNextPDFLineItemsRight("Umsatzsteuer", PDFReader.SearchDirection.BottomUp)
+            Dim list = parsedPdf.Pages.Last.GetNextPDFLineItemsRight("Umsatzsteuer", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
             If list IsNot Nothing Then
                 lines.Add(list(0).PDFLine)
             End If
@@ -533,7 +533,7 @@ Public Class Fressnapf
         If parsedPdf.Pages.Count > 1 Then
             Dim page = parsedPdf.Pages(parsedPdf.Pages.Count - 2)
             Try
-                Dim list = page.GetNextPDFLineItemsRight("Umsatzsteuer", PDFReader.SearchDirection.BottomUp)
+                Dim list = page.GetNextPDFLineItemsRight("Umsatzsteuer", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.BottomUp)
                 If list IsNot Nothing Then
                     lines.Add(list(0).PDFLine)
                 End If

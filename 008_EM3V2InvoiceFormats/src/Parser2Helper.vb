@@ -32,9 +32,9 @@ Public Class Parser2Helper
         invoice.SumAmounts.Add(New SumAmount With {.Gross = gross, .Net = net, .VAT = vat, .Level = EM3Invoice.SumAmountLevels.Total, .ItemType = EM3Invoice.SumAmountChangingItemTypes.Invoice, .TaxRate = -1, .VatType = EM3Invoice.SumAmountVATTypes.None})
     End Sub
 
-    Public Shared Function ParseAddress(lines As List(Of PDFLine)) As (FullAddress As String, Name1 As String, Name2 As String,
-    Street As String, City As String,
-    PostCode As String)
+    Public Shared Function ParseAddress(lines As List(Of PDFLine)) As (FullAddress As String, AddressName1 As String, AddressName2 As String,
+    AddressStreet As String, AddressCity As String,
+    AddressPostalCode As String)
         Return ParseAddress(lines.Select(Function(l) l.ToString).ToArray)
     End Function
 
@@ -43,9 +43,9 @@ Public Class Parser2Helper
     ''' "deutschland" line, in any case, is skipped. A leading "D" or "DEU" token is dropped, so
     ''' "D 12345 Berlin" gives postal code "12345" and city "Berlin".
     ''' </summary>
-    Public Shared Function ParseAddress(lines() As String) As (FullAddress As String, Name1 As String, Name2 As String,
-    Street As String, City As String,
-    PostCode As String)
+    Public Shared Function ParseAddress(lines() As String) As (FullAddress As String, AddressName1 As String, AddressName2 As String,
+    AddressStreet As String, AddressCity As String,
+    AddressPostalCode As String)
 
         Dim fullAddress As String
         Dim name1 As String
@@ -87,4 +87,15 @@ Public Class Parser2Helper
         Return (fullAddress, name1, name2, strasse, ort, plz)
     End Function
 
+End Class
+
+''' <summary>
+''' Address type ids under the names Metro uses, the values of AddressTypeEnum that
+''' InvoiceDatasetConverter writes.
+''' </summary>
+Public Class Globals
+    Public Enum AddressTypeIDs
+        Sender = AddressTypeEnum.SenderAddress
+        Delivery = AddressTypeEnum.DeliveryAddress
+    End Enum
 End Class
