@@ -149,7 +149,7 @@ namespace GdPicture14
                         fields.Add(Number(point.Y));
                     }
 
-                    fields.Add(word.Text);
+                    fields.Add(word.Text.Replace("\r", " ").Replace("\n", " "));
                     fields.Add(word.FontName ?? "");
                     fields.Add(Number(letter.PointSize));
                     fields.Add(((int)letter.RenderingMode).ToString(CultureInfo.InvariantCulture));
@@ -273,7 +273,7 @@ namespace GdPicture14
         }
 
         // The box of a word from the font's ascent and descent (the same height for all words of a font on a line);
-        // text that does not run left to right keeps the box of its glyphs.
+        // text that does not run left to right, or a font without these measures, keeps the box of its glyphs.
         private static PdfRectangle FontBox(Word word)
         {
             if (word.TextOrientation != TextOrientation.Horizontal)
@@ -282,7 +282,8 @@ namespace GdPicture14
             }
 
             var boxes = word.Letters.Select(l => l.GlyphRectangleLoose).ToList();
-            return new PdfRectangle(boxes.Min(b => b.Left), boxes.Min(b => b.Bottom), boxes.Max(b => b.Right), boxes.Max(b => b.Top));
+            var box = new PdfRectangle(boxes.Min(b => b.Left), boxes.Min(b => b.Bottom), boxes.Max(b => b.Right), boxes.Max(b => b.Top));
+            return box.Height > 0 && box.Width > 0 ? box : word.BoundingBox;
         }
 
         // PdfPig gives a rotated page as it is shown; the words are reported in the page's own (unrotated) space, origin top
