@@ -1107,7 +1107,7 @@ Public Class Interseroh
         Try
             ' This first conversion only turns a bad value into a readable message. The value is
             ' converted again for the result.
-            CDate(invoiceDateLine.Items.Item(invoiceDateLineItemIndex).Text)
+            Dim checkedDate As Date = CDate(invoiceDateLine.Items.Item(invoiceDateLineItemIndex).Text)
         Catch
             Throw New ConvertInvoiceFailedException(String.Format(My.Resources.Interseroh_TextNoDateMessage, invoiceDateLine.Items.Item(invoiceDateLineItemIndex).Text))
         End Try

@@ -40,6 +40,7 @@ Public Class Lieferando
     Dim _lastUsedPositionNo As Integer = 0
     Dim _allPDFLines As List(Of PDFLine) = Nothing
     Dim _firstPage As PDFPage = Nothing
+    Dim _invoiceItems As List(Of ParserInvoiceItem) = Nothing
 
     Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
     Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
@@ -372,7 +373,7 @@ Public Class Lieferando
 
             'take VATID behind keyword
             mySenderVatIDMaster = ""
-            Dim myVATIDList As List(Of String) = currentInvoicePDF.GetNextPDFLineItemsRight(Of String)("USt.-IdNr.", 0.2D, 0.2D, True, PDFReader.SearchDirection.Backward)
+            Dim myVATIDList As List(Of String) = currentInvoicePDF.GetNextPDFLineItemsRight(Of String)("USt.-IdNr.", 0.2D, 0.2D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward)
             ' Exactly one VAT ID value must be found; none or several abort parsing.
             If myVATIDList Is Nothing OrElse myVATIDList.Count <> 1 Then Throw New ReadInvoiceFailedException(My.Resources.Resources.General_VatIdNotFoundMessage)
             mySenderVatIDMaster = myVATIDList(0)
@@ -511,17 +512,17 @@ Public Class Lieferando
                 Dim myPositionLineType As PositionLineType = GetPositionLineType(tableRow)
                 Select Case myPositionLineType
                     Case PositionLineType.SumLine
-                        Dim myChangingLineType As ChangingLineType = GetChangingLineType(tableRow.TableCells("Description").ToString)
+                        Dim myChangingLineType As ChangingLineType = GetChangingLineType(tableRow.TableCells.Item("Description").ToString)
                         Select Case myChangingLineType
                             Case ChangingLineType.outpayment
                                 ' If several payout rows exist, the last one wins. Without one,
                                 ' _outpaymentAmount stays 0, and GetTotalGrossAmount then returns
                                 ' 0 in settlement mode.
-                                _outpaymentAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                                _outpaymentAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
                             Case ChangingLineType.outstandingPayment
                                 'the item amount have to be changed while including the balance from the outstanding payment to the positive side 
-                                Dim myInvoiceAmount As Decimal = CDec(tableRow.TableCells("Amount").CellValue) * (-1)
-                                Dim myArticleDescription As String = tableRow.TableCells("Description").ToString
+                                Dim myInvoiceAmount As Decimal = CDec(tableRow.TableCells.Item("Amount").CellValue) * (-1)
+                                Dim myArticleDescription As String = tableRow.TableCells.Item("Description").ToString
                                 Dim myGrossAmount As Decimal = (myInvoiceAmount * 100) / (100 + _taxRate)
                                 ' The last constructor argument is False for rows from the
                                 ' settlement table, while rows from the item table pass True.
@@ -531,16 +532,16 @@ Public Class Lieferando
                                 _invoiceItems.Add(myParserInvoiceItem)
                                 _lastUsedPositionNo = myPositionNo
                                 myPositionNo += 1
-                                _outstandingOnlineAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                                _outstandingOnlineAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
 
                             Case ChangingLineType.settlement
-                                Dim myArticleDescription As String = tableRow.TableCells("Description").ToString
+                                Dim myArticleDescription As String = tableRow.TableCells.Item("Description").ToString
                                 ' Settlement rows whose description contains this invoice number
                                 ' are skipped. All other settlement rows are booked with their
                                 ' printed sign.
                                 If Not myArticleDescription.Trim.Contains(_invoiceNo.Trim) Then     'settlement taking the whole released amount in only 534 of 1000 invoices, ignore this then
                                     'add the settlment amount to the item parts
-                                    Dim myGrossAmount As Decimal = CDec(tableRow.TableCells("Amount").CellValue)
+                                    Dim myGrossAmount As Decimal = CDec(tableRow.TableCells.Item("Amount").CellValue)
                                     Dim myNetAmount As Decimal = myGrossAmount * 100 / (100 + _taxRate)
                                     Dim myParserInvoiceItem As New ParserInvoiceItem(myPositionNo, _taxRate, myNetAmount, myGrossAmount, False)
                                     myParserInvoiceItem.ArticleDescription = myArticleDescription
@@ -550,14 +551,14 @@ Public Class Lieferando
                                     myPositionNo += 1
                                 End If
                             Case Else
-                                Throw New ReadInvoiceFailedException(My.Resources.Resources.General_LineTypeUnknownMessage & tableRow.TableCells("Gesamtzeile").ToString)
+                                Throw New ReadInvoiceFailedException(My.Resources.Resources.General_LineTypeUnknownMessage & tableRow.TableCells.Item("Gesamtzeile").ToString)
                         End Select
                     Case PositionLineType.amountLine
                         'only important for item parsing
                     Case PositionLineType.DescriptionLine
                         'only important for item parsing
                     Case Else
-                        Throw New ReadInvoiceFailedException(My.Resources.Resources.General_LineTypeUnknownMessage & tableRow.TableCells("Gesamtzeile").ToString)
+                        Throw New ReadInvoiceFailedException(My.Resources.Resources.General_LineTypeUnknownMessage & tableRow.TableCells.Item("Gesamtzeile").ToString)
                 End Select
             Next
         End If
@@ -600,7 +601,7 @@ Public Class Lieferando
 
                 Case PositionLineType.DescriptionLine
                     'description lines belong to the position itself, so first of all you have to collect them and add the collected description later to the position
-                    myDescription = myDescription & tableRow.TableCells("Gesamtzeile").ToString
+                    myDescription = myDescription & tableRow.TableCells.Item("Gesamtzeile").ToString
                 Case PositionLineType.amountLine
                     'create position and add previous gathered description
                     If Not myParserInvoiceItem Is Nothing Then myInvoiceItems.Add(myParserInvoiceItem)
@@ -617,13 +618,13 @@ Public Class Lieferando
                     If Not tableRow.ToString.Contains("kostenlos") Then
                         'quantity
                         If tableRow.HasItem("Description") Then
-                            myQuantity = GetQuantity(tableRow.TableCells("Description").ToString)
+                            myQuantity = GetQuantity(tableRow.TableCells.Item("Description").ToString)
                         Else
                             myQuantity = 1
                         End If
 
                         'amount
-                        myAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                        myAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
                     End If
 
                     'unit price net
@@ -632,7 +633,7 @@ Public Class Lieferando
                     ElseIf Not tableRow.HasItem("Description") Then
                         myUnitPriceNet = myAmount
                     Else
-                        myUnitPriceNet = GetPieceAmount(tableRow.TableCells("Description").ToString)
+                        myUnitPriceNet = GetPieceAmount(tableRow.TableCells.Item("Description").ToString)
                     End If
 
                     ' The gross is derived, not read, and it is not rounded: 10.00 net at 19 %
@@ -646,7 +647,7 @@ Public Class Lieferando
                         ' When a description cell exists, its text is the article and the gathered
                         ' lines become the additional description. Without one, the gathered lines
                         ' become the article text.
-                        myParserInvoiceItem.ArticleDescription = tableRow.TableCells("Description").ToString
+                        myParserInvoiceItem.ArticleDescription = tableRow.TableCells.Item("Description").ToString
                         myParserInvoiceItem.AdditionalArticleDescription = myDescription
                     Else    'description only in one line for item
                         myParserInvoiceItem.ArticleDescription = myDescription
@@ -668,37 +669,37 @@ Public Class Lieferando
 
                             'in this case the whole sum line belongs to the position 
                             myPositionNo += 1
-                            Dim myNetAmount As Decimal = CDec(tableRow.TableCells("Amount").CellValue)
+                            Dim myNetAmount As Decimal = CDec(tableRow.TableCells.Item("Amount").CellValue)
                             ' Damage compensation is booked at tax rate 0, so net and gross are
                             ' both the printed amount.
                             myParserInvoiceItem = New ParserInvoiceItem(myPositionNo, 0, myNetAmount, myNetAmount, True)
-                            myParserInvoiceItem.ArticleDescription = tableRow.TableCells("Description").ToString
+                            myParserInvoiceItem.ArticleDescription = tableRow.TableCells.Item("Description").ToString
                         Case SumLineType.unknownInvoicePosition
                             'assign money transfer to later correction invoice or much more low important topics by means of first only an 19% vat rate has to be assumed. later you can see how the last invoice was and you can decide between 16% and 7% vat rate
                             If Not myParserInvoiceItem Is Nothing Then myInvoiceItems.Add(myParserInvoiceItem)
                             myPositionNo += 1
-                            Dim myNetAmount As Decimal = CDec(tableRow.TableCells("Amount").CellValue)
+                            Dim myNetAmount As Decimal = CDec(tableRow.TableCells.Item("Amount").CellValue)
                             Dim myGrossAmount As Decimal = myNetAmount * (1 + _taxRate / 100)
                             myParserInvoiceItem = New ParserInvoiceItem(myPositionNo, _taxRate, myNetAmount, myGrossAmount, True)
-                            myParserInvoiceItem.ArticleDescription = tableRow.TableCells("Description").ToString
+                            myParserInvoiceItem.ArticleDescription = tableRow.TableCells.Item("Description").ToString
 
                         Case SumLineType.advertisingCosts
                             If Not myParserInvoiceItem Is Nothing Then myInvoiceItems.Add(myParserInvoiceItem)
 
                             'in this case the whole sum line belongs to the position 
                             myPositionNo += 1
-                            Dim myNetAmount As Decimal = CDec(tableRow.TableCells("Amount").CellValue)
+                            Dim myNetAmount As Decimal = CDec(tableRow.TableCells.Item("Amount").CellValue)
                             Dim myGrossAmount As Decimal = myNetAmount * (1 + _taxRate / 100)
                             myParserInvoiceItem = New ParserInvoiceItem(myPositionNo, _taxRate, myNetAmount, myGrossAmount, True)
-                            myParserInvoiceItem.ArticleDescription = tableRow.TableCells("Description").ToString
+                            myParserInvoiceItem.ArticleDescription = tableRow.TableCells.Item("Description").ToString
 
                         Case SumLineType.subtotal
                             'for the sum amount extraction, but subtotals are not always available. Instead you have a total amount
-                            _subTotalAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                            _subTotalAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
                         Case SumLineType.Total
-                            _totalAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                            _totalAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
                         Case SumLineType.settlement
-                            _settlementAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                            _settlementAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
                             ' Without a settlement table, this row is the only record of amounts
                             ' already offset, so it becomes an item. With a settlement table,
                             ' those amounts are booked from that table's rows instead, so this row
@@ -717,16 +718,16 @@ Public Class Lieferando
                                 myPositionNo += 1
                                 ' The printed amount is negated and the net is backed out of it. A
                                 ' printed -119.00 at 19 % becomes gross 119.00 and net 100.00.
-                                Dim myGrossAmount As Decimal = CDec(tableRow.TableCells("Amount").CellValue) * (-1)
+                                Dim myGrossAmount As Decimal = CDec(tableRow.TableCells.Item("Amount").CellValue) * (-1)
                                 Dim myNetAmount As Decimal = myGrossAmount * 100 / (100 + _taxRate)
                                 myParserInvoiceItem = New ParserInvoiceItem(myPositionNo, _taxRate, myNetAmount, myGrossAmount, False)
-                                myParserInvoiceItem.ArticleDescription = tableRow.TableCells("Description").ToString
+                                myParserInvoiceItem.ArticleDescription = tableRow.TableCells.Item("Description").ToString
                             Else
                                 'as part of the settlements the whole invoice is already taken, so this row has to be ignored
                             End If
 
                         Case SumLineType.invoiceAmount  'in case of no settlement the amount of money to pay for the invoice is an ongoing invoice amount
-                            _invoiceAmount = CDec(tableRow.TableCells("Amount").CellValue)
+                            _invoiceAmount = CDec(tableRow.TableCells.Item("Amount").CellValue)
                         Case Else
                             Throw New ReadInvoiceFailedException(My.Resources.Resources.Lieferando_LineStructureUnknownMessage & tableRow.ToString)
                     End Select
@@ -983,16 +984,16 @@ Public Class Lieferando
         Dim firstValueInTable As Boolean = False
 
         'euro
-        If Not tableRow.TableCells("Euro") Is Nothing Then
-            If tableRow.TableCells("Euro").CellValue.Trim = "€" Then
+        If Not tableRow.TableCells.Item("Euro") Is Nothing Then
+            If tableRow.TableCells.Item("Euro").CellValue.Trim = "€" Then
                 firstValueEuro = True
             End If
         End If
 
         'amount 
         Dim myAmount As Decimal = 0
-        If Not tableRow.TableCells("Amount") Is Nothing Then
-            If Decimal.TryParse(tableRow.TableCells("Amount").CellValue.Trim, myAmount) Then
+        If Not tableRow.TableCells.Item("Amount") Is Nothing Then
+            If Decimal.TryParse(tableRow.TableCells.Item("Amount").CellValue.Trim, myAmount) Then
                 firstValueInTable = True
             End If
         End If
@@ -1004,8 +1005,8 @@ Public Class Lieferando
         Dim firstValueNotUsed As Boolean = False
 
         'get the first value of the line
-        Dim myLineStart As List(Of PDFLine) = _allPDFLines.Where(Function(currentLine) currentLine.ToString.Trim = tableRow.TableCells("Gesamtzeile").ToString.Trim).ToList
-        If myLineStart Is Nothing OrElse myLineStart.Count = 0 Then Throw New ReadInvoiceFailedException(String.Format(My.Resources.Resources.Lieferando_TableLineNotFoundMessage, tableRow.TableCells("Gesamtzeile").ToString.Trim))
+        Dim myLineStart As List(Of PDFLine) = _allPDFLines.Where(Function(currentLine) currentLine.ToString.Trim = tableRow.TableCells.Item("Gesamtzeile").ToString.Trim).ToList
+        If myLineStart Is Nothing OrElse myLineStart.Count = 0 Then Throw New ReadInvoiceFailedException(String.Format(My.Resources.Resources.Lieferando_TableLineNotFoundMessage, tableRow.TableCells.Item("Gesamtzeile").ToString.Trim))
         ' 35 is the indentation threshold that separates item amount lines from sum and
         ' description lines.
         If myLineStart(0).Items(0).Left >= 35 Then

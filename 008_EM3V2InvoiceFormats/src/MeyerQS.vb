@@ -139,7 +139,7 @@ Public Class MeyerQS
     End Function
 
     'Rechnungskopf - alle Informationen der Rechnung 
-    Protected Overrides Function GetHeadInformation() As Base.HeadInformation
+    Protected Overrides Function GetHeadInformation() As HeadInformation
 
         'Rechnungskopfdaten
         Dim CurrencyID As CurrencyEnum = FindCurrencyID()
@@ -168,7 +168,7 @@ Public Class MeyerQS
 
     'Leistungsperiode ermitteln oder Lieferdatum 
     'Seite 1 > unten Zeile Lieferung vom DATUM ERMITTELN
-    Protected Overrides Function GetPerformancePeriod() As System.Collections.Generic.List(Of Base.PerformancePeriod)
+    Protected Overrides Function GetPerformancePeriod() As System.Collections.Generic.List(Of PerformancePeriod)
         Dim result As New List(Of PerformancePeriod)
 
         Dim deliveryDates As New List(Of Date)
@@ -222,7 +222,7 @@ Public Class MeyerQS
                 ' Fallback search through the whole document, upward, for dates right of
                 ' "Zeitraum:". A missing label is swallowed so the invoice date can be used
                 ' instead.
-                Dim foundDeliveyDates As List(Of Date) = CurrentInvoicePDF.GetNextPDFLineItemsRight(Of Date)("Zeitraum:", PDFReader.SearchDirection.Up)
+                Dim foundDeliveyDates As List(Of Date) = CurrentInvoicePDF.GetNextPDFLineItemsRight(Of Date)("Zeitraum:", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Up)
                 If Not foundDeliveyDates Is Nothing AndAlso foundDeliveyDates.Count > 0 Then
                     deliveryDates.AddRange(foundDeliveyDates)
                 End If
@@ -266,7 +266,7 @@ Public Class MeyerQS
     End Function
 
     'Erstellt Adressinformationen zur Rechnungsadresse 
-    Protected Overrides Function GetBillingAddresses() As System.Collections.Generic.List(Of Base.ParserAddress)
+    Protected Overrides Function GetBillingAddresses() As System.Collections.Generic.List(Of ParserAddress)
 
         Dim result As New List(Of ParserAddress)
 
@@ -290,7 +290,7 @@ Public Class MeyerQS
 
         ' The store-number label sits below the billing address, and lines from it downward are
         ' excluded.
-        Dim billingadressEndLineItem As PDFLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("store-nr.", True, PDFReader.SearchDirection.Down)
+        Dim billingadressEndLineItem As PDFLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("store-nr.", True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         Dim billingAddressEndLine As PDFLine = billingadressEndLineItem.PDFLine
 
         If billingAddressEndLine Is Nothing Then
@@ -363,7 +363,7 @@ Public Class MeyerQS
     End Function
 
     'Erstellt Adressinformationen zur Lieferadresse 
-    Protected Overrides Function GetDeliveryAddresses() As System.Collections.Generic.List(Of Base.ParserAddress)
+    Protected Overrides Function GetDeliveryAddresses() As System.Collections.Generic.List(Of ParserAddress)
 
         Dim result As New List(Of ParserAddress)
 
@@ -382,11 +382,11 @@ Public Class MeyerQS
         ' below the delivery label.
         Dim nameStartLineItem As PDFLineItem = CurrentInvoicePDF.Pages(0).Lines(_voucherTypeLine).Items(0)
         '<< Name 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         ' The label is searched first without a colon, then with one; the first non-empty result
         ' is used.
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift:", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift:", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         End If
 
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
@@ -395,7 +395,7 @@ Public Class MeyerQS
         Else
             ' Items to the right on the same line are appended, but only those left of the column
             ' edge, so text from the right-hand block is not merged in.
-            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Up)
+            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Up)
             If Not additionalDataComponentLineItems Is Nothing AndAlso additionalDataComponentLineItems.Count > 0 Then
                 additionalDataComponentLineItems = additionalDataComponentLineItems.Where(Function(CurrentItem) CurrentItem.Left < nameStartLineItem.Left).ToList
                 dataComponentLineItems.AddRange(additionalDataComponentLineItems)
@@ -406,9 +406,9 @@ Public Class MeyerQS
         End If
 
         '<< Name-Zusatz 1 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 2, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 2, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift:", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 2, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift:", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 2, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         End If
 
         ' The second line below the label is required.
@@ -416,7 +416,7 @@ Public Class MeyerQS
             FinishedSuccessful = False
             Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_AddressNotFoundMessage)
         Else
-            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Up)
+            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Up)
             If Not additionalDataComponentLineItems Is Nothing AndAlso additionalDataComponentLineItems.Count > 0 Then
                 additionalDataComponentLineItems = additionalDataComponentLineItems.Where(Function(CurrentItem) CurrentItem.Left < nameStartLineItem.Left).ToList
                 dataComponentLineItems.AddRange(additionalDataComponentLineItems)
@@ -427,9 +427,9 @@ Public Class MeyerQS
         End If
 
         '<< PLZ und Ort 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 3, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 3, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift:", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 3, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("lieferanschrift:", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 3, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         End If
 
         ' The third line below the label must hold postal code and city.
@@ -438,7 +438,7 @@ Public Class MeyerQS
             Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_PostalCodeAndCityNotFoundMessage)
         Else
 
-            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Up)
+            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Up)
             If Not additionalDataComponentLineItems Is Nothing AndAlso additionalDataComponentLineItems.Count > 0 Then
                 additionalDataComponentLineItems = additionalDataComponentLineItems.Where(Function(CurrentItem) CurrentItem.Left < nameStartLineItem.Left).ToList
                 dataComponentLineItems.AddRange(additionalDataComponentLineItems)
@@ -458,7 +458,7 @@ Public Class MeyerQS
     End Function
 
 
-    Protected Overrides Function GetPdfSenderAddresses(ByVal currentInvoicePDF As PDF) As System.Collections.Generic.List(Of Base.ParserAddress)
+    Protected Overrides Function GetPdfSenderAddresses(ByVal currentInvoicePDF As PDF) As System.Collections.Generic.List(Of ParserAddress)
 
         Dim result As New List(Of ParserAddress)
         ' GetSenderAddress runs in full only to supply the VAT ID. Its other fields are not
@@ -473,7 +473,7 @@ Public Class MeyerQS
     End Function
 
     'Postanschrift des Absenders (Letzter Teil der Absenderinformationen) 
-    Private Function GetSenderPostalAddress(ByVal currentPDF As PDF, ByVal vATID As String) As Base.ParserAddress
+    Private Function GetSenderPostalAddress(ByVal currentPDF As PDF, ByVal vATID As String) As ParserAddress
 
         Dim FinishedSuccessful As Boolean = True
         Dim lineIndex As Integer = 1
@@ -495,14 +495,14 @@ Public Class MeyerQS
 
         'Seiteneinblendung > PostAdr. des Absenders 
         '<< PostAdr. des Absenders (Firma und Rechtlicher Zusatz) ==> Name 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
             FinishedSuccessful = False
             Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_PostalAddressNotFoundMessage)
         Else
             ' Unlike the delivery address, items to the right are appended here without a column
             ' filter.
-            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             If Not additionalDataComponentLineItems Is Nothing AndAlso additionalDataComponentLineItems.Count > 0 Then
                 dataComponentLineItems.AddRange(additionalDataComponentLineItems)
             End If
@@ -511,9 +511,9 @@ Public Class MeyerQS
             Next
         End If
         '<< Postfach 
-        mailboxLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("postfach", True, PDFReader.SearchDirection.Down)
+        mailboxLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("postfach", True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         ' The mailbox is read next to the first "postfach" word on the first page.
-        additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(mailboxLineItem.PDFLine.Index).GetNextPDFLineItemsRight(mailboxLineItem.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+        additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(mailboxLineItem.PDFLine.Index).GetNextPDFLineItemsRight(mailboxLineItem.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
 
         If additionalDataComponentLineItems Is Nothing OrElse additionalDataComponentLineItems.Count = 0 Then
             FinishedSuccessful = False
@@ -526,7 +526,7 @@ Public Class MeyerQS
         '<< PLZ und Ort 
         If FinishedSuccessful Then
             '+1 Zeile: Postfach 
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(mailboxLineItem.Text, PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(mailboxLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
 
             ' Postal code and city are expected one line below the Postfach word.
             If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
@@ -536,7 +536,7 @@ Public Class MeyerQS
         End If
 
         If FinishedSuccessful Then
-            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+            additionalDataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             If Not additionalDataComponentLineItems Is Nothing AndAlso additionalDataComponentLineItems.Count > 0 Then
                 dataComponentLineItems.AddRange(additionalDataComponentLineItems)
             End If
@@ -586,12 +586,12 @@ Public Class MeyerQS
 
         'Seiteneinblendung > PostAdr. des Absenders 
         '<< PostAdr. des Absenders (Firma und Rechtlicher Zusatz) ==> Name 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
             FinishedSuccessful = False
             Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_SenderAddressNameNotFoundMessage)
         Else
-            additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+            additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             If Not additional_dataComponentLineItems Is Nothing AndAlso additional_dataComponentLineItems.Count > 0 Then
                 dataComponentLineItems.AddRange(additional_dataComponentLineItems)
             End If
@@ -601,13 +601,13 @@ Public Class MeyerQS
         End If
 
         '<< PostAdr. des Absenders (Straße) ==> Address 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 1, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         ' The street is one line below the name, and postal code with city two lines below.
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
             FinishedSuccessful = False
             Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_SenderAddressNotFoundMessage)
         Else
-            additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+            additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             If Not additional_dataComponentLineItems Is Nothing AndAlso additional_dataComponentLineItems.Count > 0 Then
                 dataComponentLineItems.AddRange(additional_dataComponentLineItems)
             End If
@@ -617,12 +617,12 @@ Public Class MeyerQS
         End If
 
         '<< PostAdr. des Absenders (PLZ und Ort) 
-        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 2, PDFReader.SearchDirection.Down)
+        dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 2, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
             FinishedSuccessful = False
             Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_SenderAddressPostalCodeAndCityNotFoundMessage)
         Else
-            additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+            additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             If Not additional_dataComponentLineItems Is Nothing AndAlso additional_dataComponentLineItems.Count > 0 Then
                 dataComponentLineItems.AddRange(additional_dataComponentLineItems)
             End If
@@ -637,10 +637,10 @@ Public Class MeyerQS
 
             ' The fourth line is optional. It becomes the additional name unless its first word is
             ' Postfach, because that line belongs to the postal address.
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 3, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 3, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             'No error need to be handled; this line is optional
             If Not dataComponentLineItems Is Nothing AndAlso dataComponentLineItems(0).Text.ToLower <> "postfach" Then
-                additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+                additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
                 If Not additional_dataComponentLineItems Is Nothing AndAlso additional_dataComponentLineItems.Count > 0 Then
                     dataComponentLineItems.AddRange(additional_dataComponentLineItems)
                 End If
@@ -650,7 +650,7 @@ Public Class MeyerQS
             End If
 
             '<< Telefonnummer 
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("tel.", 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("tel.", 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             ' All items right of tel. become the phone number, joined with spaces.
             If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
                 FinishedSuccessful = False
@@ -665,12 +665,12 @@ Public Class MeyerQS
 
         If FinishedSuccessful Then
             ' The website is expected two lines below tel.
-            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("tel.", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 2, PDFReader.SearchDirection.Down)
+            dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow("tel.", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 2, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             If dataComponentLineItems Is Nothing OrElse dataComponentLineItems.Count = 0 Then
                 FinishedSuccessful = False
                 Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_WebsiteNotFoundMessage)
             Else
-                additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, PDFReader.SearchDirection.Down)
+                additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
                 If Not additional_dataComponentLineItems Is Nothing AndAlso additional_dataComponentLineItems.Count > 0 Then
                     dataComponentLineItems.AddRange(additional_dataComponentLineItems)
                 End If
@@ -685,7 +685,7 @@ Public Class MeyerQS
         If FinishedSuccessful Then
             ' Searched upward from the iban: label. Every item right of it on that line is
             ' collected, and the VAT ID shares this line.
-            tmpVatIDLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("iban:", 0.01, 0.01, True, PDFReader.SearchDirection.Up)
+            tmpVatIDLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("iban:", 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Up)
             If tmpVatIDLineItems Is Nothing OrElse tmpVatIDLineItems.Count = 0 Then
                 FinishedSuccessful = False
                 Throw New ReadInvoiceFailedException(My.Resources.MeyerQS_IBANAndVATIdNotFoundMessage)
@@ -747,7 +747,7 @@ Public Class MeyerQS
     End Function
 
     'Kontierungszeilen 
-    Protected Overrides Function GetAccountAssignments() As System.Collections.Generic.List(Of Base.AccountAssignment)
+    Protected Overrides Function GetAccountAssignments() As System.Collections.Generic.List(Of AccountAssignment)
 
         Dim FinishedSuccessful As Boolean = True
         ' Largest allowed gap between a row's net amount and the sum of its two booking nets.
@@ -856,7 +856,7 @@ Public Class MeyerQS
     End Function
 
 
-    Protected Overrides Function GetSumAmounts() As System.Collections.Generic.List(Of Base.ParserSumAmount)
+    Protected Overrides Function GetSumAmounts() As System.Collections.Generic.List(Of ParserSumAmount)
 
         Dim result As New List(Of ParserSumAmount)
         result.AddRange(GetSums)
@@ -1108,7 +1108,7 @@ Public Class MeyerQS
         Dim result As String = ""
         ' The value one line below Store-Nr. is parsed as an Integer and must be the only one
         ' found. Converting it back drops leading zeros: 00123 becomes 123.
-        Dim componentData As List(Of Integer) = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(Of Integer)("Store-Nr.", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, PDFReader.SearchDirection.Down)
+        Dim componentData As List(Of Integer) = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(Of Integer)("Store-Nr.", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
 
         If Not componentData Is Nothing AndAlso componentData.Count = 1 Then
             result = componentData(0).ToString
@@ -1128,7 +1128,7 @@ Public Class MeyerQS
         Dim result As String = ""
         ' Same rule as the store number: a single Integer one line below RG-Nummer, so leading
         ' zeros are lost.
-        Dim componentData As List(Of Integer) = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(Of Integer)("RG-Nummer", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, PDFReader.SearchDirection.Down)
+        Dim componentData As List(Of Integer) = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(Of Integer)("RG-Nummer", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
 
         If Not componentData Is Nothing AndAlso componentData.Count = 1 Then
             result = componentData(0).ToString
@@ -1146,7 +1146,7 @@ Public Class MeyerQS
 
         Dim invoiceDate As Nullable(Of Date)
         ' Exactly one date must sit below Rechnungsdatum; the time of day is cut off.
-        Dim componentData As List(Of Date) = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(Of Date)("Rechnungsdatum", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, PDFReader.SearchDirection.Down)
+        Dim componentData As List(Of Date) = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(Of Date)("Rechnungsdatum", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, 1, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
 
         If componentData Is Nothing OrElse componentData.Count <> 1 Then
             Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceDateNotFoundMessage)
@@ -1535,7 +1535,7 @@ Public Class MeyerQS
 
     End Function
 
-    Protected Overrides Function GetInvoiceItems() As List(Of Base.ParserInvoiceItem)
+    Protected Overrides Function GetInvoiceItems() As List(Of ParserInvoiceItem)
         Return Nothing
     End Function
 

@@ -16,8 +16,8 @@ Partial Public Class Rentokil
     ''' instead.
     ''' </summary>
     Private _verticalSeparator As Decimal = 0
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
     Protected Overrides ReadOnly Property InvoiceTypeName As String = "Rentokil"
     Protected Overrides ReadOnly Property InvoiceTypeId As Integer = 18
 
@@ -467,7 +467,7 @@ Partial Public Class Rentokil
         Dim count As Integer = tableRow.TableCells.Count
         Dim isTextLine = True
 
-        Dim valueCell As PDFTable.TableCell = tableRow.TableCells("Text")
+        Dim valueCell As PDFTable.TableCell = tableRow.TableCells.Item("Text")
 
         If valueCell Is Nothing Then
             isTextLine = False
@@ -531,7 +531,7 @@ Partial Public Class Rentokil
                         If itemCreated Then
                             ' Gross is derived as net plus VAT amount, e.g. net 100.00 and VAT
                             ' 19.00 give gross 119.00.
-                            item = New ParserInvoiceItem(positionNo, vatIdDecimal, posAmount, posAmount + vatAmount, True)
+                            item = New ParserInvoiceItem(positionNo, vatIdDecimal * 100, posAmount, posAmount + vatAmount, True)
                             item.ArticleDescription = articleDescription
                             item.InvoiceItemStoreNo = servicesAdressStoreNo
                             serviceAdress = New ParserAddress(AddressTypeEnum.Delivery, serviceAdressStreet2, serviceAdressPostal, servicesAdressTown, "", "")
@@ -560,33 +560,33 @@ Partial Public Class Rentokil
                         servicesAdressTown = ""
                         serviceAdressStreet = ""
                         Dim tableCell As PDFTable.TableCell
-                        tableCell = row.TableCells("Text")
+                        tableCell = row.TableCells.Item("Text")
                         articleDescription = tableCell.ToString
 
-                        tableCell = row.TableCells("MwstPercent")
+                        tableCell = row.TableCells.Item("MwstPercent")
                         Try
                             ' The percent column is stored as a fraction, so a cell "19"
                             ' becomes 0.19.
                             vatIdDecimal = CDec(tableCell.CellValue) / 100
                         Catch ex As Exception
-                            Throw New ReadInvoiceFailedException(String.Format(My.Resources.General_VatIdNotFoundMessage & row.TableCells("MwstPercent").CellValue))
+                            Throw New ReadInvoiceFailedException(String.Format(My.Resources.General_VatIdNotFoundMessage & row.TableCells.Item("MwstPercent").CellValue))
                         End Try
 
-                        tableCell = row.TableCells("MwstAmount")
+                        tableCell = row.TableCells.Item("MwstAmount")
                         Try
                             ' The "EUR" suffix is removed and the remaining text is converted
                             ' to Decimal by implicit conversion, which follows the current
                             ' culture's number format.
                             vatAmount = tableCell.CellValue.Replace("EUR", "")
                         Catch ex As Exception
-                            Throw New ReadInvoiceFailedException(My.Resources.Rentokil_VatAmountNotIntegerMessage & row.TableCells("MwstAmount").CellValue)
+                            Throw New ReadInvoiceFailedException(My.Resources.Rentokil_VatAmountNotIntegerMessage & row.TableCells.Item("MwstAmount").CellValue)
                         End Try
 
-                        tableCell = row.TableCells("NettoAmount")
+                        tableCell = row.TableCells.Item("NettoAmount")
                         Try
                             posAmount = tableCell.CellValue.Replace("EUR", "")
                         Catch ex As Exception
-                            Throw New ReadInvoiceFailedException(My.Resources.Rentokil_NetAmountNotIntegerMessage & row.TableCells("MwstPercent").CellValue)
+                            Throw New ReadInvoiceFailedException(My.Resources.Rentokil_NetAmountNotIntegerMessage & row.TableCells.Item("MwstPercent").CellValue)
                         End Try
 
                     Case ItemsTableLineType.TextLine
@@ -597,19 +597,19 @@ Partial Public Class Rentokil
                         ' to serviceAdditionalText.
                         Select Case textLinesCount
                             Case 1
-                                serviceAdressStreet2 = row.TableCells("Text").ToString
+                                serviceAdressStreet2 = row.TableCells.Item("Text").ToString
                             Case 2
-                                servicesAdressStoreNo = row.TableCells("Text").ToString
+                                servicesAdressStoreNo = row.TableCells.Item("Text").ToString
                             Case 3
-                                serviceAdressStreet = row.TableCells("Text").ToString
+                                serviceAdressStreet = row.TableCells.Item("Text").ToString
                             Case 4
                                 ' The postal code is the text up to the first space and the
                                 ' town is the remainder with that code removed, e.g. "12345
                                 ' Town" gives "12345" and " Town".
-                                serviceAdressPostal = row.TableCells("Text").ToString.Substring(0, row.TableCells("Text").ToString.Trim().IndexOf(" "))
-                                servicesAdressTown = row.TableCells("Text").ToString.Trim().Replace(serviceAdressPostal, "")
+                                serviceAdressPostal = row.TableCells.Item("Text").ToString.Substring(0, row.TableCells.Item("Text").ToString.Trim().IndexOf(" "))
+                                servicesAdressTown = row.TableCells.Item("Text").ToString.Trim().Replace(serviceAdressPostal, "")
                             Case Else
-                                serviceAdditionalText = serviceAdditionalText & row.TableCells("Text").ToString
+                                serviceAdditionalText = serviceAdditionalText & row.TableCells.Item("Text").ToString
                         End Select
                     Case ItemsTableLineType.NotNeeded
                         ' do nothing

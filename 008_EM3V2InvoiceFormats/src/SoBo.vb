@@ -40,8 +40,8 @@ Public Class SoBo
     Private _performacePeriodStop As Date = Date.MinValue
     Private _invoiceDate As Date = Date.MinValue
 
-    Private _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forwards
-    Private _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backwards
+    Private _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forwards
+    Private _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backwards
 
     Private _InvoiceTypeName As String = "SoBo"
     Private _InvoiceTypeId As Integer = 19
@@ -65,13 +65,13 @@ Public Class SoBo
         _performacePeriodStop = _invoiceDate
     End Sub
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Forward
         End Get
     End Property
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Backward
         End Get
@@ -296,7 +296,7 @@ Public Class SoBo
 
         Dim currentIban As String = FindIBAN()
 
-        Dim telefonItems As List(Of ixnovia.Formats.PDF.Reader.PDFLineItem) = _firstPage.GetNextPDFLineItemsRight("Telefon", PDFReader.SearchDirection.Backwards)
+        Dim telefonItems As List(Of ixnovia.Formats.PDF.Reader.PDFLineItem) = _firstPage.GetNextPDFLineItemsRight("Telefon", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backwards)
         Dim currentNumber As String = ""
         ' Items right of "Telefon" and "E-Mail" are concatenated without separators. Both
         ' labels are searched from the bottom of the page.
@@ -304,7 +304,7 @@ Public Class SoBo
             currentNumber &= telefonItem.ToString()
         Next telefonItem
 
-        Dim eMailItems As List(Of ixnovia.Formats.PDF.Reader.PDFLineItem) = _firstPage.GetNextPDFLineItemsRight("E-Mail", PDFReader.SearchDirection.Backwards)
+        Dim eMailItems As List(Of ixnovia.Formats.PDF.Reader.PDFLineItem) = _firstPage.GetNextPDFLineItemsRight("E-Mail", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backwards)
         Dim currentEmail As String = ""
         For Each eMailItem As ixnovia.Formats.PDF.Reader.PDFLineItem In eMailItems
             currentEmail &= eMailItem.ToString()

@@ -28,8 +28,8 @@ Public Class Telekom
     ' parameters
     Private ReadOnly _originalFileName As String = ""
     Private _currentFileName As String = ""
-    Private _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Private _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Private _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Private _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
 
     Private _InvoiceTypeName As String = "Telekom"
     Private _InvoiceTypeId As Integer = 17
@@ -58,13 +58,13 @@ Public Class Telekom
         End Get
     End Property
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return Me._Backward
         End Get
     End Property
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return Me._Forward
         End Get

@@ -46,8 +46,8 @@ Public Class Telekom2
         End Get
     End Property
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
     Friend ReadOnly Property FirstPage As PDFPage
         Get
             Return _firstPage
@@ -450,9 +450,9 @@ Public Class Telekom2
 
                     ' Description uses the cell's ToString, while PosNo and Amount use
                     ' CellValue.
-                    Dim itemDesc As String = el.TableCells("Description").ToString().Trim()
-                    codeNumberString = el.TableCells("PosNo").CellValue.Trim()
-                    Dim amount As String = el.TableCells("Amount").CellValue.Trim()
+                    Dim itemDesc As String = el.TableCells.Item("Description").ToString().Trim()
+                    codeNumberString = el.TableCells.Item("PosNo").CellValue.Trim()
+                    Dim amount As String = el.TableCells.Item("Amount").CellValue.Trim()
 
                     ' Rows whose PosNo is not numeric are skipped, and the number becomes the
                     ' item code.

@@ -127,7 +127,7 @@ Public Class TwoDirect
         Dim deliveryDate As DateTime = DateTime.MinValue
         Select Case _voucherType
             Case VoucherTypeEnum.Invoice
-                Dim dates = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight(Of DateTime)("Lieferdatum", 0.1D, 0.1D, True, PDFReader.SearchDirection.Right)
+                Dim dates = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight(Of DateTime)("Lieferdatum", 0.1D, 0.1D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
                 ' Invoices must show exactly one delivery date. Credit notes use the document date
                 ' instead.
                 If dates Is Nothing OrElse dates.Count <> 1 Then
@@ -148,12 +148,12 @@ Public Class TwoDirect
 
     Private Function GetVoucherType() As VoucherTypeEnum
         Dim voucherType As VoucherTypeEnum = -1
-        Dim voucherTypeInvoiceLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("Rechnung", True, PDFReader.SearchDirection.Right)
-        Dim voucherTypeCreditNoteLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("Gutschrift", True, PDFReader.SearchDirection.Right)
+        Dim voucherTypeInvoiceLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("Rechnung", True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
+        Dim voucherTypeCreditNoteLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("Gutschrift", True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
 
         If voucherTypeInvoiceLineItem IsNot Nothing Then
 
-            Dim invoiceLineItems = voucherTypeInvoiceLineItem.PDFLine.GetNextPDFLineItemsRight(voucherTypeInvoiceLineItem.Text, PDFReader.SearchDirection.Right)
+            Dim invoiceLineItems = voucherTypeInvoiceLineItem.PDFLine.GetNextPDFLineItemsRight(voucherTypeInvoiceLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
             If invoiceLineItems IsNot Nothing AndAlso invoiceLineItems.Count > 0 Then
                 ' "Rechnung" only counts as the title if "/" and "invoice" each occur exactly once
                 ' to its right. Otherwise the type stays -1.
@@ -169,7 +169,7 @@ Public Class TwoDirect
         End If
 
         If voucherTypeCreditNoteLineItem IsNot Nothing Then
-            Dim creditNoteLineItems = voucherTypeCreditNoteLineItem.PDFLine.GetNextPDFLineItemsRight(voucherTypeCreditNoteLineItem.Text, PDFReader.SearchDirection.Right)
+            Dim creditNoteLineItems = voucherTypeCreditNoteLineItem.PDFLine.GetNextPDFLineItemsRight(voucherTypeCreditNoteLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
             If creditNoteLineItems IsNot Nothing AndAlso creditNoteLineItems.Count > 0 Then
                 If creditNoteLineItems.Where(Function(currentItem) currentItem.Text = "/").Count = 1 AndAlso creditNoteLineItems.Where(Function(currentItem) currentItem.Text = "credit").Count = 1 AndAlso
                     creditNoteLineItems.Where(Function(currentItem) currentItem.Text = "note").Count = 1 Then
@@ -192,7 +192,7 @@ Public Class TwoDirect
     Private Function GetInvoiceNo() As String
         Dim invoiceNo As String = ""
         If _voucherType = VoucherTypeEnum.CreditNote Then
-            Dim invoiceNos = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("Nummer", PDFReader.SearchDirection.Right)
+            Dim invoiceNos = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("Nummer", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
             ' Exactly one item must follow "Nummer". Zero or several matches fail the read.
             If invoiceNos Is Nothing OrElse invoiceNos.Count <> 1 Then
                 Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceNoNotFoundMessage)
@@ -218,7 +218,7 @@ Public Class TwoDirect
                 Else
                     ' Otherwise the number is the next integer right of the matched item, e.g.
                     ' "Rechnung 12345" or "RG 12345".
-                    Dim refNo = refNos(0).PDFLine.GetNextPDFLineItemsRight(Of Int32)(refNos(0).Text, PDFReader.SearchDirection.Right)
+                    Dim refNo = refNos(0).PDFLine.GetNextPDFLineItemsRight(Of Int32)(refNos(0).Text, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
                     If refNo IsNot Nothing AndAlso refNo.Count > 0 Then
                         reference = refNo(0).ToString
                     End If
@@ -242,7 +242,7 @@ Public Class TwoDirect
         End Select
 
         ' Exactly one date must be found next to the label. None or several fail the read.
-        Dim dates = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight(Of DateTime)(dateText, 0.2D, 0.2D, True, PDFReader.SearchDirection.Right)
+        Dim dates = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsRight(Of DateTime)(dateText, 0.2D, 0.2D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
         If dates Is Nothing OrElse dates.Count <> 1 Then Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceDateInvalidMessage)
         Return dates(0)
     End Function
@@ -253,10 +253,10 @@ Public Class TwoDirect
         Try
             ' The label is first tried without a colon. Only if that word is not found is it
             ' retried with a colon. Any other exception propagates.
-            lineList = CurrentInvoicePDF.GetNextPDFLineItemsRight("Zahlungsbedingung", 0.1D, 0.1D, True, PDFReader.SearchDirection.Down)
+            lineList = CurrentInvoicePDF.GetNextPDFLineItemsRight("Zahlungsbedingung", 0.1D, 0.1D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         Catch ex As Exception
             If TypeOf ex Is PDFWordNotFoundException Then
-                lineList = CurrentInvoicePDF.GetNextPDFLineItemsRight("Zahlungsbedingung:", 0.1D, 0.1D, True, PDFReader.SearchDirection.Down)
+                lineList = CurrentInvoicePDF.GetNextPDFLineItemsRight("Zahlungsbedingung:", 0.1D, 0.1D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             Else
                 Throw
             End If
@@ -517,7 +517,7 @@ Public Class TwoDirect
             city &= postCodeCity(i).Trim() & " "
         Next
         'Find First TextItem with a WordList
-        Dim vatTextList As List(Of PDFLineItem) = currentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("Id.-Nr.", 0.1D, 0.1D, True, PDFReader.SearchDirection.Down)
+        Dim vatTextList As List(Of PDFLineItem) = currentInvoicePDF.Pages(0).GetNextPDFLineItemsRight("Id.-Nr.", 0.1D, 0.1D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
         ' The sender VAT number is mandatory. All items found below "Id.-Nr." are joined with
         ' spaces.
         If vatTextList Is Nothing OrElse vatTextList.Count = 0 Then

@@ -11,7 +11,7 @@ Public Class VRPayment
     Private _invoiceNo As String = ""
     Private _itemsTable As Table = Nothing
     Private _sumsTable As Table = Nothing
-    Private ReadOnly _backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
+    Private ReadOnly _backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
     Private _firstPage As Ixnovia.Formats.PDF.Reader.PDFPage = Nothing
     Private _lastPage As Ixnovia.Formats.PDF.Reader.PDFPage = Nothing
     ''' <summary>
@@ -26,7 +26,7 @@ Public Class VRPayment
         {"AK", 0.19D},
         {"Y9", 0D}}
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
     Friend ReadOnly Property FirstPage As Ixnovia.Formats.PDF.Reader.PDFPage
         Get
             Return _firstPage
@@ -233,7 +233,7 @@ Public Class VRPayment
 
     Protected Overrides Function GetPdfSenderAddresses(ByVal currentInvoicePDF As PDF) As List(Of ParserAddress)
         Dim result = New List(Of ParserAddress)
-        Dim senderAddressLines = FirstPage.GetNextPDFLineItemsRight("Payment", 2, 2, False, PDFReader.SearchDirection.Forward)
+        Dim senderAddressLines = FirstPage.GetNextPDFLineItemsRight("Payment", 2, 2, False, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward)
 
         If senderAddressLines Is Nothing OrElse senderAddressLines.Count = 0 Then Throw New ReadInvoiceFailedException(My.Resources.VRPayment_SenderAddressNotFoundMessage)
 
@@ -281,7 +281,7 @@ Public Class VRPayment
 
         ' The VAT ID is printed as four separate items, searched backward, and joined without
         ' spaces.
-        Dim VatIDParts = currentInvoicePDF.GetNextPDFLineItemsRight(Of String)("USt.-ID ", 0.2D, 0.2D, True, PDFReader.SearchDirection.Backward)
+        Dim VatIDParts = currentInvoicePDF.GetNextPDFLineItemsRight(Of String)("USt.-ID ", 0.2D, 0.2D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward)
         If VatIDParts Is Nothing OrElse VatIDParts.Count < 4 Then
 
             Throw New ReadInvoiceFailedException(My.Resources.General_VatIdNotFoundMessage)
@@ -295,7 +295,7 @@ Public Class VRPayment
         ' or the exception thrown just below, is swallowed and leaves the IBAN empty instead
         ' of failing the invoice.
         Try
-            Dim IBANParts = currentInvoicePDF.GetNextPDFLineItemsRight("IBAN:", 0.2D, 0.2D, True, PDFReader.SearchDirection.Backward)
+            Dim IBANParts = currentInvoicePDF.GetNextPDFLineItemsRight("IBAN:", 0.2D, 0.2D, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward)
             If IBANParts Is Nothing OrElse IBANParts.Count = 0 Then
                 Throw New ReadInvoiceFailedException(My.Resources.General_IBANWrongMessage)
             End If

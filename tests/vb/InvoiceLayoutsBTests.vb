@@ -1,0 +1,216 @@
+''' <summary>008 invoice formats, the PdfParser layouts Interseroh … VRPayment: per supplier one made-up invoice in its
+''' layout, written as a PDF, read through PdfConverter and PDFReader (002 PdfReader), identified among all parsers that
+''' LoadParsers finds (exactly one match) and converted into an InvoiceDataSet, as 005 InvoiceIdentification and
+''' InvoiceConverter do. Amounts and dates are printed the German way, read under the German culture the program runs in.</summary>
+Public Class InvoiceLayoutsBTests
+
+    Private Shared Function L(x As Double, y As Double, text As String) As PdfTestHelper.TextLine
+        Return PdfTestHelper.Line(x, y, text)
+    End Function
+
+    ''' <summary>One page of the given width (points, A4 height) with all words in the given size, for layouts whose
+    ''' columns are narrower or wider than PdfTestHelper's A4 page in 9 points allows, or whose words carry umlauts, which
+    ''' the standard fonts cannot write (then DejaVu Sans, embedded).</summary>
+    Private Shared Function WritePdf(fileName As String, width As Double, fontSize As Double, umlauts As Boolean, ParamArray lines As PdfTestHelper.TextLine()) As String
+        Dim builder As New UglyToad.PdfPig.Writer.PdfDocumentBuilder()
+        Dim font = If(umlauts, builder.AddTrueTypeFont(IO.File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf")),
+                      builder.AddStandard14Font(UglyToad.PdfPig.Fonts.Standard14Fonts.Standard14Font.Helvetica))
+        Dim page = builder.AddPage(width, 842)
+        For Each word In lines
+            page.AddText(word.Text, fontSize, New UglyToad.PdfPig.Core.PdfPoint(word.X, 842 - word.Y), font)
+        Next
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim path = IO.Path.Combine(folder, fileName)
+        IO.File.WriteAllBytes(path, builder.Build())
+        Return path
+    End Function
+
+    ''' <summary>Identifies the parser of the PDF and converts the invoice into a new dataset.</summary>
+    Private Shared Function Import(expectedParser As String, path As String) As EM3.V2.Base.InvoiceDataSet
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim manager As New EM3.V2.InvoiceFormats.InvoiceParserManager()
+            manager.LoadParsers(IO.Path.GetDirectoryName(GetType(InvoiceLayoutsBTests).Assembly.Location))
+            Dim read = New EM3.V2.Base.PdfReader().ReadPDF(path)
+            Xunit.Assert.True(read.IsReadable)
+            Dim hits = manager.AvailablePdfParsers.Where(Function(p) p.IsInvoice(read.CurrentPDF)).ToList()
+            Xunit.Assert.Equal(New String() {expectedParser}, hits.Select(Function(p) p.GetType().Name).ToArray())
+            Dim data As New EM3.V2.Base.InvoiceDataSet()
+            hits(0).InvoiceData = data
+            Dim result = hits(0).ConvertInvoice(path, read.CurrentPDF)
+            Xunit.Assert.Equal(1, result.CountInvoices)
+            Xunit.Assert.Equal(result.Ids(0), data.tabZUSA(0).InvoiceID)
+            Return data
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Function
+
+    <Xunit.Fact>
+    Public Sub SoBo_InvoiceIsImported()
+        Dim data = Import("SoBo", PdfTestHelper.WritePdf("sobo.pdf", {
+            L(40, 30, "Kaffee-Service"),
+            L(40, 45, "Partner der Gastronomie"),
+            L(40, 60, "SoBo Deutschland GmbH KG"),
+            L(40, 75, "Postfach 100"),
+            L(40, 90, "Industriestr.5"), L(120, 90, "Hamburg"),
+            L(40, 120, "Burger Store GmbH"), L(400, 120, "E-Mail info@sobo.example"),
+            L(40, 135, "Hauptstr. 5"), L(400, 135, "Telefon 040 123456"),
+            L(40, 150, "54321 Beispielstadt"), L(400, 150, "Umsatzsteuer-Id.-Nr.:"), L(510, 150, "DE111222333"),
+            L(400, 170, "Sparkasse DE12 3456 7890 1234 5678 90"),
+            L(300, 185, "RECHNUNG"), L(420, 185, "BEST.-DATUM"),
+            L(300, 200, "20240311"), L(440, 200, "DATUM: 05.03.2024"),
+            L(40, 230, "LIEF. Filiale 4711"), L(450, 230, "Lief."),
+            L(40, 245, "Bahnhofstr. 9"),
+            L(40, 260, "65432 Musterdorf"),
+            L(40, 290, "Menge"), L(110, 290, "Art.-Nr."), L(210, 290, "Artikelbezeichnung"), L(460, 290, "Preis"), L(510, 290, "Gesamtpreis"),
+            L(40, 305, "2"), L(110, 305, "A-100"), L(210, 305, "Kaffeebohnen"), L(460, 305, "25,00"), L(515, 305, "50,00"),
+            L(40, 330, "Zahlungsbedingungen 30 Tage netto"),
+            L(40, 350, "Warenwert"), L(400, 350, "EUR"), L(500, 350, "50,00"),
+            L(40, 365, "19%"), L(420, 365, "MwSt."), L(500, 365, "9,50"),
+            L(40, 380, "Gesamt"), L(400, 380, "EUR"), L(500, 380, "59,50")}))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("20240311", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 5), head.InvoiceDate)
+        Xunit.Assert.Equal(59.5D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Kaffeebohnen", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(50D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Telekom_InvoiceIsImported()
+        Dim data = Import("Telekom", WritePdf("telekom.pdf", 595, 9, True,
+            L(40, 40, "Telekom"), L(500, 40, "Seite 1"),
+            L(40, 80, "Burger Store GmbH"), L(380, 80, "Haben Sie noch Fragen?"),
+            L(40, 95, "Herrn Max Muster"),
+            L(40, 110, "Hauptstr. 5"),
+            L(40, 125, "54321 Beispielstadt"),
+            L(380, 140, "www.telekom.de/kontakt"),
+            L(380, 170, "Datum 15.03.2024"),
+            L(380, 185, "Kundennummer 123456 Telefon 0800 3301000"),
+            L(380, 200, "Rechnungsnummer 1234 5678 90"),
+            L(40, 230, "Ihre Rechnung für März 2024"),
+            L(40, 260, "Die Leistungen im Überblick (Summen) Beträge (Euro)"),
+            L(95, 275, "Monatliche Grundpreise"), L(480, 275, "80,00"),
+            L(95, 290, "Verbindungen"), L(480, 290, "20,00"),
+            L(95, 305, "Summe der oben angeführten Beträge"), L(480, 305, "100,00"),
+            L(95, 320, "Umsatzsteuer 19 % auf 100,00"), L(480, 320, "19,00"),
+            L(95, 340, "Rechnungsbetrag"), L(480, 340, "119,00"),
+            L(40, 370, "Bitte überweisen Sie den Betrag bis zum 30.03.2024."),
+            L(40, 400, "Konto: DE12 3456 7890 1234 5678 90"),
+            L(40, 430, "Vertragspartner Burger Store GmbH"),
+            L(40, 445, "Hauptstr. 5, 54321 Beispielstadt"),
+            L(40, 760, "TELEKOM DEUTSCHLAND GMBH"),
+            L(40, 775, "Hausanschrift: Landgrabenweg 151, 53227 Bonn | Postanschrift: 53171 Bonn | Internet: www.telekom.de"),
+            L(40, 790, "USt-IdNr.: DE123456789, WEEE-Reg.-Nr. DE 123")))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("1234567890", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), head.InvoiceDate)
+        Xunit.Assert.Equal(119D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Monatliche Grundpreise", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(80D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub VRPayment_InvoiceIsImported()
+        ' The tax code column "St" is 10 points wide, so this layout is printed in 7 points.
+        Dim data = Import("VRPayment", WritePdf("vrpayment.pdf", 595, 7, False,
+            L(40, 40, "Abrechnung"),
+            L(40, 55, "Kunden-Service"),
+            L(40, 70, "VR Payment GmbH, Saonestr. 3a 60528 Frankfurt 123 #:4711end_infozeile"),
+            L(40, 85, "Rechnung 2018-0815"),
+            L(300, 100, "Rechnungsdatum 31.07.2018"),
+            L(300, 115, "Buchungsperiode 07.2018"),
+            L(40, 180, "Burger Store GmbH"),
+            L(40, 195, "Hauptstr. 5"),
+            L(40, 210, "54321 Beispielstadt"),
+            L(32, 280, "Artikel-Nr. St Artikeltext Menge ME Einzelpreis PE Nettowert/EUR"),
+            L(32, 295, "TerminalID"), L(101, 295, "1"), L(120, 295, "Filiale #4711"),
+            L(32, 310, "FRP-100"), L(100, 310, "A7"), L(120, 310, "Terminalmiete"), L(320, 310, "1"), L(366, 310, "St"), L(495, 310, "11,95"),
+            L(170, 340, "MWSt. Nettobetrag MwSt.Betrag Bruttobetrag"),
+            L(172, 355, "A7"), L(192, 355, "19%"), L(260, 355, "11,95"), L(360, 355, "2,27"), L(480, 355, "14,22"),
+            L(40, 380, "sofort zahlbar ohne Abzug"),
+            L(40, 420, "USt.-ID DE 123 456 789")))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("2018-0815", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2018, 7, 31), head.InvoiceDate)
+        Xunit.Assert.Equal(14.22D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Terminalmiete", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal("4711", data.tabInvoiceItems(0).InvoiceItemStoreNo)
+        Xunit.Assert.Equal(11.95D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Lekkerland_InvoiceIsImported()
+        ' The VAT column lies right of x 607, so the page is wider than A4.
+        Dim data = Import("Lekkerland", WritePdf("lekkerland.pdf", 700, 9, False,
+            L(40, 60, "Rechnung"), L(300, 60, "Beleg-Nr. 9876543"),
+            L(300, 75, "Belegdatum 15.03.2024"),
+            L(300, 90, "Leistungsdatum 14.03.2024"),
+            L(40, 100, "Rechnungsanschrift"), L(250, 100, "Lieferanschrift"),
+            L(40, 115, "Burger Store GmbH"), L(250, 115, "Burger Store Filiale 7"), L(450, 115, "Zahlungsbedingung"),
+            L(40, 130, "Hauptstr. 5"), L(250, 130, "Bahnhofstr. 9"),
+            L(40, 145, "54321 Beispielstadt"), L(250, 145, "65432 Musterdorf"),
+            L(40, 160, "Fax: 0123 456"),
+            L(15, 200, "Pos gel MEH Art.-Nr. Artikelbezeichnung mindestens UST %"),
+            L(15, 215, "1"), L(65, 215, "10"), L(92, 215, "KRT"), L(238, 215, "12345"), L(280, 215, "Cola Zero"),
+            L(505, 215, "5,000"), L(552, 215, "50,00"), L(610, 215, "19"),
+            L(15, 240, "Summe EKW"),
+            L(320, 260, "50,00"), L(400, 260, "9,50"), L(480, 260, "59,50"), L(540, 260, "EUR"),
+            L(40, 700, "Auslieferndes Logistikcenter"),
+            L(40, 715, "Lekkerland SE * Logistikcenter Nord * Europaallee 1"),
+            L(40, 730, "50226 Frechen TEL: 02234 1820"),
+            L(40, 745, "USt.-IdNr. / VAT ID No.: DE123456789"),
+            L(40, 760, "IBAN: DE12 3456 7890 1234 5678 90"),
+            L(40, 775, "Tax No. 123/4567/890")))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("9876543", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), head.InvoiceDate)
+        Xunit.Assert.Equal(59.5D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Cola Zero", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(50D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Rentokil_InvoiceIsImported_EveryPositionAtItsTaxRate()
+        Dim data = Import("Rentokil", PdfTestHelper.WritePdf("rentokil.pdf", {
+            L(400, 30, "Rechnung"),
+            L(400, 45, "Seite 1"),
+            L(40, 60, "Rentokil Initial GmbH, Mittelstr. 4, 49808 Lingen"),
+            L(40, 90, "Burger Store GmbH"), L(380, 90, "Rechnungs-Datum 20.03.2024"),
+            L(40, 105, "Hauptstr. 5"), L(380, 105, "Rechnungs Nummer"),
+            L(380, 120, "R-2024-77"),
+            L(40, 135, "54321 Beispielstadt"),
+            L(40, 160, "Leistungszeitraum: 01.03.2024 - 31.03.2024"),
+            L(300, 280, "Mwst. % Mwst. Betrag Nettobetrag"),
+            L(40, 300, "Wartung Objektschutz"), L(385, 300, "19"), L(430, 300, "19,00"), L(510, 300, "100,00"),
+            L(40, 315, "Burger Store"),
+            L(40, 330, "Filiale 4711"),
+            L(40, 345, "Bahnhofstr. 9"),
+            L(40, 360, "65432 Musterdorf"),
+            L(40, 380, "Monitoring"), L(385, 380, "19"), L(430, 380, "19,00"), L(510, 380, "100,00"),
+            L(40, 420, "Valuta: 30 Tage netto"),
+            L(300, 440, "Nettobetrag EUR 200,00"),
+            L(300, 455, "Mwst. 19% EUR 38,00"),
+            L(300, 470, "Rechnungsbetrag EUR 238,00"),
+            L(40, 780, "UST-IdNR. DE123456789 Steuer-Nr.: 61/200/12345"),
+            L(40, 795, "IBAN: DE12 3456 7890 BIC: ABCDEF")}))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("R-2024-77", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 20), head.InvoiceDate)
+        Xunit.Assert.Equal(238D, head.TotalInvoiceAmount)
+        Dim items = data.tabInvoiceItems.OrderBy(Function(i) i.PositionNo).ToList()
+        Xunit.Assert.Equal("Wartung Objektschutz", items(0).ArticleDescription)
+        Xunit.Assert.Equal("Filiale 4711", items(0).InvoiceItemStoreNo)
+        Xunit.Assert.Equal(New Decimal() {19D, 19D}, items.Select(Function(i) i.InvoiceItemTaxRate).ToArray())
+        Xunit.Assert.Equal(100D, items(0).TotalPriceNet)
+    End Sub
+
+End Class
