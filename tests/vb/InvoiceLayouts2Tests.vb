@@ -33,7 +33,14 @@ Public Class InvoiceLayouts2Tests
     ''' notActive names a format the mandate leaves off: the two Bäko BW/Ost formats (item level, article group level)
     ''' recognise the same documents, a mandate activates one of them.</summary>
     Private Shared Function Import(expectedParser As String, notActive As String, fileName As String, ParamArray pages As PdfTestHelper.TextLine()()) As EM3.V2.Base.InvoiceDataSet
-        Dim path = WritePdf(fileName, pages)
+        Dim data As New EM3.V2.Base.InvoiceDataSet()
+        Dim result = Convert(expectedParser, notActive, data, WritePdf(fileName, pages))
+        Xunit.Assert.Equal(1, result.CountInvoices)
+        Xunit.Assert.Equal(result.Ids(0), data.tabZUSA(0).InvoiceID)
+        Return data
+    End Function
+
+    Private Shared Function Convert(expectedParser As String, notActive As String, data As EM3.V2.Base.InvoiceDataSet, path As String) As EM3.V2.InvoiceFormats.ConversionResult
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Try
@@ -44,17 +51,13 @@ Public Class InvoiceLayouts2Tests
             Dim active = manager.AvailablePdfParsers.Where(Function(p) p.GetType().Name <> notActive)
             Dim hits = active.Where(Function(p) p.IsInvoice(read.CurrentPDF)).ToList()
             Xunit.Assert.Equal(New String() {expectedParser}, hits.Select(Function(p) p.GetType().Name).ToArray())
-            Dim data As New EM3.V2.Base.InvoiceDataSet()
             ' The configuration 005 InvoiceDataSetManager seeds, with the Amazon invoice address filled in.
             data.tabConfiguration.AddtabConfigurationRow("AmazonAdvertising.InvoiceAddress.Name", "Burger Store GmbH")
             data.tabConfiguration.AddtabConfigurationRow("AmazonAdvertising.InvoiceAddress.Address", "Hauptstr. 5")
             data.tabConfiguration.AddtabConfigurationRow("AmazonAdvertising.InvoiceAddress.City", "Beispielstadt")
             data.tabConfiguration.AddtabConfigurationRow("AmazonAdvertising.InvoiceAddress.PostalCode", "54321")
             hits(0).InvoiceData = data
-            Dim result = hits(0).ConvertInvoice(path, read.CurrentPDF)
-            Xunit.Assert.Equal(1, result.CountInvoices)
-            Xunit.Assert.Equal(result.Ids(0), data.tabZUSA(0).InvoiceID)
-            Return data
+            Return hits(0).ConvertInvoice(path, read.CurrentPDF)
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
@@ -113,6 +116,33 @@ Public Class InvoiceLayouts2Tests
     End Sub
 
     <Xunit.Fact>
+    Public Sub SumsNotMatchingTheTotal_RejectTheInvoice()
+        ' The VAT lines add up to 107,00, the printed total says 108,00.
+        Dim path = WritePdf("baeko-sw-wrong.pdf",
+            {L(50, 40, "BÄKO Süd-West eG Rudolf-Diesel-Strasse 2 68535 Edingen-Neckarhausen"),
+             L(50, 55, "Telefon 06203 1234"),
+             L(50, 70, "BÄKO Süd-West eG, Rudolf-Diesel-Strasse 2"),
+             L(50, 100, "Burger Store GmbH"),
+             L(50, 112, "Hauptstr. 5"),
+             L(50, 124, "54321 Beispielstadt"),
+             L(50, 150, "Rechnung"),
+             L(50, 170, "Datum Rech.-Nr. Kd.-Nr."),
+             L(50, 182, "15.03.2024 R4712 12 345"),
+             L(50, 300, "1-Mehl 2-Zucker"),
+             L(50, 312, "E 100,00 0,00"),
+             L(50, 324, "N 0,00 0,00"),
+             L(50, 336, "Zerlegung WG 6 € 0,00"),
+             L(50, 400, "Summe Warenwert 100,00 0,00"),
+             L(50, 412, "Mehrwertsteuer 7,00 0,00"),
+             L(50, 424, "Rechnungsbetrag 108,00"),
+             L(50, 800, "BÄKO Süd-West eG http://www.baeko-sued-west.de")})
+        Dim data As New EM3.V2.Base.InvoiceDataSet()
+
+        Xunit.Assert.Throws(Of EM3.V2.Base.ReadInvoiceFailedException)(Function() Convert("BaekoSW_WG", "", data, path))
+        Xunit.Assert.Empty(data.tabZUSA)
+    End Sub
+
+    <Xunit.Fact>
     Public Sub FirstData_InvoiceIsImported()
         Dim data = Import("FirstData", "", "firstdata.pdf",
             {L(60, 40, "Rechnung"),
@@ -159,6 +189,32 @@ Public Class InvoiceLayouts2Tests
              L(42, 792, "IBAN DE12 3456 7890 1234 5678 90")})
 
         AssertInvoice(data, "4711", New Date(2024, 3, 15), 11.9D, "Hundefutter", 10D)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Fressnapf_CreditNote_AmountsTurnNegative()
+        Dim data = Import("Fressnapf", "", "fressnapf-gutschrift.pdf",
+            {L(42, 40, "Gutschrift"),
+             L(42, 55, "Fressnapf Tiernahrungs GmbH Westpreußenstr. 32-38 47809 Krefeld"),
+             L(320, 100, "Rechnungsnr. 4713"),
+             L(320, 112, "Belegdatum: 18.03.2024"),
+             L(320, 124, "Währung EUR"),
+             L(320, 136, "Markt-Nr. 0815"),
+             L(42, 160, "Burger Store GmbH"),
+             L(42, 172, "Hauptstr. 5"),
+             L(42, 184, "54321 Beispielstadt"),
+             L(320, 250, "Ust-Id Nummer DE111222333"),
+             L(42, 300, "Rechnungsdetails"),
+             L(42, 315, "Position Artikel Menge Preis Steuer Wert"),
+             L(45, 330, "1"), L(135, 330, "123456"), L(235, 330, "2"), L(340, 330, "5,00"), L(395, 330, "ST"), L(445, 330, "19%"), L(505, 330, "10,00"),
+             L(140, 342, "Hundefutter"),
+             L(42, 380, "Umsatzsteuer 19 % auf 10,00 1,90"),
+             L(42, 395, "Rechnungsbetrag 11,90"),
+             L(42, 780, "UStID DE120491083"),
+             L(42, 792, "IBAN DE12 3456 7890 1234 5678 90")})
+
+        AssertInvoice(data, "4713", New Date(2024, 3, 18), -11.9D, "Hundefutter", -10D)
+        Xunit.Assert.Equal(CInt(EM3.V2.Base.VoucherTypeEnum.CreditNote), data.tabZUSA(0).VoucherTypeID)
     End Sub
 
     <Xunit.Fact>
@@ -234,6 +290,27 @@ Public Class InvoiceLayouts2Tests
 
         ' A payout: the orders and the total come with the opposite sign.
         AssertInvoice(data, "UE-2024-0815", New Date(2024, 3, 8), -82.15D, "Bestellungen im Gesamtwert von", -100D)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub UberEats_OverviewWithoutInvoice_TakesTheFileNameAsNumber()
+        Dim data = Import("UberEats", "", "statement_0815.pdf",
+            {L(50, 40, "Bestell- und Zahlungsübersicht"),
+             L(50, 60, "Burger Store GmbH"),
+             L(50, 72, "Hauptstr. 5"),
+             L(50, 84, "54321 Beispielstadt"),
+             L(50, 100, "Ausstellungsdatum: 08.03.2024"),
+             L(50, 115, "Eine Zusammenfassung für den Zeitraum 01.03.2024 bis zum 07.03.2024"),
+             L(50, 140, "Bestellungen im Gesamtwert von € 100,00"),
+             L(50, 155, "Uber Eats Gebühr € - 15,00"),
+             L(50, 170, "19% MwSt. € - 2,85"),
+             L(50, 200, "Gesamtauszahlung € 82,15"),
+             L(50, 760, "Uber Eats Germany GmbH"),
+             L(50, 772, "Prenzlauer Allee 242-247, Haus 9"),
+             L(50, 784, "10405 Berlin"),
+             L(50, 796, "Deutschland")})
+
+        AssertInvoice(data, "statement_0815", New Date(2024, 3, 8), -82.15D, "Bestellungen im Gesamtwert von", -100D)
     End Sub
 
     <Xunit.Fact>
