@@ -69,6 +69,24 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
+        public void GetNextPDFLineItemsBelow_UseAllTakesTheWholeLineBelowStartsInRangeOnlyWhatStartsUnderTheWord()
+        {
+            var pdf = PdfTestFiles.WriteWords(Path.Combine(_folder, "address.pdf"), new[]
+            {
+                (300.0, 100.0, "Lieferanschrift"),
+                (40.0, 120.0, "Filiale"), (300.0, 120.0, "Hauptstr."), (360.0, 120.0, "5"),
+                (300.0, 140.0, "54290"), (340.0, 140.0, "Trier")
+            });
+            var page = Read(pdf).Pages[0];
+
+            var all = page.GetNextPDFLineItemsBelow("Lieferanschrift", PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, true, 1, PDFReader.SearchDirection.Down);
+            var starting = page.GetNextPDFLineItemsBelow("Lieferanschrift", PDFReader.GetNextPDFLineItemsBelowSearchOption.StartsInRange, true, 2, PDFReader.SearchDirection.Down);
+
+            Assert.Equal(new[] { "Filiale", "Hauptstr.", "5" }, all.Select(i => i.Text).ToArray());
+            Assert.Equal(new[] { "54290", "Trier" }, starting.Select(i => i.Text).ToArray());
+        }
+
+        [Fact]
         public void GetTable_TakesTheLinesBetweenHeaderAndFooterThatMeetTheColumnRequirements()
         {
             var pdf = PdfTestFiles.WriteWords(Path.Combine(_folder, "items.pdf"), new[]
