@@ -213,4 +213,33 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(100D, items(0).TotalPriceNet)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub Interseroh_InvoiceIsImported()
+        Dim data = Import("Interseroh", PdfTestHelper.WritePdf("interseroh.pdf", {
+            L(60, 40, "INTERSEROH Dienstleistungs GmbH - Stollwerckstr. 9a - 51149 Koeln"),
+            L(60, 70, "Burger Restaurant GmbH Store # 4711"),
+            L(60, 85, "Hauptstr. 5"),
+            L(60, 100, "54321 Beispielstadt"),
+            L(60, 130, "Bei Zahlung bitte angeben:"),
+            L(350, 145, "Beleg-Nr. 90012345"),
+            L(350, 160, "Rechnungsdatum 29.02.2024"),
+            L(350, 175, "Unsere USt-IdNr. DE811234567"),
+            L(60, 200, "R E C H N U N G"),
+            L(60, 215, "Abrechnungszeitraum: 01.02.2024 - 29.02.2024"),
+            L(62, 240, "Art.-Nr. Leistung Menge Einheit Einzelpreis Gesamt"),
+            L(62, 255, "100200"), L(160, 255, "Entsorgung"), L(355, 255, "1"), L(382, 255, "Stk"), L(412, 255, "100,00"), L(470, 255, "100,00"),
+            L(350, 280, "Nettobetrag EUR 100,00"),
+            L(350, 295, "MwSt. 19% 19,00"),
+            L(350, 310, "Gesamtbetrag EUR 119,00"),
+            L(60, 700, "IBAN: DE12 3456 7890 BIC: ABCDEF")}))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("90012345", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 2, 29), head.InvoiceDate)
+        Xunit.Assert.Equal(119D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("4711", head.StoreNo)
+        Xunit.Assert.Equal("Entsorgung", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(100D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
 End Class
