@@ -68,16 +68,16 @@ Public Class BurgerKing
 
     End Property
 
-    Private _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Backward() As PDFReader.SearchDirection
+    Private _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Backward() As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return Me._Backward
 
         End Get
     End Property
 
-    Private _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Private _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return Me._Forward
         End Get
@@ -1224,7 +1224,7 @@ Public Class BurgerKing
     Friend Function GetSumAmountVat() As Decimal
         Dim sumAmountVat As Decimal
 
-        Dim vatItems As List(Of PDFLineItem) = Me.CurrentInvoicePDF.GetNextPDFLineItemsBelow("Nettobetrag", PDFReader.SearchDirection.Forward)
+        Dim vatItems As List(Of PDFLineItem) = Me.CurrentInvoicePDF.GetNextPDFLineItemsBelow("Nettobetrag", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward)
 
         ' The item directly below "Nettobetrag" must be "Steuer", otherwise the VAT sum is not
         ' identified.

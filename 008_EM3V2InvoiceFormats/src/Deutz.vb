@@ -35,8 +35,8 @@ Public Class Deutz
 
     Private _stopFollower As Boolean = True
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
     Friend ReadOnly Property FirstPage As PDFPage
         Get
             Return _firstPage
@@ -321,7 +321,7 @@ Public Class Deutz
         Dim iban = FindIBAN()
         ' Searched backwards, so the last "Telefon:" on the first page is used; collection stops
         ' at a lone "." item.
-        Dim telephoneNumbers = _firstPage.GetNextPDFLineItemsRight("Telefon:", PDFReader.SearchDirection.Backward)
+        Dim telephoneNumbers = _firstPage.GetNextPDFLineItemsRight("Telefon:", Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward)
 
         Dim telephoneNumberString As String = ""
         For Each telElement In telephoneNumbers

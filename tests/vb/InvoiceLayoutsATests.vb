@@ -1,0 +1,137 @@
+''' <summary>
+''' 008 PdfParser layouts, part A: per supplier one made-up invoice in its layout, written as a PDF, read through
+''' PdfConverter and PDFReader, identified among all loaded parsers and converted into an InvoiceDataSet, as an import
+''' of the program does it.
+''' </summary>
+Public Class InvoiceLayoutsATests
+
+    ''' <summary>
+    ''' Reads the PDF with 002's PdfReader, asks every parser that LoadParsers finds beside the tests whether the PDF is
+    ''' its invoice (exactly one must say yes, else the program takes it as unknown) and converts it with that parser.
+    ''' The parsers read dates and amounts in the German culture the program runs in.
+    ''' </summary>
+    Private Shared Function Import(pdfPath As String, expectedParser As Type) As EM3.V2.Base.InvoiceDataSet
+        Dim thread = Threading.Thread.CurrentThread
+        Dim culture = thread.CurrentCulture
+        thread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("de-DE")
+        Try
+            Dim read = New EM3.V2.Base.PdfReader().ReadPDF(pdfPath)
+            Xunit.Assert.True(read.IsReadable)
+
+            Dim manager As New EM3.V2.InvoiceFormats.InvoiceParserManager()
+            manager.LoadParsers(IO.Path.GetDirectoryName(GetType(InvoiceLayoutsATests).Assembly.Location))
+            Dim matches = manager.AvailablePdfParsers.Where(Function(p) p.IsInvoice(read.CurrentPDF)).ToList()
+            Xunit.Assert.Equal({expectedParser.Name}, matches.Select(Function(p) p.GetType().Name).ToArray())
+
+            Dim invoiceData As New EM3.V2.Base.InvoiceDataSet()
+            matches(0).InvoiceData = invoiceData
+            Dim result = matches(0).ConvertInvoice(pdfPath, read.CurrentPDF)
+            Xunit.Assert.Equal(1, result.CountInvoices)
+            Return invoiceData
+        Finally
+            thread.CurrentCulture = culture
+        End Try
+    End Function
+
+    Private Shared Function Line(x As Double, y As Double, text As String) As PdfTestHelper.TextLine
+        Return PdfTestHelper.Line(x, y, text)
+    End Function
+
+    ''' <summary>
+    ''' PdfTestHelper.WritePdf for invoices with German letters or "€", which its standard font cannot write: the same
+    ''' page, in DejaVu Sans (Debian fonts-dejavu-core).
+    ''' </summary>
+    Private Shared Function WriteGermanPdf(fileName As String, ParamArray pages As PdfTestHelper.TextLine()()) As String
+        Dim builder As New UglyToad.PdfPig.Writer.PdfDocumentBuilder()
+        Dim font = builder.AddTrueTypeFont(IO.File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf"))
+        For Each lines In pages
+            Dim page = builder.AddPage(UglyToad.PdfPig.Content.PageSize.A4)
+            Dim height = page.PageSize.Height
+            For Each l In lines
+                page.AddText(l.Text, 9, New UglyToad.PdfPig.Core.PdfPoint(l.X, height - l.Y), font)
+            Next
+        Next
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim path = IO.Path.Combine(folder, fileName)
+        IO.File.WriteAllBytes(path, builder.Build())
+        Return path
+    End Function
+
+    <Xunit.Fact>
+    Public Sub BurgerKing_InvoiceIsImported()
+        Dim pdf = PdfTestHelper.WritePdf("burgerking.pdf", {
+            Line(30, 40, "Burger King Europe GmbH"),
+            Line(30, 54, "Lindenstrasse 1"),
+            Line(30, 68, "12345 Hannover"),
+            Line(30, 100, "Restaurant Muster GmbH"),
+            Line(30, 114, "Hauptstrasse 7"),
+            Line(30, 128, "30159 Hannover"),
+            Line(30, 160, "Rechnung"),
+            Line(30, 180, "Konto"), Line(60, 180, "Nr."), Line(120, 180, "Rechnungsdatum"), Line(220, 180, "Beleg"), Line(250, 180, "Nr."), Line(320, 180, "Seite"),
+            Line(30, 194, "100200"), Line(120, 194, "15.03.2024"), Line(220, 194, "RE-4711"), Line(320, 194, "1"),
+            Line(30, 230, "Beschreibung"), Line(350, 230, "Betrag"), Line(460, 230, "MwSt."),
+            Line(30, 244, "Royalty Restaurant 4711"), Line(350, 244, "100,00"), Line(460, 244, "V1"),
+            Line(30, 280, "Nettobetrag"), Line(350, 280, "100,00"), Line(400, 280, "EUR"),
+            Line(30, 294, "Steuer"), Line(350, 294, "19,00"), Line(400, 294, "EUR"),
+            Line(30, 308, "Bruttobetrag"), Line(350, 308, "119,00"), Line(400, 308, "EUR"),
+            Line(100, 340, "MwSt"), Line(170, 340, "%"), Line(270, 340, "Betrag"), Line(440, 340, "Steuer"),
+            Line(100, 354, "V1"), Line(170, 354, "19.00%"), Line(270, 354, "100,00"), Line(440, 354, "19,00"),
+            Line(100, 368, "TOTAL"), Line(270, 368, "100,00"), Line(440, 368, "19,00"),
+            Line(30, 400, "IBAN: DE02100100100006820101")})
+
+        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.BurgerKing))
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("RE-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(119D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Royalty Restaurant 4711", item.ArticleDescription)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(119D, item.TotalPriceGross)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Deutz_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("deutz.pdf", {
+            Line(30, 30, "SAME DEUTZ-FAHR Vertrieb GmbH"),
+            Line(30, 44, "Deutz-Fahr-Strasse 1 - 89415 Lauingen Telefon: 09072 9970"),
+            Line(30, 70, "LIEFERANSCHRIFT"), Line(300, 70, "DOKUMENTENTYP"),
+            Line(300, 84, "Rechnung"),
+            Line(30, 98, "Muster Landtechnik GmbH"),
+            Line(30, 112, "Feldweg 3"),
+            Line(30, 126, "30159 Hannover"),
+            Line(30, 140, "Deutschland"),
+            Line(30, 166, "RECHNUNGSANSCHRIFT"),
+            Line(300, 180, "NUMMER"), Line(380, 180, "DATUM"), Line(460, 180, "SEITE"),
+            Line(300, 194, "RE-2024-4711"), Line(380, 194, "15.03.2024"), Line(460, 194, "1"),
+            Line(300, 208, "Ust-Id.-Nr."), Line(380, 208, "DE123456789"),
+            Line(300, 222, "Steuer-Nr."), Line(380, 222, "123/456/7890"),
+            Line(300, 236, "IBAN"), Line(340, 236, "DE02100100100006820101"),
+            Line(30, 250, "Muster Landtechnik GmbH"),
+            Line(30, 264, "Feldweg 3"),
+            Line(30, 278, "30159 Hannover"),
+            Line(30, 292, "Deutschland"),
+            Line(30, 320, "MAT. CODE DESCRIPTION QUANTITY U.M. UNIT PRICE DISC % TOTAL PRICE VAT ID"),
+            Line(30, 334, "Ersatzteil Filter"), Line(260, 334, "2"), Line(300, 334, "ST"), Line(340, 334, "50,00"), Line(465, 334, "100,00"), Line(530, 334, "V2"),
+            Line(410, 360, "ENDBETRAG"),
+            Line(30, 374, "UST."), Line(60, 374, "/"), Line(70, 374, "NETTOBETRAG"), Line(250, 374, "UST"), Line(280, 374, "MWST-BETRAG"), Line(400, 374, "WÄHRUNG"), Line(470, 374, "CURRENCY"),
+            Line(150, 388, "100,00"), Line(300, 388, "19,00"),
+            Line(30, 402, "EUR"), Line(480, 402, "119,00"),
+            Line(30, 430, "ZAHLUNGSBEDINGUNG"),
+            Line(30, 444, "30 Tage netto")})
+
+        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.Deutz))
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("RE-2024-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(119D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Ersatzteil Filter", item.ArticleDescription)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(119D, item.TotalPriceGross)
+    End Sub
+
+End Class
