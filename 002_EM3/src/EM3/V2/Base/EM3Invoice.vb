@@ -164,8 +164,8 @@ Public Class EM3Invoice
         LogFile = 5
         ExportFile = 6
         ' The parsers list two rows for the file they read: the first (original) and the second
-        ' (the voucher image that is shown and exported); a ZIP parser the archive and then the
-        ' invoice file, its data files and attachments.
+        ' (the voucher image that is shown and exported); a ZIP parser the archive, the invoice
+        ' file (PDF) as voucher image, and its data files (XML, ASC) and attachments.
         Original = OriginalFile
         VoucherOriginal = OriginalFile
         Voucher = OriginalFile
@@ -204,7 +204,7 @@ Public Class EM3Invoice
         ConvertedEM3Invoice = VoucherImage
         AccountingPdf = VoucherImage
         dtnAnlage = VoucherImage
-        XMLFile = VoucherImage
+        XMLFile = InvoiceDataFile
         PDFFile = VoucherImage
         InvoiceFile = VoucherImage
         DataFile = InvoiceDataFile
