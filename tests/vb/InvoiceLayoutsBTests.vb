@@ -242,4 +242,35 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(100D, data.tabInvoiceItems(0).TotalPriceNet)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub Lieferando_InvoiceIsImported()
+        Dim data = Import("Lieferando", WritePdf("lieferando.pdf", 595, 9, True,
+            L(40, 40, "Rechnung"),
+            L(40, 70, "Burger Store GmbH"),
+            L(40, 85, "Hauptstr. 5"),
+            L(40, 100, "54321 Beispielstadt"),
+            L(40, 115, "Deutschland"),
+            L(40, 140, "Kundennummer: 12345"),
+            L(40, 155, "Rechnungsnummer: 1234567"),
+            L(40, 170, "Datum: 05.04.2024"),
+            L(40, 200, "Ihr Umsatz in der Zeit vom 01.03.2024 bis 31.03.2024"),
+            L(40, 230, "Folgende Leistungen stellen wir Ihnen in Rechnung:"),
+            L(40, 250, "Onlinebestellungen € 2,50 x 40"), L(491, 250, "€"), L(520, 250, "100,00"),
+            L(20, 270, "Zwischensumme netto"), L(491, 270, "€"), L(520, 270, "100,00"),
+            L(20, 285, "MwSt. (19% von 100,00)"), L(491, 285, "€"), L(520, 285, "19,00"),
+            L(20, 300, "Gesamtbetrag brutto"), L(491, 300, "€"), L(520, 300, "119,00"),
+            L(20, 320, "Offener Rechnungsbetrag"), L(491, 320, "€"), L(520, 320, "119,00"),
+            L(40, 760, "yd.yourdelivery GmbH, Cuvrystr. 50, 10997 Berlin"),
+            L(40, 775, "USt.-IdNr. DE266545123"),
+            L(40, 790, "yd.yourdelivery GmbH")))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("1234567", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 4, 5), head.InvoiceDate)
+        Xunit.Assert.Equal(119D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Onlinebestellungen € 2,50 x 40", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(40D, data.tabInvoiceItems(0).Quantity)
+        Xunit.Assert.Equal(100D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
 End Class
