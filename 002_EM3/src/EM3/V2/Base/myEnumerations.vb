@@ -235,26 +235,17 @@ Public Enum EM3MappingType
     SumAmount_VatType
 
     ''' <summary>
-    ''' The parsers name the fields they deliver in their own words. These names have values of their
-    ''' own from 10000 on; none of them stands for an entry of EM3Mapping.All.
+    ''' The parsers name the fields they deliver in their own words. Names that stand for no field of
+    ''' EM3Mapping.All have values of their own from 10000 on; the others (further down) share the
+    ''' value of the field they stand for.
     ''' </summary>
     AbsenderAdresszeileZwei = 10000
     AbsenderAnsprechpartner
-    AbsenderEinrichtung
     AbsenderLand
-    AbsenderOrt
-    AbsenderPLZ
-    AbsenderStrasse
-    AbsenderTelefon
     AbsenderUstId
     AccountAssignments
     AccountAssignments_Description_OrderNo
-    AccountAssignments_GoodsDescription
-    AccountAssignments_GrossAmount
-    AccountAssignments_NetAmount
     AccountAssignments_TaxAccountNumber
-    AccountAssignments_TaxAmount
-    AccountAssignments_TaxRate
     AccountAssignments_TaxReportNo
     AccountAssignments_VoucherNo
     AccountingSuggestion1
@@ -268,7 +259,6 @@ Public Enum EM3MappingType
     addresscontactLastname
     addresscontactPhone
     addressCountry
-    AddressDeliveryAddress
     AddressIBAN
     AddressName
     addressName1
@@ -277,52 +267,27 @@ Public Enum EM3MappingType
     addressPostalcode
     addressStreet
     AddressVatId
-    addressVatnoSender
     AddressWebsite
-    Address_Delivery_Address
-    Address_Delivery_Address_AdditionalName
-    Address_Delivery_Address_City
     Address_Delivery_Address_PostalCode
     Address_Delivery_Name
-    Address_Recipient_AdditionalAddressName
-    Address_Recipient_AddressName
-    Address_Recipient_City
     Address_Recipient_CountryCode
     Address_Recipient_CustomerNo
     Address_Recipient_PostalCode
     Address_Recipient_StateCode
-    Address_Recipient_Street
     Address_Recipient_UStID
-    Address_Sender_AdditionalAddressName
-    Address_Sender_Address
-    Address_Sender_AddressName
-    Address_Sender_Address_AdditionalName
-    Address_Sender_Address_City
     Address_Sender_Address_PostalCode
-    Address_Sender_City
     Address_Sender_CountryCode
-    Address_Sender_Name
     Address_Sender_PostalCode
     Address_Sender_StateCode
-    Address_Sender_Street
     Address_Sender_VATID
-    amountTotal
-    Anlieferort
     Article
-    ArticleDescription
     ArticleDescriptionIsPNOTXT1
     ArticleDescriptionIsPNOTXT2
     ArticleDescriptionIsPNOTXT3
     ArticleDescriptionIsPNOTXT4
-    Artikelbeschreibung
-    Artikelnummer
     BankDetails
     Base64
     BaseValue
-    Belegdatum
-    BelegNummer
-    Belegtyp
-    BelegWaehrung
     BillingAdditionalAddressName
     BillingAddress
     BillingAddressAddon
@@ -366,7 +331,6 @@ Public Enum EM3MappingType
     Billing_BillingDate
     Billing_BillingMonth
     Billing_BillingYear
-    Billing_CurrencyID
     Billing_CustomerNo
     Billing_DueDate
     Billing_FreeAlphaField
@@ -377,11 +341,9 @@ Public Enum EM3MappingType
     Billing_PerformancePeriodFromDate
     Billing_PerformancePeriodFromMonth
     Billing_PerformancePeriodFromYear
-    Billing_PerformancePeriodString
     Billing_PerformancePeriodToDate
     Billing_PerformancePeriodToMonth
     Billing_PerformancePeriodToYear
-    Bruttobetrag
     BuyerAdditionalName
     BuyerAddress
     BuyerCity
@@ -404,23 +366,15 @@ Public Enum EM3MappingType
     ClientBillToPostCode
     ClientBillToStoreNo
     ClientBillToStreet
-    ClientRecipientCity
     ClientRecipientContact
     ClientRecipientCountry
     ClientRecipientCustomerNumber
-    ClientRecipientName1
-    ClientRecipientNameAdditional
     ClientRecipientPostcode
     ClientRecipientStoreNo
-    ClientRecipientStreet
-    ClientSenderCity
     ClientSenderContact
     ClientSenderCountry
     ClientSenderCustomerNumber
-    ClientSenderName1
-    ClientSenderNameAdditional
     ClientSenderPostcode
-    ClientSenderStreet
     CollectiveCopyMark
     CompanyAccountingCompanyId
     CompanyAccountingExternalStoreNo
@@ -445,36 +399,16 @@ Public Enum EM3MappingType
     CompanyInvoiceStoreNoAlt
     CompanyVatNo
     CompleteDelivery
-    ConsigneeAdditionalName
-    ConsigneeAddress
-    ConsigneeCity
-    ConsigneeCompanyName
     ConsigneeTaxNumber
-    ConsigneeVatNumber
     ConsigneeVatNumberCountry
-    ConsigneeZip
-    ConsignorAddress
-    ConsignorCity
-    ConsignorCompanyName
     ConsignorTaxNumber
-    ConsignorVatNumber
     ConsignorVatNumberCountry
-    ConsignorZip
     CreditDays
-    creditorCity
     creditorCountry
-    creditorEmail
     creditorFax
-    creditorName
-    creditorPhone
-    creditorStreet
     creditorTaxId
     creditorVatId
     creditorZipcode
-    currency
-    CurrencyCode
-    CurrencyID
-    Currency_109
     CustomerInvoiceExternalCompanyId
     CustomerInvoiceExternalStoreNo
     CustomerInvoiceMatchCode
@@ -484,53 +418,27 @@ Public Enum EM3MappingType
     CustomerVatId
     [Date]
     dateof
-    dateOfShipping
     debitorCity
     debitorName
     debitorStreet
     debitorVatId
     debitorZipcode
-    DeliverNoteNo
-    DeliveryAdditionalAddressName
-    DeliveryAddressAddressName
-    DeliveryAddressAddressNameAdditional
-    deliveryaddressCity
     DeliveryAddressCustomerNumber
     DeliveryAddresses
-    deliveryaddressName1
     deliveryaddressPostalcode
-    deliveryaddressStreet
     DeliveryAddressTaxNumber
     DeliveryAddressVATID
-    DeliveryAddress_PostalCodeAndCity
-    DeliveryAdressEMail
-    DeliveryAdressKundenName1
-    DeliveryAdressName2
-    DeliveryAdressName2Strasse
-    DeliveryAdressPLZ
-    DeliveryAdressTelefonnummer
-    DeliveryCity
     DeliveryContactEmail
     DeliveryContactName
-    DeliveryDate
     DeliveryFormerPin
     DeliveryLocalCourt
-    DeliveryMailAddress
     DeliveryMarkDateReceipt
-    DeliveryName
-    DeliveryName1
     DeliveryNoteDate
-    DeliveryNoteNo
-    DeliveryNoteNumber
     DeliveryPositionNo
     DeliveryPostalCode
     DeliveryPostCode
-    DeliveryStreet
     DeliveryVatId
     Delivery_AddressCountryName
-    Delivery_Address_AddOn
-    Delivery_Address_Name
-    Delivery_Address_Street
     DestinationDepartment
     DestinationDepartmentNo
     DestinationLocation
@@ -568,25 +476,16 @@ Public Enum EM3MappingType
     EKP5
     EKP7
     Emailadresse
-    EmpfaengerAdresszeileZwei
     EmpfaengerAnsprechpartner
-    EmpfaengerEinrichtung
     EmpfaengerLand
-    EmpfaengerOrt
-    EmpfaengerPLZ
-    EmpfaengerStrasse
     EmploeeCode
     EmploeeName
     EndOfCashDiscountPeriod
     Ersteller
-    ExporterCity
     ExporterContact
     ExporterCountry
     ExporterCustomerNumber
-    ExporterName1
-    ExporterNameAdditional
     ExporterPostcode
-    ExporterStreet
     ExternalReference
     Ext_InvoiceReferences_invoicereference_cdb_partner_id
     Ext_InvoiceReferences_invoicereference_cost_center
@@ -596,7 +495,6 @@ Public Enum EM3MappingType
     Ext_InvoiceReferences_invoicereference_mandants_nr
     Ext_InvoiceReferences_invoicereference_supplier_id
     Ext_InvoiceReferences_sender_customer_no
-    Ext_InvoiceReferences_sender_name
     Ext_TransportVoucher_cdb_partner_id
     Ext_TransportVoucher_invoicereference_cost_center
     Ext_TransportVoucher_invoicereference_debitor_nr
@@ -607,12 +505,9 @@ Public Enum EM3MappingType
     Ext_TransportVoucher_sender_account_bic
     Ext_TransportVoucher_sender_account_iban
     Ext_TransportVoucher_sender_customer_no
-    Ext_TransportVoucher_sender_name
     Ext_TransportVoucher_sender_ustid
-    Ext_TransportVoucher_sender_website
     Ext_TransportVoucher_status_importprofile_name
     Ext_VoucherInfo_additional_info
-    Ext_VoucherInfo_amount_invoice_gross
     Ext_VoucherInfo_amount_invoice_net
     Ext_VoucherInfo_original_invoice_no
     Ext_VoucherInfo_sender_invoicetype_additional_info
@@ -622,23 +517,16 @@ Public Enum EM3MappingType
     fileLogicalname
     FileName
     filetype
-    Filiale
     FinalPaymentMark
     FIN_DUE_DATE
     FIN_PAYMENT_METHOD
-    General_CurrencyID
-    General_InvoiceCurrencyID
-    General_InvoiceDate
     General_InvoiceFileName
-    General_InvoiceNo
     General_InvoiceTypeID
     General_LanguageID
-    General_PaymentCondition
     General_PaymentMethodID
     General_PerformancePeriodFrom
     General_PerformancePeriodTo
     General_SenderSubsidiaryExternalKey
-    General_StoreNo
     General_Summary_GrossAmount
     General_Summary_NetAmount
     General_Summary_RoundingAmount
@@ -658,15 +546,8 @@ Public Enum EM3MappingType
     HauptzahlungskonditionenZahlungskondition
     Header
     HeadInformation
-    HeadInformationCurrency
-    HeadInformationInvoiceDate
-    HeadInformationInvoiceNumber
     HeadInformationLanguage
-    HeadInformationVoucherType
-    HeadInformation_InvoiceDate
-    HeadInformation_InvoiceNo
     HeadInformation_Language
-    HeadInformation_PaymentCondition
     HeadInformation_Reference
     HeadInformation_StoreNo
     HeadInformation_VoucherTypeID
@@ -681,16 +562,10 @@ Public Enum EM3MappingType
     INF_INVOICE_SUM_TOTAL
     INF_INVOICE_TOTAL
     INF_INVOICE_TYPE
-    INF_ORIGINATOR_CITY
-    INF_ORIGINATOR_NAME
     INF_ORIGINATOR_NO
     INF_ORIGINATOR_TAX_ID
-    INF_ORIGINATOR_ZIP
-    INF_RECIPIENT_CITY
-    INF_RECIPIENT_NAME
     INF_RECIPIENT_NO
     INF_RECIPIENT_TAX_ID
-    INF_RECIPIENT_ZIP
     INF_RETURN_MEMO
     INVOFICE_FOOTER_PAYMENT_PERIOD
     INVOFICE_HEADER_RANGE_FROM
@@ -703,25 +578,18 @@ Public Enum EM3MappingType
     InvoiceAmountChangingItemsNetValue
     InvoiceAmountChangingItemsTaxRate
     InvoiceCity
-    InvoiceCurrency
-    InvoiceDate
     InvoiceDocumentsVoucherFiles
     InvoiceDocumentsZipFile
     InvoiceDueDate
-    InvoiceGross
-    InvoiceItemArticleDescription
     InvoiceItemArticleNo
     InvoiceItemCode
     InvoiceItemDescriptions
-    InvoiceItemGoodsGroup
     InvoiceItemGrossAmount
     InvoiceItemNetAmount
     InvoiceItemPriceUnit
     InvoiceItemProductDescription
-    InvoiceItemQuantity
     InvoiceItems
     InvoiceItemUnitPrice
-    InvoiceItemUnitPriceNet
     InvoiceItemVatAmount
     InvoiceItemVatPercent
     InvoiceItemVATRate
@@ -741,9 +609,7 @@ Public Enum EM3MappingType
     InvoiceMwst
     InvoiceName
     InvoiceNetto
-    invoiceNo
     InvoiceNr
-    InvoiceNumber
     InvoiceOrderNumber
     InvoicePaymentMethod
     InvoicePostalCode
@@ -758,7 +624,6 @@ Public Enum EM3MappingType
     InvoiceSumNetAmount
     InvoiceSumVatAmount
     InvoiceTaxRate
-    InvoiceTotalAmount
     InvoiceTotalTax
     InvoiceType
     InvoiceTypeId
@@ -766,7 +631,6 @@ Public Enum EM3MappingType
     InvoiceTypeName
     invoiceVoucheramount
     invoiceVoucherdate
-    invoiceVoucherno
     invoiceVouchertype
     INVOICE_BILLING_ADDRESS
     INVOICE_BILLING_CITY
@@ -774,10 +638,8 @@ Public Enum EM3MappingType
     INVOICE_BILLING_ZIP
     Invoice_CashAllowPercent
     Invoice_Currency
-    Invoice_CurrencyCode
     Invoice_CustomerNo
     Invoice_Date
-    INVOICE_DELIVERY_ADDRESS
     INVOICE_DELIVERY_CITY
     INVOICE_DELIVERY_CUSTOMER_NO
     INVOICE_DELIVERY_NAME
@@ -793,26 +655,15 @@ Public Enum EM3MappingType
     INVOICE_HEADER_VOUCHER_FORMAT
     INVOICE_HEADER_VOUCHER_NO
     INVOICE_HEADER_VOUCHER_TYPE
-    Invoice_No
-    Invoice_PerformancePeriod
     Invoice_PerformancePeriodFrom
     Invoice_PerformancePeriodTo
     INVOICE_PERIOD_End
     INVOICE_PERIOD_Start
-    Invoice_RecipientEmail
-    Invoice_RecipientPhoneNo
     Invoice_RecipientVatId
-    Invoice_SenderEmail
-    Invoice_SenderPhoneNo
     Invoice_SenderVatId
-    INVOICE_SENDER_ADDRESS
     INVOICE_SENDER_BIC
-    INVOICE_SENDER_CITY
-    INVOICE_SENDER_EMAIL
     INVOICE_SENDER_IBAN
-    INVOICE_SENDER_NAME
     INVOICE_SENDER_UST_ID
-    INVOICE_SENDER_ZIP
     Invoice_StoreNo
     INVOICE_SUMMARY_TOTAL_AMOUNT
     INVOICE_SUMMARY_TOTAL_GROSS
@@ -824,17 +675,11 @@ Public Enum EM3MappingType
     Invoice_VoucherType
     Invoice_VoucherTypeId
     IsInvoice
-    itemAdditionalArticleDescription
-    itemDescription
     itemGrossamount
     itemInvoiceItemStoreNo
     itemNetamount
-    itemNo
     ItemNumber
     itemPosition
-    itemQuantity
-    itemTaxrate
-    itemUnitPriceNet
     ITM_ITEM_DESCRIPTION
     ITM_ITEM_PRICE_GROSS
     ITM_ITEM_PRICE_NET
@@ -870,24 +715,17 @@ Public Enum EM3MappingType
     Mengeneinheit
     MwStBetrag
     MwStSatz
-    netAmount
     NetAmount_1
     NetAmount_x_Rate_1
-    Nettobetrag
-    orderNo
     OrderReference
     OriginalFileType
     OriginalInvoice
-    OTH_ORIGINATOR_EMAIL
     OTH_ORIGINATOR_IBAN
-    OTH_ORIGINATOR_PHONE
     OTH_PERFORMANCE_PERIOD
-    PaymentCondition
     PaymentConditions
     PaymentConditionsCashDiscountDays
     PaymentConditionsCashDiscountPercent
     PCR
-    PerformancePeriod
     PerformancePeriodEnd
     PerformancePeriodEndDate
     PerformancePeriodEndTime
@@ -925,21 +763,16 @@ Public Enum EM3MappingType
     Program
     Provider
     PurchaserAccountNo
-    quantity
     QuantityTypeUnit
     QuantityValue
     Quittungsart
     ReceiverAddressGLN
     ReceiverAddressSupplierNumber
     ReceiverAlternateAddress_ExternalNumber
-    ReceiverAlternateAddress_Name
     ReceiversVoucherNo
-    Receiver_Address
     Receiver_AddressDescription
     Receiver_CountryID
-    Receiver_Name
     Receiver_PostalCode
-    Receiver_Townname
     RechnungsBetrag_105
     RechnungsdatumMonat
     RechnungsdatumTag
@@ -947,9 +780,6 @@ Public Enum EM3MappingType
     RechnungsNummer_100
     Rechnung_Absender_Land_306
     Rechnung_Absender_Name_305
-    Rechnung_Absender_Ort_308
-    Rechnung_Absender_PLZ_302
-    Rechnung_Absender_Strasse_301
     ReferenceArrivalNumber
     ReferenceDate
     ReferenceInvoiceVoucherNo
@@ -958,72 +788,39 @@ Public Enum EM3MappingType
     Releaser
     Satzart
     SelfBillingMark
-    SellerAdditionalName
-    SellerAddress
-    SellerCity
-    SellerCompanyName
-    SellerPhoneNumber
     SellerTaxNumber
-    SellerVatNumber
     SellerVatNumberCountry
-    SellerZip
-    SenderAdditionalAddressName
-    SenderAddress
-    SenderAddressAddress1
-    SenderAddressCity
     SenderAddressCountryCode
     SenderAddresses
-    SenderAddressName
-    SenderAddressName2
     SenderAddressName3
     SenderAddressName4
-    SenderAddressStreet
     SenderAddressTaxCode
-    SenderAddressVATIdentificationNumber
     SenderAddressZipCode
-    SenderAddress_Email
     SenderAddress_IBAN
-    SenderAddress_PostalCodeAndCity
-    SenderCity
     SenderFormerPin
     SenderGln
     SenderLocalCourt
-    SenderMailAddress
-    SenderName
-    SenderName1
     SenderPostalCode
     SenderPostCode
     SenderReference
-    SenderStreet
     SenderVatId
-    SenderVatNo
     Sender_Abteilung_1
     Sender_Abteilung_2
     Sender_AccountNumber
-    Sender_Address
     Sender_AddressDescription
     Sender_BIC
     Sender_BLZ
     Sender_CountryID
     Sender_Herr_Frau
     Sender_IBAN
-    Sender_Name
-    Sender_Ort
-    Sender_PLZ
     Sender_PostalCode
-    Sender_Strasse
     Sender_TaxNumber
-    Sender_TownName
     Sender_VATRegistrationNo
     Sender_Vorname
     ServiceProviderCustomerNo
-    shippingOrderNo
-    ShipTo_Address
     ShipTo_AddressDescription
     ShipTo_CountryID
-    ShipTo_Name
     ShipTo_PostalCode
-    ShipTo_TownName
     SingleFormattedTaxAmount
     SingleFormattedTaxRate
     SingleFormattedTotalValueConstantAverageTaxRate
@@ -1043,7 +840,6 @@ Public Enum EM3MappingType
     STB3_UsageType
     StockEntryMonth
     StoredAtCustomerMark
-    storeNo
     StoreNo_102
     SU1_INFO_SUM_TAX_RATE
     SU1_INFO_SUM_VALUE_GROSS
@@ -1072,7 +868,6 @@ Public Enum EM3MappingType
     SumAmount_Total_TaxRate
     SumAmount_VatAmount
     SumAmount_VatID
-    sumGrossAmount
     Summenart
     Summensatz
     sumNetAmount
@@ -1095,15 +890,12 @@ Public Enum EM3MappingType
     TableQuantity
     TableShipToPartyNumber
     TableTaxRate
-    TableUnitPriceNet
     TableVatAmount
     TaxBaseValue
     taxcode
-    taxRate
     Tax_1
     Text
     TextFreitextAdresse
-    TotalAmount
     TotalGrossAmount
     TotalNetAmount
     TotalNetAmountExcludingTax
@@ -1111,8 +903,6 @@ Public Enum EM3MappingType
     TotalVAT
     TotalVatAmount
     unit
-    UnitPrice
-    UnitPriceNet
     UserDefinedField1
     UserDefinedField2
     UserDefinedField3
@@ -1132,10 +922,8 @@ Public Enum EM3MappingType
     VoucherDate
     VoucherFiles
     VoucherNo
-    voucherType
     VoucherType_103
     VOUCHER_ItemArticleGroup
-    VOUCHER_ItemGoodsGroup
     ZI103
     ZI104
     ZI105
@@ -1158,14 +946,230 @@ Public Enum EM3MappingType
     SAPCostCenter
     SenderIBAN
     Rechnung_Empfänger_Name_803
-    Rechnung_Empfänger_Strasse_800
     Rechnungsempfänger_Abteilung_1
     Rechnungsempfänger_Abteilung_2
-    Rechnungsempfänger_Abteilung_Strasse
     Rechnungsempfänger_Herr_Frau
-    Rechnungsempfänger_Ort
-    Rechnungsempfänger_PLZ
     Rechnungsempfänger_Vorname
+
+    ' Names of the parsers that stand for a field of EM3Mapping.All: the same value, so the rules offer
+    ' that field for the format.
+    AbsenderEinrichtung = SenderAddress_Name
+    AbsenderOrt = SenderAddress_City
+    AbsenderPLZ = SenderAddress_PostalCode
+    AbsenderStrasse = SenderAddress_Address
+    AbsenderTelefon = SenderAddress_TelephoneNo
+    AccountAssignments_GoodsDescription = AccountAssignment_GoodsDescription
+    AccountAssignments_GrossAmount = AccountAssignment_AmountGross
+    AccountAssignments_NetAmount = AccountAssignment_AmountNet
+    AccountAssignments_TaxAmount = AccountAssignment_AmountVat
+    AccountAssignments_TaxRate = AccountAssignment_TaxRate
+    AddressDeliveryAddress = DeliveryAddress_Address
+    addressVatnoSender = SenderAddress_VatId
+    Address_Delivery_Address = DeliveryAddress_Address
+    Address_Delivery_Address_AdditionalName = DeliveryAddress_AdditionalName
+    Address_Delivery_Address_City = DeliveryAddress_City
+    Address_Recipient_AdditionalAddressName = DeliveryAddress_AdditionalName
+    Address_Recipient_AddressName = DeliveryAddress_Name
+    Address_Recipient_City = DeliveryAddress_City
+    Address_Recipient_Street = DeliveryAddress_Address
+    Address_Sender_AdditionalAddressName = SenderAddress_AdditionalName
+    Address_Sender_Address = SenderAddress_Address
+    Address_Sender_AddressName = SenderAddress_Name
+    Address_Sender_Address_AdditionalName = SenderAddress_AdditionalName
+    Address_Sender_Address_City = SenderAddress_City
+    Address_Sender_City = SenderAddress_City
+    Address_Sender_Name = SenderAddress_Name
+    Address_Sender_Street = SenderAddress_Address
+    amountTotal = ZUSA_Gross
+    Anlieferort = DeliveryAddress_City
+    ArticleDescription = InvoiceItem_ArticleDescription
+    Artikelbeschreibung = InvoiceItem_ArticleDescription
+    Artikelnummer = ArticleNumberType_SenderArticleNumber
+    Belegdatum = ZUSA_InvoiceDate
+    BelegNummer = ZUSA_InvoiceNo
+    Belegtyp = ZUSA_VoucherTypeId
+    BelegWaehrung = ZUSA_CurrencyId
+    Billing_CurrencyID = ZUSA_CurrencyId
+    Billing_PerformancePeriodString = ZUSA_PerformancePeriod
+    Bruttobetrag = ZUSA_Gross
+    ClientRecipientCity = DeliveryAddress_City
+    ClientRecipientName1 = DeliveryAddress_Name
+    ClientRecipientNameAdditional = DeliveryAddress_AdditionalName
+    ClientRecipientStreet = DeliveryAddress_Address
+    ClientSenderCity = SenderAddress_City
+    ClientSenderName1 = SenderAddress_Name
+    ClientSenderNameAdditional = SenderAddress_AdditionalName
+    ClientSenderStreet = SenderAddress_Address
+    ConsigneeAdditionalName = DeliveryAddress_AdditionalName
+    ConsigneeAddress = DeliveryAddress_Address
+    ConsigneeCity = DeliveryAddress_City
+    ConsigneeCompanyName = DeliveryAddress_Name
+    ConsigneeVatNumber = DeliveryAddress_VatId
+    ConsigneeZip = DeliveryAddress_PostalCode
+    ConsignorAddress = SenderAddress_Address
+    ConsignorCity = SenderAddress_City
+    ConsignorCompanyName = SenderAddress_Name
+    ConsignorVatNumber = SenderAddress_VatId
+    ConsignorZip = SenderAddress_PostalCode
+    creditorCity = SenderAddress_City
+    creditorEmail = SenderAddress_EMailAddress
+    creditorName = SenderAddress_Name
+    creditorPhone = SenderAddress_TelephoneNo
+    creditorStreet = SenderAddress_Address
+    currency = ZUSA_CurrencyId
+    CurrencyCode = ZUSA_CurrencyId
+    CurrencyID = ZUSA_CurrencyId
+    Currency_109 = ZUSA_CurrencyId
+    dateOfShipping = InvoiceItem_DeliveryDate
+    DeliverNoteNo = InvoiceItem_ShippingOrderNo
+    DeliveryAdditionalAddressName = DeliveryAddress_AdditionalName
+    DeliveryAddressAddressName = DeliveryAddress_Name
+    DeliveryAddressAddressNameAdditional = DeliveryAddress_AdditionalName
+    deliveryaddressCity = DeliveryAddress_City
+    deliveryaddressName1 = DeliveryAddress_Name
+    deliveryaddressStreet = DeliveryAddress_Address
+    DeliveryAddress_PostalCodeAndCity = DeliveryAddress_City
+    DeliveryAdressEMail = DeliveryAddress_EMailAddress
+    DeliveryAdressKundenName1 = DeliveryAddress_Name
+    DeliveryAdressName2 = DeliveryAddress_AdditionalName
+    DeliveryAdressName2Strasse = DeliveryAddress_AdditionalName
+    DeliveryAdressPLZ = DeliveryAddress_PostalCode
+    DeliveryAdressTelefonnummer = DeliveryAddress_TelephoneNo
+    DeliveryCity = DeliveryAddress_City
+    DeliveryDate = InvoiceItem_DeliveryDate
+    DeliveryMailAddress = DeliveryAddress_EMailAddress
+    DeliveryName = DeliveryAddress_Name
+    DeliveryName1 = DeliveryAddress_Name
+    DeliveryNoteNo = InvoiceItem_ShippingOrderNo
+    DeliveryNoteNumber = InvoiceItem_ShippingOrderNo
+    DeliveryStreet = DeliveryAddress_Address
+    Delivery_Address_AddOn = DeliveryAddress_AdditionalName
+    Delivery_Address_Name = DeliveryAddress_Name
+    Delivery_Address_Street = DeliveryAddress_Address
+    EmpfaengerAdresszeileZwei = DeliveryAddress_AdditionalName
+    EmpfaengerEinrichtung = DeliveryAddress_Name
+    EmpfaengerOrt = DeliveryAddress_City
+    EmpfaengerPLZ = DeliveryAddress_PostalCode
+    EmpfaengerStrasse = DeliveryAddress_Address
+    ExporterCity = SenderAddress_City
+    ExporterName1 = SenderAddress_Name
+    ExporterNameAdditional = SenderAddress_AdditionalName
+    ExporterStreet = SenderAddress_Address
+    Ext_InvoiceReferences_sender_name = SenderAddress_Name
+    Ext_TransportVoucher_sender_name = SenderAddress_Name
+    Ext_TransportVoucher_sender_website = SenderAddress_Website
+    Ext_VoucherInfo_amount_invoice_gross = ZUSA_Gross
+    Filiale = ZUSA_StoreNo
+    General_CurrencyID = ZUSA_CurrencyId
+    General_InvoiceCurrencyID = ZUSA_CurrencyId
+    General_InvoiceDate = ZUSA_InvoiceDate
+    General_InvoiceNo = ZUSA_InvoiceNo
+    General_PaymentCondition = ZUSA_PaymentCondition
+    General_StoreNo = ZUSA_StoreNo
+    HeadInformationCurrency = ZUSA_CurrencyId
+    HeadInformationInvoiceDate = ZUSA_InvoiceDate
+    HeadInformationInvoiceNumber = ZUSA_InvoiceNo
+    HeadInformationVoucherType = ZUSA_VoucherTypeId
+    HeadInformation_InvoiceDate = ZUSA_InvoiceDate
+    HeadInformation_InvoiceNo = ZUSA_InvoiceNo
+    HeadInformation_PaymentCondition = ZUSA_PaymentCondition
+    INF_ORIGINATOR_CITY = SenderAddress_City
+    INF_ORIGINATOR_NAME = SenderAddress_Name
+    INF_ORIGINATOR_ZIP = SenderAddress_PostalCode
+    INF_RECIPIENT_CITY = DeliveryAddress_City
+    INF_RECIPIENT_NAME = DeliveryAddress_Name
+    INF_RECIPIENT_ZIP = DeliveryAddress_PostalCode
+    InvoiceCurrency = ZUSA_CurrencyId
+    InvoiceDate = ZUSA_InvoiceDate
+    InvoiceGross = ZUSA_Gross
+    InvoiceItemArticleDescription = InvoiceItem_ArticleDescription
+    InvoiceItemGoodsGroup = InvoiceItem_GoodsGroup
+    InvoiceItemQuantity = InvoiceItem_Quantity
+    InvoiceItemUnitPriceNet = InvoiceItem_UnitPriceNet
+    invoiceNo = ZUSA_InvoiceNo
+    InvoiceNumber = ZUSA_InvoiceNo
+    InvoiceTotalAmount = ZUSA_Gross
+    invoiceVoucherno = ZUSA_InvoiceNo
+    Invoice_CurrencyCode = ZUSA_CurrencyId
+    INVOICE_DELIVERY_ADDRESS = DeliveryAddress_Address
+    Invoice_No = ZUSA_InvoiceNo
+    Invoice_PerformancePeriod = ZUSA_PerformancePeriod
+    Invoice_RecipientEmail = DeliveryAddress_EMailAddress
+    Invoice_RecipientPhoneNo = DeliveryAddress_TelephoneNo
+    Invoice_SenderEmail = SenderAddress_EMailAddress
+    Invoice_SenderPhoneNo = SenderAddress_TelephoneNo
+    INVOICE_SENDER_ADDRESS = SenderAddress_Address
+    INVOICE_SENDER_CITY = SenderAddress_City
+    INVOICE_SENDER_EMAIL = SenderAddress_EMailAddress
+    INVOICE_SENDER_NAME = SenderAddress_Name
+    INVOICE_SENDER_ZIP = SenderAddress_PostalCode
+    itemAdditionalArticleDescription = InvoiceItem_AdditionalArticleDescription
+    itemDescription = InvoiceItem_ArticleDescription
+    itemNo = ArticleNumberType_SenderArticleNumber
+    itemQuantity = InvoiceItem_Quantity
+    itemTaxrate = InvoiceItem_TaxRate
+    itemUnitPriceNet = InvoiceItem_UnitPriceNet
+    netAmount = InvoiceItem_TotalPriceNet
+    Nettobetrag = InvoiceItem_TotalPriceNet
+    orderNo = InvoiceItem_OrderNo
+    OTH_ORIGINATOR_EMAIL = SenderAddress_EMailAddress
+    OTH_ORIGINATOR_PHONE = SenderAddress_TelephoneNo
+    PaymentCondition = ZUSA_PaymentCondition
+    PerformancePeriod = ZUSA_PerformancePeriod
+    quantity = InvoiceItem_Quantity
+    ReceiverAlternateAddress_Name = DeliveryAddress_Name
+    Receiver_Address = DeliveryAddress_Address
+    Receiver_Name = DeliveryAddress_Name
+    Receiver_Townname = DeliveryAddress_City
+    Rechnung_Absender_Ort_308 = SenderAddress_City
+    Rechnung_Absender_PLZ_302 = SenderAddress_PostalCode
+    Rechnung_Absender_Strasse_301 = SenderAddress_Address
+    SellerAdditionalName = SenderAddress_AdditionalName
+    SellerAddress = SenderAddress_Address
+    SellerCity = SenderAddress_City
+    SellerCompanyName = SenderAddress_Name
+    SellerPhoneNumber = SenderAddress_TelephoneNo
+    SellerVatNumber = SenderAddress_VatId
+    SellerZip = SenderAddress_PostalCode
+    SenderAdditionalAddressName = SenderAddress_AdditionalName
+    SenderAddress = SenderAddress_Address
+    SenderAddressAddress1 = SenderAddress_Address
+    SenderAddressCity = SenderAddress_City
+    SenderAddressName = SenderAddress_Name
+    SenderAddressName2 = SenderAddress_AdditionalName
+    SenderAddressStreet = SenderAddress_Address
+    SenderAddressVATIdentificationNumber = SenderAddress_VatId
+    SenderAddress_Email = SenderAddress_EMailAddress
+    SenderAddress_PostalCodeAndCity = SenderAddress_City
+    SenderCity = SenderAddress_City
+    SenderMailAddress = SenderAddress_EMailAddress
+    SenderName = SenderAddress_Name
+    SenderName1 = SenderAddress_Name
+    SenderStreet = SenderAddress_Address
+    SenderVatNo = SenderAddress_VatId
+    Sender_Address = SenderAddress_Address
+    Sender_Name = SenderAddress_Name
+    Sender_Ort = SenderAddress_City
+    Sender_PLZ = SenderAddress_PostalCode
+    Sender_Strasse = SenderAddress_Address
+    Sender_TownName = SenderAddress_City
+    shippingOrderNo = InvoiceItem_ShippingOrderNo
+    ShipTo_Address = DeliveryAddress_Address
+    ShipTo_Name = DeliveryAddress_Name
+    ShipTo_TownName = DeliveryAddress_City
+    storeNo = ZUSA_StoreNo
+    sumGrossAmount = ZUSA_Gross
+    TableUnitPriceNet = InvoiceItem_UnitPriceNet
+    taxRate = InvoiceItem_TaxRate
+    TotalAmount = ZUSA_Gross
+    UnitPrice = InvoiceItem_UnitPriceNet
+    UnitPriceNet = InvoiceItem_UnitPriceNet
+    voucherType = ZUSA_VoucherTypeId
+    VOUCHER_ItemGoodsGroup = InvoiceItem_GoodsGroup
+    Rechnung_Empfänger_Strasse_800 = DeliveryAddress_Address
+    Rechnungsempfänger_Abteilung_Strasse = DeliveryAddress_Address
+    Rechnungsempfänger_Ort = DeliveryAddress_City
+    Rechnungsempfänger_PLZ = DeliveryAddress_PostalCode
 
 End Enum
 
