@@ -273,4 +273,53 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(100D, data.tabInvoiceItems(0).TotalPriceNet)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub MeyerQS_InvoiceIsImportedAsAccountAssignments()
+        Dim data = Import("MeyerQS", PdfTestHelper.WritePdf("meyerqs.pdf", {
+            L(350, 40, "Rechnung"),
+            L(51, 55, "Burger Store GmbH"),
+            L(350, 70, "Quick Service Logistics GmbH"),
+            L(350, 85, "Industriestr. 7"),
+            L(350, 100, "86899 Landsberg"),
+            L(350, 115, "Postfach 1234"),
+            L(350, 130, "D 86891 Landsberg"),
+            L(51, 145, "Hauptstr. 5"),
+            L(51, 160, "54321 Beispielstadt"), L(350, 160, "tel. 08191 123"),
+            L(51, 175, "Deutschland"),
+            L(350, 190, "www.quick-service-logistics.de"),
+            L(350, 205, "IBAN: DE12 3456 USt-IdNr. DE123456789"),
+            L(350, 230, "Store-Nr."),
+            L(350, 245, "4711"),
+            L(350, 260, "RG-Nummer"), L(450, 260, "Rechnungsdatum"),
+            L(350, 275, "1234567"), L(450, 275, "15.03.2024"),
+            L(51, 295, "Lieferanschrift"),
+            L(51, 310, "Burger Store Filiale 7"),
+            L(51, 325, "Bahnhofstr. 9"),
+            L(51, 340, "D 65432 Musterdorf"),
+            L(51, 370, "Summen"),
+            L(51, 385, "Summe Warenwert netto"), L(510, 385, "100,00"),
+            L(51, 400, "Total Netto"), L(510, 400, "100,00"),
+            L(51, 415, "MwSt."), L(510, 415, "19,00"),
+            L(51, 430, "Total Euro Brutto"), L(510, 430, "119,00"),
+            L(51, 445, "Zahlbar"),
+            L(51, 460, "Bankverbindung"),
+            L(51, 475, "Zahlbar innerhalb von 10 Tagen"),
+            L(51, 490, "ohne Abzug"),
+            L(51, 520, "Kontensummen Warenwert Nebenkosten"),
+            L(51, 535, "Waren- DATEV- Netto"),
+            L(51, 550, "bezeichnung Konto Betrag"),
+            L(51, 565, "Food"), L(155, 565, "4400"), L(200, 565, "100,00"), L(250, 565, "19%"), L(285, 565, "19,00"), L(550, 565, "100,00"),
+            L(51, 580, "Gesamt"), L(200, 580, "100,00"), L(285, 580, "19,00"), L(550, 580, "100,00"),
+            L(51, 595, "Summe")}))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("1234567", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), head.InvoiceDate)
+        Xunit.Assert.Equal(119D, head.TotalInvoiceAmount)
+        Dim assignment = data.tabAccountAssignments.Single()
+        Xunit.Assert.Equal(4400, assignment.AccountNo)
+        Xunit.Assert.Equal("Food", assignment.GoodsDescription)
+        Xunit.Assert.Equal(100D, assignment.AmountNet)
+    End Sub
+
 End Class
