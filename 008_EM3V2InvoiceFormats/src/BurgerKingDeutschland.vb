@@ -30,15 +30,15 @@ Public Class BurgerKingDeutschland
     Private _InvoiceTypeName As String = "BurgerKingDeutschland"
     Private _InvoiceTypeId As Integer = 13
 
-    Private _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection
+    Private _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Backward
         End Get
     End Property
 
-    Private _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Private _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Forward
         End Get

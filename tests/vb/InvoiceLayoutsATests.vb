@@ -134,4 +134,42 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub BurgerKingDeutschland_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("bkd.pdf", {
+            Line(30, 30, "Burger King Deutschland GmbH"),
+            Line(30, 44, "Postfach 10 01 00, 30001 Hannover"),
+            Line(30, 70, "Muster Restaurant GmbH"),
+            Line(30, 84, "Hauptstrasse 7"),
+            Line(30, 98, "30159 Hannover"),
+            Line(30, 126, "Rechnung"),
+            Line(30, 146, "Konto"), Line(62, 146, "Nr"), Line(120, 146, "Rechnungsdatum"), Line(220, 146, "Beleg"), Line(250, 146, "Nr"), Line(320, 146, "Seite"),
+            Line(30, 160, "100200"), Line(120, 160, "15.03.2024"), Line(220, 160, "RE-4711"), Line(320, 160, "1"),
+            Line(30, 190, "Beschreibung"), Line(400, 190, "Betrag"), Line(470, 190, "MwSt."),
+            Line(30, 204, "Royalty 4711 Maerz"), Line(405, 204, "100,00"), Line(475, 204, "V1"),
+            Line(30, 230, "Nettobetrag"), Line(405, 230, "100,00"), Line(440, 230, "EUR"),
+            Line(30, 244, "Fälligkeitsdatum"), Line(150, 244, "15.04.2024"), Line(300, 244, "Steuer"), Line(405, 244, "19,00"),
+            Line(30, 258, "Bruttobetrag"), Line(405, 258, "119,00"), Line(440, 258, "EUR"),
+            Line(80, 290, "MwSt"), Line(212, 290, "%"), Line(300, 290, "Betrag"), Line(430, 290, "Steuer"),
+            Line(80, 304, "V1"), Line(212, 304, "19.00"), Line(300, 304, "100,00"), Line(430, 304, "19,00"),
+            Line(80, 318, "TOTAL"), Line(300, 318, "100,00"), Line(430, 318, "19,00"), Line(470, 318, "EUR"),
+            Line(40, 350, "Restaurant"), Line(90, 350, "Name"), Line(155, 350, "BK"), Line(170, 350, "No."), Line(205, 350, "Nettobetrag"), Line(285, 350, "Ertragsart"), Line(355, 350, "Betrag"), Line(455, 350, "%"), Line(500, 350, "Schätzung"),
+            Line(40, 364, "Muster Hannover"), Line(155, 364, "4711"), Line(205, 364, "1.000,00"), Line(285, 364, "Royalty"), Line(355, 364, "100,00"), Line(455, 364, "10,00"),
+            Line(30, 780, "BURGER KING DEUTSCHLAND GMBH"),
+            Line(30, 794, "Sitz der Gesellschaft: Schanzenstrasse 1, 30159 Hannover"),
+            Line(30, 808, "Telefon: 0511 123456"),
+            Line(30, 822, "UST-ID.: DE 123 456 789")})
+
+        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.BurgerKingDeutschland))
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("RE-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(119D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("4711", item.InvoiceItemStoreNo)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(119D, item.TotalPriceGross)
+    End Sub
+
 End Class
