@@ -136,9 +136,9 @@ Public Class InvoiceFormatsTests
 
 #End Region
 
-    <Xunit.Fact>
-    Public Sub ZUGFeRD1InvoiceIsImported()
-        Dim xml = "<?xml version=""1.0"" encoding=""UTF-8""?>" &
+    ''' <summary>A ZUGFeRD 1.0 invoice over 30.00 at 7 % and 100.00 at 19 %; charges go into the settlement.</summary>
+    Private Shared Function ZUGFeRD1Xml(charges As String, taxBasis As String, taxTotal As String, grandTotal As String) As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
             "<rsm:CrossIndustryDocument xmlns:rsm=""urn:ferd:CrossIndustryDocument:invoice:1p0"" xmlns:ram=""urn:un:unece:uncefact:data:standard:ReusableAggregateBusinessInformationEntity:12"" xmlns:udt=""urn:un:unece:uncefact:data:standard:UnqualifiedDataType:15"">" &
             "<rsm:SpecifiedExchangedDocumentContext><ram:GuidelineSpecifiedDocumentContextParameter><ram:ID>urn:ferd:CrossIndustryDocument:invoice:1p0:comfort</ram:ID></ram:GuidelineSpecifiedDocumentContextParameter></rsm:SpecifiedExchangedDocumentContext>" &
             "<rsm:HeaderExchangedDocument><ram:ID>ZF-1001</ram:ID><ram:Name>RECHNUNG</ram:Name><ram:TypeCode>380</ram:TypeCode>" &
@@ -152,13 +152,18 @@ Public Class InvoiceFormatsTests
             "<ram:ApplicableSupplyChainTradeDelivery><ram:ActualDeliverySupplyChainEvent><ram:OccurrenceDateTime><udt:DateTimeString format=""102"">20240129</udt:DateTimeString></ram:OccurrenceDateTime></ram:ActualDeliverySupplyChainEvent></ram:ApplicableSupplyChainTradeDelivery>" &
             "<ram:ApplicableSupplyChainTradeSettlement><ram:InvoiceCurrencyCode>EUR</ram:InvoiceCurrencyCode>" &
             "<ram:ApplicableTradeTax><ram:CalculatedAmount currencyID=""EUR"">2.10</ram:CalculatedAmount><ram:TypeCode>VAT</ram:TypeCode><ram:BasisAmount currencyID=""EUR"">30.00</ram:BasisAmount><ram:CategoryCode>S</ram:CategoryCode><ram:ApplicablePercent>7.00</ram:ApplicablePercent></ram:ApplicableTradeTax>" &
-            "<ram:ApplicableTradeTax><ram:CalculatedAmount currencyID=""EUR"">19.00</ram:CalculatedAmount><ram:TypeCode>VAT</ram:TypeCode><ram:BasisAmount currencyID=""EUR"">100.00</ram:BasisAmount><ram:CategoryCode>S</ram:CategoryCode><ram:ApplicablePercent>19.00</ram:ApplicablePercent></ram:ApplicableTradeTax>" &
+            "<ram:ApplicableTradeTax><ram:CalculatedAmount currencyID=""EUR"">19.00</ram:CalculatedAmount><ram:TypeCode>VAT</ram:TypeCode><ram:BasisAmount currencyID=""EUR"">100.00</ram:BasisAmount><ram:CategoryCode>S</ram:CategoryCode><ram:ApplicablePercent>19.00</ram:ApplicablePercent></ram:ApplicableTradeTax>" & charges &
             "<ram:SpecifiedTradeSettlementMonetarySummation><ram:LineTotalAmount currencyID=""EUR"">130.00</ram:LineTotalAmount><ram:ChargeTotalAmount currencyID=""EUR"">0.00</ram:ChargeTotalAmount><ram:AllowanceTotalAmount currencyID=""EUR"">0.00</ram:AllowanceTotalAmount>" &
-            "<ram:TaxBasisTotalAmount currencyID=""EUR"">130.00</ram:TaxBasisTotalAmount><ram:TaxTotalAmount currencyID=""EUR"">21.10</ram:TaxTotalAmount><ram:GrandTotalAmount currencyID=""EUR"">151.10</ram:GrandTotalAmount></ram:SpecifiedTradeSettlementMonetarySummation>" &
+            "<ram:TaxBasisTotalAmount currencyID=""EUR"">" & taxBasis & "</ram:TaxBasisTotalAmount><ram:TaxTotalAmount currencyID=""EUR"">" & taxTotal & "</ram:TaxTotalAmount><ram:GrandTotalAmount currencyID=""EUR"">" & grandTotal & "</ram:GrandTotalAmount></ram:SpecifiedTradeSettlementMonetarySummation>" &
             "</ram:ApplicableSupplyChainTradeSettlement>" &
             LineItem1("1", "Apfelsaft", "C62", "12", "2.50", "30.00", "7.00") &
             LineItem1("2", "Mineralwasser Kasten", "C62", "10", "10.00", "100.00", "19.00") &
             "</rsm:SpecifiedSupplyChainTradeTransaction></rsm:CrossIndustryDocument>"
+    End Function
+
+    <Xunit.Fact>
+    Public Sub ZUGFeRD1InvoiceIsImported()
+        Dim xml = ZUGFeRD1Xml("", "130.00", "21.10", "151.10")
         Dim pdf = WritePdf("zf1.pdf", "RECHNUNG ZF-1001", "ZUGFeRD-invoice.xml", xml,
                            Xmp("zf", "urn:ferd:pdfa:CrossIndustryDocument:invoice:1p0#", "ZUGFeRD-invoice.xml"))
 
@@ -181,6 +186,29 @@ Public Class InvoiceFormatsTests
         Xunit.Assert.Equal(119D, gross(19D))
         Xunit.Assert.Equal("DE123456789", ds.tabAddresses.Single(Function(a) a.InvoiceID = id AndAlso a.AddressTypeID = Global.EM3.V2.Base.AddressTypeEnum.SenderAddress).VATID)
         Xunit.Assert.Equal(New Date(2024, 1, 29), ds.tabPerformancePeriod.Single(Function(p) p.InvoiceID = id).DeliveryDateFrom)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ZUGFeRD1ChargeWithoutTaxRateIsSplitOverTheRatesOfTheItems()
+        ' Freight of 13.00 net without a tax rate: split by the items' net amounts, 30 : 100.
+        Dim freight = "<ram:SpecifiedLogisticsServiceCharge><ram:Description>Fracht</ram:Description><ram:AppliedAmount currencyID=""EUR"">13.00</ram:AppliedAmount>" &
+                      "<ram:AppliedTradeTax><ram:TypeCode>VAT</ram:TypeCode><ram:CategoryCode>S</ram:CategoryCode></ram:AppliedTradeTax></ram:SpecifiedLogisticsServiceCharge>"
+        Dim pdf = WritePdf("zf1-fracht.pdf", "RECHNUNG ZF-1001", "ZUGFeRD-invoice.xml", ZUGFeRD1Xml(freight, "143.00", "23.21", "166.21"),
+                           Xmp("zf", "urn:ferd:pdfa:CrossIndustryDocument:invoice:1p0#", "ZUGFeRD-invoice.xml"))
+
+        Dim ds As New Global.EM3.V2.Base.InvoiceDataSet
+        Dim result As Global.EM3.V2.InvoiceFormats.ConversionResult = Nothing
+        Import(LoadManager(), pdf, ds, result)
+
+        Dim id = result.Ids.Single()
+        Dim perRate = ds.tabInvoiceAmountChangingItems.Where(Function(c) c.InvoiceID = id AndAlso c.InvoiceAmountChangingItemTaxRate >= 0).
+            ToDictionary(Function(c) c.InvoiceAmountChangingItemTaxRate, Function(c) c.InvoiceAmountChangingItemAmountNet)
+        Xunit.Assert.Equal(2, perRate.Count)
+        Xunit.Assert.Equal(3D, perRate(7D))
+        Xunit.Assert.Equal(10D, perRate(19D))
+        Dim total = ds.tabInvoiceAmountChangingItems.Single(Function(c) c.InvoiceID = id AndAlso c.InvoiceAmountChangingItemTaxRate = -1)
+        Xunit.Assert.Equal("Fracht", total.InvoiceAmountChangingItemName.Trim())
+        Xunit.Assert.Equal(15.11D, total.InvoiceAmountChangingItemAmountGross)
     End Sub
 
     Private Shared Function LineItem1(no As String, name As String, unit As String, quantity As String, price As String, net As String, rate As String) As String
