@@ -145,11 +145,10 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(11.95D, data.tabInvoiceItems(0).TotalPriceNet)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub Lekkerland_InvoiceIsImported()
-        ' The VAT column lies right of x 607, so the page is wider than A4.
-        Dim data = Import("Lekkerland", WritePdf("lekkerland.pdf", 700, 9, False,
-            L(40, 60, "Rechnung"), L(300, 60, "Beleg-Nr. 9876543"),
+    ''' <summary>A Lekkerland voucher under the given title. The VAT column lies right of x 607, so the page is wider than A4.</summary>
+    Private Shared Function ImportLekkerland(title As String) As EM3.V2.Base.InvoiceDataSet
+        Return Import("Lekkerland", WritePdf("lekkerland.pdf", 700, 9, False,
+            L(40, 60, title), L(300, 60, "Beleg-Nr. 9876543"),
             L(300, 75, "Belegdatum 15.03.2024"),
             L(300, 90, "Leistungsdatum 14.03.2024"),
             L(40, 100, "Rechnungsanschrift"), L(250, 100, "Lieferanschrift"),
@@ -168,6 +167,11 @@ Public Class InvoiceLayoutsBTests
             L(40, 745, "USt.-IdNr. / VAT ID No.: DE123456789"),
             L(40, 760, "IBAN: DE12 3456 7890 1234 5678 90"),
             L(40, 775, "Tax No. 123/4567/890")))
+    End Function
+
+    <Xunit.Fact>
+    Public Sub Lekkerland_InvoiceIsImported()
+        Dim data = ImportLekkerland("Rechnung")
 
         Dim head = data.tabZUSA(0)
         Xunit.Assert.Equal("9876543", head.InvoiceNo)
@@ -175,6 +179,16 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(59.5D, head.TotalInvoiceAmount)
         Xunit.Assert.Equal("Cola Zero", data.tabInvoiceItems(0).ArticleDescription)
         Xunit.Assert.Equal(50D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Lekkerland_CorrectionVoucherIsImportedAsCreditNoteWithNegativeAmounts()
+        Dim data = ImportLekkerland("Korrekturbeleg")
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal(CInt(EM3.V2.Base.VoucherTypeEnum.CreditNote), head.VoucherTypeID)
+        Xunit.Assert.Equal(-59.5D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal(-50D, data.tabInvoiceItems(0).TotalPriceNet)
     End Sub
 
     <Xunit.Fact>
