@@ -39,9 +39,9 @@ Public Class DeliveryHero
 
     Private _firstPage As PDFPage = Nothing
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
 
     Friend ReadOnly Property FirstPage As PDFPage
         Get
@@ -774,7 +774,7 @@ Public Class DeliveryHero
         If _voucherType = Base.VoucherTypeEnum.CreditVoucher Then
 
             Dim tableTerminationLine = New List(Of String) From {"Beschreibung", "Menge", "Preis", "Gesamtbetrag"}
-            Dim tableSequenceLine = New TableSequenceLine(tableTerminationLine, TableSequenceLine.TableTerminationSequenceSearchMode.OneHit)
+            Dim tableSequenceLine = New TableSequenceLine(tableTerminationLine, PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.OneHit)
             Dim tableSequenceLines = New List(Of TableSequenceLine) From {tableSequenceLine}
             Dim tableTerminationSequence = New TableTerminationSequence(tableSequenceLines, False)
             tableTerminationSequences.Add(tableTerminationSequence)
@@ -787,7 +787,7 @@ Public Class DeliveryHero
 
         ElseIf _voucherType = Base.VoucherTypeEnum.Invoice Then
             Dim tableTerminationLine = New List(Of String) From {"Beschreibung", "Menge", "Umsatz/Preis", "Gesamtbetrag"}
-            Dim tableSequenceLine = New TableSequenceLine(tableTerminationLine, TableSequenceLine.TableTerminationSequenceSearchMode.OneHit)
+            Dim tableSequenceLine = New TableSequenceLine(tableTerminationLine, PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.OneHit)
             Dim tableSequenceLines = New List(Of TableSequenceLine) From {tableSequenceLine}
             Dim tableTerminationSequence = New TableTerminationSequence(tableSequenceLines, False)
             tableTerminationSequences.Add(tableTerminationSequence)

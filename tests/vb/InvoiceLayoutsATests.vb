@@ -172,4 +172,30 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub DeliveryHero_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("deliveryhero.pdf", {
+            Line(30, 30, "Delivery Hero Germany GmbH - Oranienburger Str. 70 - 10117 Berlin"),
+            Line(30, 60, "Muster Restaurant GmbH"),
+            Line(30, 74, "Hauptstrasse 7"),
+            Line(30, 88, "30159 Hannover"),
+            Line(30, 120, "Rechnung Nr.: DH-4711"), Line(300, 120, "Rechnungsdatum: 15.03.2024"),
+            Line(80, 150, "Beschreibung"), Line(300, 150, "Menge"), Line(350, 150, "Umsatz/Preis"), Line(480, 150, "Gesamtbetrag"),
+            Line(80, 164, "Lieferungen Maerz"), Line(300, 164, "1"), Line(350, 164, "100,00"), Line(480, 164, "100,00"), Line(535, 164, "€"),
+            Line(30, 184, "Rechnungssumme"), Line(480, 184, "119,00"), Line(535, 184, "€"),
+            Line(30, 210, "Umsatzsteuer 19 %"),
+            Line(30, 240, "USt-IdNr.: DE123456789")})
+
+        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.DeliveryHero))
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("DH-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(119D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Lieferungen Maerz", item.ArticleDescription)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(119D, item.TotalPriceGross)
+    End Sub
+
 End Class
