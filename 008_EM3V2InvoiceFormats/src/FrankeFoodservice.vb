@@ -24,8 +24,8 @@ Public Class FrankeFoodservice
     Private _headerBoundLeft As Decimal
     Private _headerBoundRight As Decimal
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
 
     Friend ReadOnly Property FirstPage As PDFPage
         Get
@@ -235,7 +235,7 @@ Public Class FrankeFoodservice
     Private Function FindCurrencyID() As CurrencyEnum
         ' The currency is read from the first item below the column header that ends in
         ' "Gesamtpreis".
-        Dim SearchResult As List(Of PDFLineItem) = FirstPage.GetNextPDFLineItemsBelow("Gesamtpreis", PDFReader.GetNextPDFLineItemsBelowSearchOption.StringEnds, True, -1, Forward)
+        Dim SearchResult As List(Of PDFLineItem) = FirstPage.GetNextPDFLineItemsBelow("Gesamtpreis", Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.StringEnds, True, -1, Forward)
         If SearchResult Is Nothing OrElse SearchResult.Count = 0 Then Throw New ReadInvoiceFailedException(My.Resources.General_CurrencyNotFoundMessage)
 
         Dim CurrencySearchResult As CurrencyEnum = FindCurrencyCode(SearchResult(0).Text)
@@ -305,7 +305,7 @@ Public Class FrankeFoodservice
 
         Select Case _voucherType
             Case VoucherTypeEnum.Invoice
-                Dim FoundDeliveryDateItems As List(Of Date) = FirstPage.GetNextPDFLineItemsRight(Of Date)("Auslieferdatum:", 1, 1, True, PDFReader.SearchDirection.Forward)
+                Dim FoundDeliveryDateItems As List(Of Date) = FirstPage.GetNextPDFLineItemsRight(Of Date)("Auslieferdatum:", 1, 1, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward)
 
                 ' Zero or several dates next to the label are both rejected.
                 If FoundDeliveryDateItems Is Nothing OrElse
@@ -644,7 +644,7 @@ Public Class FrankeFoodservice
                     HasVat = True
                     VoucherPositionNo = CInt(CurrentRow.TableCells.Item("Position").CellValue)
 
-                    CurrentInvoiceItem = New ParserInvoiceItem(VoucherPositionNo, CurrentTaxRate, NetAmount, GrossAmount, HasVat)
+                    CurrentInvoiceItem = New ParserInvoiceItem(VoucherPositionNo, CurrentTaxRate * 100, NetAmount, GrossAmount, HasVat)
 
                     Dim ArticleNumberItem As New ArticleNumber(ArticleNumberTypeEnum.SellerProductNo)
                     ArticleNumberItem.ArticleNo = CurrentRow.TableCells.Item("Artikel").CellValue

@@ -198,4 +198,45 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub FrankeFoodservice_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("franke.pdf", {
+            Line(40, 30, "Franke Foodservice Systems GmbH"),
+            Line(40, 40.5, "Abteilung Service"),
+            Line(40, 51, "Industriestrasse 10"),
+            Line(40, 61.5, "12345 Musterstadt"),
+            Line(40, 72, "Telefon: 0123 4567"),
+            Line(40, 82.5, "Email: info@franke.example"),
+            Line(40, 93, "Fax: 0123 4568"),
+            Line(40, 103.5, "www.franke.example"),
+            Line(40, 130, "Rechnungsadresse"), Line(300, 130, "Anlieferadresse"),
+            Line(40, 144, "Muster Restaurant GmbH"), Line(300, 144, "Muster Restaurant GmbH"),
+            Line(40, 158, "Hauptstrasse 7"), Line(300, 158, "Bahnhofstrasse 1"),
+            Line(40, 172, "30159 Hannover"), Line(300, 172, "30159 Hannover"),
+            Line(40, 205, "Rechnung"),
+            Line(40, 220, "Rechnungsnr.:"), Line(120, 220, "FR-4711"),
+            Line(40, 234, "Rechnungsdatum:"), Line(130, 234, "15.03.2024"),
+            Line(40, 248, "Auslieferdatum:"), Line(130, 248, "14.03.2024"),
+            Line(40, 262, "KundenStore#:"), Line(120, 262, "1234"),
+            Line(40, 276, "Zahlungsbed.:"), Line(120, 276, "14 Tage netto"),
+            Line(470, 300, "Einzelpreis"), Line(520, 300, "Gesamtpreis"),
+            Line(40, 314, "Position"), Line(80, 314, "Artikel"), Line(120, 314, "#"), Line(200, 314, "Position"), Line(250, 314, "Beschreibung"), Line(390, 314, "Menge"), Line(475, 314, "EUR"), Line(540, 314, "EUR"),
+            Line(45, 330, "10"), Line(80, 330, "A-100"), Line(200, 330, "Spuelmaschine Service"), Line(400, 330, "2"), Line(475, 330, "50,00"), Line(525, 330, "100,00"),
+            Line(40, 360, "Wert Total:"), Line(525, 360, "100,00"),
+            Line(40, 374, "19%"), Line(65, 374, "Mwst.:"), Line(525, 374, "19,00"),
+            Line(40, 388, "Gesamt inkl. Mwst.:"), Line(525, 388, "119,00"),
+            Line(40, 420, "IBAN DE0210010010 0006820101")})
+
+        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.FrankeFoodservice))
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("FR-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(119D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Spuelmaschine Service", item.ArticleDescription)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(119D, item.TotalPriceGross)
+    End Sub
+
 End Class
