@@ -142,7 +142,7 @@ Public MustInherit Class PdfParser
     ''' Builds a termination sequence of one line that holds all the words, checked with a
     ''' single search mode.
     ''' </summary>
-    Protected Function CreateTableTerminationSequence(words() As String, searchmode As PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode, includeInTable As Boolean) As PDF.Reader.PDFTable.TableTerminationSequence
+    Protected Function CreateTableTerminationSequence(words() As String, Optional searchmode As PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode = PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.Part, Optional includeInTable As Boolean = False) As PDF.Reader.PDFTable.TableTerminationSequence
 
         Return New PDF.Reader.PDFTable.TableTerminationSequence(
                           New List(Of PDF.Reader.PDFTable.TableSequenceLine)({

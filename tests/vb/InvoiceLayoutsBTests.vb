@@ -336,4 +336,67 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(100D, assignment.AmountNet)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub TwoDirect_InvoiceIsImported()
+        Dim data = Import("TwoDirect", PdfTestHelper.WritePdf("2direct.pdf", {
+            L(70, 40, "2direct GmbH - Musterweg 1 - 12345 Musterstadt"),
+            L(350, 60, "Id.-Nr. DE123456789"),
+            L(70, 80, "Burger Store GmbH"),
+            L(70, 95, "Filiale 12"),
+            L(70, 110, "z.Hd. Buchhaltung"),
+            L(70, 125, "Einkauf"),
+            L(70, 140, "Hauptstr. 5"),
+            L(70, 155, "D 54321 Beispielstadt"),
+            L(70, 200, "Rechnung / invoice 4711"),
+            L(350, 230, "Rechnungsdatum 12.03.2024"),
+            L(350, 245, "Lieferdatum 11.03.2024"),
+            L(70, 270, "P Art. Nr. Bezeichnung / Description Menge EUR/Stk. Gesamt"),
+            L(70, 285, "1"), L(85, 285, "A100"), L(135, 285, "Pommes"), L(360, 285, "10"), L(430, 285, "2,50"), L(520, 285, "25,00"),
+            L(70, 320, "Summe Netto"), L(520, 320, "25,00"),
+            L(70, 335, "MwSt."), L(220, 335, "19%"), L(520, 335, "4,75"),
+            L(70, 350, "Endsumme"), L(520, 350, "29,75"),
+            L(70, 380, "Zahlungsbedingung 14 Tage netto")}))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("4711", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 12), head.InvoiceDate)
+        Xunit.Assert.Equal(29.75D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Pommes", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(25D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Telekom2_InvoiceWithoutPageHeaderIsImported()
+        Dim data = Import("Telekom2", WritePdf("telekom2.pdf", 595, 9, True,
+            L(40, 40, "Telekom"),
+            L(40, 70, "Burger Store GmbH"), L(350, 70, "Ihre Rechnung für März 2024"),
+            L(40, 85, "Herrn Max Muster"),
+            L(40, 100, "Hauptstr. 5"),
+            L(40, 115, "54321 Beispielstadt"),
+            L(40, 140, "Guten Tag"),
+            L(350, 160, "Datum 05.04.2024"),
+            L(350, 175, "Rechnungsnummer 1234 5678 90"),
+            L(40, 200, "Summe der Beträge ohne USt. 19 % 100,00 EUR"),
+            L(40, 215, "zzgl. USt. 19 % auf 100,00 EUR 19,00 EUR"),
+            L(40, 240, "Den Betrag buchen wir ab heute ab."),
+            L(40, 255, "Bitte beachten Sie"),
+            L(40, 270, "Betrag"),
+            L(40, 285, "119,00 EUR"),
+            L(40, 320, "Datum / Zeitraum Nettobetrag"),
+            L(40, 335, "1"), L(110, 335, "Grundpreis Mobilfunk"), L(515, 335, "80,00"),
+            L(40, 350, "2"), L(110, 350, "Verbindungen"), L(515, 350, "20,00"),
+            L(40, 375, "Summe Leistungen der Telekom Deutschland GmbH"),
+            L(40, 760, "TELEKOM DEUTSCHLAND GMBH"),
+            L(40, 775, "Hausanschrift: Landgrabenweg 151, 53227 Bonn | Postanschrift: 53171 Bonn | Internet: www.telekom.de"),
+            L(40, 790, "USt-IdNr.: DE123456789, WEEE-Reg.-Nr. DE 123"),
+            L(40, 805, "Konto: IBAN DE12 3456 7890 1234 5678 90")))
+
+        Dim head = data.tabZUSA(0)
+        Xunit.Assert.Equal("1234567890", head.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 4, 5), head.InvoiceDate)
+        Xunit.Assert.Equal(119D, head.TotalInvoiceAmount)
+        Xunit.Assert.Equal("Grundpreis Mobilfunk", data.tabInvoiceItems(0).ArticleDescription)
+        Xunit.Assert.Equal(80D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
 End Class

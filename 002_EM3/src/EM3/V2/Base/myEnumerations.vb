@@ -117,9 +117,9 @@ Public Enum ArticleNumberTypeEnum
     VendorNumber = SenderArticleNumber
     BuyerArticleNo = ReceiverArticleNumber
     ClientInventory = ReceiverArticleNumber
-    Other = None
-    Undefined = None
-    Unknown = None
+    Other = SenderArticleNumber
+    Undefined = SenderArticleNumber
+    Unknown = SenderArticleNumber
 End Enum
 ''' <summary>
 ''' An unset field holds 0, which is Bankeinzug, not None.
