@@ -32,7 +32,7 @@ Friend Class Billing
         Try
             ' Any failure in this call or in building the results below is rethrown as
             ' BillingDataTransferException.
-            Dim items As List(Of ixnoviaUniversal.Web.BillingInfo) = _session.Parent.Licencer(False).GetBillingInfo(year, month, mandateID, dataObjectID)
+            Dim items As List(Of ixnoviaUniversal.Web.BillingInfo) = _session.Parent.Licencer.WebServices(False).GetBillingInfo(year, month, mandateID, dataObjectID)
             If Not (items Is Nothing) AndAlso items.Count > 0 Then
                 For Each item As ixnoviaUniversal.Web.BillingInfo In items
                     ' CType does not check the server's SourceObjectID against the enum, so
@@ -72,7 +72,7 @@ Friend Class Billing
             End If
             ' With a null or empty input list the server is not called at all.
             If itemList.Count > 0 Then
-                _session.Parent.Licencer(False).WriteBillingInfo(itemList)
+                _session.Parent.Licencer.WebServices(False).WriteBillingInfo(itemList)
             End If
         Catch ex As Exception
             ' An invalid year or month makes the DateTime constructor above throw, and that

@@ -132,7 +132,7 @@ Friend Class BookingSetWriter
             .BookingRuleTableName = par.BookingRuleTableName
             .BookingRuleName = par.BookingRuleName
             ' The direction is carried by DebitCredit, so the amount is stored without sign.
-            .BookingSetAmountEUR = Math.Abs(bookingSetAmountEUR)
+            .BookingSetAmountEUR = System.Math.Abs(bookingSetAmountEUR)
             .BookingText = bookingText
             .ContraAccount = contraAccount
             .CostCenter = GetCostCenter(par.CostCenter, par.ZusaRow, par.ItemRow)
@@ -144,7 +144,7 @@ Friend Class BookingSetWriter
             .DeliveryDate = deliveryDate
             .DocumentLink = ""
             .EUInfo = eUInfo
-            .ForeignCurrencyAmount = Math.Abs(foreignCurrencyAmount)
+            .ForeignCurrencyAmount = System.Math.Abs(foreignCurrencyAmount)
             .InvoiceID = par.ZusaRow.Id
             .InvoicePosition = par.InvoicePosition
             .InvoicePrimaryKeyID = par.InvoiceTablePrimaryKeyID

@@ -329,7 +329,7 @@ Friend Class Converter
         End Try
 
         Dim newMandateRow As DataBase.tabMandateListRow = _dataSet.tabMandateList.NewtabMandateListRow()
-        newMandateRow.MandateID = Me.Licencer(False).GetNewMandateID()
+        newMandateRow.MandateID = Me.Licencer.WebServices(False).GetNewMandateID()
         newMandateRow.MandateName = "Neuer Mandant"
         newMandateRow.MandateNo = maxMandateNo
         _dataSet.tabMandateList.AddtabMandateListRow(newMandateRow)
@@ -560,8 +560,8 @@ Friend Class Converter
 
         With _dataSet.tabScopeList
             .Clear()
-            .AddtabScopeListRow(CInt(Scope.Settings), "Einstellungen")
-            .AddtabScopeListRow(CInt(Scope.Mandates), "Mandanten")
+            .AddtabScopeListRow(CInt(Scope.Einstellungen), "Einstellungen")
+            .AddtabScopeListRow(CInt(Scope.Mandant), "Mandanten")
         End With
 
         With _dataSet.tabGeneralSettings

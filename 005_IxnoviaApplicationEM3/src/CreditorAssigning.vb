@@ -20,7 +20,7 @@ Public Class CreditorAssigning
 
             ' The invoice is reset to unassigned before searching. Every early exit below
             ' therefore leaves CreditorID at -1 with a warning status.
-            sourceZUSA.Status = InvoiceStatus.Warning
+            sourceZUSA.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Warning
             MandateZusa.SetStatusInfo(sourceZUSA, "Die " & Universal.GetVoucherNameByID(sourceZUSA.VoucherTypeID) & " wurde noch keinem Kreditor zugeordnet." & vbNewLine & "Die " & Universal.GetVoucherNameByID(sourceZUSA.VoucherTypeID) & " wurde noch nicht verbucht.")
             sourceZUSA.CreditorID = -1
             sourceZUSA.CreditorName = ""
@@ -170,7 +170,7 @@ Public Class CreditorAssigning
     Private Shared Sub UpdateInvoiceFromCreditor(invoiceData As InvoiceDataSet, zusaRow As InvoiceDataSet.tabZUSARow, creditorsRow As DataSession.tabCreditorsRow)
         zusaRow.CreditorID = creditorsRow.CreditorID
         zusaRow.CreditorName = creditorsRow.CreditorName
-        zusaRow.Status = InvoiceStatus.Warning
+        zusaRow.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Warning
         MandateZusa.SetStatusInfo(zusaRow, "Die " & Universal.GetVoucherNameByID(zusaRow.VoucherTypeID) & " wurde einem Kreditor zugeordnet." & vbNewLine & "Die " & Universal.GetVoucherNameByID(zusaRow.VoucherTypeID) & " wurde noch nicht verbucht.")
         ' Commits the change, so the row has no pending modification afterwards.
         zusaRow.AcceptChanges()

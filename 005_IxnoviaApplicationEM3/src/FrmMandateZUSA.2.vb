@@ -6,7 +6,6 @@ Partial Friend Class FrmMandateZUSA
     'die aktuell angeziegte DataView
 
     'alle Rechnungen ab 
-    Friend Property ExternalTimePeriod As Date = Date.MaxValue
 
     ' das aktuell verwendete Datum
     Private _timePeriod As Date = Date.MaxValue
@@ -59,7 +58,7 @@ Partial Friend Class FrmMandateZUSA
         ' The error filter on the booking-set strip uses the same FilterError image as the main
         ' strip's error filter.
         ToolStripButtonShowErrors.Image = Ixnovia.GUI.Resources.Images32.FilterError
-        ToolStripButtonNewBookingSet.Image = Ixnovia.GUI.Resources.Images32.New
+        ToolStripButtonNewBookingSet.Image = Ixnovia.GUI.Resources.Images32.[New]
         ToolStripButtonSplitBooking.Image = Ixnovia.GUI.Resources.Images32.ListDetails
         ToolStripButtonEditBookingSet.Image = Ixnovia.GUI.Resources.Images32.Changes
         ToolStripButtonDeleteBookingSet.Image = Ixnovia.GUI.Resources.Images32.Delete

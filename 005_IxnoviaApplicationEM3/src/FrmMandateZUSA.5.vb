@@ -325,7 +325,7 @@ Partial Class FrmMandateZUSA
             Try
                 itemID = CInt(rowView.Cells("BookingSetID").Value)
 
-                infoform = New dlgShowMatchingInvoiceItem(AddressOf _mandateZUSA.Parent.MandateBookings.Parent.ShowMatchingInvoiceItem, itemID)
+                infoform = New dlgShowMatchingInvoiceItem(_mandateZUSA.Parent.MandateBookings.Parent.ShowMatchingInvoiceItem, itemID)
                 infoform.ShowDialog()
                 infoform.Dispose()
                 infoform.Close()

@@ -71,6 +71,6 @@ Partial Friend Class FrmMandateZUSA
 	''' <summary>
 	''' This also holds DateTime.MinValue until it is assigned, separately from _timePeriod.
 	''' </summary>
-	Private _ExternalTimePeriod As DateTime
+	Private _ExternalTimePeriod As DateTime = Date.MaxValue
 
 End Class

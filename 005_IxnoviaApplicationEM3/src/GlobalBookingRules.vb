@@ -178,7 +178,7 @@ Friend Class GlobalBookingRules
     ''' entry of FieldOperatorView, so that view must not be empty. Any other ID must exist,
     ''' otherwise ApplicationException is thrown. invoiceFormatIxnoviaID is not used here.
     ''' </summary>
-    Public ReadOnly Property SubRuleRow(ByVal subRuleID As Integer, ByVal ruleID As Integer, ByVal invoiceFormatIxnoviaID As Integer) As System.Data.DataRow
+    Public Overrides ReadOnly Property SubRuleRow(ByVal subRuleID As Integer, ByVal ruleID As Integer, ByVal invoiceFormatIxnoviaID As Integer) As System.Data.DataRow
         Get
             Dim mySubRule As DataBase.tabBookingSubRulesRow = Nothing
             Select Case subRuleID
@@ -589,7 +589,7 @@ Friend Class GlobalBookingRules
                                                                                                   currentRule.WholeRuleID = CInt(ruleID)
                                                                                                   Order By currentRule.Position
 
-        Return myGlobalBookingRules.AsDataView
+        Return myGlobalBookingRules.AsDataView("Position")
     End Function
 
     ''' <summary>

@@ -19,6 +19,7 @@ Public Interface ISubRules
     ReadOnly Property FieldOperatorView() As DataView
     ReadOnly Property ClosingBracketsView(subRule As DataRow) As DataView
     ReadOnly Property WholeRuleText(ruleID As Integer, validate As Boolean) As RuleTextResult
+    Default ReadOnly Property SubRuleRow(subRuleID As Integer, ruleID As Integer, invoiceFormatIxnoviaID As Integer) As DataRow
 
 
 End Interface

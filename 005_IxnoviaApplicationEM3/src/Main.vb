@@ -38,7 +38,7 @@ Public Class Main
         '' Toolbar: Setzen der Bilder
         ToolStripButtonQuit.Image = Ixnovia.GUI.Resources.Images32.Close
         ToolStripDropDownButtonMandateAction.Image = Ixnovia.GUI.Resources.Images32.Menue
-        NewMandateToolStripMenuItem.Image = Ixnovia.GUI.Resources.Images32.New
+        NewMandateToolStripMenuItem.Image = Ixnovia.GUI.Resources.Images32.[New]
         DeleteMandateToolStripMenuItem.Image = Ixnovia.GUI.Resources.Images32.Delete
         ToolStripButtonSave.Image = Ixnovia.GUI.Resources.Images32.Save
         ToolStripButtonLicence.Image = Ixnovia.GUI.Resources.Images32.LicenseFile
@@ -133,9 +133,9 @@ Public Class Main
 
             '' Combo-Box Bereich aktivieren, Bereichswechsel und Kundenwechsel durchführen
             If Me._converter.DataSet.tabMandateList.Rows.Count > 0 Then
-                Me._scopeInnerComboBox.SelectedValue = Scope.Mandant
+                Me._scopeInnerComboBox.SelectedValue = CInt(Scope.Mandant)
             Else
-                Me._scopeInnerComboBox.SelectedValue = Scope.Einstellungen
+                Me._scopeInnerComboBox.SelectedValue = CInt(Scope.Einstellungen)
             End If
             Me._ScopeInnerComboBox_SelectionChangeCommitted(Nothing, Nothing)
             Me.ShowControls()

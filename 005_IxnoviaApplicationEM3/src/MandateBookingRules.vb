@@ -673,7 +673,7 @@ Friend Class MandateBookingRules
     Friend Function GetBelongingSubRulesView(ByVal ruleID As Integer) As DataView
 
         ' Subrules come back in Position order, including any at position 0.
-        Dim subRulesView As DataView = Me.SessionDataSet.tabMandateBookingSubRules.Where(Function(currentRule As DataSession.tabMandateBookingSubRulesRow) (Extensions.IsValidRow(currentRule) AndAlso currentRule.WholeRuleID = ruleID)).OrderBy(Function(currentRule As DataSession.tabMandateBookingSubRulesRow) currentRule.Position).AsDataView
+        Dim subRulesView As DataView = Me.SessionDataSet.tabMandateBookingSubRules.Where(Function(currentRule As DataSession.tabMandateBookingSubRulesRow) (Extensions.IsValidRow(currentRule) AndAlso currentRule.WholeRuleID = ruleID)).OrderBy(Function(currentRule As DataSession.tabMandateBookingSubRulesRow) currentRule.Position).AsDataView("Position")
 
         Return subRulesView
 

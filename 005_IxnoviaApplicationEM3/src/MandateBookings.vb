@@ -167,7 +167,7 @@ Friend Class MandateBookings
         ' The new booking takes whatever is still open: the absolute invoice total minus the net
         ' of existing bookings. Example: a total of -119.00 with an existing H booking of 100.00
         ' gives 19.00. The amount turns negative when existing bookings already exceed the total.
-        Dim _Amount As Decimal = Math.Abs(_ZusaRow.TotalAmount) - GetBookingSetsSumAmount(invoiceID)
+        Dim _Amount As Decimal = System.Math.Abs(_ZusaRow.TotalAmount) - GetBookingSetsSumAmount(invoiceID)
         Dim _CreditorAccount As Integer = 0
         ' Without a creditor (-1) the creditor account stays 0.
         If _ZusaRow.CreditorId <> -1 Then
@@ -322,7 +322,7 @@ Friend Class MandateBookings
 
         ' Invoices without a creditor, or with InvoiceTypeIxnoviaID 0, keep their current status.
         If _ZUSARow.CreditorID <> -1 AndAlso _ZUSARow.InvoiceTypeIxnoviaID <> 0 Then
-            _ZUSARow.Status = ZUSARow.StatusValues.booked_err
+            _ZUSARow.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.booked_err
             MandateZusa.SetStatusInfo(_ZUSARow, "Die " & GetVoucherNameByID(_ZUSARow.VoucherTypeID) & " wurde verbucht, ist aber fehlerhaft.")
         End If
     End Sub
@@ -336,8 +336,8 @@ Friend Class MandateBookings
 
         ' An invoice that is exported, or whose status text already says it was exported, keeps
         ' its status, so booking it again does not set it back.
-        If _ZUSARow.Status <> ZUSARow.StatusValues.exported AndAlso Not _ZUSARow.StatusInfo.Contains("wurde exportiert.") Then
-            _ZUSARow.Status = ZUSARow.StatusValues.booked
+        If _ZUSARow.Status <> Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.exported AndAlso Not _ZUSARow.StatusInfo.Contains("wurde exportiert.") Then
+            _ZUSARow.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.booked
             MandateZusa.SetStatusInfo(_ZUSARow, "Die " & GetVoucherNameByID(_ZUSARow.VoucherTypeID) & " wurde korrekt verbucht." & vbCrLf & "Die verbuchte " & GetVoucherNameByID(_ZUSARow.VoucherTypeID) & " wurde noch nicht exportiert.")
         End If
     End Sub
@@ -373,7 +373,7 @@ Friend Class MandateBookings
         If Not _Rows Is Nothing AndAlso _Rows.Count > 0 Then
             _BookingSetsAmount = _Rows.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - _Rows.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
         End If
-        Return Math.Abs(_BookingSetsAmount)
+        Return System.Math.Abs(_BookingSetsAmount)
     End Function
 
     ''' <summary>
@@ -385,9 +385,9 @@ Friend Class MandateBookings
         If primaryKeyID > -1 Then
             Select Case tableName.ToLower.Trim
                 Case "tabmandatebookingrules"
-                    _SkipCostCenterInfo = Parent.MandateBookingRules.BookingRule(primaryKeyID).SkipCostCenterInfo
+                    _SkipCostCenterInfo = Parent.MandateBookingRules.BookingRuleRow(primaryKeyID, -1).SkipCostCenterInfo
                 Case "tabglobalbookingrules"
-                    _SkipCostCenterInfo = Parent.Parent.GlobalBookingRules.BookingRule(primaryKeyID).SkipCostCenterInfo
+                    _SkipCostCenterInfo = Parent.Parent.GlobalBookingRules.BookingRuleRow(primaryKeyID, -1).SkipCostCenterInfo
                 Case Else
                     Throw New ApplicationException("Unbekannte Tabelle für Buchungsregel: " & tableName)
             End Select
@@ -403,9 +403,9 @@ Friend Class MandateBookings
         If primaryKeyID > -1 Then
             Select Case tableName.ToLower.Trim
                 Case "tabmandatebookingrules"
-                    _SkipCostUnitInfo = Parent.MandateBookingRules.BookingRule(primaryKeyID).SkipCostUnitInfo
+                    _SkipCostUnitInfo = Parent.MandateBookingRules.BookingRuleRow(primaryKeyID, -1).SkipCostUnitInfo
                 Case "tabglobalbookingrules"
-                    _SkipCostUnitInfo = Parent.Parent.GlobalBookingRules.BookingRule(primaryKeyID).SkipCostUnitInfo
+                    _SkipCostUnitInfo = Parent.Parent.GlobalBookingRules.BookingRuleRow(primaryKeyID, -1).SkipCostUnitInfo
                 Case Else
                     Throw New ApplicationException("Unbekannte Tabelle für Buchungsregel: " & tableName)
             End Select
@@ -420,10 +420,10 @@ Friend Class MandateBookings
         If primaryKeyID > -1 Then
             Select Case tableName.ToLower.Trim
                 Case "tabmandatebookingrules"
-                    _EUInfoTypes = Parent.MandateBookingRules.BookingRule(primaryKeyID).EuInfo
+                    _EUInfoTypes = Parent.MandateBookingRules.BookingRuleRow(primaryKeyID, -1).EuInfo
 
                 Case "tabglobalbookingrules"
-                    _EUInfoTypes = Parent.Parent.GlobalBookingRules.BookingRule(primaryKeyID).EUInfo
+                    _EUInfoTypes = Parent.Parent.GlobalBookingRules.BookingRuleRow(primaryKeyID, -1).EUInfo
                 Case Else
                     Throw New ApplicationException("Unbekannte Tabelle für Buchungsregel: " & tableName)
             End Select
@@ -982,7 +982,7 @@ Friend Class MandateBookings
 
         ' A row is flagged when any other row has a different VoucherNo1. With two distinct
         ' numbers every row gets flagged. Example: A, A, B flags all three.
-        Dim _InvalidBookingSets As List(Of DataSession.tabDatevBookingSetsRow) = bookingSets.Where(Function(currentRow) bookingSets.Count(Function(innerCurrentRow) innerCurrentRow.VoucherNo1 <> currentRow.VoucherNo1) > 0).ToList
+        Dim _InvalidBookingSets As List(Of DataSession.tabDatevBookingSetsRow) = bookingSets.Where(Function(currentRow) bookingSets.AsEnumerable.Count(Function(innerCurrentRow) innerCurrentRow.VoucherNo1 <> currentRow.VoucherNo1) > 0).ToList
         If _InvalidBookingSets IsNot Nothing AndAlso _InvalidBookingSets.Count > 0 Then
             _VoucherNoIsOK = False
             For Each currentBookingSet As DataSession.tabDatevBookingSetsRow In _InvalidBookingSets
@@ -1009,7 +1009,7 @@ Friend Class MandateBookings
         ' This flags rows with a non-zero contra account when another row has the same contra
         ' account and booking key but a different tax rate. Example: two such rows with 19 and 7
         ' are both flagged. Rows with contra account 0 are ignored.
-        Dim _InvalidBookingSets As List(Of DataSession.tabDatevBookingSetsRow) = bookingSets.Where(Function(currentRow) currentRow.ContraAccount <> 0 AndAlso bookingSets.Count(Function(currentBookingSet) currentBookingSet.ContraAccount <> 0 AndAlso
+        Dim _InvalidBookingSets As List(Of DataSession.tabDatevBookingSetsRow) = bookingSets.Where(Function(currentRow) currentRow.ContraAccount <> 0 AndAlso bookingSets.AsEnumerable.Count(Function(currentBookingSet) currentBookingSet.ContraAccount <> 0 AndAlso
                                                 currentBookingSet.TaxRate <> currentRow.TaxRate AndAlso currentBookingSet.ContraAccount = currentRow.ContraAccount AndAlso currentBookingSet.BookingKey = currentRow.BookingKey) > 0).ToList
         If _InvalidBookingSets IsNot Nothing AndAlso _InvalidBookingSets.Count > 0 Then
             _TaxRateIsOK = False
@@ -1042,18 +1042,18 @@ Friend Class MandateBookings
             _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
             ' The net is H minus S. In both branches the sort uses the absolute EUR amount, and
             ' that order decides where the difference is spread.
-            _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
+            _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) System.Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
         Else
             'Soll- und Habenbetrag in der Fremdwährung
             _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "H").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "S").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount)
-            _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
+            _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) System.Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
         End If
 
         Dim _TotalAmount As Decimal = zusaRow.TotalInvoiceAmount
 
         ' The difference is rounded to cents away from zero. Example: a total of 119.00 and a net
         ' of 118.995 give 0.01.
-        Dim _Difference As Decimal = Math.Round(_TotalAmount - _SumOfBookingSets, 2, MidpointRounding.AwayFromZero)
+        Dim _Difference As Decimal = System.Math.Round(_TotalAmount - _SumOfBookingSets, 2, MidpointRounding.AwayFromZero)
 
         If _Difference <> 0 Then
 
@@ -1066,7 +1066,7 @@ Friend Class MandateBookings
                 _MaxAllowedDifference = Parent.MandateSettings.MandateSettingsRow.AllocateDifferenceUpperBound
             End If
 
-            Dim _AbsAllowedDifference As Decimal = Math.Abs(_Difference)
+            Dim _AbsAllowedDifference As Decimal = System.Math.Abs(_Difference)
             If _AbsAllowedDifference > _MaxAllowedDifference Then
                 'Wert nicht verteilen. SUmmenfehler ausgeben
 
@@ -1074,12 +1074,12 @@ Friend Class MandateBookings
                 zusaRow.IsPayable = False
                 Dim _ErrorText As String = "Summenfehler: Der Gesamtbetrag stimmt nicht mit der aus den Einzelbuchungen berechneten Summe überein."
 
-                Select Case Math.Sign(_Difference)
+                Select Case System.Math.Sign(_Difference)
                     Case -1
-                        _ErrorText = _ErrorText & " Die Summe der Einzelbuchungen ist " & Math.Abs(_Difference).ToString & " EUR größer als der Gesamtbetrag."
+                        _ErrorText = _ErrorText & " Die Summe der Einzelbuchungen ist " & System.Math.Abs(_Difference).ToString & " EUR größer als der Gesamtbetrag."
                     Case 1
 
-                        _ErrorText = _ErrorText & "Die Summe der Einzelbuchungen ist " & Math.Abs(_Difference).ToString & " EUR kleiner als der Gesamtbetrag."
+                        _ErrorText = _ErrorText & "Die Summe der Einzelbuchungen ist " & System.Math.Abs(_Difference).ToString & " EUR kleiner als der Gesamtbetrag."
                     Case 0
                         ' This cannot be reached, because this branch only runs for a difference
                         ' other than 0.
@@ -1094,16 +1094,16 @@ Friend Class MandateBookings
                 ' The difference is spread one cent at a time over the rows, largest EUR amount
                 ' first, starting again at the top until nothing is left. Example: 0.03 over two
                 ' rows gives 0.02 to the larger row and 0.01 to the smaller.
-                While Math.Abs(_RestDifference) > 0
+                While System.Math.Abs(_RestDifference) > 0
                     For i = 0 To _SortedBookingSEts.Count - 1
                         Dim _CacheDifference As Decimal = 0.01D
-                        If Math.Sign(_RestDifference) = -1 Then
+                        If System.Math.Sign(_RestDifference) = -1 Then
                             _CacheDifference = _CacheDifference * -1D
                         End If
 
                         ' The difference was rounded to cents, so the last step is a whole cent.
                         ' Once the rest reaches zero, the remaining rows in that pass receive 0.
-                        If Math.Abs(_RestDifference) <= 0.01 Then
+                        If System.Math.Abs(_RestDifference) <= 0.01 Then
                             _CacheDifference = _RestDifference
                         End If
 
@@ -1129,19 +1129,19 @@ Friend Class MandateBookings
                 ' This is recomputed from the EUR amounts after spreading. Any difference still
                 ' left is logged as a sum error.
                 Dim _RestBookingSetsSum As Decimal = _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
-                Dim _RestDifferenceAfterSplit As Decimal = Math.Round(_TotalAmount - _RestBookingSetsSum, 2, MidpointRounding.AwayFromZero)
+                Dim _RestDifferenceAfterSplit As Decimal = System.Math.Round(_TotalAmount - _RestBookingSetsSum, 2, MidpointRounding.AwayFromZero)
 
                 If _RestDifferenceAfterSplit <> 0 Then 'System hat beim Splitten Restbeträge nicht aufgeteilt konnte => Fehler ausgeben.
                     _CheckBookingSumOK = False
                     zusaRow.IsPayable = False
                     Dim _ErrorText As String = "Summenfehler: Der Gesamtbetrag stimmt nicht mit der aus den Einzelbuchungen berechneten Summe überein."
 
-                    Select Case Math.Sign(_RestDifferenceAfterSplit)
+                    Select Case System.Math.Sign(_RestDifferenceAfterSplit)
                         Case -1
-                            _ErrorText = _ErrorText & " Die Summe der Einzelbuchungen ist " & Math.Abs(_Difference).ToString & " EUR größer als der Gesamtbetrag."
+                            _ErrorText = _ErrorText & " Die Summe der Einzelbuchungen ist " & System.Math.Abs(_Difference).ToString & " EUR größer als der Gesamtbetrag."
                         Case 1
 
-                            _ErrorText = _ErrorText & "Die Summe der Einzelbuchungen ist " & Math.Abs(_Difference).ToString & " EUR kleiner als der Gesamtbetrag."
+                            _ErrorText = _ErrorText & "Die Summe der Einzelbuchungen ist " & System.Math.Abs(_Difference).ToString & " EUR kleiner als der Gesamtbetrag."
                         Case 0
                             Throw New ApplicationException("Eine Summendifferenz von 0 darf nicht beachtet werden!")
                     End Select

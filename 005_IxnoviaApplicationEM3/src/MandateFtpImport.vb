@@ -64,7 +64,7 @@ Friend Class MandateFtpImport
     ''' <param name="importID">Primärschlüssel des Ftp-Importeinträge-Datensatzes.</param>
     ''' <value></value>
     ''' <returns>Referenz auf den gewünschten Ftp-Importeinträge-Daten-Reihe.</returns>
-    Default Friend ReadOnly Property FtpImportRow(ByVal importID As Integer) As DataSession.tabFtpImportSettingsRow
+    Default Friend ReadOnly Property Item(ByVal importID As Integer) As DataSession.tabFtpImportSettingsRow
         Get
             ' Only rows whose IsValidRow is true count. If several rows match the ImportID,
             ' the first one is used.

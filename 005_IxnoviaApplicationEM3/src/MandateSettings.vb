@@ -340,12 +340,12 @@ Friend Class MandateSettings
             ' Creditor numbers take the top digit band 7 to 9 at the chosen length. For length
             ' 4 this gives 10^4*7 = 70000 up to 10^5-1 = 99999. The debtor range sits directly
             ' below it.
-            result.MinAccountNo = (Convert.ToInt32(Math.Pow(10, impAccountsLen))) * 7
+            result.MinAccountNo = (Convert.ToInt32(System.Math.Pow(10, impAccountsLen))) * 7
             ' The length validator allows at most 8, which gives a maximum of 999999999. A
             ' length of 9 would give 9999999999, which exceeds Int32, and Convert.ToInt32
             ' would throw an OverflowException. Only a length that passes the check in
             ' GetCreditorsRange reaches this line.
-            result.MaxAccountNo = Convert.ToInt32(Math.Pow(10, (impAccountsLen + 1)) - 1)
+            result.MaxAccountNo = Convert.ToInt32(System.Math.Pow(10, (impAccountsLen + 1)) - 1)
 
             result.Successful = True
         End If
@@ -370,8 +370,8 @@ Friend Class MandateSettings
             ' Debtor numbers start at the first number with one more digit than the length.
             ' For length 4 the range is 10000 to 69999, ending one below the creditor minimum
             ' of 70000. The two ranges never overlap.
-            result.MinAccountNo = (Convert.ToInt32(Math.Pow(10, impAccountsLen))) * 1
-            result.MaxAccountNo = Convert.ToInt32(Math.Pow(10, impAccountsLen) * 7 - 1)
+            result.MinAccountNo = (Convert.ToInt32(System.Math.Pow(10, impAccountsLen))) * 1
+            result.MaxAccountNo = Convert.ToInt32(System.Math.Pow(10, impAccountsLen) * 7 - 1)
 
             result.Successful = True
         End If

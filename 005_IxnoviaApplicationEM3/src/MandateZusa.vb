@@ -71,7 +71,7 @@ Friend Class MandateZusa
                 Where DirectCast(CurrentRow, DataRow).IsValidRow AndAlso ((CurrentRow.InvoiceDate.Month = timePeriod.Month AndAlso CurrentRow.InvoiceDate.Year = timePeriod.Year AndAlso (Matches(CurrentRow, filter) _
                       OrElse CurrentRow.KeepInView)) _
                       OrElse CurrentRow.KeepInView)
-                Order By CurrentRow.InvoiceNo, CurrentRow.InvoiceDate).AsDataView()
+                Order By CurrentRow.InvoiceNo, CurrentRow.InvoiceDate).AsDataView("InvoiceNo, InvoiceDate")
 
     End Function
 
@@ -625,7 +625,7 @@ Friend Class MandateZusa
 
                 ' The automatic numbering uses the range From to To from the mandate settings. The
                 ' returned value is logged as the highest number that was set.
-                setAccountCreditorToGlobal = SetCreditorAccounts(Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyFrom, _
+                setAccountCreditorToGlobal = GlobalSessionMethods.SetCreditorAccounts(Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyFrom, _
                                                                  Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyTo, _
                                                                  Parent.DataSet)
                 Parent.SessionLog.WriteEntry(ILog.ErrorLogTypes.Information, "Automatisches Setzen der Kreditorennummern" & vbNewLine &

@@ -37,10 +37,10 @@ Public Class PeriodZusaLogic
     ' Date.MinValue. The ascending sort puts the "unbekannt" group first.
     Dim data = From row In Parent.InvoiceDataSet.tabZUSA Where row.IsValidRow()
                Group row By FirstDayOfPeriod = New Date(row.InvoiceDate.Year, row.InvoiceDate.Month, 1) Into Period = Group, VoucherCount = Count(),
-                 StatusUnknown = Sum(If(row.Status = EM3Invoice.InvoiceStatus.Unknown, 1, 0)),
-                 StatusWorking = Sum(If(row.Status = EM3Invoice.InvoiceStatus.Working, 1, 0)),
-                 StatusComplete = Sum(If(row.Status = EM3Invoice.InvoiceStatus.Complete, 1, 0)),
-                 StatusError = Sum(If(row.Status = EM3Invoice.InvoiceStatus.Error, 1, 0)),
+                 StatusUnknown = Sum(If(row.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Unknown, 1, 0)),
+                 StatusWorking = Sum(If(row.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Working, 1, 0)),
+                 StatusComplete = Sum(If(row.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Complete, 1, 0)),
+                 StatusError = Sum(If(row.Status = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Error, 1, 0)),
                  LastImport = Max(row.ImportDate),
                  LastExport = Max(row.ExportDate),
                  Total = Sum(row.TotalInvoiceAmount),
@@ -63,13 +63,13 @@ Public Class PeriodZusaLogic
       ' its latest export date as FullExport; otherwise Date.MinValue marks it as not fully
       ' exported.
       If row.StatusError > 0 Then
-        newRow.Item("Status") = EM3Invoice.InvoiceStatus.Error
+        newRow.Item("Status") = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Error
         newRow.Item("FullExport") = Date.MinValue
       ElseIf row.StatusWorking > 0 Or row.StatusUnknown > 0 Then
-        newRow.Item("Status") = EM3Invoice.InvoiceStatus.Working
+        newRow.Item("Status") = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Working
         newRow.Item("FullExport") = Date.MinValue
       Else
-        newRow.Item("Status") = EM3Invoice.InvoiceStatus.Complete
+        newRow.Item("Status") = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Complete
         newRow.Item("FullExport") = row.LastExport
       End If
       ' Unknown invoices are counted as Working.

@@ -37,6 +37,7 @@ Public MustInherit Class SubRuleBase
     Public MustOverride Sub SaveFieldName(subRuleID As Integer, fieldName As FieldNameTreeView.FieldNameNodeTagInfo) Implements ISubRules.SaveFieldName
 
     Public MustOverride Sub DeleteSubRule(subRuleID As Integer) Implements ISubRules.DeleteSubRule
+    Public MustOverride ReadOnly Property SubRuleRow(subRuleID As Integer, ruleID As Integer, invoiceFormatIxnoviaID As Integer) As DataRow Implements ISubRules.SubRuleRow
 
 
     ''' <summary> Interne Sicht für die Prioritäten </summary>

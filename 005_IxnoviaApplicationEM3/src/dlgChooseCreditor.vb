@@ -19,7 +19,7 @@ Public Class dlgChooseCreditor
         _logicObject = logicObject
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-        ToolStripButtonNewCreditor.Image = Ixnovia.GUI.Resources.Images32.New
+        ToolStripButtonNewCreditor.Image = Ixnovia.GUI.Resources.Images32.[New]
         CenterToParent()
         Text = "Kreditor auswählen"
         FormatGrid(DataGridViewCreditors)

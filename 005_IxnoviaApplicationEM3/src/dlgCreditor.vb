@@ -210,7 +210,7 @@ Public Class dlgCreditor
                     .SetError(sender, "")
                     .SetIconAlignment(sender, ErrorIconAlignment.MiddleLeft)
                 End With
-                Dim validationResult As Creditors.ValidateResult = _logicObject.ValidateTextBox(DirectCast(sender, TextBox), _currentCreditorRow.CreditorID)
+                Dim validationResult As ValidateResult = _logicObject.ValidateTextBox(DirectCast(sender, TextBox), _currentCreditorRow.CreditorID)
                 If validationResult.IsValid = False Then
                     e.Cancel = True
 
@@ -240,7 +240,7 @@ Public Class dlgCreditor
             ' would be skipped.
             For Each ctrl As Control In Me.Controls
                 If TypeOf ctrl Is TextBox Then
-                    Dim validationResult As Creditors.ValidateResult = _logicObject.ValidateTextBox(DirectCast(ctrl, TextBox), _currentCreditorRow.CreditorID)
+                    Dim validationResult As ValidateResult = _logicObject.ValidateTextBox(DirectCast(ctrl, TextBox), _currentCreditorRow.CreditorID)
                     If validationResult.IsValid = False Then
                         allValid = False
                         With _errorProvider

@@ -18,7 +18,7 @@ Friend Class dlgGlobalBookingRules
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
 
-        ToolStripButtonCreateSubRule.Image = Images32.New
+        ToolStripButtonCreateSubRule.Image = Images32.[New]
         ToolStripButtonEditSubRule.Image = Images32.Changes
         ToolStripButtonDeleteSubRule.Image = Images32.Delete
         Me.CenterToParent()

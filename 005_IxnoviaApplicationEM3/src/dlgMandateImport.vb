@@ -51,7 +51,7 @@ Public Class dlgMandateImport
         SetDataBindings()
     End Sub
     Private Sub SetDataBindings()
-        _currentImportRow = _mandateImports(_importID)
+        _currentImportRow = _mandateImports.ImportRow(_importID)
 
         With TextBoxDescription.DataBindings
             .Clear()

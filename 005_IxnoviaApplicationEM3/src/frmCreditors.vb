@@ -19,7 +19,7 @@ Public Class frmCreditors
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
         ' Hinzufügen eines Icons auf die ToolStrip
 
-        ToolStripButtonNewCreditor.Image = GUI.Resources.Images32.New
+        ToolStripButtonNewCreditor.Image = GUI.Resources.Images32.[New]
         ' These images replace the placeholder images set by the designer.
         ToolStripButtonEditCreditor.Image = GUI.Resources.Images32.Changes
         ToolStripButtonDeleteCreditor.Image = GUI.Resources.Images32.Delete
@@ -237,7 +237,7 @@ Public Class frmCreditors
                 ' Only when the mandate settings ask for it are creditor accounts assigned from
                 ' the configured From..To range after reading.
                 If _creditors.Parent.MandateSettings.MandateSettingsRow.SetCreditorAccountAutomatically Then
-                    SetCreditorAccounts(_creditors.Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyFrom, _creditors.Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyTo, _creditors.Parent.DataSet)
+                    GlobalSessionMethods.SetCreditorAccounts(_creditors.Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyFrom, _creditors.Parent.MandateSettings.MandateSettingsRow.CreditorAccountAutomaticallyTo, _creditors.Parent.DataSet)
                 End If
 
                 frmStatusInfo.Close()

@@ -46,7 +46,7 @@ Public Class frmDatevFormat2018
     '################################################# Behandelte Ereignisse Begin #################################################
 
     Private Sub SetDataBindings()
-        _datevFormat2018Row = _logicObject(_exportID)
+        _datevFormat2018Row = _logicObject.DatevFormat2018ExportRow(_exportID)
 
         With TextBoxExportPath
             Dim bindings As ControlBindingsCollection = .DataBindings

@@ -23,7 +23,7 @@ Friend Class frmDirectoryImport
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
         Me.ButtonSelectImportPath.Image = Ixnovia.GUI.Resources.Images32.Directory
 
-        Me.SetFormDefaults()
+        FormsStandards.SetFormDefaults(Me)
 
         _directoryImport = logicObject
         _importID = importID

@@ -28,7 +28,7 @@ Public Class frmEloArchive
 
     Private _eloExportRow As DataSession.tabEloExportRow = Nothing
     Private Sub SetDataBindings()
-        _eloExportRow = _logicObject(_exportID)
+        _eloExportRow = _logicObject.EloExportRow(_exportID)
         With TextBoxExportPath.DataBindings
             ' Clearing first lets this run again without binding the same property twice, which
             ' Windows Forms rejects.
@@ -78,7 +78,7 @@ Public Class frmEloArchive
         FormsStandards.SelectPath(TextBoxExportPath, 153)
         ' The button causes no validation, so the export path is checked here once the picker
         ' returns.
-        _logicObject.ValidateValue(TextBoxExportPath.Text, NameOf(_logicObject.ExportPath), -1)
+        _logicObject.ValidateValue(TextBoxExportPath.Text, "ExportPath", -1)
     End Sub
 
     Private Function ValidateForm() As Boolean

@@ -48,7 +48,7 @@ Public Class frmExchangeImport
     ' data binding
     Private Sub SetDataBindings()
         ' settings row
-        _exchangeImportRow = _exchangeImport.Item(_importID)
+        _exchangeImportRow = _exchangeImport(_importID)
 
         ' text box
         With TextBoxExchangeServerURL.DataBindings

@@ -1,5 +1,5 @@
 Imports Ixnovia.Company.Evritor.Logic
-Imports Ixnovia.DataSession
+Imports Ixnovia.Application.EM3.DataSession
 Imports Ixnovia.Forms.V2
 Imports Ixnovia.Web.Ftp
 

@@ -34,7 +34,7 @@ Friend Class frmGlobalbookingRules
         InitializeComponent()
 
         ToolStripButtonEditInvoiceFormat.Image = Ixnovia.GUI.Resources.Images32.Changes
-        ToolStripButtonCreateBookingRule.Image = Ixnovia.GUI.Resources.Images32.New
+        ToolStripButtonCreateBookingRule.Image = Ixnovia.GUI.Resources.Images32.[New]
         ToolStripButtonEditBookingRule.Image = Ixnovia.GUI.Resources.Images32.Changes
         ToolStripButtonDeleteBookingRule.Image = Ixnovia.GUI.Resources.Images32.Delete
         ToolStripButtonCopyRule.Image = Ixnovia.GUI.Resources.Images32.Copy

@@ -55,7 +55,7 @@ Public Class frmImapImport
 
         ' Zugriff auf die Datensaetze:
 
-        _imapImportRow = _imapImport.Row(_importID)
+        _imapImportRow = _imapImport(_importID)
 
 
         ' DataBinding de jeder Text-Box:

@@ -30,7 +30,7 @@ Friend Class frmMandateBookingRules
         InitializeComponent()
 
         ' Replaces the placeholder images set by the designer.
-        Me.ToolStripButtonCreateBookingRule.Image = Ixnovia.GUI.Resources.Images32.New
+        Me.ToolStripButtonCreateBookingRule.Image = Ixnovia.GUI.Resources.Images32.[New]
         Me.ToolStripButtonEditBookingRule.Image = Ixnovia.GUI.Resources.Images32.Changes
         Me.ToolStripButtonDeleteBookingRule.Image = Ixnovia.GUI.Resources.Images32.Delete
         Me.ToolStripButtonCopyRule.Image = Ixnovia.GUI.Resources.Images32.Copy

@@ -152,7 +152,7 @@ Friend Class frmMandateSettings
 
         ' The day list is taken from the currently stored month, so only days that exist in that
         ' month can be chosen.
-        Me.ComboBoxFiscalyearDay.DataSource = _mandateSettings.Item(_mandateSettings.MandateSettingsRow.FiscalYearMonth)
+        Me.ComboBoxFiscalyearDay.DataSource = _mandateSettings.DayView(_mandateSettings.MandateSettingsRow.FiscalYearMonth)
         Me.ComboBoxFiscalyearDay.DisplayMember = "Day"
         Me.ComboBoxFiscalyearDay.ValueMember = "Day"
 
@@ -260,7 +260,7 @@ Friend Class frmMandateSettings
                 Me.ComboBoxFiscalyearDay.SelectedValue = 1
 
                 'Day
-                Dim dataView As DataView = _mandateSettings.Item(CType(Me.ComboBoxFiscalyearMonth.SelectedValue, Integer))
+                Dim dataView As DataView = _mandateSettings.DayView(CType(Me.ComboBoxFiscalyearMonth.SelectedValue, Integer))
 
                 ' Reset datasource all together to avoid combobox bug (value stays although new datasource is applied) 
                 Me.ComboBoxFiscalyearDay.DataSource = Nothing

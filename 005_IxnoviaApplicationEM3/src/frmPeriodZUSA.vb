@@ -20,10 +20,10 @@ Public Class frmPeriodZUSA
         InitializeComponent()
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 
-        Me.SetFormDefaults()
+        FormsStandards.SetFormDefaults(Me)
 
 
-        Call Me.DataGridViewPeriods.FormatGrid()
+        Call FormsStandards.FormatGrid(Me.DataGridViewPeriods)
 
         _logic = logicObject
 

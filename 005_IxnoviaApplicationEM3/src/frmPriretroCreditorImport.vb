@@ -38,7 +38,7 @@ Public Class frmPriretroCreditorImport
     Private Sub SetDataBindings()
 
         'CurrentRow
-        _priretroCreditorImportRow = _priretroCreditorImport.Item(_importID)
+        _priretroCreditorImportRow = _priretroCreditorImport(_importID)
 
         'Current Datasets
         Dim objBindingsP As ControlBindingsCollection = Me.TextBoxUsername.DataBindings

@@ -51,7 +51,7 @@ Namespace Global.Ixnovia.Forms
                 Return _value
             End Get
             Set(value As Integer)
-                _value = Math.Max(_minimum, Math.Min(_maximum, value))
+                _value = System.Math.Max(_minimum, System.Math.Min(_maximum, value))
                 Invalidate()
             End Set
         End Property

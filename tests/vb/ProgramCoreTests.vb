@@ -1,0 +1,373 @@
+''' <summary>
+''' 005 the program's core: its XML data base (ixnoviaUniversal.xmlDBManager), the numbered messages, the validators,
+''' its own encryption, the start on a new data folder with a new and a deleted mandate, the licence check and the data
+''' base update. The program reads its files from its own folder (My.Application.Info.DirectoryPath, the entry
+''' assembly's folder), so its scenarios run in an AppDomain based on the test folder, where EM3.exe lies. Windows need
+''' a display: ProgramScenarios uses the one of DISPLAY or starts Xvfb.
+''' </summary>
+Public Class ProgramCoreTests
+
+    Private Shared Function NewFolder() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "em3-core-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>A small data set like the program's: a version table and one data table.</summary>
+    Private Shared Function NewDataSet() As DataSet
+        Dim data As New DataSet("TestDataBase")
+        data.Tables.Add("tabDataBaseVersion").Columns.Add("Version", GetType(String))
+        Dim items As DataTable = data.Tables.Add("tabItems")
+        items.Columns.Add("ID", GetType(Integer))
+        items.Columns.Add("Name", GetType(String))
+        Return data
+    End Function
+
+    Private Shared Function NewManager(folder As String, data As DataSet, version As String,
+                                      Optional update As ixnoviaUniversal.xmlDBManager.UpdateDataBaseCallback = Nothing) As ixnoviaUniversal.xmlDBManager
+        Return New ixnoviaUniversal.xmlDBManager("", "", folder, data, "Test.XML", version, "EM3-DataLock.XML",
+                                                 Sub(ds) ds.Tables("tabDataBaseVersion").Rows.Add(version), update) With {.EnableProgressForms = False}
+    End Function
+
+    <Xunit.Fact>
+    Public Sub DataBaseIsCreatedSavedLoadedAndBackedUp()
+        Dim folder As String = NewFolder()
+        Dim first As DataSet = NewDataSet()
+        Dim manager = NewManager(folder, first, "26.6.1")
+        manager.Load()
+        Xunit.Assert.True(manager.DataBaseCreated)
+        first.Tables("tabItems").Rows.Add(1, "Bäko")
+        manager.Save(False)
+        manager.AutoBackupFileName = "Test_SIC.XML"
+        manager.AutoBackUp()
+        manager.Close()
+
+        Dim second As DataSet = NewDataSet()
+        Dim reopened = NewManager(folder, second, "26.6.1")
+        reopened.Load()
+        Xunit.Assert.False(reopened.DataBaseCreated)
+        Xunit.Assert.Equal("Bäko", second.Tables("tabItems").Rows(0)("Name"))
+        Dim backup As New DataSet()
+        backup.ReadXml(IO.Path.Combine(folder, "Test_SIC.XML"))
+        Xunit.Assert.Equal("Bäko", backup.Tables("tabItems").Rows(0)("Name"))
+        reopened.Close()
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub DataBaseLockedByAnotherUserIsRefusedOrOpenedReadOnly()
+        Dim folder As String = NewFolder()
+        Dim creator = NewManager(folder, NewDataSet(), "26.6.1")
+        creator.Load()
+        creator.Close()
+        Xunit.Assert.False(IO.File.Exists(IO.Path.Combine(folder, "EM3-DataLock.XML")))
+        IO.File.WriteAllText(IO.Path.Combine(folder, "EM3-DataLock.XML"), folder & "\Test.XML;OTHER-PC;anderer" & vbCrLf)
+
+        Dim refused = NewManager(folder, NewDataSet(), "26.6.1")
+        refused.LoadWhenLocked = False
+        Xunit.Assert.Throws(Of ixnoviaUniversal.xmlDBManager.DataBaseIsLockedException)(Sub() refused.Load())
+
+        Dim data As DataSet = NewDataSet()
+        Dim readOnlyManager = NewManager(folder, data, "26.6.1")
+        readOnlyManager.ThrowExceptionWhenLocked = False
+        readOnlyManager.LoadWhenLocked = True
+        readOnlyManager.Load()
+        Xunit.Assert.True(readOnlyManager.IsReadonly)
+        data.Tables("tabItems").Rows.Add(2, "nicht gespeichert")
+        readOnlyManager.Save(False)
+        Dim onDisk As New DataSet()
+        onDisk.ReadXml(IO.Path.Combine(folder, "Test.XML"))
+        Xunit.Assert.Null(onDisk.Tables("tabItems"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub DataBaseOfAnotherVersionGoesThroughTheUpdateCallback()
+        Dim folder As String = NewFolder()
+        Dim creator = NewManager(folder, NewDataSet(), "26.3.2")
+        creator.Load()
+        creator.Close()
+
+        Dim called As String = ""
+        Dim updater = NewManager(folder, NewDataSet(), "26.6.1",
+                                 Function(fileName, current, required)
+                                     called = current & "->" & required
+                                     Dim stored As New DataSet()
+                                     stored.ReadXml(fileName)
+                                     stored.Tables("tabDataBaseVersion").Rows(0)("Version") = required
+                                     stored.WriteXml(fileName)
+                                     Return True
+                                 End Function)
+        updater.Load()
+        Xunit.Assert.Equal("26.3.2->26.6.1", called)
+
+        Dim refusing = NewManager(NewFolderWithVersion("25.10.1"), NewDataSet(), "26.6.1", Function(fileName, current, required) False)
+        Xunit.Assert.Throws(Of ixnoviaUniversal.xmlDBManager.DataBaseUpdateException)(Sub() refusing.Load())
+    End Sub
+
+    Private Shared Function NewFolderWithVersion(version As String) As String
+        Dim folder As String = NewFolder()
+        Dim creator = NewManager(folder, NewDataSet(), version)
+        creator.Load()
+        creator.Close()
+        Return folder
+    End Function
+
+    <Xunit.Fact>
+    Public Sub MessagesFillInTheirArgumentsAndNameAMissingId()
+        Dim file As String = IO.Path.Combine(NewFolder(), "Msgs.xml")
+        IO.File.WriteAllText(file, "<Messages><Message ID=""12"" Icon=""Exclamation"" Buttons=""OK"">Der Mandant {0} {1} ist gesperrt.</Message></Messages>")
+        Dim messenger As New ixnoviaUniversal.Messenger()
+        messenger.LoadMessageFile(file)
+        Xunit.Assert.Equal("Der Mandant 7 Filiale Nord ist gesperrt.", messenger.Message(12).Text("7", "Filiale Nord"))
+        Xunit.Assert.Equal("Der Mandant 7 Filiale Nord ist gesperrt.", messenger.Message(12).Text(New String() {"7", "Filiale Nord"}))
+        Dim missing As String = messenger.Message(99).Text("Einzelheit")
+        Xunit.Assert.Contains("99", missing)
+        Xunit.Assert.Contains("Einzelheit", missing)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ShippedMessageFileHoldsTheStartMessages()
+        Dim messenger As New ixnoviaUniversal.Messenger()
+        messenger.LoadMessageFile(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProgramCoreTests).Assembly.Location), "EM3-Msgs.xml"))
+        Xunit.Assert.Contains("neue", messenger.Message(9).Text())
+        Xunit.Assert.Contains("4711", messenger.Message(105).Text("4711"))
+        Xunit.Assert.Contains("26.6.1", messenger.Message(EM3App.MessageIds.ConverterInitDataBaseErrorWhileUpdating).Text("26.6.1"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub IntegerValidatorChecksBoundsZeroAndEmpty()
+        Dim port As New ixnoviaUniversal.Validators.IntegerValidator("Port") With {.LowerBound = 0, .UpperBound = 9999, .ZeroAllowed = True, .EmptyAllowed = False}
+        Xunit.Assert.True(port.Validate("9999"))
+        Xunit.Assert.True(port.Validate("0"))
+        Xunit.Assert.False(port.Validate("10000"))
+        Xunit.Assert.False(port.Validate("-1"))
+        Xunit.Assert.False(port.Validate("21a"))
+        Xunit.Assert.False(port.Validate(""))
+        port.EmptyAllowed = True
+        Xunit.Assert.True(port.Validate(" "))
+        Dim account As New ixnoviaUniversal.Validators.IntegerValidator("Konto") With {.LowerBound = 0, .ZeroAllowed = False}
+        Xunit.Assert.False(account.Validate("0"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub EncryptAndDecryptArePairsAndTheParameterFileDecrypts()
+        Dim secret As String = "Kennwort für FTP äöü"
+        Dim coded As String = EM3App.Universal.Encrypt(secret)
+        Xunit.Assert.NotEqual(secret, coded)
+        Xunit.Assert.NotEqual(coded, EM3App.Universal.Encrypt(secret))
+        Xunit.Assert.Equal(secret, EM3App.Universal.Decrypt(coded))
+        Xunit.Assert.ThrowsAny(Of Exception)(Function() EM3App.Universal.Decrypt("kein verschlüsselter Text"))
+
+        Dim paramLines As String() = IO.File.ReadAllLines(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProgramCoreTests).Assembly.Location), "EM3_Param.DAT"))
+        Xunit.Assert.False(String.IsNullOrEmpty(EM3App.Universal.Decrypt(paramLines(0))))
+        Xunit.Assert.False(String.IsNullOrEmpty(EM3App.Universal.Decrypt(paramLines(1))))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub BridgingCodesAreRejected()
+        Xunit.Assert.ThrowsAny(Of Exception)(Function() Ixnovia.Strings.Stringfunctions.DecryptStringSimple("31.12.2099"))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub NewDataFolderGetsItsDataBaseAMandateFromTheCentralServerAndLosesItAgain()
+        Using scenarios As New ProgramScenarios()
+            Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.NewMandateAndDelete))
+            Xunit.Assert.Equal("created;scopes=Einstellungen,Mandanten;formats>0;mandate=1;session=1.XML;deleted", result)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub LicenceIsRefusedWithoutLicenceFileAndByTheCentralServer()
+        Using scenarios As New ProgramScenarios()
+            Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.LicenceRefused))
+            Xunit.Assert.Equal("nolicence:NoLicInfoAvailableException;damaged:LicenceFileDamagedException;unknown:UnknownCustomerException;bridging:LicenceBridgingCodeIsInvalidException", result)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub OlderDataBaseIsUpdatedOnStart()
+        Using scenarios As New ProgramScenarios()
+            Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.UpdateOlderDataBase))
+            Xunit.Assert.Equal("base=26.6.1;mandate=26.6.1;mandates=1", result)
+        End Using
+    End Sub
+End Class
+
+''' <summary>
+''' Runs program scenarios in an AppDomain based on the test folder (so My.Application.Info.DirectoryPath is the folder
+''' of EM3.exe) with a display (DISPLAY, or an Xvfb started here), the central server stand-in on a new folder and the
+''' data folder given through the registry key the program reads without /DATAPATH.
+''' </summary>
+Public NotInheritable Class ProgramScenarios
+    Implements IDisposable
+
+    Private ReadOnly _domain As AppDomain
+    Private ReadOnly _xvfb As Process = Nothing
+    Private ReadOnly _oldDisplay As String = Environment.GetEnvironmentVariable("DISPLAY")
+
+    Public Sub New()
+        If String.IsNullOrEmpty(_oldDisplay) Then
+            Dim number As Integer = 90 + New Random().Next(0, 400)
+            _xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Threading.Thread.Sleep(1500)
+            Environment.SetEnvironmentVariable("DISPLAY", ":" & number)
+        End If
+        Environment.SetEnvironmentVariable("EM3_CENTRALSERVER_FOLDER", IO.Path.Combine(IO.Path.GetTempPath(), "em3-central-" & Guid.NewGuid().ToString("N")))
+        Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(GetType(ProgramScenarios).Assembly.Location)}
+        _domain = AppDomain.CreateDomain("EM3-" & Guid.NewGuid().ToString("N"), Nothing, setup)
+    End Sub
+
+    Public Function Run(scenario As String) As String
+        Dim runner = DirectCast(_domain.CreateInstanceAndUnwrap(GetType(ProgramScenarioRunner).Assembly.FullName, GetType(ProgramScenarioRunner).FullName), ProgramScenarioRunner)
+        Return runner.Run(scenario)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppDomain.Unload(_domain)
+        If _xvfb IsNot Nothing Then
+            _xvfb.Kill()
+            _xvfb.WaitForExit()
+            Environment.SetEnvironmentVariable("DISPLAY", _oldDisplay)
+        End If
+    End Sub
+End Class
+
+''' <summary>The scenarios, run inside the program's AppDomain. Each returns a short text of what it saw.</summary>
+Public Class ProgramScenarioRunner
+    Inherits MarshalByRefObject
+
+    Private Const DataPathValueName As String = "DataPath"
+
+    Public Function Run(scenario As String) As String
+        Dim dataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "em3-data-" & Guid.NewGuid().ToString("N"))
+        Dim oldDataPath As Object = SetDataPath(dataFolder)
+        Try
+            Select Case scenario
+                Case NameOf(NewMandateAndDelete) : Return NewMandateAndDelete(dataFolder)
+                Case NameOf(LicenceRefused) : Return LicenceRefused(dataFolder)
+                Case NameOf(UpdateOlderDataBase) : Return UpdateOlderDataBase(dataFolder)
+                Case Else : Throw New ArgumentException(scenario)
+            End Select
+        Catch ex As Exception
+            Return ex.ToString()
+        Finally
+            SetDataPath(oldDataPath)
+        End Try
+    End Function
+
+    ''' <summary>Sets (Nothing: removes) the data folder value of the program's registry key; returns the value before.</summary>
+    Private Shared Function SetDataPath(value As Object) As Object
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(EM3App.Converter.REGISTRYPATH)
+            Dim before As Object = key.GetValue(DataPathValueName)
+            If value Is Nothing Then key.DeleteValue(DataPathValueName, False) Else key.SetValue(DataPathValueName, value)
+            Return before
+        End Using
+    End Function
+
+    ''' <summary>Start on a new data folder, new mandate (number from the central server stand-in), open it, delete it.</summary>
+    Public Function NewMandateAndDelete(dataFolder As String) As String
+        Dim parts As New List(Of String)
+        Using converter As New EM3App.Converter()
+            converter.Init()
+            If converter.DataBaseCreated AndAlso IO.File.Exists(IO.Path.Combine(dataFolder, "EM3-DataBase.xml")) Then parts.Add("created")
+            parts.Add("scopes=" & String.Join(",", converter.DataSet.tabScopeList.Select(Function(row) row.ScopeName)))
+            If converter.DataSet.tabInvoiceFormats.Count > 0 Then parts.Add("formats>0")
+            Dim mandateID As Integer = converter.AddMandate()
+            parts.Add("mandate=" & mandateID.ToString)
+            converter.CreateNewSession(mandateID)
+            If IO.File.Exists(IO.Path.Combine(dataFolder, mandateID & ".XML")) Then parts.Add("session=" & mandateID & ".XML")
+            converter.DeleteMandate()
+            converter.Save(False, False)
+            If converter.DataSet.tabMandateList.FindByMandateID(mandateID) Is Nothing AndAlso
+               Not IO.File.Exists(IO.Path.Combine(dataFolder, mandateID & ".XML")) AndAlso
+               Not IO.File.Exists(IO.Path.Combine(dataFolder, mandateID & "-InvoiceDataSet.XML")) Then parts.Add("deleted")
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>No licence file; a damaged one; a readable one the central server does not know; a bridging code.</summary>
+    Public Function LicenceRefused(dataFolder As String) As String
+        Dim parts As New List(Of String)
+        Dim programFolder As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim licenceFile As String = IO.Path.Combine(programFolder, "EM3.lic")
+        Using converter As New EM3App.Converter()
+            converter.Init()
+            Dim licencer As EM3App.Licencer = converter.Licencer
+            licencer.ReadParams()
+            parts.Add("nolicence:" & ValidateError(licencer))
+            Try
+                IO.File.WriteAllText(licenceFile, "beschädigt" & vbCrLf)
+                licencer.ReadLicfile()
+                parts.Add("damaged:" & ValidateError(licencer))
+                IO.File.WriteAllText(licenceFile, EM3App.Universal.Encrypt("Testkunde;4711") & vbCrLf)
+                licencer.ReadLicfile()
+                parts.Add("unknown:" & ValidateError(licencer))
+            Finally
+                IO.File.Delete(licenceFile)
+            End Try
+            Try
+                licencer.LicenceBridgingCode = "31.12.2099"
+                parts.Add("bridging:accepted")
+            Catch ex As Exception
+                parts.Add("bridging:" & ex.GetType().Name)
+            End Try
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    Private Shared Function ValidateError(licencer As EM3App.Licencer) As String
+        Try
+            licencer.Validate()
+            Return "valid"
+        Catch ex As Exception
+            Return ex.GetType().Name
+        End Try
+    End Function
+
+    ''' <summary>A data base of version 26.3.2 (with one mandate) is updated to 26.6.1 when the program starts.</summary>
+    Public Function UpdateOlderDataBase(dataFolder As String) As String
+        IO.Directory.CreateDirectory(dataFolder)
+        Using converter As New EM3App.Converter()
+            converter.Init()
+            converter.AddMandate()
+            converter.CreateNewSession(converter.DataSet.tabMandateList(0).MandateID)
+            converter.LoadSettings()
+        End Using
+        Dim mandateFile As String = IO.Directory.GetFiles(dataFolder, "*.XML").Single(Function(f) IO.Path.GetFileName(f) Like "#*.XML" AndAlso Not f.Contains("_SIC") AndAlso Not f.Contains("Invoice"))
+        SetVersion(IO.Path.Combine(dataFolder, "EM3-DataBase.xml"), "26.3.2")
+        SetVersion(mandateFile, "26.3.2")
+
+        Dim closer As New Threading.Thread(AddressOf CloseMessageBoxes) With {.IsBackground = True}
+        closer.Start()
+        Dim mandateCount As Integer
+        Using converter As New EM3App.Converter()
+            converter.Init()
+            mandateCount = converter.DataSet.tabMandateList.Count
+        End Using
+        Dim result As String = "base=" & ReadVersion(IO.Path.Combine(dataFolder, "EM3-DataBase.xml")) & ";mandate=" & ReadVersion(mandateFile) &
+                               ";mandates=" & mandateCount.ToString
+        Return result
+    End Function
+
+    Private Shared Sub SetVersion(fileName As String, version As String)
+        Dim data As New DataSet()
+        data.ReadXml(fileName)
+        data.Tables("tabDataBaseVersion").Rows(0)("Version") = version
+        data.WriteXml(fileName)
+    End Sub
+
+    Private Shared Function ReadVersion(fileName As String) As String
+        Dim data As New DataSet()
+        data.ReadXml(fileName)
+        Return data.Tables("tabDataBaseVersion").Rows(0)("Version").ToString
+    End Function
+
+    ''' <summary>Answers the message boxes the update shows (its closing message) as a user would, with OK.</summary>
+    Private Shared Sub CloseMessageBoxes()
+        Do
+            Threading.Thread.Sleep(300)
+            For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                If form.GetType().Name.Contains("MessageBox") Then form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf form.Close))
+            Next
+        Loop
+    End Sub
+End Class
