@@ -293,14 +293,14 @@ Public Class BaekoBWOst_WG
         ' The column header is printed with or without a period after MwSt, so both spellings are
         ' listed.
         Dim termSeqs As List(Of Ixnovia.Formats.PDF.Reader.PDFTable.TableTerminationSequence) = New List(Of Ixnovia.Formats.PDF.Reader.PDFTable.TableTerminationSequence) From {
-        CreateTableTerminationSequence(New String() {"Ohne", "MwSt", "MwSt", "Volle", "MwSt", "Betrag"}),
-        CreateTableTerminationSequence(New String() {"Ohne", "MwSt.", "MwSt.", "Volle", "MwSt.", "Betrag"})
+        CreateTableTerminationSequence(New String() {"Ohne", "MwSt", "MwSt", "Volle", "MwSt", "Betrag"}, Ixnovia.Formats.PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.Part, False),
+        CreateTableTerminationSequence(New String() {"Ohne", "MwSt.", "MwSt.", "Volle", "MwSt.", "Betrag"}, Ixnovia.Formats.PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.Part, False)
         }
 
         Dim termSeqs2 As List(Of Ixnovia.Formats.PDF.Reader.PDFTable.TableTerminationSequence) = New List(Of Ixnovia.Formats.PDF.Reader.PDFTable.TableTerminationSequence) From {
-        CreateTableTerminationSequence(New String() {"Ist", "auf", "der", "Rechnung", "nichts", "anderes", "vermerkt,"}),
-        CreateTableTerminationSequence(New String() {"Bankverbindungen:"}),
-        CreateTableTerminationSequence(New String() {"www.meinebaeko.de", "Volksbank Reutlingen"})
+        CreateTableTerminationSequence(New String() {"Ist", "auf", "der", "Rechnung", "nichts", "anderes", "vermerkt,"}, Ixnovia.Formats.PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.Part, False),
+        CreateTableTerminationSequence(New String() {"Bankverbindungen:"}, Ixnovia.Formats.PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.Part, False),
+        CreateTableTerminationSequence(New String() {"www.meinebaeko.de", "Volksbank Reutlingen"}, Ixnovia.Formats.PDF.Reader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.Part, False)
         }
 
         ' The x ranges must stay contiguous and non-overlapping. A value outside every range lands

@@ -92,6 +92,25 @@ Public Class InvoiceLayouts2Tests
     End Sub
 
     <Xunit.Fact>
+    Public Sub BaekoBWOst_WG_InvoiceIsImported()
+        Dim data = Import("BaekoBWOst_WG", "BaekoBWOst", "baeko-ost-wg.pdf",
+            {L(50, 40, "BÄKO Ost eG Henningstr. 1 01665 Klipphausen"),
+             L(320, 165, "Rechnung"),
+             L(50, 180, "Burger Store GmbH"), L(320, 180, "Belegnummer: 4712"),
+             L(50, 192, "Hauptstr. 5"), L(320, 192, "Belegdatum: 15.03.2024"),
+             L(50, 204, "54321 Beispielstadt"), L(320, 204, "Kundennummer: 12345"),
+             L(35, 400, "Ohne MwSt. MwSt. Volle MwSt. Betrag"),
+             L(35, 415, "Backwaren"), L(270, 415, "0,00"), L(335, 415, "50,00"), L(400, 415, "0,00"), L(471, 415, "53,50"),
+             L(35, 450, "Bankverbindungen:"),
+             L(310, 610, "Netto EUR MwSt. EUR Brutto"),
+             L(310, 625, "7% MwSt.: 50,00 3,50 53,50"),
+             L(310, 640, "19% MwSt.: 0,00 0,00 0,00"),
+             L(310, 655, "Rechnungssumme EUR: 53,50")})
+
+        AssertInvoice(data, "4712", New Date(2024, 3, 15), 53.5D, "Backwaren", 50D)
+    End Sub
+
+    <Xunit.Fact>
     Public Sub BaekoSW_WG_InvoiceIsImported()
         Dim data = Import("BaekoSW_WG", "", "baeko-sw.pdf",
             {L(50, 40, "BÄKO Süd-West eG Rudolf-Diesel-Strasse 2 68535 Edingen-Neckarhausen"),
