@@ -143,7 +143,7 @@ Friend Class MandateExchangeImport
 			result = ValidateValue(exchangeImportsRow(column).ToString, column.ColumnName)
 
 			If result.IsValid = False Then
-				exchangeImportsRow.SetColumnError(column.ColumnName, result.MessageID.Message.Text())
+				exchangeImportsRow.SetColumnError(column.ColumnName, Converter.Messenger.Message(result.MessageID).Text())
 				resultList.Add(result)
 			End If
 		Next
