@@ -39,7 +39,7 @@ namespace Ixnovia.Formats.PDF.Reader
             /// <summary>
             /// Forward under the names the parsers use
             /// </summary>
-            Down = Forward, Right = Forward, ToRight = Forward, Forwards = Forward, ZUERST_NACH_UNTEN = Forward,
+            Down = Forward, Right = Forward, ToRight = Forward, Forwards = Forward, ZUERST_NACH_UNTEN = Forward, SearchDirectionMiddle = Forward,
             /// <summary>
             /// Back ward under the names the parsers use
             /// </summary>

@@ -355,4 +355,28 @@ Public Class InvoiceLayouts2Tests
         AssertInvoice(data, "4711", New Date(2024, 3, 15), 119D, "Handytarif Business", 100D)
     End Sub
 
+
+    <Xunit.Fact>
+    Public Sub AmazonAdvertising_InvoiceIsImported()
+        Dim data = Import("AmazonAdvertising", "", "amazon.pdf",
+            {L(50, 40, "Rechnung Gesamtbetrag 119.00"),
+             L(50, 55, "Rechnungsnummer: DE-AA-2024-1"),
+             L(50, 67, "Rechnungsdatum: 15-03-2024"),
+             L(50, 79, "Rechnungszeitraum: 01-02-2024 - 29-02-2024"),
+             L(50, 91, "Amazon Online Germany"),
+             L(50, 103, "Rechnungswährung: EUR"),
+             L(50, 130, "Kampagne Kampagnentyp Klicks Durchschnittliche CPC Betrag"),
+             L(50, 145, "Fruehling"), L(210, 145, "Sponsored"), L(330, 145, "200"), L(370, 145, "0.50"), L(475, 145, "100.00"),
+             L(50, 160, "Kampagnengebühren insgesamt : 100.00 EUR"),
+             L(50, 190, "Datum Comment Betrag"),
+             L(50, 205, "01-03-2024"), L(160, 205, "Keine"), L(475, 205, "0.00"),
+             L(50, 220, "Anpassungen insgesamt : 0.00 EUR"),
+             L(50, 250, "Land Betrag"),
+             L(50, 265, "Deutschland"), L(330, 265, "0.00"),
+             L(50, 280, "Gesetzliche Anzeigengebühren gesamt : 0.00 EUR")})
+
+        AssertInvoice(data, "DE-AA-2024-1", New Date(2024, 3, 15), 119D, "Fruehling", 100D)
+        Xunit.Assert.Equal("Burger Store GmbH", data.tabAddresses.Single(Function(a) a.AddressTypeID = EM3.V2.Base.AddressTypeEnum.InvoiceAddress).AddressName)
+    End Sub
+
 End Class
