@@ -41,7 +41,7 @@ Public Class ExchangeCommunicator
             If emailsToSearch Is Nothing OrElse emailsToSearch.TotalCount = 0 Then
                 searchForOtherEmails = False
             Else
-                pathCount = FindAndSavePDFAttachments(service, emailAddress, emailsToSearch,
+                pathCount += FindAndSavePDFAttachments(service, emailAddress, emailsToSearch,
                                                       completedFolder, pendingFolder, saveDirectory)
             End If
         End While

@@ -55,6 +55,24 @@ Public Class ExchangeStubTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub Import_MoreMailsThanOnePage_AllAttachmentsCounted()
+        Dim work As String = Nothing
+        Dim mailbox = NewMailbox(work)
+        Try
+            For i = 1 To 20
+                WriteMail(IO.Path.Combine(mailbox, "Inbox"), "Sammelrechnung " & i, "S" & i & ".pdf")
+            Next
+
+            Dim found = Ixnovia.Application.EM3.ExchangeImport.Import(mailbox, 1, Address, "em3", "geheim", "Erledigt", "Ungeklärt", work)
+
+            Xunit.Assert.Equal(22, found)
+            Xunit.Assert.Equal(22, Names(work, "*.pdf").Length)
+        Finally
+            IO.Directory.Delete(IO.Path.GetDirectoryName(mailbox), True)
+        End Try
+    End Sub
+
+    <Xunit.Fact>
     Public Sub Import_WrongPasswordOrMissingMailbox_FailsAndImportsNothing()
         Dim work As String = Nothing
         Dim mailbox = NewMailbox(work)

@@ -62,11 +62,11 @@ Public Class FormulaParserTests
     <Xunit.Fact>
     Public Sub UnknownField_ErrorAtEvaluationStopsTheRule()
         Dim rule As New Ixnovia.Application.EM3.VoucherRule With {.Name = "Alt", .InvoiceTypeId = 7}
-        rule.ParserText = "Belegebene_Zahlungsbedingungen = '30 Tage'"
+        rule.ParserText = "Belegebene_Skonto = '2 %'"
 
         Dim ex = Xunit.Assert.Throws(Of ApplicationException)(Function() rule.Test(MakeInvoice("Metro", 119D)))
 
-        Xunit.Assert.Equal("Error in rule Alt: Unbekanntes Feld 'Belegebene_Zahlungsbedingungen'.", ex.Message)
+        Xunit.Assert.Equal("Error in rule Alt: Unbekanntes Feld 'Belegebene_Skonto'.", ex.Message)
     End Sub
 
 End Class
