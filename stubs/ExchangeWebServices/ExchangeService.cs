@@ -41,14 +41,12 @@ namespace Microsoft.Exchange.WebServices.Data
 
     public class ExchangeService
     {
-        public const string InboxFolderName = "Inbox";
+        internal const string InboxFolderName = "Inbox";
 
+        /// <summary>The version is that of the server; a mailbox folder has none, so it is not kept.</summary>
         public ExchangeService(ExchangeVersion requestedServerVersion)
         {
-            RequestedServerVersion = requestedServerVersion;
         }
-
-        public ExchangeVersion RequestedServerVersion { get; }
 
         public ICredentials Credentials { get; set; }
 
@@ -64,9 +62,8 @@ namespace Microsoft.Exchange.WebServices.Data
         {
             string folder = ResolveFolder(parentFolderId);
             List<string> files = Directory.GetFiles(folder, "*.eml").OrderBy(f => f, StringComparer.Ordinal).ToList();
-            List<Item> items = files.Skip(view.Offset).Take(view.PageSize)
-                .Select(f => (Item)new EmailMessage(this, f)).ToList();
-            return new FindItemsResults<Item>(items, files.Count, view.Offset + items.Count < files.Count);
+            List<Item> items = files.Take(view.PageSize).Select(f => (Item)new EmailMessage(this, f)).ToList();
+            return new FindItemsResults<Item>(items, files.Count);
         }
 
         /// <summary>The mailbox folder the Url points at, after checking the credentials.</summary>
@@ -150,8 +147,6 @@ namespace Microsoft.Exchange.WebServices.Data
         }
 
         public int PageSize { get; }
-
-        public int Offset { get; set; }
     }
 
     public class ItemView : PagedView
@@ -168,18 +163,16 @@ namespace Microsoft.Exchange.WebServices.Data
 
     public class FindItemsResults<TItem> : IEnumerable<TItem> where TItem : Item
     {
-        internal FindItemsResults(List<TItem> items, int totalCount, bool moreAvailable)
+        private readonly List<TItem> Items;
+
+        internal FindItemsResults(List<TItem> items, int totalCount)
         {
-            Items = items.AsReadOnly();
+            Items = items;
             TotalCount = totalCount;
-            MoreAvailable = moreAvailable;
         }
 
-        public IReadOnlyList<TItem> Items { get; }
-
+        /// <summary>All mails of the folder; the results hold the first page of them.</summary>
         public int TotalCount { get; }
-
-        public bool MoreAvailable { get; }
 
         public IEnumerator<TItem> GetEnumerator() => Items.GetEnumerator();
 
@@ -188,12 +181,12 @@ namespace Microsoft.Exchange.WebServices.Data
 
     public class FindFoldersResults : IEnumerable<Folder>
     {
+        private readonly List<Folder> Folders;
+
         internal FindFoldersResults(List<Folder> folders)
         {
-            Folders = folders.AsReadOnly();
+            Folders = folders;
         }
-
-        public IReadOnlyList<Folder> Folders { get; }
 
         public IEnumerator<Folder> GetEnumerator() => Folders.GetEnumerator();
 
@@ -231,7 +224,7 @@ namespace Microsoft.Exchange.WebServices.Data
         {
             if (_path == null) throw new InvalidOperationException("This operation can't be performed because this service object doesn't have an Id.");
             List<Folder> folders = Directory.GetDirectories(_path).OrderBy(d => d, StringComparer.Ordinal)
-                .Skip(view.Offset).Take(view.PageSize)
+                .Take(view.PageSize)
                 .Select(d => new Folder(_service) { _path = d, DisplayName = Path.GetFileName(d), Id = new FolderId(_service.RelativePath(d)) })
                 .ToList();
             return new FindFoldersResults(folders);

@@ -10,24 +10,22 @@ namespace Microsoft.Exchange.WebServices.Data
 {
     public class PropertyDefinition
     {
-        internal PropertyDefinition(string name) { Name = name; }
-
-        public string Name { get; }
+        internal PropertyDefinition() { }
     }
 
     public static class ItemSchema
     {
-        public static readonly PropertyDefinition Attachments = new PropertyDefinition("Attachments");
+        public static readonly PropertyDefinition Attachments = new PropertyDefinition();
     }
 
     public class PropertySet
     {
         public PropertySet(params PropertyDefinition[] additionalProperties)
         {
-            Properties = additionalProperties.ToList().AsReadOnly();
+            Properties = additionalProperties.ToList();
         }
 
-        public IReadOnlyList<PropertyDefinition> Properties { get; }
+        internal List<PropertyDefinition> Properties { get; }
     }
 
     public class Item
