@@ -31,9 +31,9 @@ Public Class Carbo
 
     Private _invoiceDate As New DateTime
 
-    Private _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Private _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
 
-    Private _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
+    Private _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
 
     Private _InvoiceTypeName As String = "Carbo"
 
@@ -58,14 +58,14 @@ Public Class Carbo
         FindDeliveryDate()
     End Sub
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Forward
         End Get
 
     End Property
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Backward
         End Get
@@ -809,7 +809,7 @@ Public Class Carbo
         Select Case numberOfCells
             Case 1
                 'Anticipate the interesting one.
-                Dim dummyItem As PDFLineItem = tableRow.TableCells.Item("Artikel")
+                Dim dummyItem As PDFTable.TableCell = tableRow.TableCells.Item("Artikel")
                 If dummyItem IsNot Nothing Then
                     result = RowLineType.PositionFollower
                     allOK = True

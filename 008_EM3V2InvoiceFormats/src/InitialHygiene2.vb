@@ -63,8 +63,8 @@ Public Class InitialHygiene2
 
 
 #Region "Props"
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
     Friend ReadOnly Property FirstPage As PDFPage
         Get
             Return _firstPage

@@ -239,4 +239,82 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
     End Sub
 
+    ''' <summary>Lines of an Initial Hygieneservice invoice; the two layouts differ in a few labels and the footer.</summary>
+    Private Shared Function InitialHygieneLines(numberLabel As String, weekLabel As String, totalLabel As String, footer As String) As PdfTestHelper.TextLine()
+        Return {
+            Line(30, 30, "Waschraumhygiene Service"),
+            Line(30, 44, "Kundenservice"),
+            Line(30, 62, "Initial Hygieneservice GmbH, Musterweg 1, 12345 Musterstadt"),
+            Line(30, 90, "Muster Restaurant GmbH"), Line(330, 90, "Abrechnungszeiträume:"), Line(440, 90, "03/2024"),
+            Line(30, 104, "Hauptstrasse 7"), Line(330, 104, "Beleg-Datum:"), Line(440, 104, "15.03.2024"),
+            Line(30, 118, "30159 Hannover"), Line(330, 118, "Leistungsdatum:"), Line(440, 118, "14.03.2024"),
+            Line(330, 132, numberLabel), Line(440, 132, "4711"),
+            Line(330, 146, "Ust-IdNr.:"), Line(440, 146, "DE123456789"),
+            Line(30, 180, "Rechnung 4711"),
+            Line(30, 194, "Seite 1 von 1"),
+            Line(30, 214, "Kostenstelle 100: Restaurant Hannover"),
+            Line(30, 228, "Store Nummer 1234"),
+            Line(30, 242, "Waschraum"),
+            Line(30, 262, "Art.-Nr."), Line(100, 262, "Artikel"), Line(250, 262, weekLabel), Line(330, 262, "Menge"), Line(400, 262, "Preis"), Line(470, 262, totalLabel),
+            Line(30, 276, "A-100"), Line(100, 276, "Handtuchspender"), Line(340, 276, "2"), Line(395, 276, "10,00"), Line(475, 276, "20,00"),
+            Line(100, 296, "Zwischensumme"), Line(475, 296, "20,00"),
+            Line(330, 320, "Netto-Summe:"), Line(440, 320, "20,00"), Line(480, 320, "€"),
+            Line(330, 334, "MwSt:"), Line(440, 334, "3,80"), Line(480, 334, "€"), Line(500, 334, "19%"),
+            Line(330, 348, "Brutto-Summe:"), Line(440, 348, "23,80"), Line(480, 348, "€"),
+            Line(30, 780, footer),
+            Line(30, 794, "Geschäftsführer: Max Muster"),
+            Line(30, 808, "Amtsgericht Musterstadt HRB 1"),
+            Line(30, 822, "IBAN DE02100100100006820101")}
+    End Function
+
+    Private Shared Sub AssertInitialHygieneInvoice(data As EM3.V2.Base.InvoiceDataSet)
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(23.8D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Handtuchspender", item.ArticleDescription.Trim())
+        Xunit.Assert.Equal("1234", item.InvoiceItemStoreNo)
+        Xunit.Assert.Equal(2D, item.Quantity)
+        Xunit.Assert.Equal(23.8D, item.TotalPriceGross)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub InitialHygiene2_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("initialhygiene2.pdf", InitialHygieneLines("Beleg-Nr:", "Woche", "Gesamt", "Initial Hygieneservice GmbH ist Joint Venture Partner von CWS-boco"))
+
+        AssertInitialHygieneInvoice(Import(pdf, GetType(EM3.V2.InvoiceFormats.InitialHygiene2)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Carbo_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("carbo.pdf", {
+            Line(30, 30, "CARBO Kohlensaeurewerke GmbH & Co. KG"),
+            Line(30, 44, "Kohlensaeurewerk. Industriestr 1. 53498 Bad Breisig"),
+            Line(30, 58, "USt-IdNr. DE123456789"), Line(300, 58, "Steuer-Nr.: 12/345/67890"),
+            Line(30, 72, "E-Mail info@carbo.example"), Line(300, 72, "IBAN DE02100100100006820101"),
+            Line(300, 90, "Rechnungsdatum"), Line(400, 90, "15.03.2024"),
+            Line(300, 110, "Warenempfänger"),
+            Line(30, 124, "Muster Restaurant GmbH"), Line(300, 124, "Muster Restaurant GmbH"),
+            Line(30, 138, "Hauptstrasse 7"), Line(300, 138, "Filiale Bahnhof"),
+            Line(30, 152, "30159 Hannover"), Line(300, 152, "30159 Hannover"),
+            Line(30, 172, "RECHNUNG"), Line(300, 172, "RE-Nr."), Line(360, 172, "4711"),
+            Line(60, 192, "Menge"), Line(92, 192, "Einh"), Line(115, 192, "Artikel"), Line(260, 192, "Preis"), Line(340, 192, "Einh"), Line(440, 192, "%"), Line(450, 192, "USt"), Line(490, 192, "Betrag"),
+            Line(60, 206, "2"), Line(92, 206, "ST"), Line(115, 206, "CO2-10KG"), Line(260, 206, "25,00"), Line(340, 206, "ST"), Line(450, 206, "19"), Line(490, 206, "50,00"),
+            Line(30, 240, "Waren"), Line(90, 240, "Kosten"), Line(150, 240, "Sonstige"), Line(210, 240, "Summe"), Line(270, 240, "Netto"), Line(330, 240, "USt-Summe"), Line(420, 240, "Summe"),
+            Line(30, 254, "EUR"), Line(250, 254, "50,00"), Line(340, 254, "9,50"), Line(425, 254, "59,50"),
+            Line(30, 280, "Zahlungshinweis"), Line(110, 280, ":"), Line(120, 280, "14 Tage netto")})
+
+        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.Carbo))
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("4711", invoice.InvoiceNo.Trim())
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(59.5D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal(2D, item.Quantity)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(59.5D, item.TotalPriceGross)
+    End Sub
+
 End Class
