@@ -19,8 +19,8 @@ Public Class AirLiquide
     ''' disagreed. Once set to "NIX" it stays "NIX".
     ''' </summary>
     Private _storeNumber As String = "Null"
-    Dim _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Dim _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Dim _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Dim _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
     Private _LastPage As PDFPage = Nothing
     Dim _InvoiceTypeName As String = "AirLiquide"
     Dim _InvoiceTypeId As Integer = 8
@@ -47,13 +47,13 @@ Public Class AirLiquide
         GetDeliveryAddresses()
     End Sub
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Backward
         End Get
     End Property
 
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Forward
         End Get
@@ -260,7 +260,7 @@ Public Class AirLiquide
         Dim searchKey As String = ""
         Dim searchResultStore As List(Of PDFLineItem) = FirstPage.SearchContainingItems("Store", True, Forward)
 
-        Dim searchResultRestaurant As List(Of PDFLineItem) = FirstPage.SearchContainingItems("Restaurant", FilterContains:=False, Direction:=Forward)
+        Dim searchResultRestaurant As List(Of PDFLineItem) = FirstPage.SearchContainingItems("Restaurant", False, Forward)
 
         If searchResultStore Is Nothing OrElse searchResultStore.Count = 0 Then
             If searchResultRestaurant Is Nothing OrElse searchResultRestaurant.Count = 0 Then
@@ -908,14 +908,14 @@ Public Class AirLiquide
         TS1.Add(New TableSequenceLine(New String() {"Bezeichnung", "Verrechnungsart", "Menge", "Preis", "Netto", "Preis", "Netto", "MwSt", "Indizes"}.ToList, TableSequenceLine.TableTerminationSequenceSearchMode.JumpLine))
         TS1.Add(New TableSequenceLine(New String() {"Material", "wert", "Preis*"}.ToList, TableSequenceLine.TableTerminationSequenceSearchMode.JumpLine))
 
-        Dim TTS1 As New TableTerminationSequence(TS1, negateMatch:=False)
+        Dim TTS1 As New TableTerminationSequence(TS1, False)
 
         Dim TS2 As List(Of TableSequenceLine) = New List(Of TableSequenceLine)
         TS2.Add(New TableSequenceLine(New String() {"Bezeichnung", "Verrechnungsart", "Menge", "Netto", "Preis", "Netto", "MwSt", "Indizes"}.ToList, TableSequenceLine.TableTerminationSequenceSearchMode.JumpLine))
         TS2.Add(New TableSequenceLine(New String() {"Material", "wert", "Preis*"}.ToList, TableSequenceLine.TableTerminationSequenceSearchMode.JumpLine))
 
 
-        Dim TTS2 As New TableTerminationSequence(TS2, negateMatch:=False)
+        Dim TTS2 As New TableTerminationSequence(TS2, False)
 
         Dim TerminationList As New List(Of TableTerminationSequence) From {TTS1, TTS2}
 

@@ -285,10 +285,10 @@ Public Class Burgerware
         Next
 
         ' Rechnungsadresse
-        Dim billingAddress As New ParserAddress(Base.AddressTypeEnum.CustomerAddress, streetAndNoLine, postCodeCity, city) With {.Address = addressLine}
+        Dim billingAddress As New ParserAddress(Base.AddressTypeEnum.CustomerAddress, streetAndNoLine, postCodeCity, city, "", "") With {.Address = addressLine}
 
         ' Empfänger Adresse 
-        Dim deliveryAddress As New ParserAddress(Base.AddressTypeEnum.RecipientAddress, streetAndNoLine, postCodeCity, city) With {.Address = addressLine}
+        Dim deliveryAddress As New ParserAddress(Base.AddressTypeEnum.RecipientAddress, streetAndNoLine, postCodeCity, city, "", "") With {.Address = addressLine}
 
         Me._billingAddresslist = New List(Of ParserAddress) From {
             billingAddress}
@@ -347,7 +347,7 @@ Public Class Burgerware
         Dim posVerticalColumn = New List(Of String) From {"#", "Position"}
         Dim startTableSequenceLine = New PDFReader.PDFTable.TableSequenceLine(posVerticalColumn, PDFReader.PDFTable.TableSequenceLine.TableTerminationSequenceSearchMode.BeginsWithElement)
         ' The table starts at a line beginning with "#" or "Position".
-        Dim startTableSequence = New PDFReader.PDFTable.TableTerminationSequence(New List(Of PDFReader.PDFTable.TableSequenceLine) From {startTableSequenceLine})
+        Dim startTableSequence = New PDFReader.PDFTable.TableTerminationSequence(New List(Of PDFReader.PDFTable.TableSequenceLine) From {startTableSequenceLine}, False)
         Dim startTableSequenceList = New List(Of PDFReader.PDFTable.TableTerminationSequence) From {startTableSequence}
 
         Dim tbsl_A = New List(Of String) From {"zzgl. 19% USt."}
@@ -358,7 +358,7 @@ Public Class Burgerware
         ' bottom. The 19% in this marker is fixed, while the rate used for the items is read from
         ' the page.
         Dim List1 As List(Of PDFReader.PDFTable.TableSequenceLine) = {tbsl_B_SUM, tbsl_A_UST}.ToList
-        Dim ends_AND_Sum = New PDFReader.PDFTable.TableTerminationSequence(List1)
+        Dim ends_AND_Sum = New PDFReader.PDFTable.TableTerminationSequence(List1, False)
         Dim ends_AND_SumLIST As New List(Of PDFReader.PDFTable.TableTerminationSequence) From {ends_AND_Sum}
 
         'Create an instance of TableDescription
@@ -401,7 +401,7 @@ Public Class Burgerware
                 If Not articleNo = 0 Then
                     ' neue Rechnungsposition (Zeile)
                     ' alte Rechnungsposition speichern 
-                    Dim invoiceItem As New ParserInvoiceItem(articleNo, _vATPercent, articleUnitPrice, articleUnitPriceGross) With {.ArticleDescription = articleDescription,
+                    Dim invoiceItem As New ParserInvoiceItem(articleNo, _vATPercent, articleUnitPrice, articleUnitPriceGross, True) With {.ArticleDescription = articleDescription,
                                                                                                                                       .Quantity = quantity}
                     ParserInvoiceItems.Add(invoiceItem)
                     articleNo = 0
@@ -436,7 +436,7 @@ Public Class Burgerware
 
         If Not articleNo = 0 Then
             ' letzte Rechnungsposition speichern 
-            Dim invoiceItem As New ParserInvoiceItem(articleNo, _vATPercent, articleUnitPrice, articleUnitPriceGross) With {.ArticleDescription = articleDescription,
+            Dim invoiceItem As New ParserInvoiceItem(articleNo, _vATPercent, articleUnitPrice, articleUnitPriceGross, True) With {.ArticleDescription = articleDescription,
                                                                                                                               .Quantity = quantity}
             ParserInvoiceItems.Add(invoiceItem)
         End If

@@ -21,8 +21,8 @@ Public Class Facebook
     End Property
 
     Dim _deliveryAddressList As List(Of ParserAddress) = Nothing
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
 
 
     Protected Overloads Overrides Sub Init(ByVal currentFileName As String, ByVal currentPDF As PDF)
@@ -366,7 +366,7 @@ Public Class Facebook
                         ' and 119.00 gross.
                         Dim _taxAmount = _amountNet * TaxRate
                         Dim _amountGross = _amountNet + _taxAmount
-                        Dim singleInvoiceItem = New ParserInvoiceItem(_positionCount, _taxRate, _amountNet, _amountGross)
+                        Dim singleInvoiceItem = New ParserInvoiceItem(_positionCount, _taxRate, _amountNet, _amountGross, True)
                         singleInvoiceItem.ArticleDescription = _itemName
                         singleInvoiceItem.UnitPriceNet = _amountNet
                         singleInvoiceItem.Quantity = 1

@@ -33,8 +33,8 @@ Partial Public Class InitialHygiene
 
     Private _firstPage As PDFPage = Nothing
     Private _lastPage As PDFPage = Nothing
-    Private _Backward As PDFReader.SearchDirection = PDFReader.SearchDirection.Backward
-    Private _Forward As PDFReader.SearchDirection = PDFReader.SearchDirection.Forward
+    Private _Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Backward
+    Private _Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection = Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Forward
     Private _InvoiceTypeName As String = "InitialHygiene"
     Private _InvoiceTypeId As Integer = 16
 
@@ -65,12 +65,12 @@ Partial Public Class InitialHygiene
         _deliveryAdressesAndInvoicePositions = GetAdressesAndPositions()
     End Sub
 
-    Friend ReadOnly Property Backward As PDFReader.SearchDirection
+    Friend ReadOnly Property Backward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Backward
         End Get
     End Property
-    Friend ReadOnly Property Forward As PDFReader.SearchDirection
+    Friend ReadOnly Property Forward As Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection
         Get
             Return _Forward
         End Get
@@ -304,7 +304,7 @@ Partial Public Class InitialHygiene
                 documentItems.Add(Item)
             Next
 
-            Dim teilSumTaxes As New ParserSumAmount(SumAmountLevels.SubSum, netSum, vatAmount, grossSum, documentItems) With {
+            Dim teilSumTaxes As New ParserSumAmount(EM3Invoice.SumAmountLevels.SubSum, netSum, vatAmount, grossSum, documentItems) With {
                 .Name = Goodsgroup
             }
             allSums.Add(teilSumTaxes)
@@ -318,7 +318,7 @@ Partial Public Class InitialHygiene
         Dim allSumTaxAmount = GetSumAmountVat()
 
         Dim allSumGrossAmount = GetTotalGrossAmount()
-        Dim allSumTaxes As New ParserSumAmount(SumAmountLevels.AllInvoiceItems, netsumAmount, allSumTaxAmount, allSumGrossAmount, AllItems)
+        Dim allSumTaxes As New ParserSumAmount(EM3Invoice.SumAmountLevels.AllInvoiceItems, netsumAmount, allSumTaxAmount, allSumGrossAmount, AllItems)
         allSums.Add(allSumTaxes)
 
         Return allSums
