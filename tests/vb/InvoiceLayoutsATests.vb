@@ -10,7 +10,7 @@ Public Class InvoiceLayoutsATests
     ''' its invoice (exactly one must say yes, else the program takes it as unknown) and converts it with that parser.
     ''' The parsers read dates and amounts in the German culture the program runs in.
     ''' </summary>
-    Private Shared Function Import(pdfPath As String, expectedParser As Type) As EM3.V2.Base.InvoiceDataSet
+    Private Shared Function Import(pdfPath As String, expectedParser As String) As EM3.V2.Base.InvoiceDataSet
         Dim thread = Threading.Thread.CurrentThread
         Dim culture = thread.CurrentCulture
         thread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("de-DE")
@@ -21,7 +21,7 @@ Public Class InvoiceLayoutsATests
             Dim manager As New EM3.V2.InvoiceFormats.InvoiceParserManager()
             manager.LoadParsers(IO.Path.GetDirectoryName(GetType(InvoiceLayoutsATests).Assembly.Location))
             Dim matches = manager.AvailablePdfParsers.Where(Function(p) p.IsInvoice(read.CurrentPDF)).ToList()
-            Xunit.Assert.Equal({expectedParser.Name}, matches.Select(Function(p) p.GetType().Name).ToArray())
+            Xunit.Assert.Equal({expectedParser}, matches.Select(Function(p) p.GetType().Name).ToArray())
 
             Dim invoiceData As New EM3.V2.Base.InvoiceDataSet()
             matches(0).InvoiceData = invoiceData
@@ -80,7 +80,7 @@ Public Class InvoiceLayoutsATests
             Line(100, 368, "TOTAL"), Line(270, 368, "100,00"), Line(440, 368, "19,00"),
             Line(30, 400, "IBAN: DE02100100100006820101")})
 
-        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.BurgerKing))
+        Dim data = Import(pdf, "BurgerKing")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("RE-4711", invoice.InvoiceNo)
@@ -122,7 +122,7 @@ Public Class InvoiceLayoutsATests
             Line(30, 430, "ZAHLUNGSBEDINGUNG"),
             Line(30, 444, "30 Tage netto")})
 
-        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.Deutz))
+        Dim data = Import(pdf, "Deutz")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("RE-2024-4711", invoice.InvoiceNo)
@@ -160,7 +160,7 @@ Public Class InvoiceLayoutsATests
             Line(30, 808, "Telefon: 0511 123456"),
             Line(30, 822, "UST-ID.: DE 123 456 789")})
 
-        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.BurgerKingDeutschland))
+        Dim data = Import(pdf, "BurgerKingDeutschland")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("RE-4711", invoice.InvoiceNo)
@@ -186,7 +186,7 @@ Public Class InvoiceLayoutsATests
             Line(30, 210, "Umsatzsteuer 19 %"),
             Line(30, 240, "USt-IdNr.: DE123456789")})
 
-        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.DeliveryHero))
+        Dim data = Import(pdf, "DeliveryHero")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("DH-4711", invoice.InvoiceNo)
@@ -227,7 +227,7 @@ Public Class InvoiceLayoutsATests
             Line(40, 388, "Gesamt inkl. Mwst.:"), Line(525, 388, "119,00"),
             Line(40, 420, "IBAN DE0210010010 0006820101")})
 
-        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.FrankeFoodservice))
+        Dim data = Import(pdf, "FrankeFoodservice")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("FR-4711", invoice.InvoiceNo)
@@ -283,7 +283,7 @@ Public Class InvoiceLayoutsATests
     Public Sub InitialHygiene2_InvoiceIsImported()
         Dim pdf = WriteGermanPdf("initialhygiene2.pdf", InitialHygieneLines("Beleg-Nr:", "Woche", "Gesamt", "Initial Hygieneservice GmbH ist Joint Venture Partner von CWS-boco"))
 
-        AssertInitialHygieneInvoice(Import(pdf, GetType(EM3.V2.InvoiceFormats.InitialHygiene2)))
+        AssertInitialHygieneInvoice(Import(pdf, "InitialHygiene2"))
     End Sub
 
     <Xunit.Fact>
@@ -305,7 +305,7 @@ Public Class InvoiceLayoutsATests
             Line(30, 254, "EUR"), Line(250, 254, "50,00"), Line(340, 254, "9,50"), Line(425, 254, "59,50"),
             Line(30, 280, "Zahlungshinweis"), Line(110, 280, ":"), Line(120, 280, "14 Tage netto")})
 
-        Dim data = Import(pdf, GetType(EM3.V2.InvoiceFormats.Carbo))
+        Dim data = Import(pdf, "Carbo")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("4711", invoice.InvoiceNo.Trim())
@@ -315,6 +315,121 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(2D, item.Quantity)
         Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
         Xunit.Assert.Equal(59.5D, item.TotalPriceGross)
+    End Sub
+
+    <Xunit.Fact(Skip:="InitialHygiene stays out until 002 gives SumAmountLevels.AllInvoiceItems (its invoice total) the total level")>
+    Public Sub InitialHygiene_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("initialhygiene.pdf", InitialHygieneLines("Beleg-Nr.:", "Woche:", "Gesamtpreis", "Initial Hygieneservice GmbH, Sitz Musterstadt"))
+
+        AssertInitialHygieneInvoice(Import(pdf, "InitialHygiene"))
+    End Sub
+
+    <Xunit.Fact(Skip:="Facebook stays out until 002 gives VoucherTypeEnum.Unknown (its voucher type) a value HeadInformation accepts")>
+    Public Sub Facebook_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("facebook.pdf", {
+            Line(30, 40, "Quittung"),
+            Line(30, 54, "Rechnungsnummer"), Line(150, 54, "FBADS-4711"),
+            Line(30, 68, "Rechnungsdatum"),
+            Line(30, 82, "15.03.2024"),
+            Line(30, 96, "Betrag:"), Line(80, 96, "100,00"), Line(115, 96, "€"), Line(125, 96, "(EUR)"),
+            Line(30, 110, "Bezahlt:"), Line(80, 110, "100,00"),
+            Line(30, 124, "Zahlungsmethode:"), Line(130, 124, "Lastschrift"),
+            Line(30, 138, "Konto"),
+            Line(30, 152, "Produktart"),
+            Line(30, 166, "Meta ads"),
+            Line(60, 190, "Kampagnen"), Line(510, 190, "Betrag"),
+            Line(60, 204, "Kampagne Fruehling"),
+            Line(60, 218, "Von 01.03.2024 00:00 bis 14.03.2024 23:59"),
+            Line(510, 232, "100,00"),
+            Line(30, 274, "Summe"), Line(480, 274, "100,00"), Line(515, 274, "€"),
+            Line(30, 300, "Meta Platforms Ireland Limited"), Line(330, 300, "Muster Restaurant GmbH"),
+            Line(30, 314, "Merrion Road"), Line(330, 314, "Hauptstrasse 7"),
+            Line(30, 328, "Dublin 4, D04 X2K5"), Line(330, 328, "30159 Hannover"),
+            Line(30, 342, "VAT Reg. No. IE9692928F"),
+            Line(30, 370, "Originalrechnung"), Line(330, 370, "Registrierungsnummer: 12345"),
+            Line(330, 384, "USt"), Line(360, 384, "DE123456789")})
+
+        Dim data = Import(pdf, "Facebook")
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("FBADS-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(100D, invoice.TotalInvoiceAmount)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Kampagne Fruehling", item.ArticleDescription)
+        Xunit.Assert.Equal(100D, item.TotalPriceGross)
+    End Sub
+
+    <Xunit.Fact(Skip:="AirLiquide stays out until 009 keeps table rows that leave a Mandatory column empty (its position start rows)")>
+    Public Sub AirLiquide_InvoiceIsImported()
+        Dim pdf = WriteGermanPdf("airliquide.pdf", {
+            Line(30, 30, "Rechnung"), Line(80, 30, ":"), Line(90, 30, "4711"), Line(150, 30, "Datum"), Line(190, 30, ":"), Line(200, 30, "15.03.2024"),
+            Line(30, 44, "Währung"), Line(80, 44, ":"), Line(90, 44, "EUR"),
+            Line(30, 58, "Auftraggeber"), Line(330, 58, "AIR LIQUIDE Deutschland GmbH"),
+            Line(30, 72, "AIR LIQUIDE Deutschland GmbH Postfach 1 40001 Duesseldorf"), Line(330, 72, "Hans-Guenther-Sohl-Str. 5"),
+            Line(30, 86, "Muster Restaurant GmbH"), Line(330, 86, "40235 Duesseldorf"),
+            Line(30, 100, "Hauptstrasse 7"), Line(330, 100, "betreut durch Frau Muster"),
+            Line(30, 114, "30159 Hannover"),
+            Line(30, 128, "_____________________"),
+            Line(30, 150, "AIR LIQUIDE Deutschland GmbH"), Line(330, 150, "USt-ID-Nr"), Line(390, 150, "DE123456789"),
+            Line(30, 170, "Warenempfänger Nr. 4711 Muster Restaurant Store Nr.: 1234"),
+            Line(30, 184, "Hauptstrasse 7 - 30159 Hannover"),
+            Line(20, 210, "Bezeichnung Verrechnungsart Menge Preis Netto Preis Netto MwSt Indizes"),
+            Line(20, 224, "Material wert Preis*"),
+            Line(20, 240, "Sauerstoff 10 l"),
+            Line(20, 254, "100200"), Line(130, 254, "Miete"), Line(220, 254, "2"), Line(275, 254, "ST"), Line(315, 254, "5,00"), Line(485, 254, "10,00"), Line(530, 254, "1"),
+            Line(195, 280, "MwSt % Nettobetrag MwSt Betrag Gesamtsumme"),
+            Line(195, 294, "1"), Line(235, 294, "19,00"), Line(300, 294, "10,00"), Line(390, 294, "1,90"), Line(480, 294, "11,90"),
+            Line(235, 308, "Summe"), Line(300, 308, "10,00"), Line(390, 308, "1,90"), Line(480, 308, "11,90"),
+            Line(30, 330, "Zahlungsbedingungen : 30 Tage netto"),
+            Line(30, 344, "Regulierer"), Line(100, 344, "Muster Restaurant GmbH"),
+            Line(30, 380, "Zeitraum"),
+            Line(30, 394, "vom 01.03.2024 bis 14.03.2024"),
+            Line(30, 780, "AIR LIQUIDE Deutschland GmbH www.airliquide.de Bankverbindung Musterbank IBAN DE02100100100006820101"),
+            Line(30, 794, "Firmensitz: Duesseldorf"),
+            Line(30, 808, "USt-ID-Nr. DE 123 456 789")})
+
+        Dim data = Import(pdf, "AirLiquide")
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(11.9D, invoice.TotalInvoiceAmount)
+        Xunit.Assert.Equal("1234", invoice.StoreNo)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Sauerstoff 10 l", item.ArticleDescription)
+        Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
+        Xunit.Assert.Equal(11.9D, item.TotalPriceGross)
+    End Sub
+
+    <Xunit.Fact(Skip:="Burgerware stays out until 009 keeps table rows with a number in a MustContainNotNumericals column (its position numbers)")>
+    Public Sub Burgerware_InvoiceIsImported()
+        Dim pdf = PdfTestHelper.WritePdf("burgerware.pdf", {
+            Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - 12345 Musterstadt"),
+            Line(30, 60, "Muster Restaurant GmbH"),
+            Line(30, 74, "Hauptstrasse 7"),
+            Line(30, 88, "30159 Hannover"),
+            Line(30, 102, "Store #1234"),
+            Line(30, 130, "Rechnung"), Line(300, 130, "RG-Nr."), Line(360, 130, "RE-4711"),
+            Line(360, 144, "15.03.2024"),
+            Line(80, 170, "#"), Line(110, 170, "Position"), Line(370, 170, "Menge"), Line(410, 170, "Einheit"), Line(488, 170, "Preis"),
+            Line(80, 184, "1"), Line(110, 184, "Burger Boxen"), Line(370, 184, "1"), Line(410, 184, "Karton"), Line(486, 184, "100,00"),
+            Line(370, 220, "Summe"), Line(486, 220, "100,00"),
+            Line(370, 234, "zzgl. 19% USt."), Line(486, 234, "19,00"),
+            Line(370, 248, "Gesamtbetrag"), Line(486, 248, "119,00"), Line(530, 248, "EUR"),
+            Line(370, 262, "Endbetrag:"), Line(486, 262, "119,00"),
+            Line(30, 290, "USt.-IdNr.:"), Line(100, 290, "DE123456789")})
+
+        Dim data = Import(pdf, "Burgerware")
+
+        Dim invoice = data.tabZUSA.Single()
+        Xunit.Assert.Equal("RE-4711", invoice.InvoiceNo)
+        Xunit.Assert.Equal(New Date(2024, 3, 15), invoice.InvoiceDate)
+        Xunit.Assert.Equal(119D, invoice.TotalInvoiceAmount)
+        Xunit.Assert.Equal("1234", invoice.StoreNo)
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Burger Boxen", item.ArticleDescription)
+        Xunit.Assert.Equal(119D, item.TotalPriceGross)
     End Sub
 
 End Class
