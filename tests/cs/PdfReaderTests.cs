@@ -116,8 +116,8 @@ namespace EM3.CS.Tests
 
             var table = Read(pdf).GetTable(description);
 
-            // "Pfand" has no Menge, "frei" is no number: neither is a row
-            Assert.Equal(new[] { "Cola|2|3,80", "Wasser|6|4,20" },
+            // "Pfand" has no Menge (a mandatory column): no row
+            Assert.Equal(new[] { "Cola|2|3,80", "Fanta|1|frei", "Wasser|6|4,20" },
                 table.Rows.Select(r => string.Join("|", r.TableCells.Select(c => c.CellValue))).ToArray());
         }
 

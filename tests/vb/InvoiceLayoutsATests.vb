@@ -317,14 +317,14 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(59.5D, item.TotalPriceGross)
     End Sub
 
-    <Xunit.Fact(Skip:="InitialHygiene stays out until 002 gives SumAmountLevels.AllInvoiceItems (its invoice total) the total level")>
+    <Xunit.Fact>
     Public Sub InitialHygiene_InvoiceIsImported()
         Dim pdf = WriteGermanPdf("initialhygiene.pdf", InitialHygieneLines("Beleg-Nr.:", "Woche:", "Gesamtpreis", "Initial Hygieneservice GmbH, Sitz Musterstadt"))
 
         AssertInitialHygieneInvoice(Import(pdf, "InitialHygiene"))
     End Sub
 
-    <Xunit.Fact(Skip:="Facebook stays out until 002 gives VoucherTypeEnum.Unknown (its voucher type) a value HeadInformation accepts")>
+    <Xunit.Fact>
     Public Sub Facebook_InvoiceIsImported()
         Dim pdf = WriteGermanPdf("facebook.pdf", {
             Line(30, 40, "Quittung"),
@@ -360,7 +360,7 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(100D, item.TotalPriceGross)
     End Sub
 
-    <Xunit.Fact(Skip:="AirLiquide stays out until 009 keeps table rows that leave a Mandatory column empty (its position start rows)")>
+    <Xunit.Fact(Skip:="AirLiquide stays out: its position start rows leave a Mandatory column empty, and 009 takes a line as a table row only with a value there (as Lieferando needs)")>
     Public Sub AirLiquide_InvoiceIsImported()
         Dim pdf = WriteGermanPdf("airliquide.pdf", {
             Line(30, 30, "Rechnung"), Line(80, 30, ":"), Line(90, 30, "4711"), Line(150, 30, "Datum"), Line(190, 30, ":"), Line(200, 30, "15.03.2024"),
@@ -402,7 +402,7 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(11.9D, item.TotalPriceGross)
     End Sub
 
-    <Xunit.Fact(Skip:="Burgerware stays out until 009 keeps table rows with a number in a MustContainNotNumericals column (its position numbers)")>
+    <Xunit.Fact>
     Public Sub Burgerware_InvoiceIsImported()
         Dim pdf = PdfTestHelper.WritePdf("burgerware.pdf", {
             Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - 12345 Musterstadt"),

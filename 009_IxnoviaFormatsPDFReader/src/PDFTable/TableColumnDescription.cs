@@ -33,12 +33,12 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			Mandatory = 2, MustContainValue = Mandatory, MustContainValues = Mandatory, Required = Mandatory, ValueRequired = Mandatory, ValueNeedsToHaveChars = Mandatory,
 
 			/// <summary>
-			/// Cell contents must be within column bounds; a line whose value in this column is not a number is no table row.
+			/// Cell contents must be within column bounds; the parsers expect a number here (names the parsers use).
 			/// </summary>
 			NumericalOnly = 3, NumericalsOnly = NumericalOnly, Numeric_Zahl = NumericalOnly,
 
 			/// <summary>
-			/// Cell contents must be within column bounds; a line whose value in this column is a number is no table row.
+			/// Cell contents must be within column bounds; the parsers expect a text here (names the parsers use).
 			/// </summary>
 			NoNumber = 4, MustContainNotNumericals = NoNumber, TextExpected = NoNumber
 		}

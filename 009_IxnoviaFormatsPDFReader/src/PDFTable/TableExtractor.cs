@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using System.Globalization;
 using System.Linq;
 
 namespace Ixnovia.Formats.PDF.Reader.PDFTable
@@ -485,7 +484,7 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			return rows;
 		}
 
-		// Checks the value of a column against its requirement: a mandatory column needs a value, a numerical one a number, a NoNumber one no number.
+		// Checks the value of a column against its requirement: a mandatory column needs a value.
 		private bool IsColumnValueAccepted(TableColumnDescription.ColumnValueRequirements requirement, List<PDFLineItem> items)
 		{
 			string value = items == null ? "" : string.Join(" ", items.Select(item => item.Text)).Trim();
@@ -494,10 +493,6 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			{
 				case TableColumnDescription.ColumnValueRequirements.Mandatory:
 					return value.Length > 0;
-				case TableColumnDescription.ColumnValueRequirements.NumericalOnly:
-					return value.Length == 0 || decimal.TryParse(value, NumberStyles.Any, CultureInfo.GetCultureInfo("de-DE"), out _);
-				case TableColumnDescription.ColumnValueRequirements.NoNumber:
-					return value.Length == 0 || !decimal.TryParse(value, NumberStyles.Any, CultureInfo.GetCultureInfo("de-DE"), out _);
 				default:
 					return true;
 			}

@@ -136,6 +136,7 @@ Public Class EM3Invoice
         NetLevel = Belegsumme
         InvoiceDetail = Belegsumme
         Undefined = Belegsumme
+        AllInvoiceItems = Belegsumme
         ' Group level.
         Group = Gruppensumme
         GroupLevel = Gruppensumme
@@ -149,7 +150,6 @@ Public Class EM3Invoice
         ' Item level.
         Item = Positionssumme
         Position = Positionssumme
-        AllInvoiceItems = Positionssumme
 
     End Enum
 

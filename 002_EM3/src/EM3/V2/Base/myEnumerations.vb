@@ -27,7 +27,8 @@ Public Enum VoucherTypeEnum
     InvoiceCorrection = Rechnungskorrektur
     CorrectionVoucher = Rechnungskorrektur
     InvoiceCreditNote = Rechnungskorrektur
-    Unknown = None
+    ' A voucher whose kind the supplier's layout does not say (e.g. a receipt): a voucher of its own kind.
+    Unknown = 3
     Undefined = None
     NotSet = None
 End Enum
