@@ -34,7 +34,7 @@ Partial Public Class frmDatevDocumentPackage5
 
         ' With a rate of zero the error icon does not blink.
         Me._errorProvider = New ErrorProvider() With {
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         }
 
         AddHandler TextBoxExportPath.GotFocus, AddressOf FormsStandards.ControlGotFocus

@@ -136,7 +136,13 @@ Friend Module Universal
         Next
         Dim fileName As String = Path.Combine(Path.GetTempPath(), "EM3_" & grid.Name & "_" & TimeStamp & ".csv")
         File.WriteAllText(fileName, csv.ToString, New UTF8Encoding(True))
-        If openFile Then Process.Start(New ProcessStartInfo(fileName) With {.UseShellExecute = True})
+        If openFile Then
+            Try
+                Process.Start(New ProcessStartInfo(fileName) With {.UseShellExecute = True})
+            Catch ex As Exception
+                Throw New ApplicationException("Die Datei " & fileName & " wurde geschrieben, kann aber nicht geöffnet werden: " & ex.Message, ex)
+            End Try
+        End If
         Return fileName
     End Function
 

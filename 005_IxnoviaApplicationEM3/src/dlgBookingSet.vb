@@ -72,7 +72,7 @@ Friend Class dlgBookingSet
         _toolTip = New ToolTip()
 
         ' A BlinkRate of 0 keeps the error icon steady.
-        _errorProvider = New ErrorProvider With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
 
         ' DropDownList allows only values that are in the list.
         ComboBox13b.DropDownStyle = ComboBoxStyle.DropDownList

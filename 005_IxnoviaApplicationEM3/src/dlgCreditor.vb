@@ -31,7 +31,7 @@ Public Class dlgCreditor
         _creditorID = creditorID
 
         _errorProvider = New ErrorProvider()
-        _errorProvider.BlinkRate = 0
+        _errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
         Select Case creditorID
             Case -1
                 Me.Text = "Neuen Kreditor anlegen"

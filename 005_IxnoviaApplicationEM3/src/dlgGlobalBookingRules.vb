@@ -32,7 +32,7 @@ Friend Class dlgGlobalBookingRules
         ' that rule by this ID, and the sub-rule dialogs are opened with it.
         _currentRule = _logicObject(_ruleID, _invoiceFormatIxnoviaID)
         ' A blink rate of 0 keeps the error icon steady.
-        _errorProvider = New ErrorProvider With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
         _newSubRuleIDs = New List(Of Integer)
         _toolTip = New ToolTip
 

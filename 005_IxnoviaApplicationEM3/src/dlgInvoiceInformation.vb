@@ -27,7 +27,7 @@ Public Class dlgInvoiceInformation
         _toolTip = New ToolTip
         _errorProvider = New ErrorProvider
         ' With a rate of 0 the error icon stays still instead of blinking.
-        _errorProvider.BlinkRate = 0
+        _errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
 
         ' Change title
         Text = "Rechnung bearbeiten"

@@ -53,7 +53,7 @@ Friend Class dlgMandateBookingRule
         'ErrorProvider initialisieren
         Me._errorProvider = New ErrorProvider
         ' BlinkRate 0 keeps the error icon steady instead of blinking.
-        Me._errorProvider.BlinkRate = 0
+        Me._errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
 
         'neue Ausnahmeliste initialisieren
         Me._newSubRuleIDs = New List(Of Integer)

@@ -37,7 +37,7 @@ Public Class dlgMandateExport
         _exportID = exportID
 
         ' A BlinkRate of 0 keeps the error icon still.
-        _errorProvider = New ErrorProvider() With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider() With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
 
         Select Case exportID
             Case -1

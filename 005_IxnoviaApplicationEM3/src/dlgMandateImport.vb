@@ -30,7 +30,7 @@ Public Class dlgMandateImport
         _importID = importID
 
         ' A BlinkRate of 0 keeps the error icon from blinking.
-        _errorProvider = New ErrorProvider With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
 
         Select Case importID
             Case -1

@@ -21,7 +21,7 @@ Public Class frmDatevDocumentPackage
         _exportID = exportID
 
         ' A blink rate of 0 keeps the error icon steady.
-        _errorProvider = New ErrorProvider With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
 
         AddHandler TextBoxExportPath.GotFocus, AddressOf FormsStandards.ControlGotFocus
         AddHandler TextBoxAddress.GotFocus, AddressOf FormsStandards.ControlGotFocus

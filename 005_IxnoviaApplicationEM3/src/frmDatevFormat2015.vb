@@ -36,7 +36,7 @@ Public Class frmDatevFormat2015
 
         'Create the error provider object
         Me._errorProvider = New ErrorProvider() With {
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         }
 
         'Assign form standard events

@@ -25,7 +25,7 @@ Public Class frmDatevFormat2018
         _exportID = exportID
 
         _errorProvider = New ErrorProvider
-        _errorProvider.BlinkRate = 0
+        _errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
 
         'Damit ein beim Validieren nicht zurückgewiesener Eingabeinhalt komplett markiert wird.
         AddHandler TextBoxExportPath.GotFocus, AddressOf FormsStandards.ControlGotFocus

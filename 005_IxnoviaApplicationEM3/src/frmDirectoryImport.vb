@@ -30,7 +30,7 @@ Friend Class frmDirectoryImport
         _errorProvider = New ErrorProvider()
         With _errorProvider
             ' A rate of 0 keeps the error icon steady instead of blinking.
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         End With
 
         AddHandler Me.TextBoxImportPath.GotFocus, AddressOf ControlGotFocus

@@ -12,7 +12,7 @@ Public Class frmEloArchive
         _logicObject = logicObject
         _exportID = exportID
         ' A blink rate of 0 shows the error icon steadily.
-        _errorProvider = New ErrorProvider() With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider() With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
         AddHandler TextBoxExportPath.GotFocus, AddressOf FormsStandards.ControlGotFocus
         AddHandler TextBoxEloFolder.GotFocus, AddressOf FormsStandards.ControlGotFocus
         AddHandler TextBoxExportPath.LostFocus, AddressOf FormsStandards.ControlLostFocus

@@ -22,7 +22,7 @@ Public Class frmExchangeImport
         _importID = importID
         _errorProvider = New ErrorProvider
         ' A BlinkRate of 0 keeps the error icon steady.
-        _errorProvider.BlinkRate = 0
+        _errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
 
         ' form controls
         AddHandler ComboBoxExchangeServerVersion.GotFocus, AddressOf FormsStandards.ControlGotFocus

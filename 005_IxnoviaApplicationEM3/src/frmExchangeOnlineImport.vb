@@ -37,7 +37,7 @@ Public Class frmExchangeOnlineImport
 
         ' Neuen ErrorProvider anmelden
         _errorProvider = New ErrorProvider With {
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         }
 
         ' GotFocus-Events für alle Controls anmelden

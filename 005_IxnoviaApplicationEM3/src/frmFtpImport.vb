@@ -27,7 +27,7 @@ Public Class frmFtpImport
 
         ' A blink rate of 0 keeps the error icon steady instead of flashing.
         _errorProvider = New ErrorProvider With {
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         }
 
         'GotFocus-Handler:

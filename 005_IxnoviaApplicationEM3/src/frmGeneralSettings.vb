@@ -26,7 +26,7 @@ Friend Class frmGeneralSettings
         FormsStandards.SetFormDefaults(Me)
         ' BlinkRate 0 keeps the error icon steady instead of blinking.
         _errorProvider = New ErrorProvider With {
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         }
         _logicObject = logicObject
         ' focus change SubRoutinen

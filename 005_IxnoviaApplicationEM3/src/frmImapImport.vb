@@ -20,7 +20,7 @@ Public Class frmImapImport
         _importID = importID
 
         ' A BlinkRate of 0 shows the error icon steadily instead of blinking.
-        _errorProvider = New ErrorProvider With {.BlinkRate = 0}
+        _errorProvider = New ErrorProvider With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
 
 
         ' Form alle Events auf Focus-Wechsel von TextBoxes zuweisen:

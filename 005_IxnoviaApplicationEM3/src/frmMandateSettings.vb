@@ -37,7 +37,7 @@ Friend Class frmMandateSettings
         ' Error-Provider mandatory 
         _errorProvider = New ErrorProvider()
         ' The error icon stays steady instead of blinking.
-        _errorProvider.BlinkRate = 0
+        _errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
 
         ' Every editable field gets the same GotFocus and LostFocus handlers. A new field must be
         ' added to both lists. TextBoxID and the checkbox are left out.

@@ -23,7 +23,7 @@ Public Class frmPriretroCreditorImport
 
         _errorProvider = New ErrorProvider With
         {
-            .BlinkRate = 0
+            .BlinkStyle = ErrorBlinkStyle.NeverBlink
         }
 
         AddHandler Me.TextBoxPassword.GotFocus, AddressOf FormsStandards.ControlGotFocus

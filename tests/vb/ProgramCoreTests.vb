@@ -190,6 +190,14 @@ Public Class ProgramCoreTests
             Xunit.Assert.Equal("base=26.6.1;mandate=26.6.1;mandates=1", result)
         End Using
     End Sub
+
+    <Xunit.Fact>
+    Public Sub UnhandledExceptionIsWrittenToTheCrashLog()
+        Using scenarios As New ProgramScenarios()
+            Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.CrashLog))
+            Xunit.Assert.Equal("logged:Absturz im Test", result)
+        End Using
+    End Sub
 End Class
 
 ''' <summary>
@@ -221,6 +229,11 @@ Public NotInheritable Class ProgramScenarios
         Return runner.Run(scenario)
     End Function
 
+    ''' <summary>A runner of another part's scenarios, made in the program's AppDomain.</summary>
+    Public Function CreateRunner(Of T As MarshalByRefObject)() As T
+        Return DirectCast(_domain.CreateInstanceAndUnwrap(GetType(T).Assembly.FullName, GetType(T).FullName), T)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         AppDomain.Unload(_domain)
         If _xvfb IsNot Nothing Then
@@ -245,6 +258,7 @@ Public Class ProgramScenarioRunner
                 Case NameOf(NewMandateAndDelete) : Return NewMandateAndDelete(dataFolder)
                 Case NameOf(LicenceRefused) : Return LicenceRefused(dataFolder)
                 Case NameOf(UpdateOlderDataBase) : Return UpdateOlderDataBase(dataFolder)
+                Case NameOf(CrashLog) : Return CrashLog(dataFolder)
                 Case Else : Throw New ArgumentException(scenario)
             End Select
         Catch ex As Exception
@@ -255,7 +269,7 @@ Public Class ProgramScenarioRunner
     End Function
 
     ''' <summary>Sets (Nothing: removes) the data folder value of the program's registry key; returns the value before.</summary>
-    Private Shared Function SetDataPath(value As Object) As Object
+    Friend Shared Function SetDataPath(value As Object) As Object
         Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(EM3App.Converter.REGISTRYPATH)
             Dim before As Object = key.GetValue(DataPathValueName)
             If value Is Nothing Then key.DeleteValue(DataPathValueName, False) Else key.SetValue(DataPathValueName, value)
@@ -320,6 +334,21 @@ Public Class ProgramScenarioRunner
             Return "valid"
         Catch ex As Exception
             Return ex.GetType().Name
+        End Try
+    End Function
+
+    ''' <summary>An exception nobody handles is written to EM3ExLog.txt beside the program (the handler Converter registers).</summary>
+    Public Function CrashLog(dataFolder As String) As String
+        Dim logFile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EM3ExLog.txt")
+        If IO.File.Exists(logFile) Then IO.File.Delete(logFile)
+        Using converter As New EM3App.Converter()
+            converter.EM3_UnhandledException(AppDomain.CurrentDomain, New UnhandledExceptionEventArgs(New InvalidOperationException("Absturz im Test"), False))
+        End Using
+        Try
+            Dim text As String = IO.File.ReadAllText(logFile, System.Text.Encoding.GetEncoding(1252))
+            Return If(text.Contains("Unhandled Exception") AndAlso text.Contains("Message:Absturz im Test"), "logged:Absturz im Test", text)
+        Finally
+            IO.File.Delete(logFile)
         End Try
     End Function
 

@@ -35,6 +35,7 @@ Namespace Global.Ixnovia.GUI.SplashScreen
             Dim closeButton As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(548, 382), .Size = New Size(76, 28)}
             Me.Controls.AddRange(New Control() {title, info, descriptionBox, closeButton})
             Me.AcceptButton = closeButton
+            Me.ActiveControl = closeButton
             Me.CancelButton = closeButton
             AddHandler title.Click, AddressOf CloseOnClick
             AddHandler info.Click, AddressOf CloseOnClick
