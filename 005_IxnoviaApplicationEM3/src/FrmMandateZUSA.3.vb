@@ -588,7 +588,7 @@ Partial Friend Class FrmMandateZUSA
         AcceptLogicalErrors()
     End Sub
 
-    Private Sub DataGridViewZUSA_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub DataGridViewZUSA_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridViewZUSA.KeyDown
         e.Handled = False
         ' Modifiers must equal Control exactly, so Ctrl+Shift+Enter or Alt+Ctrl+Enter do not
         ' trigger acceptance.

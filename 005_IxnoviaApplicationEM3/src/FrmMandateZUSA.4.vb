@@ -217,6 +217,17 @@ Partial Friend Class FrmMandateZUSA
         End If
     End Sub
     Private Sub ToolStripButtonExportInvoiceVoucher_Click(sender As Object, e As EventArgs) Handles ToolStripButtonExportInvoiceVoucher.Click
+        ' The voucher of the first selected invoice is copied to a file the user chooses.
+        Dim mySelectedDGRows As List(Of DataGridViewRow) = Me.GetSelectedDatagridViewRows(DataGridViewZUSA)
+        If mySelectedDGRows.Any = False Then Exit Sub
+        Try
+            Dim voucherPath As String = VoucherImageViewer.GetVoucherPath(_mandateZUSA.Parent.MandateSettings.ArchivePath, CType(mySelectedDGRows.First.Cells("InvoiceID").Value, Integer), _mandateZUSA.Parent.InvoiceDataSet)
+            Using saveDialog As New SaveFileDialog With {.FileName = Path.GetFileName(voucherPath), .Filter = "Beleg|*" & Path.GetExtension(voucherPath)}
+                If saveDialog.ShowDialog() = DialogResult.OK Then File.Copy(voucherPath, saveDialog.FileName, True)
+            End Using
+        Catch ex As Exception
+            Converter.Messenger.Message(181).Show(ex.Message & vbCrLf & ex.StackTrace)
+        End Try
     End Sub
     Private Sub ToolStripButtonEditUnknownInvoice_Click(sender As Object, e As EventArgs) Handles ToolStripButtonEditUnknownInvoice.Click
         Dim mySelectedDGRows As List(Of DataGridViewRow) = Me.GetSelectedDatagridViewRows(DataGridViewZUSA)

@@ -96,6 +96,16 @@ Friend Class frmVoucher
 		End If
 	End Sub
 
+	''' <summary>Enter in the page count shows the last page, through the same checks as a typed page number.</summary>
+	Private Sub ToolStripTextBoxPageCount_KeyDown(sender As Object, e As KeyEventArgs) Handles ToolStripTextBoxPageCount.KeyDown
+		e.Handled = False
+		If e.KeyCode = Keys.Return Then
+			e.Handled = True
+			ToolStripTextBoxCurrentPageNo.Text = ToolStripTextBoxPageCount.Text
+			ShowPage()
+		End If
+	End Sub
+
 	Private Sub ToolStripButtonPreviousPage_Click(sender As Object, e As EventArgs) Handles ToolStripButtonPreviousPage.Click
 		ShowPreviousPage()
 	End Sub

@@ -1,0 +1,481 @@
+''' <summary>
+''' 005 the invoice list (FrmMandateZUSA, "Rechnungsliste") and what it starts on the selected invoices: delete and mark
+''' completed behind their confirmation codes, creditors by rule and by hand, an unknown invoice completed, logical errors
+''' removed (Ctrl+Enter), inline edits validated, views and filters, the voucher window, the voucher export, the invoice
+''' internals, the invoice overview as text and PDF, the Excel export and the data retention clean-up. Each scenario runs
+''' in the program's AppDomain (ProgramScenarios) on a new data folder with a mandate whose made-up invoices are saved and
+''' archived as the import does; the form's dialogs are answered as a user would.
+''' </summary>
+Public Class InvoiceListTests
+
+    Private Shared Function RunScenario(scenario As String) As String
+        Using scenarios As New ProgramScenarios()
+            Return scenarios.CreateRunner(Of InvoiceListScenarioRunner)().Run(scenario)
+        End Using
+    End Function
+
+    <Xunit.Fact>
+    Public Sub DeleteNeedsTheConfirmationCodeThenRemovesRowsAndVoucherFiles()
+        Xunit.Assert.Equal("wrong code:kept;code:deleted;voucher folder:gone;other:kept", RunScenario(NameOf(InvoiceListScenarioRunner.DeleteInvoices)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CompletedByHandAfterTheConfirmationCodeWithEntryDateAndComment()
+        Xunit.Assert.Equal("wrong code:open;status=2;fibu=05.04.2024;comment=per Hand;manual", RunScenario(NameOf(InvoiceListScenarioRunner.CompleteInvoices)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CreditorsAreAssignedByVatIdAndByHandButNotOnCompletedInvoices()
+        Xunit.Assert.Equal("auto=Frischdienst GmbH;hand=Getränke Nord;completed kept=-1", RunScenario(NameOf(InvoiceListScenarioRunner.AssignCreditors)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub UnknownInvoiceIsCompletedInItsDialogAndInTheImportArchive()
+        Xunit.Assert.Equal("no=U-77;amount=99,90;creditor=Frischdienst GmbH;archive=U-77", RunScenario(NameOf(InvoiceListScenarioRunner.CompleteUnknownInvoice)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CtrlEnterRemovesTheLogicalErrorsOfTheSelectedInvoice()
+        Xunit.Assert.Equal("before=3;after=1;correct", RunScenario(NameOf(InvoiceListScenarioRunner.RemoveLogicalErrors)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ViewsFiltersAndInlineEditsWithTheirValidation()
+        Xunit.Assert.Equal("month=2;all month=1;text=1;errors=1;edit:geprüft,left;row check:116,-1;cell check:190,191;columns 11>16",
+                           RunScenario(NameOf(InvoiceListScenarioRunner.ViewsAndInlineEdits)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub VoucherWindowPagesZoomsAndExportsTheVoucher()
+        Xunit.Assert.Equal("pages=2;shown=2;prev=1;count enter=2;zoom+;none:label;exported=%PDF;internal=R-1",
+                           RunScenario(NameOf(InvoiceListScenarioRunner.VoucherWindow)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub InvoiceOverviewAsTextAndPdfAndTheGridAsExcelFile()
+        Xunit.Assert.Equal("text:title,R-1,2;pdf:title,R-1;excel:header,R-1", RunScenario(NameOf(InvoiceListScenarioRunner.Reports)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub RetentionCleanUpDeletesOnlyOldCompletedInvoices()
+        Xunit.Assert.Equal("old completed:gone;old open:kept;recent completed:kept;voucher folder:gone", RunScenario(NameOf(InvoiceListScenarioRunner.CleanUp)))
+    End Sub
+End Class
+
+''' <summary>The invoice list scenarios, run in the program's AppDomain. Each returns a short text of what it saw.</summary>
+Public Class InvoiceListScenarioRunner
+    Inherits MarshalByRefObject
+
+    Private _converter As EM3App.Converter
+    Private _session As EM3App.Session
+    Private _form As EM3App.FrmMandateZUSA
+    ''' <summary>What the answering thread types into input boxes, one entry per box, in order.</summary>
+    Private ReadOnly _inputs As New Queue(Of String)
+    ''' <summary>The dialogs the user answers, by form type name, with what is done there.</summary>
+    Private ReadOnly _dialogs As New Dictionary(Of String, Action(Of Windows.Forms.Form))
+    Private _answering As Threading.Thread
+    ''' <summary>The texts of the message boxes answered.</summary>
+    Private ReadOnly _messages As New List(Of String)
+
+    Public Function Run(scenario As String) As String
+        Dim dataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "em3-list-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dataFolder)
+        Dim oldDataPath As Object = ProgramScenarioRunner.SetDataPath(dataFolder)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            OpenMandate(dataFolder)
+            Return CStr(Me.GetType().GetMethod(scenario).Invoke(Me, Nothing))
+        Catch ex As Exception
+            Return ex.ToString()
+        Finally
+            If _answering IsNot Nothing Then _answering.Abort()
+            If _form IsNot Nothing Then _form.Dispose()
+            If _converter IsNot Nothing Then
+                _converter.Save(False, False)
+                _converter.Dispose()
+            End If
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            ProgramScenarioRunner.SetDataPath(oldDataPath)
+        End Try
+    End Function
+
+#Region "Set-up: a mandate, its creditors and made-up invoices"
+
+    Private Sub OpenMandate(dataFolder As String)
+        _converter = New EM3App.Converter()
+        _converter.Init()
+        Dim mandateID As Integer = _converter.AddMandate()
+        _converter.CreateNewSession(mandateID)
+        _session = _converter.Session
+        Dim basePath As String = IO.Path.Combine(dataFolder, "Mandant")
+        IO.Directory.CreateDirectory(IO.Path.Combine(basePath, "Work"))
+        _session.MandateSettings.MandateSettingsRow.BasePath = basePath
+        _session.DataSet.tabCreditors.AddtabCreditorsRow("Frischdienst GmbH", 70001, "DE111111111", 0, "")
+        _session.DataSet.tabCreditors.AddtabCreditorsRow("Getränke Nord", 70002, "DE222222222", 0, "")
+        _session.DataSet.AcceptChanges()
+    End Sub
+
+    Private Function CreditorID(name As String) As Integer
+        Return _session.DataSet.tabCreditors.Single(Function(c) c.RowState <> DataRowState.Deleted AndAlso c.CreditorName = name).CreditorID
+    End Function
+
+    ''' <summary>Saves a made-up invoice (typeId 0: a format no parser knew) with a PDF voucher of the given pages, archives
+    ''' it and assigns its creditor as the import does; returns its id.</summary>
+    Private Function AddInvoice(no As String, invoiceDate As Date, amount As Decimal, Optional typeId As Integer = 106,
+                                Optional vatId As String = "DE111111111", Optional pages As Integer = 1) As Integer
+        Dim pageLines = Enumerable.Range(1, pages).Select(Function(p) {PdfTestHelper.Line(60, 80, "Rechnung " & no & " Seite " & p)}).ToArray()
+        Dim pdf As String = PdfTestHelper.WritePdf(no & ".pdf", pageLines)
+        Dim inv As New Global.EM3.V2.Base.Invoice With {
+            .No = no, .Date = invoiceDate, .StoreNo = "4711", .InvoiceTypeId = typeId, .Currency = "EUR",
+            .VoucherType = Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, .TotalAmount = amount, .VoucherImageFilename = no & ".pdf",
+            .SenderAddress = New Global.EM3.V2.Base.Address With {.Name = "Lieferant " & no, .VatId = vatId}}
+        Dim id As Integer = Global.EM3.V2.Base.InvoiceDatasetConverter.SaveNewInvoice(_session.InvoiceDataSet, inv, no & ".pdf")
+        Dim ids As New List(Of Integer) From {id}
+        Dim archivePath As String = _session.MandateSettings.ArchivePath
+        EM3App.ImportArchive.ArchiveVouchers(archivePath, pdf, ids, _session.InvoiceDataSet)
+        _session.InvoiceDataSet.tabZUSA.FindByInvoiceID(id).MandateID = _session.MandateID
+        EM3App.CreditorAssigning.AssignCreditor(id, _session.InvoiceDataSet, _session.DataSet, _session.SessionLog, _session.MandateSettings.MandateSettingsRow)
+        EM3App.ImportArchive.ArchiveImport(archivePath, IO.Path.GetDirectoryName(pdf), Date.Now, _session.MandateSettings.MandateSettingsRow.MandateNo.ToString, ids, _session.InvoiceDataSet)
+        _session.InvoiceDataSet.AcceptChanges()
+        Return id
+    End Function
+
+    Private Function Row(id As Integer) As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow
+        Return _session.InvoiceDataSet.tabZUSA.FindByInvoiceID(id)
+    End Function
+
+    Private Function VoucherFolder(id As Integer) As String
+        Return IO.Path.Combine(_session.MandateSettings.ArchivePath, "Vouchers", Row(id).VoucherPath)
+    End Function
+
+#End Region
+
+#Region "The form, as the user has it"
+
+    ''' <summary>Shows the invoice list on the month of the given date, as the mandate tree does.</summary>
+    Private Sub ShowList(month As Date)
+        _form = New EM3App.FrmMandateZUSA(_session.MandateZusa) With {.ExternalTimePeriod = New Date(month.Year, month.Month, 1)}
+        _form.Show()
+        Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>Selects the grid rows of the given invoices, the first one current.</summary>
+    Private Sub SelectInvoices(ParamArray ids As Integer())
+        Dim grid = _form.DataGridViewZUSA
+        grid.ClearSelection()
+        grid.CurrentCell = RowOf(ids(0)).Cells("InvoiceNo")
+        For Each id In ids
+            RowOf(id).Cells("InvoiceNo").Selected = True
+        Next
+    End Sub
+
+    Private Function RowOf(invoiceID As Integer) As Windows.Forms.DataGridViewRow
+        Return _form.DataGridViewZUSA.Rows.Cast(Of Windows.Forms.DataGridViewRow).First(Function(r) CInt(r.Cells("InvoiceID").Value) = invoiceID)
+    End Function
+
+    ''' <summary>Answers the dialogs the form opens as a user: message boxes with Yes/OK, input boxes with the next of
+    ''' _inputs, other dialogs through _dialogs.</summary>
+    Private Sub StartAnswering()
+        _answering = New Threading.Thread(
+            Sub()
+                Do
+                    Threading.Thread.Sleep(200)
+                    Dim forms As List(Of Windows.Forms.Form)
+                    Try
+                        forms = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                    Catch ex As InvalidOperationException
+                        Continue Do
+                    End Try
+                    For Each form In forms
+                        Dim f = form
+                        If Not f.Visible Then Continue For
+                        If f.GetType().Name.Contains("MessageBox") Then
+                            SyncLock _messages
+                                _messages.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                    Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f)))))
+                            End SyncLock
+                            f.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() ClickButton(f, "Yes", "Ja", "OK")))
+                        ElseIf f.GetType() Is GetType(Windows.Forms.Form) AndAlso f.Controls.OfType(Of Windows.Forms.TextBox).Any Then
+                            f.BeginInvoke(New Windows.Forms.MethodInvoker(
+                                Sub()
+                                    If Not f.Visible Then Return
+                                    f.Controls.OfType(Of Windows.Forms.TextBox).First.Text = If(_inputs.Count > 0, _inputs.Dequeue(), "")
+                                    ClickButton(f, "OK")
+                                End Sub))
+                        ElseIf _dialogs.ContainsKey(f.GetType().Name) Then
+                            f.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() If f.Visible Then _dialogs(f.GetType().Name)(f)))
+                        Else
+                            Continue For
+                        End If
+                        Threading.Thread.Sleep(400)
+                    Next
+                Loop
+            End Sub) With {.IsBackground = True}
+        _answering.Start()
+    End Sub
+
+    Private Shared Sub ClickButton(form As Windows.Forms.Control, ParamArray texts As String())
+        If Not form.Visible Then Return
+        Dim button = AllControls(form).OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) texts.Contains(b.Text.Replace("&", "")))
+        If button IsNot Nothing Then button.PerformClick()
+    End Sub
+
+    Private Shared Function AllControls(parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return parent.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Clicks a menu item of the form's toolbar as the user does.</summary>
+    Private Sub Click(item As Windows.Forms.ToolStripItem)
+        If _answering Is Nothing Then StartAnswering()
+        item.PerformClick()
+        Windows.Forms.Application.DoEvents()
+    End Sub
+
+    Private Shared Sub RaiseKeyDown(target As Object, keys As Windows.Forms.Keys)
+        target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {New Windows.Forms.KeyEventArgs(keys)})
+    End Sub
+
+#End Region
+
+#Region "Scenarios"
+
+    Public Function DeleteInvoices() As String
+        Dim parts As New List(Of String)
+        Dim gone = AddInvoice("R-1", New Date(2024, 3, 5), 100D)
+        Dim other = AddInvoice("R-2", New Date(2024, 3, 6), 50D)
+        Dim folder = VoucherFolder(gone)
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(gone)
+        _inputs.Enqueue("RECHNUNG_LOSCHEN")
+        _inputs.Enqueue("")
+        Click(_form.ToolStripButtonDeleteInvoices)
+        parts.Add("wrong code:" & If(Row(gone) IsNot Nothing AndAlso IO.File.Exists(IO.Path.Combine(folder, "R-1.pdf")), "kept", "deleted"))
+        SelectInvoices(gone)
+        _inputs.Enqueue("RECHNUNG_LOESCHEN")
+        Click(_form.ToolStripButtonDeleteInvoices)
+        parts.Add("code:" & If(Row(gone) Is Nothing AndAlso Not _session.InvoiceDataSet.tabVoucherFiles.Any(Function(v) v.InvoiceID = gone), "deleted", "kept"))
+        parts.Add("voucher folder:" & If(IO.Directory.Exists(folder), "there", "gone"))
+        parts.Add("other:" & If(Row(other) IsNot Nothing AndAlso IO.Directory.Exists(VoucherFolder(other)), "kept", "deleted"))
+        Return String.Join(";", parts)
+    End Function
+
+    Public Function CompleteInvoices() As String
+        Dim parts As New List(Of String)
+        Dim id = AddInvoice("R-1", New Date(2024, 3, 5), 100D)
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(id)
+        _dialogs(NameOf(EM3App.dlgSetInvoicesCompleted)) =
+            Sub(f)
+                Dim dialog = DirectCast(f, EM3App.dlgSetInvoicesCompleted)
+                dialog.TextBoxFibuEntryDate.Text = "05.04.2024"
+                dialog.TextBoxComment.Text = "per Hand"
+                dialog.OK_Button.PerformClick()
+            End Sub
+        _inputs.Enqueue("falsch")
+        _inputs.Enqueue("")
+        Click(_form.ToolStripButtonCompleteInvoicesManually)
+        parts.Add("wrong code:" & If(Row(id).Status = 2, "completed", "open"))
+        _inputs.Enqueue("RECHNUNG_VERARBEITET")
+        Click(_form.ToolStripButtonCompleteInvoicesManually)
+        parts.Add("status=" & Row(id).Status)
+        parts.Add("fibu=" & Row(id).FibuEntryDate.ToString("dd.MM.yyyy"))
+        parts.Add("comment=" & Row(id).Comment)
+        If Row(id).StatusInfo.Contains("Manuell gesetzt am") Then parts.Add("manual")
+        Return String.Join(";", parts)
+    End Function
+
+    Public Function AssignCreditors() As String
+        Dim parts As New List(Of String)
+        Dim auto = AddInvoice("R-1", New Date(2024, 3, 5), 100D, vatId:="")
+        Dim hand = AddInvoice("R-2", New Date(2024, 3, 6), 50D, vatId:="DE999999999")
+        Dim completed = AddInvoice("R-3", New Date(2024, 3, 7), 70D, vatId:="DE999999999")
+        _session.MandateZusa.SetInvoiceStatusCompleted(completed, "", "fertig")
+        ' The creditor's VAT id is known only now: the automatic assignment finds it.
+        _session.InvoiceDataSet.tabAddresses.Single(Function(a) a.InvoiceID = auto AndAlso a.AddressTypeID = Global.EM3.V2.Base.AddressType.SenderAddress.ID).VATID = "DE111111111"
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(auto)
+        Click(_form.ToolStripButtonAssignCreditors)
+        parts.Add("auto=" & Row(auto).CreditorName)
+        Dim wanted = CreditorID("Getränke Nord")
+        _dialogs(NameOf(EM3App.dlgChooseCreditor)) =
+            Sub(f)
+                Dim dialog = DirectCast(f, EM3App.dlgChooseCreditor)
+                dialog.DataGridViewCreditors.CurrentCell = dialog.DataGridViewCreditors.Rows.Cast(Of Windows.Forms.DataGridViewRow).
+                    First(Function(r) CInt(r.Cells("CreditorID").Value) = wanted).Cells(0)
+                dialog.OK_Button.PerformClick()
+            End Sub
+        SelectInvoices(hand, completed)
+        Click(_form.ToolStripButtonSelectCreditor)
+        parts.Add("hand=" & Row(hand).CreditorName)
+        parts.Add("completed kept=" & Row(completed).CreditorID)
+        Return String.Join(";", parts)
+    End Function
+
+    Public Function CompleteUnknownInvoice() As String
+        Dim id = AddInvoice("scan-1", New Date(2024, 3, 5), 0D, typeId:=0)
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(id)
+        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) =
+            Sub(f)
+                Dim dialog = DirectCast(f, EM3App.dlgInvoiceInformation)
+                dialog.TextBoxInvoiceNo.Text = "U-77"
+                dialog.TextBoxTotalInvoiceAmount.Text = "99,90"
+                dialog.TextBoxInvoiceDate.Text = "06.03.2024"
+                dialog.ComboBoxCreditor.SelectedValue = CreditorID("Frischdienst GmbH")
+                dialog.ValidateChildren()
+                dialog.OK_Button.PerformClick()
+            End Sub
+        Click(_form.ToolStripButtonEditUnknownInvoice)
+        Dim zusa = Row(id)
+        Dim importFolder As String = IO.Path.Combine(_session.MandateSettings.ArchivePath, "Imports", zusa.ArchivePath.Split(":"c)(0))
+        Dim archived As Boolean = IO.Directory.GetFiles(importFolder, "*", IO.SearchOption.AllDirectories).Any(Function(f) IO.File.ReadAllText(f).Contains("U-77"))
+        Return "no=" & zusa.InvoiceNo & ";amount=" & zusa.TotalInvoiceAmount.ToString("0.00") & ";creditor=" & zusa.CreditorName &
+               ";archive=" & If(archived, "U-77", "old")
+    End Function
+
+    Public Function RemoveLogicalErrors() As String
+        Dim id = AddInvoice("R-1", New Date(2024, 3, 5), 100D)
+        ' The invoice was marked faulty; its error is accepted by the user.
+        _session.MandateBookings.SetInvoiceToBookedWithError(id)
+        Dim before = Row(id).Status
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(id)
+        If _answering Is Nothing Then StartAnswering()
+        RaiseKeyDown(_form.DataGridViewZUSA, Windows.Forms.Keys.Control Or Windows.Forms.Keys.Enter)
+        Return "before=" & before & ";after=" & Row(id).Status &
+               If(Row(id).StatusInfo.Contains("wurde korrekt verbucht."), ";correct", ";" & Row(id).StatusInfo)
+    End Function
+
+    Public Function ViewsAndInlineEdits() As String
+        Dim parts As New List(Of String)
+        Dim first = AddInvoice("R-1", New Date(2024, 3, 5), 100D)
+        Dim second = AddInvoice("X-2", New Date(2024, 3, 6), 50D, vatId:="DE999999999")
+        AddInvoice("R-3", New Date(2024, 4, 6), 70D)
+        Row(second).MarkInvoice = True
+        Dim zusa = _session.MandateZusa
+        parts.Add("month=" & zusa.GetZusaView(New Date(2024, 3, 1), New EM3App.MandateZusaFilter).Count)
+        parts.Add("all month=" & zusa.GetZusaView(New Date(2024, 4, 1), New EM3App.MandateZusaFilter).Count)
+        parts.Add("text=" & zusa.GetZusaView(New Date(2024, 3, 1), New EM3App.MandateZusaFilter With {.Text = "x-"}).Count)
+        parts.Add("errors=" & zusa.GetZusaView(New Date(2024, 3, 1), New EM3App.MandateZusaFilter With {.ErrorsOnly = True}).Count)
+        ' Inline edits in the grid: a comment typed into the row is kept; the row check the grid runs when a changed row is
+        ' left refuses a row without creditor (116), the cell check an invoice date that does not exist (190).
+        ShowList(New Date(2024, 3, 1))
+        StartAnswering()
+        parts.Add("edit:" & EditComment(first, "geprüft", second))
+        Dim grid = _form.DataGridViewZUSA
+        parts.Add("row check:" & zusa.ValidateGridRow(RowOf(second)).MessageID & "," & zusa.ValidateGridRow(RowOf(first)).MessageID &
+                  ";cell check:" & zusa.ValidateValue("InvoiceDate", "31.02.2024").MessageID & "," & zusa.ValidateValue("InvoiceNo", "").MessageID)
+        Dim standard = grid.Columns.Cast(Of Windows.Forms.DataGridViewColumn).Count(Function(c) c.Visible)
+        _form.ToolStripButtonShowHideAllInvoiceData.PerformClick()
+        parts.Add("columns " & standard & ">" & grid.Columns.Cast(Of Windows.Forms.DataGridViewColumn).Count(Function(c) c.Visible))
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>Types a comment into the invoice's row and moves on to the row of another invoice, as the user does;
+    ''' returns the comment then in the data, whether the grid left the row, and the messages shown.</summary>
+    Private Function EditComment(invoiceID As Integer, comment As String, nextInvoiceID As Integer) As String
+        Dim grid = _form.DataGridViewZUSA
+        SelectInvoices(invoiceID)
+        grid.CurrentCell = grid.CurrentRow.Cells("Comment")
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = comment
+        grid.NotifyCurrentCellDirty(True)
+        SyncLock _messages
+            _messages.Clear()
+        End SyncLock
+        Try
+            grid.CurrentCell = RowOf(nextInvoiceID).Cells("InvoiceNo")
+        Catch ex As InvalidOperationException
+        End Try
+        Windows.Forms.Application.DoEvents()
+        SyncLock _messages
+            Return Row(invoiceID).Comment & "," & If(CInt(grid.CurrentRow.Cells("InvoiceID").Value) = invoiceID, "stays", "left") &
+                   String.Concat(_messages.Select(Function(m) "," & m))
+        End SyncLock
+    End Function
+
+    Public Function VoucherWindow() As String
+        Dim parts As New List(Of String)
+        Dim id = AddInvoice("R-1", New Date(2024, 3, 5), 100D, pages:=2)
+        Dim voucher As New EM3App.frmVoucher(False)
+        voucher.Show()
+        voucher.ShowVoucher(EM3App.VoucherImageViewer.GetVoucherPath(_session.MandateSettings.ArchivePath, id, _session.InvoiceDataSet))
+        parts.Add("pages=" & voucher.ToolStripTextBoxPageCount.Text)
+        parts.Add("shown=" & voucher.ToolStripTextBoxCurrentPageNo.Text)
+        voucher.ToolStripButtonPreviousPage.PerformClick()
+        parts.Add("prev=" & voucher.ToolStripTextBoxCurrentPageNo.Text)
+        RaiseKeyDown(voucher.ToolStripTextBoxPageCount, Windows.Forms.Keys.Return)
+        parts.Add("count enter=" & voucher.ToolStripTextBoxCurrentPageNo.Text)
+        Dim viewer = voucher.Panel1.Controls.OfType(Of GdPicture14.GdViewer).Single()
+        Dim zoom = viewer.Zoom
+        voucher.ToolStripButtonZoomIn.PerformClick()
+        parts.Add(If(viewer.Zoom > zoom, "zoom+", "zoom=" & viewer.Zoom))
+        voucher.ShowVoucher("")
+        parts.Add("none:" & If(voucher.LabelGdViewer.Visible AndAlso Not viewer.Visible, "label", "viewer"))
+        voucher.Close()
+
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(id)
+        Dim target As String = IO.Path.Combine(IO.Path.GetTempPath(), "em3-export-" & Guid.NewGuid().ToString("N") & ".pdf")
+        _dialogs("DialogForm") = Sub(f) SaveAs(f, target)
+        Click(_form.ToolStripButtonExportInvoiceVoucher)
+        parts.Add("exported=" & If(IO.File.Exists(target), Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(target), 0, 4), "none"))
+
+        Dim internalText As String = ""
+        _dialogs(NameOf(EM3App.frmInvoiceInternal)) =
+            Sub(f)
+                internalText = DirectCast(f, EM3App.frmInvoiceInternal).TextBoxJson.Text
+                f.Close()
+            End Sub
+        _form.GetType().GetMethod("ShowInvoiceInternal", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(_form, {_form.DataGridViewZUSA.CurrentRow})
+        parts.Add("internal=" & If(internalText.Contains("""R-1"""), "R-1", internalText))
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>Types the full path into the file dialog's name field and saves.</summary>
+    Private Shared Sub SaveAs(dialog As Windows.Forms.Form, fileName As String)
+        Dim nameBox = AllControls(dialog).OfType(Of Windows.Forms.ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
+        nameBox.Text = fileName
+        ClickButton(dialog, "Save", "Speichern", "OK")
+    End Sub
+
+    Public Function Reports() As String
+        Dim parts As New List(Of String)
+        AddInvoice("R-1", New Date(2024, 3, 5), 1234.5D)
+        AddInvoice("R-2", New Date(2024, 3, 6), 50D)
+        Dim writer = _session.MandateZusa.ProtocolWriter
+        Dim text As String = IO.File.ReadAllText(writer.WriteInvoiceProtocollAsTextFile(New Date(2024, 3, 1)))
+        parts.Add("text:" & If(text.Contains("EM3 - Rechnungsübersicht für den Zeitraum März 2024"), "title", "no title") &
+                  If(text.Contains("R-1") AndAlso text.Contains("1.234,50"), ",R-1", ",no row") & "," & System.Text.RegularExpressions.Regex.Match(text, "Anzahl Rechnungen:\s+(\d+)").Groups(1).Value)
+        Using pdf = UglyToad.PdfPig.PdfDocument.Open(writer.WriteInvoiceProtocolAsPdf(New Date(2024, 3, 1)))
+            Dim words = String.Join(" ", pdf.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text))
+            parts.Add("pdf:" & If(words.Contains("Rechnungsübersicht für den Zeitraum März 2024"), "title", "no title " & words) &
+                      If(words.Contains("R-1 05.03.2024 1.234,50"), ",R-1", ",no row " & words))
+        End Using
+        ShowList(New Date(2024, 3, 1))
+        Dim csv As String = IO.File.ReadAllText(EM3App.Universal.DataGridViewToExcel(_form.DataGridViewZUSA, False))
+        parts.Add("excel:" & If(csv.TrimStart(ChrW(&HFEFF)).StartsWith("Status;Status-Info"), "header", "no header " & csv.Split(ChrW(10))(0)) &
+                  If(csv.Split(ChrW(10)).Any(Function(l) l.Contains(";R-1;") AndAlso l.Contains("1.234,50")), ",R-1", ",no row"))
+        Return String.Join(";", parts)
+    End Function
+
+    Public Function CleanUp() As String
+        Dim parts As New List(Of String)
+        Dim oldCompleted = AddInvoice("A-1", New Date(2023, 1, 10), 10D)
+        Dim oldOpen = AddInvoice("A-2", New Date(2023, 1, 11), 20D)
+        Dim recentCompleted = AddInvoice("B-1", Date.Today, 30D)
+        Dim folder = VoucherFolder(oldCompleted)
+        _session.MandateZusa.SetInvoiceStatusCompleted(oldCompleted, "", "")
+        _session.MandateZusa.SetInvoiceStatusCompleted(recentCompleted, "", "")
+        ' As the program does when the mandate opens, with a retention of 12 months.
+        _session.MandateZusa.CleanUpOldInvoices(New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(-12).AddDays(-1))
+        parts.Add("old completed:" & If(Row(oldCompleted) Is Nothing, "gone", "kept"))
+        parts.Add("old open:" & If(Row(oldOpen) Is Nothing, "gone", "kept"))
+        parts.Add("recent completed:" & If(Row(recentCompleted) Is Nothing, "gone", "kept"))
+        parts.Add("voucher folder:" & If(IO.Directory.Exists(folder), "there", "gone"))
+        Return String.Join(";", parts)
+    End Function
+
+#End Region
+End Class
