@@ -215,7 +215,10 @@ Public NotInheritable Class ProgramScenarios
     Public Sub New()
         If String.IsNullOrEmpty(_oldDisplay) Then
             Dim number As Integer = 90 + New Random().Next(0, 400)
-            _xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Do While IO.File.Exists("/tmp/.X11-unix/X" & number) OrElse IO.File.Exists("/tmp/.X" & number & "-lock")
+                number += 1
+            Loop
+            _xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False})
             Threading.Thread.Sleep(1500)
             Environment.SetEnvironmentVariable("DISPLAY", ":" & number)
         End If
@@ -237,7 +240,7 @@ Public NotInheritable Class ProgramScenarios
     Public Sub Dispose() Implements IDisposable.Dispose
         AppDomain.Unload(_domain)
         If _xvfb IsNot Nothing Then
-            _xvfb.Kill()
+            If Not _xvfb.HasExited Then _xvfb.Kill()
             _xvfb.WaitForExit()
             Environment.SetEnvironmentVariable("DISPLAY", _oldDisplay)
         End If
