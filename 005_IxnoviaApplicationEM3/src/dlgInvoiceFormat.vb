@@ -71,6 +71,6 @@ Friend Class dlgInvoiceFormat
         CheckBoxIsActive.Checked = IsActive
         TextBoxDescription.Text = Description
         CheckBoxMergeBookings.Checked = MergeBookings
-        ComboBoxVoucherNoTrimMode.SelectedValue = VoucherNoTrimMode
+        ComboBoxVoucherNoTrimMode.SelectedValue = CInt(VoucherNoTrimMode)
     End Sub
 End Class

@@ -1,0 +1,506 @@
+''' <summary>
+''' 005 the settings and mandate screens, through the logic classes the screens work on (Converter, Session,
+''' MandateSettings, GeneralSettings, GlobalBookingRules, MandateBookingRules, RuleExportImport, Creditors,
+''' MappingTables, ImportArchivesLogic, ExportLogLogic, PeriodZUSALogic, MandateImports, MandateExports). Each job
+''' runs in the program's AppDomain (ScreensScenarios) on a new data folder, saves as the program does and reads the
+''' data back after a restart of the Converter.
+''' </summary>
+Public Class ScreensTests
+
+    Private Shared Function Run(scenario As String) As String
+        Using scenarios As New ScreensScenarios()
+            Return scenarios.Run(scenario)
+        End Using
+    End Function
+
+    <Xunit.Fact>
+    Public Sub MandateSettingsBasePathCreatesFoldersAndSettingsSurviveRestart()
+        Xunit.Assert.Equal("missing:113,kept;folders:Work,Archiv,Archiv/Imports,Archiv/Vouchers;no0:22;dupname:23;list=Filiale Nord (7);restart:Filiale Nord,7,base",
+                           Run(NameOf(ScreensScenarioRunner.MandateSettings)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub GeneralSettingsCheckDatevFolderTimeoutAndPortAndSurviveRestart()
+        Xunit.Assert.Equal("nokrstapv:90;krstapv:ok;timeout0:91;port10000:92;restart:proxy.local,8080,geheim,krstapv",
+                           Run(NameOf(ScreensScenarioRunner.GeneralSettings)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub GlobalBookingRulesAreCopiedDeletedExportedAndImported()
+        Xunit.Assert.Equal("copy:2 rules,4 subrules;deleted:1 rule,2 subrules;json:1;reimport:1 rule,2 subrules;format:inactive;restart:1 rule,2 subrules,inactive",
+                           Run(NameOf(ScreensScenarioRunner.GlobalBookingRules)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub MandateBookingRulesAreImportedCopiedDeletedAndFormatsActivatedPerMandate()
+        Xunit.Assert.Equal("import:1 rule,priority 105;copy:2;deleted:1;format:inactive;restart:1 rule,inactive",
+                           Run(NameOf(ScreensScenarioRunner.MandateBookingRules)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CreditorsAreImportedOnceFromDatevFileWithLog()
+        Xunit.Assert.Equal("read:2;again:2;log:Müller GmbH;header:refused;restart:2",
+                           Run(NameOf(ScreensScenarioRunner.Creditors)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub MappingTablesAreImportedExportedRenamedAndDeleted()
+        Xunit.Assert.Equal("add:True,again:False;import:0815->4711;export:""0815"";""4711"";renamed:True;restart:Filialen2;deleted:0",
+                           Run(NameOf(ScreensScenarioRunner.MappingTables)))
+    End Sub
+    <Xunit.Fact>
+    Public Sub EveryScreenOfTheMainTreeOpensWithoutAnError()
+        Xunit.Assert.Equal("Rechnungsformate,Allgemeine Einstellungen|ZUSA,Rechnungsliste,Allgemeine Einstellungen,Import,Export,Kreditoren,Buchungsregeln,Umsetztabellen,Importe,Abrechnungsdaten",
+                           Run(NameOf(ScreensScenarioRunner.OpenEveryScreen)))
+    End Sub
+    <Xunit.Fact>
+    Public Sub MonthsArchiveAndBillingLogShowWhatWasImportedAndExported()
+        Xunit.Assert.Equal("periods:03/26=2 open,04/26=1 complete;doubleclick:2026-03;archives:2026-03;elements:1,2 vouchers;contents:R-1,R-2;extracted:R-1.pdf;billing:2026/03,5 invoices",
+                           Run(NameOf(ScreensScenarioRunner.MonthsArchiveAndBillingLog)))
+    End Sub
+End Class
+
+''' <summary>
+''' Runs ScreensScenarioRunner in an AppDomain based on the test folder (where EM3.exe lies, so the program finds its
+''' message file), with the central server stand-in on a new folder and a display (DISPLAY, or an Xvfb started here).
+''' </summary>
+Public NotInheritable Class ScreensScenarios
+    Implements IDisposable
+
+    Private Shared s_xvfb As Process = Nothing
+    Private ReadOnly _domain As AppDomain
+
+    ''' <summary>
+    ''' Without a DISPLAY, one Xvfb is started for the rest of the test run (and ended with it): the native drawing
+    ''' library stays bound to the first display a window was shown on, so the display must not change between scenarios.
+    ''' </summary>
+    Public Sub New()
+        If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")) AndAlso s_xvfb Is Nothing Then
+            Dim number As Integer = 500 + New Random().Next(0, 400)
+            Do While IO.File.Exists("/tmp/.X11-unix/X" & number) OrElse IO.File.Exists("/tmp/.X" & number & "-lock")
+                number += 1
+            Loop
+            s_xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() s_xvfb.Kill()
+            Threading.Thread.Sleep(1500)
+            Environment.SetEnvironmentVariable("DISPLAY", ":" & number)
+        End If
+        Environment.SetEnvironmentVariable("EM3_CENTRALSERVER_FOLDER", IO.Path.Combine(IO.Path.GetTempPath(), "em3-central-" & Guid.NewGuid().ToString("N")))
+        Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(GetType(ScreensScenarios).Assembly.Location)}
+        _domain = AppDomain.CreateDomain("EM3-" & Guid.NewGuid().ToString("N"), Nothing, setup)
+    End Sub
+
+    Public Function Run(scenario As String) As String
+        Dim runner = DirectCast(_domain.CreateInstanceAndUnwrap(GetType(ScreensScenarioRunner).Assembly.FullName, GetType(ScreensScenarioRunner).FullName), ScreensScenarioRunner)
+        Return runner.Run(scenario)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppDomain.Unload(_domain)
+    End Sub
+End Class
+
+''' <summary>The scenarios, run inside the program's AppDomain on a new data folder. Each returns what it saw.</summary>
+Public Class ScreensScenarioRunner
+    Inherits MarshalByRefObject
+
+    Private _dataFolder As String
+
+    Public Function Run(scenario As String) As String
+        _dataFolder = NewFolder("em3-data-")
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Dim oldDataPath As Object = ProgramScenarioRunner.SetDataPath(_dataFolder)
+        Try
+            Return CStr(GetType(ScreensScenarioRunner).GetMethod(scenario).Invoke(Me, Nothing))
+        Catch ex As Reflection.TargetInvocationException
+            Return ex.InnerException.ToString()
+        Catch ex As Exception
+            Return ex.ToString()
+        Finally
+            ProgramScenarioRunner.SetDataPath(oldDataPath)
+        End Try
+    End Function
+
+    Private Shared Function NewFolder(prefix As String) As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), prefix & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>Starts the program's Converter on the data folder; with a mandate: opens (or first creates) it.</summary>
+    Private Shared Function Start(withMandate As Boolean) As EM3App.Converter
+        Dim converter As New EM3App.Converter()
+        converter.Init()
+        If withMandate Then
+            If converter.DataSet.tabMandateList.Count = 0 Then converter.AddMandate()
+            converter.CreateNewSession(converter.DataSet.tabMandateList(0).MandateID)
+        End If
+        Return converter
+    End Function
+
+    ''' <summary>Saves as the toolbar's Save and the closing program do, and closes.</summary>
+    Private Shared Sub SaveAndClose(converter As EM3App.Converter)
+        converter.Save(False, True)
+        converter.LoadSettings()
+        converter.Dispose()
+    End Sub
+
+    Private Shared Function Check(result As EM3App.ValidateResult) As String
+        Return If(result.IsValid, "ok", result.MessageID.ToString)
+    End Function
+
+    ''' <summary>Base path: a missing folder is refused and not stored; a valid one gets its sub folders. Name and number.</summary>
+    Public Function MandateSettings() As String
+        Dim parts As New List(Of String)
+        Dim basePath As String = NewFolder("em3-base-")
+        Using converter = Start(True)
+            Dim settings = converter.Session.MandateSettings
+            Dim missing As String = IO.Path.Combine(basePath, "fehlt", "nicht")
+            parts.Add("missing:" & Check(settings.ValidateValue(missing, "BasePath")) &
+                      If(IO.Directory.Exists(missing) OrElse settings.MandateSettingsRow.BasePath = missing, ",changed", ",kept"))
+            Dim valid = settings.ValidateValue(basePath, "BasePath")
+            If valid.IsValid Then settings.MandateSettingsRow.BasePath = basePath
+            parts.Add("folders:" & String.Join(",", {"Work", "Archiv", "Archiv/Imports", "Archiv/Vouchers"}.Where(Function(f) IO.Directory.Exists(IO.Path.Combine(basePath, f)))))
+            parts.Add("no0:" & Check(settings.ValidateValue("0", "MandateNo")))
+            converter.DataSet.tabMandateList.AddtabMandateListRow(99, 9, "Andere Filiale")
+            parts.Add("dupname:" & Check(settings.ValidateValue("Andere Filiale", "MandateName")))
+            converter.DataSet.tabMandateList.FindByMandateID(99).Delete()
+            converter.DataSet.tabMandateList.AcceptChanges()
+            settings.MandateSettingsRow.MandateName = "Filiale Nord"
+            settings.MandateSettingsRow.MandateNo = 7
+            parts.Add("list=" & String.Join(",", converter.MandateSelectionListView.Cast(Of DataRowView).Select(Function(r) r("Entry").ToString)))
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(True)
+            Dim row = converter.Session.MandateSettings.MandateSettingsRow
+            parts.Add("restart:" & row.MandateName & "," & row.MandateNo & "," & If(row.BasePath = basePath, "base", row.BasePath))
+            SaveAndClose(converter)
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>DATEV program folder must hold KrStapV.exe; timeout and port in range; the proxy password is stored encrypted.</summary>
+    Public Function GeneralSettings() As String
+        Dim parts As New List(Of String)
+        Dim datevFolder As String = NewFolder("em3-datev-")
+        Using converter = Start(False)
+            Dim settings = converter.GeneralSettings
+            parts.Add("nokrstapv:" & Check(settings.ValidateValue(datevFolder, "DatevAutoImportProgrammPath")))
+            IO.File.WriteAllText(IO.Path.Combine(datevFolder, "KrStapV.exe"), "")
+            parts.Add("krstapv:" & Check(settings.ValidateValue(datevFolder & "\", "DatevAutoImportProgrammPath")))
+            parts.Add("timeout0:" & Check(settings.ValidateValue("0", "IxnoviaWebServicesTimeOut")))
+            parts.Add("port10000:" & Check(settings.ValidateValue("10000", "ProxyPort")))
+            With settings.GeneralSettingsRow
+                .ProxyIP = "proxy.local"
+                .ProxyPort = 8080
+                .ProxyPassword = EM3App.Universal.Encrypt("geheim")
+                .DatevAutoImportProgrammPath = datevFolder
+            End With
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(False)
+            With converter.GeneralSettings.GeneralSettingsRow
+                parts.Add("restart:" & .ProxyIP & "," & .ProxyPort & "," & EM3App.Universal.Decrypt(.ProxyPassword) & "," &
+                          If(.DatevAutoImportProgrammPath = datevFolder, "krstapv", .DatevAutoImportProgrammPath))
+                If .ProxyPassword.Contains("geheim") Then parts.Add("plain password")
+            End With
+            converter.Dispose()
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    Private Shared Function NewRule(name As String, formatID As Integer, priority As Integer) As EM3App.RuleData
+        Return New EM3App.RuleData With {
+            .Name = name, .ExpenseAccountA = "4900", .ExpenseAccount2 = "", .BookingKey = 0, .BookingText = "<Kreditorname>",
+            .InvoiceFormatIxnoviaID = formatID, .Comment = "", .Priority = priority, .CostCenter = "", .CostUnit = "", .IsActive = True,
+            .SubRules = New List(Of EM3App.SubRuleData) From {
+                New EM3App.SubRuleData With {.Name = "A", .Position = 1, .ForeRunnerOperator = "", .OpenBrackets = "", .FieldName = "InvoiceNo", .FieldOperator = "=", .FieldValue = "1", .ClosingBrackets = ""},
+                New EM3App.SubRuleData With {.Name = "B", .Position = 2, .ForeRunnerOperator = "und", .OpenBrackets = "", .FieldName = "StoreNo", .FieldOperator = "=", .FieldValue = "7", .ClosingBrackets = ""}}}
+    End Function
+
+    ''' <summary>Takes a rule in as the screen's import does: the rule with its sub-rules, then its text.</summary>
+    Private Shared Function ImportGlobalRule(rules As EM3App.GlobalBookingRules, rule As EM3App.RuleData) As Integer
+        Dim ruleID As Integer = EM3App.RuleExportImport.GlobalBookingRuleFromRuleData(rules.BaseDataSet, rule)
+        With rules.BaseDataSet.tabGlobalBookingRules.FindByWholeRuleID(ruleID)
+            .WholeRuleText = rules.WholeRuleText(ruleID, True).UserText
+            .AcceptChanges()
+        End With
+        Return ruleID
+    End Function
+
+    Private Shared Function ImportMandateRule(rules As EM3App.MandateBookingRules, rule As EM3App.RuleData) As Integer
+        Dim ruleID As Integer = EM3App.RuleExportImport.MandateBookingRuleFromRuleData(rules.SessionDataSet, rule)
+        With rules.SessionDataSet.tabMandateBookingRules.FindByWholeRuleID(ruleID)
+            .WholeRuleText = rules.WholeRuleText(ruleID, True).UserText
+            .AcceptChanges()
+        End With
+        Return ruleID
+    End Function
+
+    ''' <summary>Rules of a format: copy (with sub-rules), delete, JSON export and import (a same-named rule is replaced); format settings.</summary>
+    Public Function GlobalBookingRules() As String
+        Dim parts As New List(Of String)
+        Dim jsonFile As String = IO.Path.Combine(NewFolder("em3-json-"), "regeln.json")
+        Dim formatID As Integer
+        Using converter = Start(False)
+            Dim rules = converter.GlobalBookingRules
+            Dim data = rules.BaseDataSet
+            formatID = data.tabInvoiceFormats(0).InvoiceFormatIxnoviaID
+            Dim ruleID As Integer = ImportGlobalRule(rules, NewRule("Ware", formatID, 10))
+            Dim copyID As Integer = rules.CopyWholeRule(ruleID)
+            parts.Add("copy:" & rules.GetBookingRules(formatID).Count & " rules," & data.tabBookingSubRules.Count & " subrules")
+            rules.DeleteWholeRule(copyID)
+            parts.Add("deleted:" & rules.GetBookingRules(formatID).Count & " rule," & data.tabBookingSubRules.Count & " subrules")
+            EM3App.RuleExportImport.SaveRules(jsonFile, New List(Of EM3App.RuleData) From {EM3App.RuleExportImport.GlobalBookingRuleToRuleData(data, ruleID)})
+            Dim loaded = EM3App.RuleExportImport.LoadRules(jsonFile)
+            parts.Add("json:" & loaded.Count)
+            ImportGlobalRule(rules, loaded(0))
+            parts.Add("reimport:" & rules.GetBookingRules(formatID).Count & " rule," & data.tabBookingSubRules.Count & " subrules")
+            Dim format = data.tabInvoiceFormats(0)
+            format.IsActive = False
+            format.AcceptChanges()
+            parts.Add("format:" & If(rules.InvoiceFormatsView.Cast(Of DataRowView).First(Function(r) CInt(r("InvoiceFormatIxnoviaID")) = formatID)("IsActive"), "active", "inactive"))
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(False)
+            Dim data = converter.GlobalBookingRules.BaseDataSet
+            parts.Add("restart:" & converter.GlobalBookingRules.GetBookingRules(formatID).Count & " rule," & data.tabBookingSubRules.Count & " subrules," &
+                      If(data.tabInvoiceFormats.First(Function(r) r.InvoiceFormatIxnoviaID = formatID).IsActive, "active", "inactive"))
+            converter.Dispose()
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>Rules of the mandate: JSON import (priorities into the mandate range), copy, delete; a format switched off for the mandate.</summary>
+    Public Function MandateBookingRules() As String
+        Dim parts As New List(Of String)
+        Dim jsonFile As String = IO.Path.Combine(NewFolder("em3-json-"), "regeln.json")
+        Dim formatID As Integer
+        Using converter = Start(True)
+            Dim rules = converter.Session.MandateBookingRules
+            Dim data = rules.SessionDataSet
+            formatID = data.tabInvoiceFormats(0).InvoiceFormatIxnoviaID
+            EM3App.RuleExportImport.SaveRules(jsonFile, New List(Of EM3App.RuleData) From {NewRule("Miete", formatID, 5)})
+            Dim ruleID As Integer = ImportMandateRule(rules, EM3App.RuleExportImport.LoadRules(jsonFile)(0))
+            parts.Add("import:" & rules.GetBookingRules(formatID).Count & " rule,priority " & data.tabMandateBookingRules.FindByWholeRuleID(ruleID).Priority)
+            Dim copyID As Integer = rules.CopyWholeRule(ruleID)
+            parts.Add("copy:" & rules.GetBookingRules(formatID).Count)
+            rules.DeleteWholeRule(copyID)
+            parts.Add("deleted:" & rules.GetBookingRules(formatID).Count)
+            rules.UpdateIsActive(data.tabInvoiceFormats(0).ID, False)
+            parts.Add("format:" & If(data.tabInvoiceFormats(0).IsActive, "active", "inactive"))
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(True)
+            Dim data = converter.Session.DataSet
+            parts.Add("restart:" & converter.Session.MandateBookingRules.GetBookingRules(formatID).Count & " rule," &
+                      If(data.tabInvoiceFormats.First(Function(r) r.InvoiceFormatIxnoviaID = formatID).IsActive, "active", "inactive"))
+            SaveAndClose(converter)
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>A DATEV creditor export (ANSI, DTVF header) is read once: a second read adds nothing; the log names the new ones.</summary>
+    Public Function Creditors() As String
+        Dim parts As New List(Of String)
+        Dim folder As String = NewFolder("em3-creditors-")
+        Dim file As String = IO.Path.Combine(folder, "Kreditoren.csv")
+        IO.File.WriteAllText(file, """DTVF"";700;16;""Debitoren/Kreditoren"";5" & vbCrLf &
+                             "Konto;Name (Adressattyp Unternehmen);EU-Land;EU-UStID" & vbCrLf &
+                             "70001;""Müller GmbH"";DE;123456789" & vbCrLf &
+                             "70002;Bäckerei Schmitz;;" & vbCrLf &
+                             "70003;;;" & vbCrLf, Text.Encoding.GetEncoding(1252))
+        Dim wrong As String = IO.Path.Combine(folder, "Falsch.csv")
+        IO.File.WriteAllText(wrong, "Konto;Name" & vbCrLf & "70001;X" & vbCrLf)
+        Using converter = Start(True)
+            Dim logic = converter.Session.Creditors
+            Dim log As New EM3App.Log()
+            logic.ReadCreditorMasterData(log, file)
+            parts.Add("read:" & converter.Session.DataSet.tabCreditors.Where(Function(c) c.CreditorNo > 0).Count())
+            logic.ReadCreditorMasterData(New EM3App.Log(), file)
+            parts.Add("again:" & converter.Session.DataSet.tabCreditors.Where(Function(c) c.CreditorNo > 0).Count())
+            Dim logFile As String = IO.Path.Combine(folder, "Log", "Kreditorenimport.txt")
+            log.LogToFile("Protokoll Kreditorenstammdaten", logFile)
+            parts.Add("log:" & If(IO.File.ReadAllText(logFile, Text.Encoding.GetEncoding(1252)).Contains("Müller GmbH"), "Müller GmbH", "missing"))
+            Try
+                logic.ReadCreditorMasterData(New EM3App.Log(), wrong)
+                parts.Add("header:read")
+            Catch ex As EM3App.CreditorMasterDataReadFailedException
+                parts.Add("header:refused")
+            End Try
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(True)
+            parts.Add("restart:" & converter.Session.DataSet.tabCreditors.Where(Function(c) c.CreditorNo > 0).Count())
+            SaveAndClose(converter)
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>A mapping table: added once, values from CSV, replacement, export to CSV, rename, delete.</summary>
+    Public Function MappingTables() As String
+        Dim parts As New List(Of String)
+        Dim folder As String = NewFolder("em3-mapping-")
+        Dim importFile As String = IO.Path.Combine(folder, "in.csv")
+        IO.File.WriteAllText(importFile, """Wert"";""Umgesetzter Wert""" & vbCrLf & """0815"";""4711""" & vbCrLf)
+        Dim exportFile As String = IO.Path.Combine(folder, "out.csv")
+        Using converter = Start(True)
+            Dim logic = converter.Session.MappingTables
+            Dim fieldName As String = logic.FieldNamesView().Cast(Of DataRowView).Last()("FieldName").ToString
+            parts.Add("add:" & logic.AddTable(fieldName, "Filialen") & ",again:" & logic.AddTable(fieldName, "Filialen"))
+            logic.ImportTableFromCsv(importFile, fieldName, "Filialen")
+            parts.Add("import:0815->" & logic.GetReplacementValue(fieldName, "Filialen", "0815"))
+            logic.ExportTableToCsv(exportFile, fieldName, "Filialen")
+            parts.Add("export:" & IO.File.ReadAllLines(exportFile).Last())
+            logic.RenameTable(fieldName, "Filialen", fieldName, "Filialen2")
+            parts.Add("renamed:" & logic.ExistsTable(fieldName, "Filialen2"))
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(True)
+            Dim logic = converter.Session.MappingTables
+            parts.Add("restart:" & String.Join(",", logic.TablesView.Cast(Of DataRowView).Select(Function(r) r("TableName").ToString)))
+            Dim fieldName As String = logic.TablesView(0)("FieldName").ToString
+            logic.DeleteTable(fieldName, "Filialen2")
+            parts.Add("deleted:" & logic.TablesView.Count)
+            SaveAndClose(converter)
+        End Using
+        Return String.Join(";", parts)
+    End Function
+    ''' <summary>
+    ''' Builds the settings tree and the mandate tree as Main does and shows the form of every node in a panel, as
+    ''' Main.LoadPanel does. A node whose form shows a message (an error) is listed with the message's text.
+    ''' </summary>
+    Public Function OpenEveryScreen() As String
+        Dim basePath As String = NewFolder("em3-base-")
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Dim trees As New List(Of String)
+        Using converter = Start(True)
+            converter.Session.MandateSettings.MandateSettingsRow.BasePath = basePath
+            converter.Session.MandateSettings.ValidateValue(basePath, "BasePath")
+            Using host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}
+                Dim tree As New EM3App.MainTreeView()
+                host.Controls.Add(tree)
+                host.Show()
+                tree.BuildSettingsTree(converter)
+                trees.Add(OpenNodes(host, tree.Nodes, seen))
+                tree.BuildMandateTree(converter.Session)
+                trees.Add(OpenNodes(host, tree.Nodes, seen))
+                tree.RemoveForms(Nothing)
+            End Using
+            SaveAndClose(converter)
+        End Using
+        closer.Abort()
+        Return String.Join("|", trees)
+    End Function
+
+    Private Shared Function OpenNodes(host As Windows.Forms.Form, nodes As Windows.Forms.TreeNodeCollection, seen As List(Of String)) As String
+        Dim opened As New List(Of String)
+        For Each node As Windows.Forms.TreeNode In nodes
+            Dim form As Windows.Forms.Form = DirectCast(node.Tag, EM3App.NodeTagInfo).Form
+            If form IsNot Nothing Then
+                SyncLock seen
+                    seen.Clear()
+                End SyncLock
+                host.Controls.Add(form)
+                form.Show()
+                For i As Integer = 1 To 20
+                    Windows.Forms.Application.DoEvents()
+                    Threading.Thread.Sleep(25)
+                Next
+                form.Hide()
+                host.Controls.Remove(form)
+                SyncLock seen
+                    opened.Add(node.Name & If(seen.Count = 0, "", "=" & String.Join(" / ", seen)))
+                End SyncLock
+            End If
+            Dim inner As String = OpenNodes(host, node.Nodes, seen)
+            If inner <> "" Then opened.Add(inner)
+        Next
+        Return String.Join(",", opened)
+    End Function
+
+    ''' <summary>Notes the text of each message box the program shows and answers it as a user would, with its default.</summary>
+    Private Shared Sub CloseMessageBoxes(seen As List(Of String))
+        Do
+            Threading.Thread.Sleep(200)
+            For Each box As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                If box.GetType().Name.Contains("MessageBox") Then
+                    Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    SyncLock seen
+                        seen.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))).Split(CChar(vbLf))(0))
+                    End SyncLock
+                    box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf box.Close))
+                End If
+            Next
+        Loop
+    End Sub
+    Private Shared Function AddInvoice(data As Global.EM3.V2.Base.InvoiceDataSet, no As String, invoiceDate As Date, status As Global.EM3.V2.Base.EM3Invoice.InvoiceStatus) As Integer
+        Dim row = data.tabZUSA.NewtabZUSARow
+        row.InvoiceGUID = Guid.NewGuid.ToString : row.InvoiceTypeIxnoviaID = 0 : row.CreditorID = -1 : row.MandateID = -1
+        row.Status = status : row.StatusInfo = "" : row.ImportDate = invoiceDate : row.ExportDate = Nothing : row.BookingPeriod = Nothing
+        row.FibuEntryDate = Nothing : row.Comment = "" : row.TotalInvoiceAmount = 119D : row.StoreNo = "7" : row.InvoiceNo = no
+        row.InvoiceDate = invoiceDate : row.CurrencyID = 0 : row.PaymentCondition = "" : row.Language = "" : row.VoucherTypeID = 0
+        row.Reference = "" : row.PaymentMethodID = -1 : row.ArchivePath = "" : row.KeepInView = False : row.MarkInvoice = False
+        row.IsPayable = False : row.CreditorName = "Müller GmbH" : row.VoucherPath = ""
+        data.tabZUSA.Rows.Add(row)
+        row.AcceptChanges()
+        Return row.InvoiceID
+    End Function
+
+    ''' <summary>
+    ''' Month overview of three invoices (a double click asks for the invoice list of its month), the import archive
+    ''' of an imported file (browse, contents, extract the original) and the billing log of an export.
+    ''' </summary>
+    Public Function MonthsArchiveAndBillingLog() As String
+        Dim parts As New List(Of String)
+        Dim basePath As String = NewFolder("em3-base-")
+        Dim source As String = IO.Path.Combine(NewFolder("em3-import-"), "Lieferung")
+        IO.Directory.CreateDirectory(source)
+        IO.File.WriteAllText(IO.Path.Combine(source, "R-1.pdf"), "%PDF-1.4")
+        Dim output As String = NewFolder("em3-out-")
+        Using converter = Start(True)
+            Dim session = converter.Session
+            session.MandateSettings.ValidateValue(basePath, "BasePath")
+            session.MandateSettings.MandateSettingsRow.BasePath = basePath
+            Dim invoices = session.InvoiceDataSet
+            Dim ids As New List(Of Integer) From {
+                AddInvoice(invoices, "R-1", New Date(2026, 3, 2), Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Complete),
+                AddInvoice(invoices, "R-2", New Date(2026, 3, 20), Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Working)}
+            AddInvoice(invoices, "R-3", New Date(2026, 4, 1), Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Complete)
+
+            Dim periods As New EM3App.PeriodZusaLogic(session)
+            parts.Add("periods:" & String.Join(",", periods.PeriodsView.Cast(Of DataRowView).Select(
+                      Function(r) r("TimePeriod").ToString & "=" & r("VoucherCount").ToString & " " & If(CInt(r("Status")) = Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Complete, "complete", "open"))))
+            Dim shown As String = "none"
+            AddHandler session.ShowZusa, Sub(month As Date) shown = month.ToString("yyyy-MM")
+            Using form As New EM3App.frmPeriodZUSA(periods) With {.TopLevel = True}
+                form.Show()
+                Windows.Forms.Application.DoEvents()
+                Dim grid = DirectCast(form.Controls.Find("DataGridViewPeriods", True)(0), Windows.Forms.DataGridView)
+                grid.CurrentCell = grid.Rows.Cast(Of Windows.Forms.DataGridViewRow).First(Function(r) r.Cells("TimePeriod").Value.ToString = "03/26").Cells("TimePeriod")
+                grid.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
+            End Using
+            parts.Add("doubleclick:" & shown)
+
+            EM3App.ImportArchive.ArchiveImport(session.MandateSettings.ArchivePath, source, New Date(2026, 3, 25), session.MandateSettings.MandateSettingsRow.MandateNo.ToString, ids, invoices)
+            Dim archives = session.ImportArchivesLogic
+            Dim folder As String = archives.ArchivesView()(0)("Name").ToString
+            parts.Add("archives:" & folder)
+            Dim element = archives.ArchiveElementsView(folder)(0)
+            parts.Add("elements:" & archives.ArchiveElementsView(folder).Count & "," & element("VoucherCount").ToString & " vouchers")
+            parts.Add("contents:" & String.Join(",", archives.ArchiveElementView(folder, element("ElementId").ToString).Cast(Of DataRowView).Select(Function(r) r("No").ToString).OrderBy(Function(n) n)))
+            archives.ExtractElementToFolder(folder, element("ElementId").ToString, CBool(element("IsFolder")), output)
+            parts.Add("extracted:" & String.Join(",", IO.Directory.GetFiles(output, "*", IO.SearchOption.AllDirectories).Select(Function(f) IO.Path.GetFileName(f))))
+
+            Dim exported As New EM3App.ExportResult With {.ExportedInvoiceCount = 5, .PayableInvoiceCount = 5}
+            session.Billing.WriteBillingDataToTable(0, exported, New List(Of EM3App.BillingInfo) From {
+                New EM3App.BillingInfo(session.MandateID, EM3App.BillingInfo.PayableDataType.Invoices, New Date(2026, 3, 31), 5)}, 1)
+            Dim log = session.ExportLogLogic.ExportsView()(0)
+            parts.Add("billing:" & log("InvoicingPeriod").ToString & "," & log("ExportedInvoices").ToString & " invoices")
+            SaveAndClose(converter)
+        End Using
+        Return String.Join(";", parts)
+    End Function
+End Class
