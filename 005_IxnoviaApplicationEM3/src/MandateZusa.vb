@@ -671,7 +671,7 @@ Friend Class MandateZusa
                                                                       ftpImportSettingRow.ProxyIP, _
                                                                       ftpImportSettingRow.ProxyPort, _
                                                                       ftpImportSettingRow.ProxyUserName, _
-                                                                      ftpImportSettingRow.ProxyPassword)
+                                                                      Decrypt(ftpImportSettingRow.ProxyPassword))
 
             Dim text As New StringBuilder
             text.AppendLine("Import aus FTP")
