@@ -24,6 +24,9 @@ Public Class EvaluationContext
     Public Property Belegebene_Steuersatz As Decimal = -1D
     Public Property Belegebene_Summenbezeichnung As String = ""
     Public Property Belegebene_Waehrung As String = ""
+    ' Offered by EM3Mapping (belegebene.zahlungsbedingungen); the invoice model carries no payment
+    ' condition (tabZUSA.PaymentCondition is saved empty), so a rule reads it as empty text.
+    Public Property Belegebene_Zahlungsbedingungen As String = ""
     Public Property Belegebene_BruttoRgPosten As Decimal = 0D
     Public Property Belegebene_NameRgPosten As String = ""
     Public Property Belegebene_SteuerartRgPosten As String = ""

@@ -69,7 +69,13 @@ Friend Class dlgSplitBooking
         LabelRest.Text = mandateBooking.BookingSetAmountEUR.ToString()
         _dtSplit = _mandateBookings.SplitTable(mandateBooking.BookingText)
         ' The columns below are looked up by the names of the table from SplitTable, so renaming a
-        ' table column breaks these lookups.
+        ' table column breaks these lookups. They are made here, one per table column, as the
+        ' grid would generate them: generated columns are dropped again on Mono when the grid
+        ' binds anew with AutoGenerateColumns off (as soon as the dialog is shown).
+        Me.DataGridViewSplitBookings.AutoGenerateColumns = False
+        For Each splitColumn As DataColumn In _dtSplit.Columns
+            Me.DataGridViewSplitBookings.Columns.Add(New DataGridViewTextBoxColumn With {.Name = splitColumn.ColumnName, .DataPropertyName = splitColumn.ColumnName, .ValueType = splitColumn.DataType})
+        Next
         Me.DataGridViewSplitBookings.DataSource = _dtSplit
         With Me.DataGridViewSplitBookings
             .AutoGenerateColumns = False
