@@ -80,6 +80,11 @@ Partial Class FrmMandateZUSA
                 e.Value = statusImage
                 e.FormattingApplied = True
 
+            Case "CreditorID"
+                ' Mono's combo box cell shows the stored id, not its DisplayMember: the creditor's name is shown here.
+                e.Value = rowValue.OwningRow.Cells("CreditorName").Value
+                e.FormattingApplied = True
+
             Case "VoucherTypeID"
                 Dim laufid As Integer = CInt(e.Value)
                 ' If no voucher type has this ID, the raw number is shown.

@@ -84,6 +84,7 @@ Public Class InvoiceListScenarioRunner
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Try
+            StartAnswering()
             OpenMandate(dataFolder)
             Return CStr(Me.GetType().GetMethod(scenario).Invoke(Me, Nothing))
         Catch ex As Exception
@@ -174,8 +175,8 @@ Public Class InvoiceListScenarioRunner
         Return _form.DataGridViewZUSA.Rows.Cast(Of Windows.Forms.DataGridViewRow).First(Function(r) CInt(r.Cells("InvoiceID").Value) = invoiceID)
     End Function
 
-    ''' <summary>Answers the dialogs the form opens as a user: message boxes with Yes/OK, input boxes with the next of
-    ''' _inputs, other dialogs through _dialogs.</summary>
+    ''' <summary>Answers the dialogs the program opens as a user: message boxes with Yes/OK, input boxes with the next of
+    ''' _inputs, other dialogs through _dialogs (so nothing waits for a user who is not there).</summary>
     Private Sub StartAnswering()
         _answering = New Threading.Thread(
             Sub()
@@ -227,7 +228,6 @@ Public Class InvoiceListScenarioRunner
 
     ''' <summary>Clicks a menu item of the form's toolbar as the user does.</summary>
     Private Sub Click(item As Windows.Forms.ToolStripItem)
-        If _answering Is Nothing Then StartAnswering()
         item.PerformClick()
         Windows.Forms.Application.DoEvents()
     End Sub
@@ -341,7 +341,6 @@ Public Class InvoiceListScenarioRunner
         Dim before = Row(id).Status
         ShowList(New Date(2024, 3, 1))
         SelectInvoices(id)
-        If _answering Is Nothing Then StartAnswering()
         RaiseKeyDown(_form.DataGridViewZUSA, Windows.Forms.Keys.Control Or Windows.Forms.Keys.Enter)
         Return "before=" & before & ";after=" & Row(id).Status &
                If(Row(id).StatusInfo.Contains("wurde korrekt verbucht."), ";correct", ";" & Row(id).StatusInfo)
@@ -361,7 +360,6 @@ Public Class InvoiceListScenarioRunner
         ' Inline edits in the grid: a comment typed into the row is kept; the row check the grid runs when a changed row is
         ' left refuses a row without creditor (116), the cell check an invoice date that does not exist (190).
         ShowList(New Date(2024, 3, 1))
-        StartAnswering()
         parts.Add("edit:" & EditComment(first, "geprüft", second))
         Dim grid = _form.DataGridViewZUSA
         parts.Add("row check:" & zusa.ValidateGridRow(RowOf(second)).MessageID & "," & zusa.ValidateGridRow(RowOf(first)).MessageID &
