@@ -15,7 +15,7 @@ Public Class ScreensTests
 
     <Xunit.Fact>
     Public Sub MandateSettingsBasePathCreatesFoldersAndSettingsSurviveRestart()
-        Xunit.Assert.Equal("missing:113,kept;folders:Work,Archiv,Archiv/Imports,Archiv/Vouchers;no0:22;dupname:23;list=Filiale Nord (7);restart:Filiale Nord,7,base",
+        Xunit.Assert.Equal("missing:113,kept;folders:Work,Archiv,Archiv/Imports,Archiv/Vouchers;no0:22;dupname:23;length4:70000-99999;creditor0:78,debitor0:ok;list=Filiale Nord (7);restart:Filiale Nord,7,base",
                            Run(NameOf(ScreensScenarioRunner.MandateSettings)))
     End Sub
 
@@ -39,7 +39,7 @@ Public Class ScreensTests
 
     <Xunit.Fact>
     Public Sub CreditorsAreImportedOnceFromDatevFileWithLog()
-        Xunit.Assert.Equal("read:2;again:2;log:Müller GmbH;header:refused;restart:2",
+        Xunit.Assert.Equal("read:2;valid:0 wrong;wrong:161,162,311;again:2;log:Müller GmbH;header:refused;restart:2",
                            Run(NameOf(ScreensScenarioRunner.Creditors)))
     End Sub
 
@@ -55,8 +55,16 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub MonthsArchiveAndBillingLogShowWhatWasImportedAndExported()
-        Xunit.Assert.Equal("periods:03/26=2 open,04/26=1 complete;doubleclick:2026-03;archives:2026-03;elements:1,2 vouchers;contents:R-1,R-2;extracted:R-1.pdf;billing:2026/03,5 invoices",
+        Xunit.Assert.Equal("periods:03/26=2 open,04/26=1 complete;doubleclick:2026-03;archives:2026-03;elements:1,2 vouchers;contents:R-1,R-2;extracted:R-1.pdf;billing:2026/03,5 invoices;excel:2026/03",
                            Run(NameOf(ScreensScenarioRunner.MonthsArchiveAndBillingLog)))
+    End Sub
+    <Xunit.Fact>
+    Public Sub ImportsAndExportsAreConfiguredInTheirDialogsWithEveryKindOfSettings()
+        Xunit.Assert.Equal("kinds:frmPriretroCreditorImport,frmDirectoryImport,frmExchangeImport,frmImapImport,frmExchangeOnlineImport,frmFtpImport;" &
+                           "port99999:Der,Die,still open;test:nicht erfolgreich;import:FTP Lieferanten,127.0.0.1;" &
+                           "exportkinds:frmDatevFormat2018,frmDatevDocumentPackage,frmDatevDocumentPackage5,frmEloArchive,frmDatevFormat2015;export:DATEV,path;" &
+                           "restart:1 import,127.0.0.1,geheim encrypted,1 export,path",
+                           Run(NameOf(ScreensScenarioRunner.ImportsAndExports)))
     End Sub
 End Class
 
@@ -164,6 +172,9 @@ Public Class ScreensScenarioRunner
             parts.Add("no0:" & Check(settings.ValidateValue("0", "MandateNo")))
             converter.DataSet.tabMandateList.AddtabMandateListRow(99, 9, "Andere Filiale")
             parts.Add("dupname:" & Check(settings.ValidateValue("Andere Filiale", "MandateName")))
+            settings.MandateSettingsRow.ImpersonalAccountsLength = 4
+            parts.Add("length4:" & settings.MandateSettingsRow.CreditorAccountFrom & "-" & settings.MandateSettingsRow.CreditorAccountTo)
+            parts.Add("creditor0:" & Check(settings.ValidateValue("0", "CreditorAccountFrom")) & ",debitor0:" & Check(settings.ValidateValue("0", "DebitorAccountFrom")))
             converter.DataSet.tabMandateList.FindByMandateID(99).Delete()
             converter.DataSet.tabMandateList.AcceptChanges()
             settings.MandateSettingsRow.MandateName = "Filiale Nord"
@@ -314,9 +325,18 @@ Public Class ScreensScenarioRunner
         IO.File.WriteAllText(wrong, "Konto;Name" & vbCrLf & "70001;X" & vbCrLf)
         Using converter = Start(True)
             Dim logic = converter.Session.Creditors
+            With converter.Session.MandateSettings.MandateSettingsRow
+                .ImpersonalAccountsLength = 4
+                .CreditorAccountFrom = 70000 : .CreditorAccountTo = 99999 : .DebitorAccountFrom = 10000 : .DebitorAccountTo = 69999
+            End With
             Dim log As New EM3App.Log()
             logic.ReadCreditorMasterData(log, file)
             parts.Add("read:" & converter.Session.DataSet.tabCreditors.Where(Function(c) c.CreditorNo > 0).Count())
+            parts.Add("valid:" & logic.ValidateAll().Count & " wrong")
+            Dim unnamed = converter.Session.DataSet.tabCreditors.AddtabCreditorsRow("", 7, "", 5, "")
+            parts.Add("wrong:" & String.Join(",", logic.ValidateAll().Values.Single().Select(Function(r) r.MessageID).OrderBy(Function(id) id)))
+            unnamed.Delete()
+            converter.Session.DataSet.tabCreditors.AcceptChanges()
             logic.ReadCreditorMasterData(New EM3App.Log(), file)
             parts.Add("again:" & converter.Session.DataSet.tabCreditors.Where(Function(c) c.CreditorNo > 0).Count())
             Dim logFile As String = IO.Path.Combine(folder, "Log", "Kreditorenimport.txt")
@@ -421,7 +441,7 @@ Public Class ScreensScenarioRunner
         Return String.Join(",", opened)
     End Function
 
-    ''' <summary>Notes the text of each message box the program shows and answers it as a user would, with its default.</summary>
+    ''' <summary>Notes the text of each message box the program shows and answers it as a user would: Yes where asked, else OK.</summary>
     Private Shared Sub CloseMessageBoxes(seen As List(Of String))
         Do
             Threading.Thread.Sleep(200)
@@ -431,7 +451,12 @@ Public Class ScreensScenarioRunner
                     SyncLock seen
                         seen.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))).Split(CChar(vbLf))(0))
                     End SyncLock
-                    box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf box.Close))
+                    Dim yes = box.Controls.OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) b.DialogResult = Windows.Forms.DialogResult.Yes OrElse {"Yes", "Ja"}.Contains(b.Text.Replace("&", "")))
+                    If yes IsNot Nothing Then
+                        box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf yes.PerformClick))
+                    Else
+                        box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf box.Close))
+                    End If
                 End If
             Next
         Loop
@@ -499,8 +524,144 @@ Public Class ScreensScenarioRunner
                 New EM3App.BillingInfo(session.MandateID, EM3App.BillingInfo.PayableDataType.Invoices, New Date(2026, 3, 31), 5)}, 1)
             Dim log = session.ExportLogLogic.ExportsView()(0)
             parts.Add("billing:" & log("InvoicingPeriod").ToString & "," & log("ExportedInvoices").ToString & " invoices")
+            Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(New List(Of String))) With {.IsBackground = True}
+            closer.Start()
+            Dim excelFiles = IO.Directory.GetFiles(IO.Path.GetTempPath(), "EM3_DataGridViewExportLog_*.csv")
+            Using form As New EM3App.frmExportLog(session.ExportLogLogic) With {.TopLevel = True}
+                form.Show()
+                Pump()
+                FindControl(Of Windows.Forms.ToolStrip)(form).Items("ToolStripButtonExcelExport").PerformClick()
+                Pump()
+            End Using
+            closer.Abort()
+            Dim written = IO.Directory.GetFiles(IO.Path.GetTempPath(), "EM3_DataGridViewExportLog_*.csv").Except(excelFiles).ToList
+            parts.Add("excel:" & If(written.Count = 1 AndAlso IO.File.ReadAllText(written(0)).Contains("2026/03"), "2026/03", written.Count & " files"))
             SaveAndClose(converter)
         End Using
+        Return String.Join(";", parts)
+    End Function
+    Private Shared Function FindControl(Of T As Windows.Forms.Control)(parent As Windows.Forms.Control) As T
+        For Each child As Windows.Forms.Control In parent.Controls
+            If TypeOf child Is T Then Return DirectCast(child, T)
+            Dim inner As T = FindControl(Of T)(child)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function Named(Of T As Windows.Forms.Control)(parent As Windows.Forms.Control, name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Sub Pump()
+        For i As Integer = 1 To 10
+            Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
+    ''' <summary>Types into a box and leaves it, as a user does: its Validating runs, and unless refused its Validated (the binding).</summary>
+    Private Shared Sub Enter(box As Windows.Forms.TextBox, text As String)
+        box.Text = text
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim validating As New ComponentModel.CancelEventArgs()
+        GetType(Windows.Forms.Control).GetMethod("OnValidating", flags).Invoke(box, {validating})
+        If Not validating.Cancel Then GetType(Windows.Forms.Control).GetMethod("OnValidated", flags).Invoke(box, {EventArgs.Empty})
+        Pump()
+    End Sub
+
+    ''' <summary>Chooses an entry of a combo box as a user does (SelectionChangeCommitted).</summary>
+    Private Shared Sub Choose(combo As Windows.Forms.ComboBox, value As Integer)
+        combo.SelectedIndex = combo.Items.Cast(Of DataRowView).ToList.FindIndex(Function(item) CInt(item(combo.ValueMember)) = value)
+        GetType(Windows.Forms.ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, {EventArgs.Empty})
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' A new import in its dialog: every kind shows its settings form; a wrong FTP port is refused and not stored; the
+    ''' connection test reports a server that does not answer; OK stores it. A new export likewise. Both survive a restart.
+    ''' </summary>
+    Public Function ImportsAndExports() As String
+        Dim parts As New List(Of String)
+        Dim exportPath As String = NewFolder("em3-export-")
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Using converter = Start(True)
+            Dim session = converter.Session
+            Using dialog As New EM3App.dlgMandateImport(session.MandateImports, -1)
+                dialog.Show()
+                Pump()
+                Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxImportType")
+                Dim kinds As New List(Of String)
+                For Each importType In {EM3App.MandateImportTypes.CreditorsFromPriretro, EM3App.MandateImportTypes.VouchersFromDirectory, EM3App.MandateImportTypes.VouchersFromExchange,
+                                        EM3App.MandateImportTypes.VouchersFromImap, EM3App.MandateImportTypes.VouchersFromExchangeOnline, EM3App.MandateImportTypes.VouchersFromFtp}
+                    Choose(kind, CInt(importType))
+                    Dim settings = FindControl(Of Windows.Forms.Form)(Named(Of Windows.Forms.SplitContainer)(dialog, "SplitContainer1").Panel2)
+                    kinds.Add(If(settings Is Nothing, "none", settings.GetType().Name))
+                Next
+                parts.Add("kinds:" & String.Join(",", kinds))
+                Dim ftp = FindControl(Of EM3App.frmFtpImport)(dialog)
+                Dim ftpRow = DirectCast(ftp.FtpImportRow, EM3App.DataSession.tabFtpImportSettingsRow)
+                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "FTP Lieferanten")
+                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxHostName"), "127.0.0.1")
+                SyncLock seen
+                    seen.Clear()
+                End SyncLock
+                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPort"), "99999")
+                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                Pump()
+                SyncLock seen
+                    parts.Add("port99999:" & String.Join(",", seen.Select(Function(m) m.Split(" "c)(0)).Distinct()) & If(dialog.Visible, ",still open", ",closed"))
+                End SyncLock
+                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPort"), "1")
+                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxUsername"), "em3")
+                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPassword"), "geheim")
+                SyncLock seen
+                    seen.Clear()
+                End SyncLock
+                Named(Of Windows.Forms.Button)(ftp, "TestButton").PerformClick()
+                Pump()
+                SyncLock seen
+                    parts.Add("test:" & If(seen.Any(Function(m) m.Contains("nicht erfolgreich")), "nicht erfolgreich", String.Join(" / ", seen)))
+                End SyncLock
+                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                Pump()
+            End Using
+            Dim import = session.DataSet.tabMandateImports.Single()
+            parts.Add("import:" & import.Description & "," & session.DataSet.tabFtpImportSettings.Single().HostName)
+
+            Using dialog As New EM3App.dlgMandateExport(session.MandateExports, -1)
+                dialog.Show()
+                Pump()
+                Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxExportType")
+                Dim kinds As New List(Of String)
+                For Each exportType In {EM3App.MandateExportTypes.Datev_Format_2018, EM3App.MandateExportTypes.Datev_Unternehmen_Online, EM3App.MandateExportTypes.Datev_Unternehmen_Online_5,
+                                        EM3App.MandateExportTypes.ELO_Archiv, EM3App.MandateExportTypes.Datev_Format_2015}
+                    Choose(kind, CInt(exportType))
+                    Dim settings = FindControl(Of Windows.Forms.Form)(Named(Of Windows.Forms.SplitContainer)(dialog, "SplitContainer1").Panel2)
+                    kinds.Add(If(settings Is Nothing, "none", settings.GetType().Name))
+                Next
+                parts.Add("exportkinds:" & String.Join(",", kinds))
+                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "DATEV")
+                Dim datev = FindControl(Of EM3App.frmDatevFormat2015)(dialog)
+                Enter(Named(Of Windows.Forms.TextBox)(datev, "TextBoxExportPath"), exportPath)
+                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                Pump()
+            End Using
+            Dim export = session.DataSet.tabMandateExports.Single()
+            parts.Add("export:" & export.Description & "," & If(session.DataSet.tabDatevFormat2015Export.Single().ExportPath = exportPath, "path", session.DataSet.tabDatevFormat2015Export.Single().ExportPath))
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(True)
+            Dim data = converter.Session.DataSet
+            Dim ftpRow = data.tabFtpImportSettings.Single()
+            parts.Add("restart:" & data.tabMandateImports.Count & " import," & ftpRow.HostName & "," & EM3App.Universal.Decrypt(ftpRow.Password) &
+                      If(ftpRow.Password.Contains("geheim"), " plain", " encrypted") & "," & data.tabMandateExports.Count & " export," &
+                      If(data.tabDatevFormat2015Export.Single().ExportPath = exportPath, "path", "lost"))
+            SaveAndClose(converter)
+        End Using
+        closer.Abort()
         Return String.Join(";", parts)
     End Function
 End Class

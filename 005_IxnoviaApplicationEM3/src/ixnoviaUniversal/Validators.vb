@@ -16,7 +16,8 @@ Namespace Global.ixnoviaUniversal.Validators
         Public ReadOnly Property FieldCaption As String
         Public Property GeneralMessage As Integer = 0
         Public Property EmptyAllowed As Boolean = False
-        Public Property ZeroAllowed As Boolean = True
+        ' Off unless a caller allows it: the program sets ZeroAllowed = True wherever zero means "not set".
+        Public Property ZeroAllowed As Boolean = False
         Public Property BasicType As Type = GetType(String)
 
         ''' <summary>True when the value is acceptable.</summary>
@@ -43,7 +44,8 @@ Namespace Global.ixnoviaUniversal.Validators
             Dim number As Long
             If Not Long.TryParse(value, NumberStyles.Integer, CultureInfo.CurrentCulture, number) Then Return False
             If BasicType Is GetType(Integer) AndAlso (number < Integer.MinValue OrElse number > Integer.MaxValue) Then Return False
-            If number = 0 AndAlso Not ZeroAllowed Then Return False
+            ' Zero stands for "not set": with ZeroAllowed it passes whatever the bounds (a debtor range of 0 0, DebitorNo 0).
+            If number = 0 Then Return ZeroAllowed
             Return number >= LowerBound AndAlso number <= UpperBound
         End Function
     End Class
