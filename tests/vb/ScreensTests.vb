@@ -55,7 +55,7 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub MonthsArchiveAndBillingLogShowWhatWasImportedAndExported()
-        Xunit.Assert.Equal("periods:03/26=2 open,04/26=1 complete;doubleclick:2026-03;archives:2026-03;elements:1,2 vouchers;contents:R-1,R-2;extracted:R-1.pdf;billing:2026/03,5 invoices;excel:2026/03",
+        Xunit.Assert.Equal("periods:03/26=2 open,04/26=1 complete;doubleclick:2026-03;archives:2026-03;elements:1,2 vouchers;contents:R-1,R-2;filter:2->1;extracted:R-1.pdf;billing:2026/03,5 invoices;excel:2026/03",
                            Run(NameOf(ScreensScenarioRunner.MonthsArchiveAndBillingLog)))
     End Sub
     <Xunit.Fact>
@@ -65,6 +65,11 @@ Public Class ScreensTests
                            "exportkinds:frmDatevFormat2018,frmDatevDocumentPackage,frmDatevDocumentPackage5,frmEloArchive,frmDatevFormat2015;export:DATEV,path;" &
                            "restart:1 import,127.0.0.1,geheim encrypted,1 export,path",
                            Run(NameOf(ScreensScenarioRunner.ImportsAndExports)))
+    End Sub
+    <Xunit.Fact>
+    Public Sub GlobalRuleIsCreatedInItsDialogWithASubRule()
+        Xunit.Assert.Equal("empty:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;restart:Ware,1 subrule",
+                           Run(NameOf(ScreensScenarioRunner.GlobalRuleDialogs)))
     End Sub
 End Class
 
@@ -135,12 +140,17 @@ Public Class ScreensScenarioRunner
         Return folder
     End Function
 
-    ''' <summary>Starts the program's Converter on the data folder; with a mandate: opens (or first creates) it.</summary>
-    Private Shared Function Start(withMandate As Boolean) As EM3App.Converter
+    ''' <summary>
+    ''' Starts the program's Converter on the data folder; with a mandate: opens (or first creates) it. The folder is set
+    ''' again right before each data base is opened (the registry value is shared with other test runs on this machine).
+    ''' </summary>
+    Private Function Start(withMandate As Boolean) As EM3App.Converter
         Dim converter As New EM3App.Converter()
+        ProgramScenarioRunner.SetDataPath(_dataFolder)
         converter.Init()
         If withMandate Then
             If converter.DataSet.tabMandateList.Count = 0 Then converter.AddMandate()
+            ProgramScenarioRunner.SetDataPath(_dataFolder)
             converter.CreateNewSession(converter.DataSet.tabMandateList(0).MandateID)
         End If
         Return converter
@@ -516,6 +526,16 @@ Public Class ScreensScenarioRunner
             Dim element = archives.ArchiveElementsView(folder)(0)
             parts.Add("elements:" & archives.ArchiveElementsView(folder).Count & "," & element("VoucherCount").ToString & " vouchers")
             parts.Add("contents:" & String.Join(",", archives.ArchiveElementView(folder, element("ElementId").ToString).Cast(Of DataRowView).Select(Function(r) r("No").ToString).OrderBy(Function(n) n)))
+            Using form As New EM3App.frmImportArchives(archives) With {.TopLevel = True}
+                form.Show()
+                Pump()
+                Dim vouchers = Named(Of Windows.Forms.DataGridView)(form, "DataGridViewVouchers")
+                Dim shownBefore As Integer = vouchers.Rows.Count
+                Dim filter = FindControls(Of Windows.Forms.ToolStrip)(form).SelectMany(Function(t) t.Items.Cast(Of Windows.Forms.ToolStripItem)).First(Function(i) i.Name = "ToolStripTextBoxFilter")
+                filter.Text = "R-2"
+                Pump()
+                parts.Add("filter:" & shownBefore & "->" & vouchers.Rows.Count)
+            End Using
             archives.ExtractElementToFolder(folder, element("ElementId").ToString, CBool(element("IsFolder")), output)
             parts.Add("extracted:" & String.Join(",", IO.Directory.GetFiles(output, "*", IO.SearchOption.AllDirectories).Select(Function(f) IO.Path.GetFileName(f))))
 
@@ -547,6 +567,15 @@ Public Class ScreensScenarioRunner
             If inner IsNot Nothing Then Return inner
         Next
         Return Nothing
+    End Function
+
+    Private Shared Function FindControls(Of T As Windows.Forms.Control)(parent As Windows.Forms.Control) As List(Of T)
+        Dim found As New List(Of T)
+        For Each child As Windows.Forms.Control In parent.Controls
+            If TypeOf child Is T Then found.Add(DirectCast(child, T))
+            found.AddRange(FindControls(Of T)(child))
+        Next
+        Return found
     End Function
 
     Private Shared Function Named(Of T As Windows.Forms.Control)(parent As Windows.Forms.Control, name As String) As T
@@ -660,6 +689,83 @@ Public Class ScreensScenarioRunner
                       If(ftpRow.Password.Contains("geheim"), " plain", " encrypted") & "," & data.tabMandateExports.Count & " export," &
                       If(data.tabDatevFormat2015Export.Single().ExportPath = exportPath, "path", "lost"))
             SaveAndClose(converter)
+        End Using
+        closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+    ''' <summary>Chooses the entry of a combo box that shows the given text, as a user does.</summary>
+    Private Shared Sub ChooseText(combo As Windows.Forms.ComboBox, text As String)
+        combo.SelectedIndex = combo.Items.Cast(Of Object).ToList.FindIndex(Function(item) combo.GetItemText(item) = text)
+        GetType(Windows.Forms.ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, {EventArgs.Empty})
+        Pump()
+    End Sub
+
+    Private Shared Function FindNode(nodes As Windows.Forms.TreeNodeCollection, text As String) As Windows.Forms.TreeNode
+        For Each node As Windows.Forms.TreeNode In nodes
+            If node.Text = text Then Return node
+            Dim inner = FindNode(node.Nodes, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' A new global rule in its dialog: without a name it is refused; with name, contra account and a sub-rule (field,
+    ''' operator, value chosen in the sub-rule dialog) OK stores it with its text. A second new rule cancelled leaves nothing.
+    ''' </summary>
+    Public Function GlobalRuleDialogs() As String
+        Dim parts As New List(Of String)
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Dim formatID As Integer
+        Using converter = Start(False)
+            Dim rules = converter.GlobalBookingRules
+            Dim data = rules.BaseDataSet
+            formatID = data.tabInvoiceFormats(0).InvoiceFormatIxnoviaID
+            Using dialog As New EM3App.dlgGlobalBookingRules(rules, -1, formatID)
+                dialog.Show()
+                Pump()
+                SyncLock seen
+                    seen.Clear()
+                End SyncLock
+                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                Pump()
+                SyncLock seen
+                    parts.Add("empty:" & If(seen.Count > 0, "refused", "accepted") & If(dialog.Visible, ",still open", ",closed"))
+                End SyncLock
+                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Ware")
+                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxContraAccount"), "4900")
+                Dim ruleID As Integer = data.tabGlobalBookingRules.Last().WholeRuleID
+                Using subRule As New EM3App.dlgAddAndEditSubRule(rules, -1, ruleID, formatID)
+                    subRule.Show()
+                    Pump()
+                    Dim tree = FindControl(Of EM3App.FieldNameTreeView)(subRule)
+                    tree.SelectedNode = FindNode(tree.Nodes, "belegebene.rechnungsnummer")
+                    Pump()
+                    ChooseText(Named(Of Windows.Forms.ComboBox)(subRule, "ComboBoxFieldOperator"), "=")
+                    Enter(Named(Of Windows.Forms.TextBox)(subRule, "TextBoxFieldValue"), "R-1")
+                    Named(Of Windows.Forms.Button)(subRule, "OK_Button").PerformClick()
+                    Pump()
+                End Using
+                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                Pump()
+            End Using
+            Dim rule = data.tabGlobalBookingRules.Single()
+            parts.Add("created:" & rule.WholeRuleName & "," & data.tabBookingSubRules.Count & " subrule," & rules.WholeRuleText(rule.WholeRuleID, False).UserText)
+            Using dialog As New EM3App.dlgGlobalBookingRules(rules, -1, formatID)
+                dialog.Show()
+                Pump()
+                Named(Of Windows.Forms.Button)(dialog, "Cancel_Button").PerformClick()
+                Pump()
+            End Using
+            parts.Add("cancelled:" & data.tabGlobalBookingRules.Count & " rule")
+            SaveAndClose(converter)
+        End Using
+        Using converter = Start(False)
+            Dim data = converter.GlobalBookingRules.BaseDataSet
+            parts.Add("restart:" & String.Join(",", data.tabGlobalBookingRules.Select(Function(r) r.WholeRuleName)) & "," & data.tabBookingSubRules.Count & " subrule")
+            converter.Dispose()
         End Using
         closer.Abort()
         Return String.Join(";", parts)
