@@ -68,7 +68,7 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub GlobalRuleIsCreatedInItsDialogWithASubRule()
-        Xunit.Assert.Equal("empty:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;restart:Ware,1 subrule",
+        Xunit.Assert.Equal("empty:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;trimmode:TrimStart;restart:Ware,1 subrule",
                            Run(NameOf(ScreensScenarioRunner.GlobalRuleDialogs)))
     End Sub
 End Class
@@ -760,6 +760,13 @@ Public Class ScreensScenarioRunner
                 Pump()
             End Using
             parts.Add("cancelled:" & data.tabGlobalBookingRules.Count & " rule")
+            Using format As New EM3App.dlgInvoiceFormat With {.IsActive = True, .Description = "Format", .MergeBookings = True, .VoucherNoTrimMode = EM3App.VoucherNoTrimMode.TrimStart}
+                format.Show()
+                Pump()
+                Named(Of Windows.Forms.Button)(format, "OK_Button").PerformClick()
+                Pump()
+                parts.Add("trimmode:" & format.VoucherNoTrimMode.ToString)
+            End Using
             SaveAndClose(converter)
         End Using
         Using converter = Start(False)
