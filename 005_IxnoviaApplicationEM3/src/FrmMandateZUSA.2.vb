@@ -75,6 +75,8 @@ Partial Friend Class FrmMandateZUSA
         FormsStandards.FormatGrid(DataGridViewZUSA)
         FormsStandards.FormatGrid(DataGridviewBookingSets)
         FormsStandards.SetFormDefaults(Me)
+        ' On Mono a ToolStripTextBox lays out at no width; its text box keeps the designer's width this way.
+        ToolStripTextBoxFilter.TextBox.MinimumSize = New Size(100, 0)
 
         ' _mandateZUSA is ReadOnly, so this constructor is the only place it can be set. It keeps
         ' this logic object for the form's whole lifetime.

@@ -24,6 +24,8 @@ Public Class dlgChooseCreditor
         Text = "Kreditor auswählen"
         FormatGrid(DataGridViewCreditors)
         ToolStrip1.Renderer = CreateToolStripRenderer()
+        ' On Mono a ToolStripTextBox lays out at no width; its text box keeps the designer's width this way.
+        ToolStripTextBoxFilter.TextBox.MinimumSize = New Size(174, 0)
         SetDataBindings()
     End Sub
 

@@ -47,6 +47,9 @@ Friend Class frmVoucher
 		Panel1.Controls.Add(_pdfViewer)
 
 		ToolStripGdViewer.Renderer = FormsStandards.CreateToolStripRenderer()
+		' On Mono a ToolStripTextBox lays out at no width; the page boxes keep the designer's width this way.
+		ToolStripTextBoxCurrentPageNo.TextBox.MinimumSize = New Size(40, 0)
+		ToolStripTextBoxPageCount.TextBox.MinimumSize = New Size(40, 0)
 
         ' _pdfViewer is not declared WithEvents, so the handler is attached by hand and removed
         ' again in FormClosing.
