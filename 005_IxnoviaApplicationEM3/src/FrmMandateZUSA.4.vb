@@ -222,6 +222,7 @@ Partial Friend Class FrmMandateZUSA
         If mySelectedDGRows.Any = False Then Exit Sub
         Try
             Dim voucherPath As String = VoucherImageViewer.GetVoucherPath(_mandateZUSA.Parent.MandateSettings.ArchivePath, CType(mySelectedDGRows.First.Cells("InvoiceID").Value, Integer), _mandateZUSA.Parent.InvoiceDataSet)
+            If voucherPath = "" Then Throw New FileNotFoundException("Zur ausgewählten Rechnung gibt es keinen Beleg.")
             Using saveDialog As New SaveFileDialog With {.FileName = Path.GetFileName(voucherPath), .Filter = "Beleg|*" & Path.GetExtension(voucherPath)}
                 If saveDialog.ShowDialog() = DialogResult.OK Then File.Copy(voucherPath, saveDialog.FileName, True)
             End Using
