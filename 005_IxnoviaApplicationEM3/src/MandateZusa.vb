@@ -456,7 +456,7 @@ Friend Class MandateZusa
                             importSuccess = False
                         Else
                             importResult = ImportInvoicesFromWorkFolder()
-                            importSuccess = importResult.Success
+                            importSuccess = importSuccess AndAlso importResult.Success
                             result.InvoicesImported += importResult.ImportedCount
                             If DateTime.Compare(importResult.InvoiceDateFrom, result.InvoiceDateFrom) < 0 Then result.InvoiceDateFrom = importResult.InvoiceDateFrom
                             If DateTime.Compare(importResult.InvoiceDateTo, result.InvoiceDateTo) > 0 Then result.InvoiceDateTo = importResult.InvoiceDateTo
@@ -467,7 +467,7 @@ Friend Class MandateZusa
                             importSuccess = False
                         Else
                             importResult = ImportInvoicesFromWorkFolder()
-                            importSuccess = importResult.Success
+                            importSuccess = importSuccess AndAlso importResult.Success
                             result.InvoicesImported += importResult.ImportedCount
                             If DateTime.Compare(importResult.InvoiceDateFrom, result.InvoiceDateFrom) < 0 Then result.InvoiceDateFrom = importResult.InvoiceDateFrom
                             If DateTime.Compare(importResult.InvoiceDateTo, result.InvoiceDateTo) > 0 Then result.InvoiceDateTo = importResult.InvoiceDateTo
@@ -478,7 +478,7 @@ Friend Class MandateZusa
                             importSuccess = False
                         Else
                             importResult = ImportInvoicesFromWorkFolder()
-                            importSuccess = importResult.Success
+                            importSuccess = importSuccess AndAlso importResult.Success
                             result.InvoicesImported += importResult.ImportedCount
                             If DateTime.Compare(importResult.InvoiceDateFrom, result.InvoiceDateFrom) < 0 Then result.InvoiceDateFrom = importResult.InvoiceDateFrom
                             If DateTime.Compare(importResult.InvoiceDateTo, result.InvoiceDateTo) > 0 Then result.InvoiceDateTo = importResult.InvoiceDateTo
@@ -489,7 +489,7 @@ Friend Class MandateZusa
                             importSuccess = False
                         Else
                             importResult = ImportInvoicesFromWorkFolder()
-                            importSuccess = importResult.Success
+                            importSuccess = importSuccess AndAlso importResult.Success
                             result.InvoicesImported += importResult.ImportedCount
                             If DateTime.Compare(importResult.InvoiceDateFrom, result.InvoiceDateFrom) < 0 Then result.InvoiceDateFrom = importResult.InvoiceDateFrom
                             If DateTime.Compare(importResult.InvoiceDateTo, result.InvoiceDateTo) > 0 Then result.InvoiceDateTo = importResult.InvoiceDateTo
@@ -500,7 +500,7 @@ Friend Class MandateZusa
                             importSuccess = False
                         Else
                             importResult = ImportInvoicesFromWorkFolder()
-                            importSuccess = importResult.Success
+                            importSuccess = importSuccess AndAlso importResult.Success
                             result.InvoicesImported += importResult.ImportedCount
                             If DateTime.Compare(importResult.InvoiceDateFrom, result.InvoiceDateFrom) < 0 Then result.InvoiceDateFrom = importResult.InvoiceDateFrom
                             If DateTime.Compare(importResult.InvoiceDateTo, result.InvoiceDateTo) > 0 Then result.InvoiceDateTo = importResult.InvoiceDateTo

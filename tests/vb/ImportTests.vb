@@ -28,9 +28,9 @@ Public Class ImportTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub FtpImportWithWrongPasswordOrUnreachableServerFailsAndImportsNothing()
+    Public Sub FtpImportWithWrongPasswordOrUnreachableServerImportsNothingAndFailsTheWholeImport()
         Xunit.Assert.Equal("failed=0;rows=;server=RE-5.pdf;log=Fehler beim Import aus FTP,HostName: 127.0.0.1,Authentication failed|" &
-                           "failed=0;rows=;log=Fehler beim Import aus FTP,Es konnte keine Verbindung",
+                           "failed=1;rows=RE-6:10:Burger King Europe GmbH;log=Fehler beim Import aus FTP,Es konnte keine Verbindung",
                            RunScenario(NameOf(ImportScenarioRunner.FtpImportFails)))
     End Sub
 
@@ -48,6 +48,12 @@ Public Class ImportTests
                            "log=Import aus IMAP,Anzahl heruntergeladene Dateien: 3,Die Datei wird als unbekannt abgebildet.;unknown=3:Das Rechnungsformat konnte nicht erkannt werden.;" &
                            "INBOX=;Erledigt=Lieferschein,Rechnung 8;Ungeklärt=Vertrag",
                            RunScenario(NameOf(ImportScenarioRunner.ImapImport)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ExchangeOnlineImportWithoutTheSignInServiceShowsItsMessageAndFetchesNothing()
+        Xunit.Assert.Equal("ok=0;rows=;messages=(310);log=Import aus Exchange-Online,Anzahl heruntergeladene Dateien: 0",
+                           RunScenario(NameOf(ImportScenarioRunner.ExchangeOnlineImport)))
     End Sub
 
     <Xunit.Fact>
@@ -360,6 +366,10 @@ Public Class ImportScenarioRunner
             StopServer(server)
         End Try
         _session.DataSet.tabFtpImportSettings(0).Password = EM3App.Universal.Encrypt("geheim")
+        ' A folder import after the failed one still imports; the import as a whole has failed.
+        Dim folder = NewFolder("Eingang")
+        WriteInvoice(folder, "RE-6")
+        _session.DataSet.tabDirectoryImportSettings.AddtabDirectoryImportSettingsRow(AddImport(EM3App.MandateImportTypes.VouchersFromDirectory), folder)
         Dim unreachable = String.Join(";", {Import(), Rows(), LogHas("Fehler beim Import aus FTP", "Es konnte keine Verbindung")})
         Return wrong & "|" & unreachable
     End Function
@@ -433,6 +443,43 @@ Public Class ImportScenarioRunner
         Next
         message.Body = body.ToMessageBody()
         Return message
+    End Function
+
+    Public Function ExchangeOnlineImport() As String
+        ' MSAL needs Microsoft's sign-in service for the token, which cannot be reached here: the import shows message
+        ' 310 with MSAL's reason, as a user answers it with OK, and fetches nothing.
+        Dim shown As New List(Of String)
+        Dim closer As New Threading.Thread(
+            Sub()
+                Do
+                    Threading.Thread.Sleep(300)
+                    Try
+                        For Each form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+                            Dim f = form
+                            If f.GetType().Name.Contains("MessageBox") Then f.BeginInvoke(New Windows.Forms.MethodInvoker(Sub()
+                                                                                                                          SyncLock shown
+                                                                                                                              shown.Add(f.Text)
+                                                                                                                          End SyncLock
+                                                                                                                          f.Close()
+                                                                                                                      End Sub))
+                        Next
+                    Catch ex As InvalidOperationException
+                    End Try
+                Loop
+            End Sub) With {.IsBackground = True}
+        closer.Start()
+        Try
+            _session.DataSet.tabExchangeOnlineImportSettings.AddtabExchangeOnlineImportSettingsRow(AddImport(EM3App.MandateImportTypes.VouchersFromExchangeOnline),
+                "127.0.0.1", FreePort(), "00000000-0000-0000-0000-000000000001", "00000000-0000-0000-0000-000000000002", "rechnungen@example.com")
+            Dim parts As New List(Of String) From {Import(), Rows()}
+            SyncLock shown
+                parts.Add("messages=" & String.Join(",", shown.Select(Function(t) t.Substring(t.LastIndexOf("("c)))))
+            End SyncLock
+            parts.Add(LogHas("Import aus Exchange-Online", "Anzahl heruntergeladene Dateien: 0"))
+            Return String.Join(";", parts)
+        Finally
+            closer.Abort()
+        End Try
     End Function
 
     Public Function PriretroImport() As String
