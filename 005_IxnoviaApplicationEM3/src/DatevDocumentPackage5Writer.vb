@@ -296,7 +296,7 @@ Friend Class DatevDocumentPackage5Writer
 
         End If
 
-        invoice = New Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.FactoryInvoice(Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.FactoryInvoice.InvoiceType.NONE,
+        invoice = New Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.FactoryInvoice(Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0.FactoryInvoice.InvoiceType.Incoming,
                                                                                  headerInfo,
                                                                                  footerInfo,
                                                                                  invoiceParty,

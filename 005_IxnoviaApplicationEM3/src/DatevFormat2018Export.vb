@@ -278,7 +278,13 @@ Public Class DatevFormat2018Export
                 Dim zipFile As String = System.IO.Path.Combine(exportRow.ExportPath, _session.MandateSettings.MandateSettingsRow.MandateNo.ToString() & "_" & Format(bookingExportResult.FirstBookingPeriod, "MMyyyy") & "_" & Format(bookingExportResult.LastBookingPeriod, "MMyyyy") & ".zip")
                 ' CreateFromDirectory packs the whole content of the export path, not only the
                 ' files written by this run.
-                System.IO.Compression.ZipFile.CreateFromDirectory(exportRow.ExportPath, zipFile)
+                ' The zip is built in the temp folder and moved in: built inside the folder it packs, it
+                ' would be read while it is written. It holds the booking files, so it is one of the
+                ' exported files that the billing check removes.
+                Dim zipTemp As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".zip")
+                System.IO.Compression.ZipFile.CreateFromDirectory(exportRow.ExportPath, zipTemp)
+                System.IO.File.Move(zipTemp, zipFile)
+                bookingExportResult.ExportedFiles.Add(zipFile)
 
                 For Each currentZusa In zusaRows
                     Dim currentZusaToUpdate = currentZusa

@@ -183,9 +183,9 @@ Friend Class DatevLoad
 
 	Private Sub ArchivDatevLogsFiles(uploadProtFileName As String, importProtFileName As String)
 		If uploadProtFileName.Length > 0 And importProtFileName.Length > 0 Then
-			' ArchivePath is joined without a separator, so it must end with a backslash.
-			' Month and day have no leading zeros.
-			Dim datevLogsPath As String = _session.MandateSettings.ArchivePath & "Archiv\" & "DatevLogs\ " & Now.Year.ToString() & "\" & Now.Month.ToString() & "\" & Now.Day.ToString() & "\" & Format(Now, "HH_mm_ss")
+			' The logs go to <archive>\DatevLogs\<year>\<month>\<day>\<time> (ArchivePath is the
+			' mandate's Archiv folder, without a trailing separator). Month and day have no leading zeros.
+			Dim datevLogsPath As String = _session.MandateSettings.ArchivePath & "\" & "DatevLogs\" & Now.Year.ToString() & "\" & Now.Month.ToString() & "\" & Now.Day.ToString() & "\" & Format(Now, "HH_mm_ss")
 
 			If Not IO.Directory.Exists(datevLogsPath) Then
 				IO.Directory.CreateDirectory(datevLogsPath)

@@ -13,7 +13,7 @@ namespace EM3.CS.Tests
 {
     /// <summary>
     /// The DATEV XML document package 5.0 (006) as the program's DatevDocumentPackage5Writer fills it: supplier
-    /// invoices of type NONE, voucher types BUCHUNGSVORLAGE (invoice) and GUTSCHRIFT (credit note).
+    /// invoices of type Incoming, voucher types BUCHUNGSVORLAGE (invoice) and GUTSCHRIFT (credit note).
     /// </summary>
     public class DatevXmlFactory5Tests
     {
@@ -29,7 +29,7 @@ namespace EM3.CS.Tests
             var supplier = new FactoryInvoice.SupplierParty("Lieferant GmbH", "10115", "Berlin") { AccountNo = 70001, VatID = "DE123456789" };
             var item = new FactoryInvoice.InvoiceItem("Ware", 1m, new List<FactoryInvoice.PriceLineAmount> { new FactoryInvoice.PriceLineAmount(19m) { GrossAmount = itemGross } });
             item.AccountingInfos = new List<FactoryInvoice.AccountingInfo> { new FactoryInvoice.AccountingInfo("Wareneingang") { Account = 3400, BUCode = 9 } };
-            var invoice = new FactoryInvoice(FactoryInvoice.InvoiceType.None, header, footer, new FactoryInvoice.InvoiceParty("Filiale 1", "20095", "Hamburg"),
+            var invoice = new FactoryInvoice(FactoryInvoice.InvoiceType.Incoming, header, footer, new FactoryInvoice.InvoiceParty("Filiale 1", "20095", "Hamburg"),
                                              supplier, new List<FactoryInvoice.InvoiceItem> { item }, false);
             invoice.Files = new List<FactoryFile> { new FactoryFile(voucher) };
             return invoice;
@@ -107,7 +107,7 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
-        public void ValidationRefusesEmptyNumberMissingTypeAndItemsNotMatchingTheTotal()
+        public void ValidationRefusesEmptyNumberMissingTypesAndItemsNotMatchingTheTotal()
         {
             InPackageFolders((vouchers, work, target) =>
             {
@@ -116,6 +116,9 @@ namespace EM3.CS.Tests
                 Assert.StartsWith("Die Rechnungsnummer muss angegeben werden", empty.Message);
                 Assert.Throws<DatevXMLFactory.DatevXMLValidationFailedException>(
                     () => new FactoryInvoice.HeaderInfo("R1", DateTime.Today, FactoryInvoice.HeaderInfo.InvoiceType.None, DateTime.Today));
+                var header = new FactoryInvoice.HeaderInfo("R1", DateTime.Today, FactoryInvoice.HeaderInfo.InvoiceType.BUCHUNGSVORLAGE, DateTime.Today);
+                Assert.Throws<DatevXMLFactory.DatevXMLValidationFailedException>(
+                    () => new FactoryInvoice(FactoryInvoice.InvoiceType.None, header, null, null, null, null, false));
 
                 string voucher = Path.Combine(vouchers, "R2.pdf"); File.WriteAllText(voucher, "%PDF");
                 var invoices = new List<FactoryInvoice> { NewInvoice("R2", FactoryInvoice.HeaderInfo.InvoiceType.BUCHUNGSVORLAGE, 100m, 119m, voucher) };

@@ -46,8 +46,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
         {
             if (invoiceType == InvoiceType.None)
             {
-                // The program passes NONE for its supplier invoices (the 3.0 factory calls them Beleginfo): they are incoming.
-                invoiceType = InvoiceType.Incoming;
+                throw new DatevXMLValidationFailedException(Properties.Resources.InvoiceTypeNoneMessage);
             }
             if (headerInfo == null)
             {
