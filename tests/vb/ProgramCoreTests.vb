@@ -211,8 +211,21 @@ Public NotInheritable Class ProgramScenarios
     Private ReadOnly _domain As AppDomain
     Private ReadOnly _xvfb As Process = Nothing
     Private ReadOnly _oldDisplay As String = Environment.GetEnvironmentVariable("DISPLAY")
+    Private ReadOnly _registryLock As IO.FileStream
 
     Public Sub New()
+        ' The data folder goes through the user's registry, which all test runs on this machine share: one
+        ' ProgramScenarios at a time (a lock on a file of the temporary folder, held until Dispose).
+        _registryLock = New IO.FileStream(IO.Path.Combine(IO.Path.GetTempPath(), "em3-program-scenarios.lock"), IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+        Dim waitUntil As Date = Now.AddMinutes(10)
+        Do
+            Try
+                _registryLock.Lock(0, 1)
+                Exit Do
+            Catch ex As IO.IOException When Now < waitUntil
+                Threading.Thread.Sleep(200)
+            End Try
+        Loop
         If String.IsNullOrEmpty(_oldDisplay) Then
             Dim number As Integer = 90 + New Random().Next(0, 400)
             Do While IO.File.Exists("/tmp/.X11-unix/X" & number) OrElse IO.File.Exists("/tmp/.X" & number & "-lock")
@@ -244,6 +257,8 @@ Public NotInheritable Class ProgramScenarios
             _xvfb.WaitForExit()
             Environment.SetEnvironmentVariable("DISPLAY", _oldDisplay)
         End If
+        _registryLock.Unlock(0, 1)
+        _registryLock.Dispose()
     End Sub
 End Class
 
@@ -256,6 +271,9 @@ Public Class ProgramScenarioRunner
     Public Function Run(scenario As String) As String
         Dim dataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "em3-data-" & Guid.NewGuid().ToString("N"))
         Dim oldDataPath As Object = SetDataPath(dataFolder)
+        ' A message box nobody expects would wait for ever: it is closed, so the scenario fails instead.
+        Dim closer As New Threading.Thread(AddressOf CloseMessageBoxes) With {.IsBackground = True}
+        closer.Start()
         Try
             Select Case scenario
                 Case NameOf(NewMandateAndDelete) : Return NewMandateAndDelete(dataFolder)
@@ -368,8 +386,6 @@ Public Class ProgramScenarioRunner
         SetVersion(IO.Path.Combine(dataFolder, "EM3-DataBase.xml"), "26.3.2")
         SetVersion(mandateFile, "26.3.2")
 
-        Dim closer As New Threading.Thread(AddressOf CloseMessageBoxes) With {.IsBackground = True}
-        closer.Start()
         Dim mandateCount As Integer
         Using converter As New EM3App.Converter()
             converter.Init()
@@ -393,7 +409,7 @@ Public Class ProgramScenarioRunner
         Return data.Tables("tabDataBaseVersion").Rows(0)("Version").ToString
     End Function
 
-    ''' <summary>Answers the message boxes the update shows (its closing message) as a user would, with OK.</summary>
+    ''' <summary>Answers the message boxes a scenario shows (the update's closing message) as a user would, with OK.</summary>
     Private Shared Sub CloseMessageBoxes()
         Do
             Threading.Thread.Sleep(300)
