@@ -413,7 +413,12 @@ Public Class Main
             If TypeOf (ctl) Is Form Then
                 Dim frm As Form = DirectCast(ctl, Form)
                 frm.Hide()
-                Me.SplitContainer1.Panel2.Controls.Remove(frm)
+                Try
+                    Me.SplitContainer1.Panel2.Controls.Remove(frm)
+                Catch ex As NullReferenceException
+                    ' Mono: the form is already removed when its pending validation (the tree of a ZUSA node does not
+                    ' validate) is cleaned up on the wrong container and fails; the form must still be replaced.
+                End Try
             End If
         Next
     End Sub

@@ -25,6 +25,8 @@ Public Class frmCreditors
         ToolStripButtonDeleteCreditor.Image = GUI.Resources.Images32.Delete
         ToolStripButtonImportCreditors.Image = GUI.Resources.Images32.ImportB
         ToolStripButtonExcelExport.Image = GUI.Resources.Images32.Excel
+        ' On Mono a ToolStripTextBox lays out at no width; its text box keeps the designer's width this way.
+        ToolStripTextBoxFilter.TextBox.MinimumSize = New Size(150, 0)
 
 
         FormatGrid(DataGridViewCreditors)

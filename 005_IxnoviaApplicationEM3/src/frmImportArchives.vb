@@ -38,6 +38,8 @@ Public Class frmImportArchives
         ' Set after InitializeComponent so these images replace the ones the designer assigned.
         ToolStripButtonExport.Image = GUI.Resources.Images32.ExportB
         ToolStripButtonDeleteFilter.Image = GUI.Resources.Images32.RemoveFilter
+        ' On Mono a ToolStripTextBox lays out at no width; its text box keeps the designer's width this way.
+        ToolStripTextBoxFilter.TextBox.MinimumSize = New Size(100, 0)
 
         FormsStandards.FormatGrid(DataGridViewArchives)
         FormsStandards.FormatGrid(DataGridViewElements)
