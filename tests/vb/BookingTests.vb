@@ -79,6 +79,8 @@ Public Class BookingScenarioRunner
         Dim basePath As String = IO.Path.Combine(dataFolder, "Mandant")
         IO.Directory.CreateDirectory(IO.Path.Combine(basePath, "Work"))
         _session.MandateSettings.MandateSettingsRow.BasePath = basePath
+        _session.MandateSettings.MandateSettingsRow.CreditorAccountFrom = 70000
+        _session.MandateSettings.MandateSettingsRow.CreditorAccountTo = 99999
         Dim ds = _session.DataSet
         ds.tabCreditors.AddtabCreditorsRow("Frischdienst GmbH", 70001, "DE111111111", 0, "")
         ds.tabCreditors.AddtabCreditorsRow("Getränke Nord", 70002, "DE222222222", 0, "")
@@ -89,7 +91,7 @@ Public Class BookingScenarioRunner
 
         ' Global: the default rule of the format (no sub-rules), lowest priority.
         _converter.DataSet.tabGlobalBookingRules.AddtabGlobalBookingRulesRow("Standard", 0, 0, "", "Gutschrift <Kreditorname>", "", False, TypeId, 1, 2024,
-                                                                            0, Date.Today, "", 1, "", True, True, 0, True, "<Kreditornummer>", "3200")
+                                                                            0, Date.Today, "", 1, "", True, True, -1, True, "<Kreditornummer>", "3200")
         ' Mandate: one rule per tax rate of a group sum, for one supplier only.
         AddMandateRule("Wareneinkauf 19 %", "19", "3400", 9)
         AddMandateRule("Wareneinkauf 7 %", "7", "3300", 8)
@@ -99,8 +101,9 @@ Public Class BookingScenarioRunner
 
     Private Sub AddMandateRule(name As String, taxRate As String, account As String, bookingKey As Integer)
         Dim ds = _session.DataSet
-        Dim rule = ds.tabMandateBookingRules.AddtabMandateBookingRulesRow(name, 0, bookingKey, "", "<Kreditorname> " & taxRate & " %", "", False, TypeId, 1, 2024,
-                                                                          0, Date.Today, "", 2, "", True, True, 0, True, "<Kreditornummer>", account)
+        Dim ruleText = $"gruppenebene.steuersatz der summe = '{taxRate}' und belegebene.lieferantenname enthaelt 'Getränke'"
+        Dim rule = ds.tabMandateBookingRules.AddtabMandateBookingRulesRow(name, 0, bookingKey, "", "<Kreditorname> " & taxRate & " %", ruleText, False, TypeId, 1, 2024,
+                                                                          0, Date.Today, "", 2, "", True, True, -1, True, "<Kreditornummer>", account)
         ds.tabMandateBookingSubRules.AddtabMandateBookingSubRulesRow(rule, "Satz", 1, "Kein", "Keine", "=", taxRate, "Keine", "gruppenebene.steuersatz der summe")
         ds.tabMandateBookingSubRules.AddtabMandateBookingSubRulesRow(rule, "Lieferant", 2, "und", "Keine", "enthaelt", "Getränke", "Keine", "belegebene.lieferantenname")
     End Sub
@@ -163,6 +166,7 @@ Public Class BookingScenarioRunner
         Dim credit = AddInvoice("F-1", "Frischdienst GmbH", Global.EM3.V2.Base.VoucherTypeEnum.Gutschrift, 19D, -59.5D)
 
         Dim result = _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks, credit})
+        _session.MandateZusa.ValidateInvoiceBookings(result.BookedInvoices)
 
         Return String.Join(";", {drinks, credit}.Select(Function(id) $"{_session.InvoiceDataSet.tabZUSA.FindByInvoiceID(id).InvoiceNo} status={Status(id)}:" &
                                                         String.Join("|", Sets(id).Select(AddressOf Describe)))) &
