@@ -11,22 +11,8 @@ Public Class InvoiceLayouts2Tests
     ''' <summary>Writes the pages with PdfTestHelper. Its Helvetica writes no umlauts and no €, so a layout that needs
     ''' them is written the same way with DejaVu Sans (Debian fonts-dejavu-core, as the 005 report uses).</summary>
     Private Shared Function WritePdf(fileName As String, ParamArray pages As PdfTestHelper.TextLine()()) As String
-        If pages.All(Function(p) p.All(Function(t) t.Text.All(Function(c) AscW(c) < 128))) Then
-            Return PdfTestHelper.WritePdf(fileName, pages)
-        End If
-        Dim builder As New UglyToad.PdfPig.Writer.PdfDocumentBuilder()
-        Dim font = builder.AddTrueTypeFont(IO.File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf"))
-        For Each lines In pages
-            Dim page = builder.AddPage(UglyToad.PdfPig.Content.PageSize.A4)
-            For Each t In lines
-                page.AddText(t.Text, 9, New UglyToad.PdfPig.Core.PdfPoint(t.X, page.PageSize.Height - t.Y), font)
-            Next
-        Next
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
-        Dim path = IO.Path.Combine(folder, fileName)
-        IO.File.WriteAllBytes(path, builder.Build())
-        Return path
+        Dim umlauts = Not pages.All(Function(p) p.All(Function(t) t.Text.All(Function(c) AscW(c) < 128)))
+        Return PdfTestHelper.WritePdf(fileName, umlauts, 0, 9, pages)
     End Function
 
     ''' <summary>Writes the invoice, identifies its parser among the active ones and converts it into a new dataset.

@@ -42,20 +42,7 @@ Public Class InvoiceLayoutsATests
     ''' page, in DejaVu Sans (Debian fonts-dejavu-core).
     ''' </summary>
     Private Shared Function WriteGermanPdf(fileName As String, ParamArray pages As PdfTestHelper.TextLine()()) As String
-        Dim builder As New UglyToad.PdfPig.Writer.PdfDocumentBuilder()
-        Dim font = builder.AddTrueTypeFont(IO.File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf"))
-        For Each lines In pages
-            Dim page = builder.AddPage(UglyToad.PdfPig.Content.PageSize.A4)
-            Dim height = page.PageSize.Height
-            For Each l In lines
-                page.AddText(l.Text, 9, New UglyToad.PdfPig.Core.PdfPoint(l.X, height - l.Y), font)
-            Next
-        Next
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
-        Dim path = IO.Path.Combine(folder, fileName)
-        IO.File.WriteAllBytes(path, builder.Build())
-        Return path
+        Return PdfTestHelper.WritePdf(fileName, True, 0, 9, pages)
     End Function
 
     <Xunit.Fact>

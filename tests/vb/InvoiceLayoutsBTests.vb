@@ -12,18 +12,7 @@ Public Class InvoiceLayoutsBTests
     ''' columns are narrower or wider than PdfTestHelper's A4 page in 9 points allows, or whose words carry umlauts, which
     ''' the standard fonts cannot write (then DejaVu Sans, embedded).</summary>
     Private Shared Function WritePdf(fileName As String, width As Double, fontSize As Double, umlauts As Boolean, ParamArray lines As PdfTestHelper.TextLine()) As String
-        Dim builder As New UglyToad.PdfPig.Writer.PdfDocumentBuilder()
-        Dim font = If(umlauts, builder.AddTrueTypeFont(IO.File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf")),
-                      builder.AddStandard14Font(UglyToad.PdfPig.Fonts.Standard14Fonts.Standard14Font.Helvetica))
-        Dim page = builder.AddPage(width, 842)
-        For Each word In lines
-            page.AddText(word.Text, fontSize, New UglyToad.PdfPig.Core.PdfPoint(word.X, 842 - word.Y), font)
-        Next
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
-        Dim path = IO.Path.Combine(folder, fileName)
-        IO.File.WriteAllBytes(path, builder.Build())
-        Return path
+        Return PdfTestHelper.WritePdf(fileName, umlauts, width, fontSize, lines)
     End Function
 
     ''' <summary>Identifies the parser of the PDF and converts the invoice into a new dataset.</summary>

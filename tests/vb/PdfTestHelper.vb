@@ -22,13 +22,20 @@ Public Class PdfTestHelper
 
     ''' <summary>Writes the pages to a new PDF file in a temporary folder and returns its path.</summary>
     Public Shared Function WritePdf(fileName As String, ParamArray pages As TextLine()()) As String
+        Return WritePdf(fileName, False, 0, 9, pages)
+    End Function
+
+    ''' <summary>As WritePdf, with the words in DejaVu Sans (Debian fonts-dejavu-core, embedded) where unicode is set, for
+    ''' umlauts and "€", which Helvetica cannot write; pages pageWidth points wide (0: A4), words in fontSize points.</summary>
+    Public Shared Function WritePdf(fileName As String, unicode As Boolean, pageWidth As Double, fontSize As Double, ParamArray pages As TextLine()()) As String
         Dim builder As New PdfDocumentBuilder()
-        Dim font = builder.AddStandard14Font(Standard14Font.Helvetica)
+        Dim font = If(unicode, builder.AddTrueTypeFont(IO.File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf")),
+                      builder.AddStandard14Font(Standard14Font.Helvetica))
         For Each lines In pages
-            Dim page = builder.AddPage(PageSize.A4)
+            Dim page = If(pageWidth > 0, builder.AddPage(pageWidth, 842), builder.AddPage(PageSize.A4))
             Dim height = page.PageSize.Height
             For Each l In lines
-                page.AddText(l.Text, 9, New PdfPoint(l.X, height - l.Y), font)
+                page.AddText(l.Text, fontSize, New PdfPoint(l.X, height - l.Y), font)
             Next
         Next
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "em3-pdf-" & Guid.NewGuid().ToString("N"))
