@@ -87,14 +87,14 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
-        public void GetTable_TakesTheLinesBetweenHeaderAndFooterThatMeetTheColumnRequirements()
+        public void GetTable_TakesTheLinesBetweenHeaderAndFooterIntoTheirColumns()
         {
             var pdf = PdfTestFiles.WriteWords(Path.Combine(_folder, "items.pdf"), new[]
             {
                 (50.0, 100.0, "Artikel"), (200.0, 100.0, "Menge"), (300.0, 100.0, "Preis"),
                 (50.0, 120.0, "Cola"), (200.0, 120.0, "2"), (300.0, 120.0, "3,80"),
                 (50.0, 140.0, "Pfand"), (300.0, 140.0, "0,50"),
-                (50.0, 160.0, "Fanta"), (200.0, 160.0, "1"), (300.0, 160.0, "frei"),
+                (50.0, 160.0, "Fanta"), (200.0, 160.0, "1"), (300.0, 160.0, "frei"), (380.0, 160.0, "Aktionsware"),
                 (50.0, 180.0, "Wasser"), (200.0, 180.0, "6"), (300.0, 180.0, "4,20"),
                 (50.0, 200.0, "Summe"), (100.0, 200.0, "netto"), (300.0, 200.0, "8,50")
             });
@@ -111,13 +111,14 @@ namespace EM3.CS.Tests
                 {
                     new TableColumnDescription("Artikel", 40, 190, TableColumnDescription.ColumnValueRequirements.NoNumber),
                     new TableColumnDescription("Menge", 190, 290, TableColumnDescription.ColumnValueRequirements.Mandatory),
-                    new TableColumnDescription("Preis", 290, 400, TableColumnDescription.ColumnValueRequirements.NumericalOnly)
+                    new TableColumnDescription("Preis", 290, 380, TableColumnDescription.ColumnValueRequirements.NumericalOnly),
+                    new TableColumnDescription("Hinweis", 370, 400, TableColumnDescription.ColumnValueRequirements.StartsInColumn)
                 });
 
             var table = Read(pdf).GetTable(description);
 
-            // "Pfand" has no Menge (a mandatory column): no row
-            Assert.Equal(new[] { "Cola|2|3,80", "Fanta|1|frei", "Wasser|6|4,20" },
+            // a cell needs its words within the column, or only their start for StartsInColumn; an empty cell is left out
+            Assert.Equal(new[] { "Cola|2|3,80", "Pfand|0,50", "Fanta|1|frei|Aktionsware", "Wasser|6|4,20" },
                 table.Rows.Select(r => string.Join("|", r.TableCells.Select(c => c.CellValue))).ToArray());
         }
 

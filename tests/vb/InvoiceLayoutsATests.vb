@@ -347,7 +347,7 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(100D, item.TotalPriceGross)
     End Sub
 
-    <Xunit.Fact(Skip:="AirLiquide stays out: its position start rows leave a Mandatory column empty, and 009 takes a line as a table row only with a value there (as Lieferando needs)")>
+    <Xunit.Fact>
     Public Sub AirLiquide_InvoiceIsImported()
         Dim pdf = WriteGermanPdf("airliquide.pdf", {
             Line(30, 30, "Rechnung"), Line(80, 30, ":"), Line(90, 30, "4711"), Line(150, 30, "Datum"), Line(190, 30, ":"), Line(200, 30, "15.03.2024"),

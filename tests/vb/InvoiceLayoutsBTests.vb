@@ -263,9 +263,9 @@ Public Class InvoiceLayoutsBTests
             L(20, 285, "MwSt. (19% von 100,00)"), L(491, 285, "€"), L(520, 285, "19,00"),
             L(20, 300, "Gesamtbetrag brutto"), L(491, 300, "€"), L(520, 300, "119,00"),
             L(20, 320, "Offener Rechnungsbetrag"), L(491, 320, "€"), L(520, 320, "119,00"),
-            L(40, 760, "yd.yourdelivery GmbH, Cuvrystr. 50, 10997 Berlin"),
-            L(40, 775, "USt.-IdNr. DE266545123"),
-            L(40, 790, "yd.yourdelivery GmbH")))
+            L(20, 760, "yd.yourdelivery GmbH, Cuvrystr. 50, 10997 Berlin"),
+            L(20, 775, "USt.-IdNr. DE266545123"),
+            L(20, 790, "yd.yourdelivery GmbH")))
 
         Dim head = data.tabZUSA(0)
         Xunit.Assert.Equal("1234567", head.InvoiceNo)

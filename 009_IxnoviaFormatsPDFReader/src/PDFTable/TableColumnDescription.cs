@@ -28,19 +28,11 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			OnlyDefinedValues = WithinColumn, NoOtherColumnContentAllowed = WithinColumn,
 
 			/// <summary>
-			/// Cell contents must be within column bounds, and a line is a table row only when this column has a value.
+			/// Cell contents must be within column bounds; the parsers expect a value, a number or a text here (names the parsers use).
 			/// </summary>
-			Mandatory = 2, MustContainValue = Mandatory, MustContainValues = Mandatory, Required = Mandatory, ValueRequired = Mandatory, ValueNeedsToHaveChars = Mandatory,
-
-			/// <summary>
-			/// Cell contents must be within column bounds; the parsers expect a number here (names the parsers use).
-			/// </summary>
-			NumericalOnly = 3, NumericalsOnly = NumericalOnly, Numeric_Zahl = NumericalOnly,
-
-			/// <summary>
-			/// Cell contents must be within column bounds; the parsers expect a text here (names the parsers use).
-			/// </summary>
-			NoNumber = 4, MustContainNotNumericals = NoNumber, TextExpected = NoNumber
+			Mandatory = WithinColumn, MustContainValue = WithinColumn, MustContainValues = WithinColumn, Required = WithinColumn, ValueRequired = WithinColumn,
+			ValueNeedsToHaveChars = WithinColumn, NumericalOnly = WithinColumn, NumericalsOnly = WithinColumn, Numeric_Zahl = WithinColumn,
+			NoNumber = WithinColumn, MustContainNotNumericals = WithinColumn, TextExpected = WithinColumn
 		}
 
 		/// <summary>

@@ -442,7 +442,7 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 						TableColumn CurrentTableColumn = columnDescription;
 						List<PDFLineItem> LPDFLineItem = null;
 
-						if (columnDescription.ColumnValueRequirement != TableColumnDescription.ColumnValueRequirements.StartsInColumn)
+						if (columnDescription.ColumnValueRequirement == TableColumnDescription.ColumnValueRequirements.WithinColumn)
 						{
 							LPDFLineItem = l.Items.Where(CurrentLineItem => CurrentLineItem.LeftBound >= columnDescription.LeftBound && CurrentLineItem.RightBound <= columnDescription.RightBound).OrderBy(CurrentLineItem => CurrentLineItem.LeftBound).ToList();
 						}
@@ -460,11 +460,7 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 							tableRow.TableCells.Add(CurrentTableCell);
 						}
 						
-						if (!this.IsColumnValueAccepted(columnDescription.ColumnValueRequirement, LPDFLineItem))
-						{
-							tableRow.TableCells.Clear();
-							break;
-						}
+						
 					}
 
 					if (tableRow.TableCells != null && tableRow.TableCells.Count > 0)
@@ -482,20 +478,6 @@ namespace Ixnovia.Formats.PDF.Reader.PDFTable
 			}
 
 			return rows;
-		}
-
-		// Checks the value of a column against its requirement: a mandatory column needs a value.
-		private bool IsColumnValueAccepted(TableColumnDescription.ColumnValueRequirements requirement, List<PDFLineItem> items)
-		{
-			string value = items == null ? "" : string.Join(" ", items.Select(item => item.Text)).Trim();
-
-			switch (requirement)
-			{
-				case TableColumnDescription.ColumnValueRequirements.Mandatory:
-					return value.Length > 0;
-				default:
-					return true;
-			}
 		}
 	}
 }
