@@ -722,7 +722,7 @@ Public Class ScreensScenarioRunner
         Using converter = Start(False)
             Dim rules = converter.GlobalBookingRules
             Dim data = rules.BaseDataSet
-            formatID = data.tabInvoiceFormats(0).InvoiceFormatIxnoviaID
+            formatID = 1 ' MeyerQS, whose fields include the invoice number
             Using dialog As New EM3App.dlgGlobalBookingRules(rules, -1, formatID)
                 dialog.Show()
                 Pump()
