@@ -71,21 +71,15 @@ Public Class BookingScenarioRunner
 #Region "Set-up: mandate, creditors, export, rules and made-up invoices"
 
     Private Sub OpenMandate(dataFolder As String)
-        _converter = New EM3App.Converter()
-        _converter.Init()
-        Dim mandateID As Integer = _converter.AddMandate()
-        _converter.CreateNewSession(mandateID)
+        _converter = ProgramScenarioRunner.OpenNewMandate(dataFolder)
         _session = _converter.Session
-        Dim basePath As String = IO.Path.Combine(dataFolder, "Mandant")
-        IO.Directory.CreateDirectory(IO.Path.Combine(basePath, "Work"))
-        _session.MandateSettings.MandateSettingsRow.BasePath = basePath
         _session.MandateSettings.MandateSettingsRow.CreditorAccountFrom = 70000
         _session.MandateSettings.MandateSettingsRow.CreditorAccountTo = 99999
         Dim ds = _session.DataSet
         ds.tabCreditors.AddtabCreditorsRow("Frischdienst GmbH", 70001, "DE111111111", 0, "")
         ds.tabCreditors.AddtabCreditorsRow("Getränke Nord", 70002, "DE222222222", 0, "")
         Dim export = ds.tabMandateExports.AddtabMandateExportsRow("ELO", EM3App.MandateExportTypes.ELO_Archiv, "", True)
-        ds.tabEloExport.AddtabEloExportRow(export, IO.Path.Combine(basePath, "Export"), "EM3")
+        ds.tabEloExport.AddtabEloExportRow(export, IO.Path.Combine(_session.MandateSettings.MandateSettingsRow.BasePath, "Export"), "EM3")
         _converter.DataSet.tabInvoiceFormats.Single(Function(f) f.InvoiceFormatIxnoviaID = TypeId).IsActive = True
         ds.tabInvoiceFormats.Single(Function(f) f.InvoiceFormatIxnoviaID = TypeId).IsActive = True
 

@@ -17,34 +17,13 @@ Public Class FtpClientTests
         Public Sub New()
             Root = IO.Path.Combine(IO.Path.GetTempPath(), "em3-ftp-" & Guid.NewGuid().ToString("N"))
             ImportFolder = IO.Directory.CreateDirectory(IO.Path.Combine(Root, "in")).FullName
-            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            probe.Start()
-            Port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-            probe.Stop()
-            Dim info As New ProcessStartInfo("/usr/bin/python3",
-                String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u {2} -P {3}", Port, Root, User, Password))
-            info.UseShellExecute = False
-            info.RedirectStandardError = True
-            info.RedirectStandardOutput = True
-            _process = Process.Start(info)
-            _process.BeginErrorReadLine()
-            _process.BeginOutputReadLine()
-            For i As Integer = 1 To 100
-                Try
-                    Using c As New Net.Sockets.TcpClient("127.0.0.1", Port)
-                        Return
-                    End Using
-                Catch ex As Net.Sockets.SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
-            Dispose()
-            Throw New InvalidOperationException("pyftpdlib did not start on port " & Port)
+            Dim freePort As Integer
+            _process = ImportScenarioRunner.StartFtpServer(Root, freePort)
+            Port = freePort
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            If Not _process.HasExited Then _process.Kill()
-            _process.WaitForExit()
+            ImportScenarioRunner.StopServer(_process)
             Try
                 IO.Directory.Delete(Root, True)
             Catch ex As IO.IOException

@@ -98,14 +98,8 @@ Public Class ImportScenarioRunner
 #Region "Set-up: a mandate, its imports, made-up invoices, servers"
 
     Private Sub OpenMandate()
-        _converter = New EM3App.Converter()
-        _converter.Init()
-        Dim mandateID As Integer = _converter.AddMandate()
-        _converter.CreateNewSession(mandateID)
+        _converter = ProgramScenarioRunner.OpenNewMandate(_dataFolder)
         _session = _converter.Session
-        Dim basePath As String = IO.Path.Combine(_dataFolder, "Mandant")
-        IO.Directory.CreateDirectory(IO.Path.Combine(basePath, "Work"))
-        _session.MandateSettings.MandateSettingsRow.BasePath = basePath
         _session.DataSet.tabCreditors.AddtabCreditorsRow("Burger King Europe GmbH", 70001, "", 0, "")
         _session.DataSet.AcceptChanges()
     End Sub
@@ -170,13 +164,13 @@ Public Class ImportScenarioRunner
         Throw New InvalidOperationException("no server on port " & port)
     End Sub
 
-    Private Shared Sub StopServer(server As Process)
+    Friend Shared Sub StopServer(server As Process)
         If Not server.HasExited Then server.Kill()
         server.WaitForExit()
     End Sub
 
     ''' <summary>A pyftpdlib server (Debian python3-pyftpdlib) on a free port of 127.0.0.1 serving root (user em3, geheim).</summary>
-    Private Shared Function StartFtpServer(root As String, ByRef port As Integer) As Process
+    Friend Shared Function StartFtpServer(root As String, ByRef port As Integer) As Process
         port = FreePort()
         Dim info As New ProcessStartInfo("/usr/bin/python3", String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u em3 -P geheim", port, root)) With {
             .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}

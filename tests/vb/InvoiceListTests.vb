@@ -104,14 +104,8 @@ Public Class InvoiceListScenarioRunner
 #Region "Set-up: a mandate, its creditors and made-up invoices"
 
     Private Sub OpenMandate(dataFolder As String)
-        _converter = New EM3App.Converter()
-        _converter.Init()
-        Dim mandateID As Integer = _converter.AddMandate()
-        _converter.CreateNewSession(mandateID)
+        _converter = ProgramScenarioRunner.OpenNewMandate(dataFolder)
         _session = _converter.Session
-        Dim basePath As String = IO.Path.Combine(dataFolder, "Mandant")
-        IO.Directory.CreateDirectory(IO.Path.Combine(basePath, "Work"))
-        _session.MandateSettings.MandateSettingsRow.BasePath = basePath
         _session.DataSet.tabCreditors.AddtabCreditorsRow("Frischdienst GmbH", 70001, "DE111111111", 0, "")
         _session.DataSet.tabCreditors.AddtabCreditorsRow("Getränke Nord", 70002, "DE222222222", 0, "")
         _session.DataSet.AcceptChanges()

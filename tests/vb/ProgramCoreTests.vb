@@ -298,6 +298,17 @@ Public Class ProgramScenarioRunner
         End Using
     End Function
 
+    ''' <summary>The program started on the data folder set, with a new mandate opened; its base folder (with Work) below folder.</summary>
+    Friend Shared Function OpenNewMandate(folder As String) As EM3App.Converter
+        Dim converter As New EM3App.Converter()
+        converter.Init()
+        converter.CreateNewSession(converter.AddMandate())
+        Dim basePath As String = IO.Path.Combine(folder, "Mandant")
+        IO.Directory.CreateDirectory(IO.Path.Combine(basePath, "Work"))
+        converter.Session.MandateSettings.MandateSettingsRow.BasePath = basePath
+        Return converter
+    End Function
+
     ''' <summary>Start on a new data folder, new mandate (number from the central server stand-in), open it, delete it.</summary>
     Public Function NewMandateAndDelete(dataFolder As String) As String
         Dim parts As New List(Of String)

@@ -68,7 +68,7 @@ Public Class ReportDocumentTests
 
         Public Function WriteOverview() As String
             Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "em3-report-" & Guid.NewGuid().ToString("N"))
-            Dim before = SetDataPath(IO.Path.Combine(root, "Daten"))
+            Dim before = ProgramScenarioRunner.SetDataPath(IO.Path.Combine(root, "Daten"))
             Try
                 Using converter As New Ixnovia.Application.EM3.Converter()
                     converter.Init()
@@ -87,17 +87,8 @@ Public Class ReportDocumentTests
             Catch ex As Exception
                 Return ex.ToString()
             Finally
-                SetDataPath(before)
+                ProgramScenarioRunner.SetDataPath(before)
             End Try
-        End Function
-
-        ''' <summary>Sets (Nothing: removes) the data folder value of the program's registry key; returns the value before.</summary>
-        Private Shared Function SetDataPath(value As Object) As Object
-            Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Ixnovia.Application.EM3.Converter.REGISTRYPATH)
-                Dim before = key.GetValue("DataPath")
-                If value Is Nothing Then key.DeleteValue("DataPath", False) Else key.SetValue("DataPath", value)
-                Return before
-            End Using
         End Function
     End Class
 
