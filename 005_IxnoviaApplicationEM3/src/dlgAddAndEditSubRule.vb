@@ -213,6 +213,8 @@ Public Class dlgAddAndEditSubRule
                 End Select
         End Select
         '
+        ' A refused close keeps the dialog open, and with it the handlers of the tree and combo boxes.
+        If e.Cancel Then Exit Sub
         'Events wieder deaktivieren
         RemoveHandler _fieldNameTreeView.AfterSelect, AddressOf _FieldNameTreeView_AfterSelect
         RemoveHandler ComboBoxOpenBrackets.Leave, AddressOf ComboBoxOpenBrackets_Leave
@@ -222,13 +224,15 @@ Public Class dlgAddAndEditSubRule
         ' Set before Close. FormClosing resets it when the close is stopped.
         _formclosing = True
         Me.DialogResult = DialogResult.OK
-        Me.Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If Me.DialogResult = DialogResult.OK Then Me.Close()
     End Sub
     '   Button abbrechen
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
         _formclosing = True
         Me.DialogResult = DialogResult.Cancel
-        Me.Close()
+        If Me.DialogResult = DialogResult.Cancel Then Me.Close()
     End Sub
     Private Sub DlgAddAndEditBookingSubRule_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         e.Handled = False
@@ -240,7 +244,7 @@ Public Class dlgAddAndEditSubRule
             Me.Validate()
             _formclosing = True
             Me.DialogResult = DialogResult.OK
-            Me.Close()
+            If Me.DialogResult = DialogResult.OK Then Me.Close()
         End If
 
         ' Escape takes the same path as the Cancel button.
@@ -248,7 +252,7 @@ Public Class dlgAddAndEditSubRule
             e.Handled = True
             _formclosing = True
             Me.DialogResult = DialogResult.Cancel
-            Me.Close()
+            If Me.DialogResult = DialogResult.Cancel Then Me.Close()
         End If
 
     End Sub

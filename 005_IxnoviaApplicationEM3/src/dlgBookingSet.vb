@@ -489,7 +489,9 @@ Friend Class dlgBookingSet
         ' _formClosing is still False.
         DialogResult = DialogResult.OK
 
-        Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If DialogResult = DialogResult.OK Then Close()
 
         _formClosing = True
 

@@ -158,7 +158,9 @@ Public Class dlgCreditor
     Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OK_Button.Click
         _formClosing = True
         Me.DialogResult = DialogResult.OK
-        Me.Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If Me.DialogResult = DialogResult.OK Then Me.Close()
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Cancel_Button.Click
@@ -180,7 +182,7 @@ Public Class dlgCreditor
                 Me.Validate()
                 _formClosing = True
                 Me.DialogResult = DialogResult.OK
-                Me.Close()
+                If Me.DialogResult = DialogResult.OK Then Me.Close()
             End If
         End If
 

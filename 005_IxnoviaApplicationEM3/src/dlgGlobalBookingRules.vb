@@ -296,7 +296,7 @@ Friend Class dlgGlobalBookingRules
         If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Return Then
             e.Handled = True
             Me.DialogResult = DialogResult.OK
-            Me.Close()
+            If Me.DialogResult = DialogResult.OK Then Me.Close()
         End If
 
         ' Button_Cancel
@@ -462,7 +462,9 @@ Friend Class dlgGlobalBookingRules
     End Sub
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         Me.DialogResult = DialogResult.OK
-        Me.Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If Me.DialogResult = DialogResult.OK Then Me.Close()
     End Sub
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
         Me.DialogResult = DialogResult.Cancel

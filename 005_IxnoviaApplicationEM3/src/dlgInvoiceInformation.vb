@@ -297,7 +297,9 @@ Public Class dlgInvoiceInformation
 
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = DialogResult.OK
-        Me.Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If Me.DialogResult = DialogResult.OK Then Me.Close()
         ' This runs only after Close returns. Whatever Close raises before that still sees the
         ' flag as False, so a click on OK goes through field validation.
         _formClosing = True

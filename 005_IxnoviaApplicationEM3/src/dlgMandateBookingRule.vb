@@ -393,7 +393,7 @@ Friend Class dlgMandateBookingRule
             ' closes.
             e.Handled = True
             Me.DialogResult = Windows.Forms.DialogResult.OK
-            Me.Close()
+            If Me.DialogResult = Windows.Forms.DialogResult.OK Then Me.Close()
         End If
 
         'Abbruch mit ESC (Return = Cancel)
@@ -627,7 +627,9 @@ Friend Class dlgMandateBookingRule
         ' there and this click does not run. The designer gives OK_Button no DialogResult, so it
         ' is set here before Close.
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        Me.Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If Me.DialogResult = Windows.Forms.DialogResult.OK Then Me.Close()
     End Sub
 
     ''' <summary>

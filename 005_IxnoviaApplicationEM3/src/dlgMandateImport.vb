@@ -155,7 +155,9 @@ Public Class dlgMandateImport
         ' full ValidateForm instead.
         _formClosing = True
         DialogResult = System.Windows.Forms.DialogResult.OK
-        Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If DialogResult = System.Windows.Forms.DialogResult.OK Then Close()
     End Sub
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         _formClosing = True
@@ -176,7 +178,7 @@ Public Class dlgMandateImport
                 Validate()
                 _formClosing = True
                 DialogResult = DialogResult.OK
-                Close()
+                If DialogResult = DialogResult.OK Then Close()
             End If
         End If
 

@@ -68,7 +68,7 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub GlobalRuleIsCreatedInItsDialogWithASubRule()
-        Xunit.Assert.Equal("empty:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;trimmode:TrimStart;restart:Ware,1 subrule",
+        Xunit.Assert.Equal("empty:refused,still open;nofield:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;trimmode:TrimStart;restart:Ware,1 subrule",
                            Run(NameOf(ScreensScenarioRunner.GlobalRuleDialogs)))
     End Sub
 End Class
@@ -607,6 +607,29 @@ Public Class ScreensScenarioRunner
     End Sub
 
     ''' <summary>
+    ''' Shows a dialog modally, as the program does (on Mono a modal dialog closes differently), runs the steps inside its
+    ''' modal loop and returns its result; a dialog the steps leave open is cancelled.
+    ''' </summary>
+    Private Shared Function ShowModal(dialog As Windows.Forms.Form, steps As Action) As Windows.Forms.DialogResult
+        AddHandler dialog.Shown, Sub() dialog.BeginInvoke(New Windows.Forms.MethodInvoker(
+            Sub()
+                Pump()
+                steps()
+                If dialog.Visible Then Named(Of Windows.Forms.Button)(dialog, "Cancel_Button").PerformClick()
+            End Sub))
+        Return dialog.ShowDialog()
+    End Function
+
+    ''' <summary>The messages noted since the last call, and clears them.</summary>
+    Private Shared Function TakeMessages(seen As List(Of String)) As String
+        SyncLock seen
+            Dim text As String = If(seen.Count = 0, "none", String.Join(" / ", seen))
+            seen.Clear()
+            Return text
+        End SyncLock
+    End Function
+
+    ''' <summary>
     ''' A new import in its dialog: every kind shows its settings form; a wrong FTP port is refused and not stored; the
     ''' connection test reports a server that does not answer; OK stores it. A new export likewise. Both survive a restart.
     ''' </summary>
@@ -710,8 +733,8 @@ Public Class ScreensScenarioRunner
     End Function
 
     ''' <summary>
-    ''' A new global rule in its dialog: without a name it is refused; with name, contra account and a sub-rule (field,
-    ''' operator, value chosen in the sub-rule dialog) OK stores it with its text. A second new rule cancelled leaves nothing.
+    ''' A new global rule in its modal dialog: without a name it is refused; with name, contra account and a sub-rule (field,
+    ''' operator, value chosen in the modal sub-rule dialog, which refuses OK without a field) OK stores it with its text. A second new rule cancelled leaves nothing.
     ''' </summary>
     Public Function GlobalRuleDialogs() As String
         Dim parts As New List(Of String)
@@ -724,32 +747,34 @@ Public Class ScreensScenarioRunner
             Dim data = rules.BaseDataSet
             formatID = 1 ' MeyerQS, whose fields include the invoice number
             Using dialog As New EM3App.dlgGlobalBookingRules(rules, -1, formatID)
-                dialog.Show()
-                Pump()
-                SyncLock seen
-                    seen.Clear()
-                End SyncLock
-                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
-                Pump()
-                SyncLock seen
-                    parts.Add("empty:" & If(seen.Count > 0, "refused", "accepted") & If(dialog.Visible, ",still open", ",closed"))
-                End SyncLock
-                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Ware")
-                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxContraAccount"), "4900")
-                Dim ruleID As Integer = data.tabGlobalBookingRules.Last().WholeRuleID
-                Using subRule As New EM3App.dlgAddAndEditSubRule(rules, -1, ruleID, formatID)
-                    subRule.Show()
+                ShowModal(dialog, Sub()
+                    SyncLock seen
+                        seen.Clear()
+                    End SyncLock
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
                     Pump()
-                    Dim tree = FindControl(Of EM3App.FieldNameTreeView)(subRule)
-                    tree.SelectedNode = FindNode(tree.Nodes, "belegebene.rechnungsnummer")
-                    Pump()
-                    ChooseText(Named(Of Windows.Forms.ComboBox)(subRule, "ComboBoxFieldOperator"), "=")
-                    Enter(Named(Of Windows.Forms.TextBox)(subRule, "TextBoxFieldValue"), "R-1")
-                    Named(Of Windows.Forms.Button)(subRule, "OK_Button").PerformClick()
-                    Pump()
-                End Using
-                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
-                Pump()
+                    SyncLock seen
+                        parts.Add("empty:" & If(seen.Count > 0, "refused", "accepted") & If(dialog.Visible, ",still open", ",closed"))
+                    End SyncLock
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Ware")
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxContraAccount"), "4900")
+                    Dim ruleID As Integer = data.tabGlobalBookingRules.Last().WholeRuleID
+                    Using subRule As New EM3App.dlgAddAndEditSubRule(rules, -1, ruleID, formatID)
+                        ShowModal(subRule, Sub()
+                            TakeMessages(seen)
+                            Named(Of Windows.Forms.Button)(subRule, "OK_Button").PerformClick()
+                            Pump()
+                            parts.Add("nofield:" & If(TakeMessages(seen) = "none", "accepted", "refused") & If(subRule.Visible, ",still open", ",closed"))
+                            Dim tree = FindControl(Of EM3App.FieldNameTreeView)(subRule)
+                            tree.SelectedNode = FindNode(tree.Nodes, "belegebene.rechnungsnummer")
+                            Pump()
+                            ChooseText(Named(Of Windows.Forms.ComboBox)(subRule, "ComboBoxFieldOperator"), "=")
+                            Enter(Named(Of Windows.Forms.TextBox)(subRule, "TextBoxFieldValue"), "R-1")
+                            Named(Of Windows.Forms.Button)(subRule, "OK_Button").PerformClick()
+                        End Sub)
+                    End Using
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                End Sub)
             End Using
             Dim rule = data.tabGlobalBookingRules.Single()
             parts.Add("created:" & rule.WholeRuleName & "," & data.tabBookingSubRules.Count & " subrule," & rules.WholeRuleText(rule.WholeRuleID, False).UserText)
