@@ -120,7 +120,9 @@ Partial Public Class frmDatevDocumentPackage5
 
             ' This is set only after the full check, so the CheckedChanged handler also stays
             ' inactive until then.
-            Me._doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() Me._doValidateEvents = True))
 
         Else
 
@@ -204,7 +206,7 @@ Partial Public Class frmDatevDocumentPackage5
 
 #Region "Validation"
 
-    Private Function ValidateForm() As Boolean
+    Friend Function ValidateForm() As Boolean
 
         Return FormsStandards.ValidateControls(Me.Controls, AddressOf Me._logicObject.ValidateValue, Me._errorProvider, 153, Nothing, -1)
 

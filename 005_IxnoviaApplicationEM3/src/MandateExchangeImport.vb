@@ -172,6 +172,8 @@ Friend Class MandateExchangeImport
 
 		Dim dataColumn As String = ""
 		dataColumn = Universal.GetControlDataProperty(c)
+		' The password box is not bound; it stands for the Password column (as in MandateImapImport).
+		If c.Name = "TextBoxPassword" Then dataColumn = "Password"
 
 		Return ValidateValue(value, dataColumn)
 	End Function

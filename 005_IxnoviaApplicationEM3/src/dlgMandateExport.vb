@@ -183,7 +183,9 @@ Public Class dlgMandateExport
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         _formClosing = True
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.Close()
+        ' On Mono the setter already raises FormClosing, and a refused check sets it back to None:
+        ' Close would then close without a check.
+        If Me.DialogResult = System.Windows.Forms.DialogResult.OK Then Me.Close()
     End Sub
 
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
@@ -208,7 +210,7 @@ Public Class dlgMandateExport
 
                 _formClosing = True
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
-                Me.Close()
+                If Me.DialogResult = System.Windows.Forms.DialogResult.OK Then Me.Close()
             End If
 
         ElseIf e.KeyCode = Keys.Escape Then
@@ -438,7 +440,16 @@ Public Class dlgMandateExport
 
         ' This returns False if any control fails the check, and the error icons are set along the
         ' way.
-        Return FormsStandards.ValidateControls(Me.Controls, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)
+        Dim valid As Boolean = FormsStandards.ValidateControls(Me.Controls, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)
+        ' The hosted settings form checks its own boxes as well, with its own error icons.
+        For Each frm As Form In SplitContainer1.Panel2.Controls.OfType(Of Form)()
+            If TypeOf frm Is frmDatevFormat2015 Then valid = DirectCast(frm, frmDatevFormat2015).ValidateForm() AndAlso valid
+            If TypeOf frm Is frmDatevFormat2018 Then valid = DirectCast(frm, frmDatevFormat2018).ValidateForm() AndAlso valid
+            If TypeOf frm Is frmDatevDocumentPackage Then valid = DirectCast(frm, frmDatevDocumentPackage).ValidateForm() AndAlso valid
+            If TypeOf frm Is frmDatevDocumentPackage5 Then valid = DirectCast(frm, frmDatevDocumentPackage5).ValidateForm() AndAlso valid
+            If TypeOf frm Is frmEloArchive Then valid = DirectCast(frm, frmEloArchive).ValidateForm() AndAlso valid
+        Next
+        Return valid
 
     End Function
 

@@ -117,7 +117,9 @@ Public Class frmDatevDocumentPackage
             Me.CheckBoxAdjustDeliveryDate.Visible = Me.CheckBoxUseDeliveryDate.Checked
             'Validierungen durchführen
             valid = Me.ValidateForm
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If
@@ -153,7 +155,7 @@ Public Class frmDatevDocumentPackage
 
     End Sub
 
-    Private Function ValidateForm() As Boolean
+    Friend Function ValidateForm() As Boolean
         Return FormsStandards.ValidateControls(Me.Controls, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)
     End Function
 

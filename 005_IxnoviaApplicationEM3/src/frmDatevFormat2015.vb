@@ -137,7 +137,9 @@ Public Class frmDatevFormat2015
             Me.LabelAdjustDeliveryDate.Visible = False
             Me.CheckBoxAdjustDeliveryDate.Visible = False
             ValidateForm()
-            Me._doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() Me._doValidateEvents = True))
         Else
             Me._doValidateEvents = False
         End If
@@ -207,7 +209,7 @@ Public Class frmDatevFormat2015
 
 #Region "Input Validation"
 
-    Private Function ValidateForm() As Boolean
+    Friend Function ValidateForm() As Boolean
 
         'Set value and control name and control caption
         Return ValidateControls(Me.Controls, AddressOf Me._logicObject.ValidateValue, Me._errorProvider,

@@ -117,7 +117,9 @@ Public Class frmDatevFormat2018
 
             ' Set only after the first ValidateForm, so that pass and any binding-driven
             ' CheckedChanged run with the validating handlers still inactive.
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If
@@ -165,7 +167,7 @@ Public Class frmDatevFormat2018
         End If
     End Sub
 
-    Private Function ValidateForm() As Boolean
+    Friend Function ValidateForm() As Boolean
         Dim result As Boolean = False
 
         result = FormsStandards.ValidateControls(Controls, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)

@@ -70,7 +70,9 @@ Friend Class frmDirectoryImport
             ' Errors are shown as soon as the form appears. Validating events take effect only
             ' after this.
             Call ValidateForm()
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If

@@ -59,7 +59,9 @@ Public Class frmEloArchive
     Private Sub FrmDatevArchiveClassicExport_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         If Me.Visible Then
             ValidateForm()
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If
@@ -81,7 +83,7 @@ Public Class frmEloArchive
         _logicObject.ValidateValue(TextBoxExportPath.Text, "ExportPath", -1)
     End Sub
 
-    Private Function ValidateForm() As Boolean
+    Friend Function ValidateForm() As Boolean
         Return FormsStandards.ValidateControls(Controls, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)
     End Function
 End Class

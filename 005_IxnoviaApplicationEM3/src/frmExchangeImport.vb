@@ -121,7 +121,9 @@ Public Class frmExchangeImport
             ValidateForm()
 
             ' set flag to enable automatic validating
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If

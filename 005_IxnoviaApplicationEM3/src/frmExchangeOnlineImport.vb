@@ -126,7 +126,9 @@ Public Class frmExchangeOnlineImport
             ValidateForm()
 
             ' Jetzt auch bei Validating-Events validieren
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
 
         Else
 

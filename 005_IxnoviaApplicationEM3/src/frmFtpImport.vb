@@ -151,7 +151,9 @@ Public Class frmFtpImport
         ' check input after that, so events fired during construction and binding do nothing.
         If Me.Visible Then
             ValidateForm()
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If

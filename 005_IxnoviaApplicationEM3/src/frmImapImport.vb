@@ -94,7 +94,9 @@ Public Class frmImapImport
         ' Only then are per-field checks switched on.
         If Me.Visible Then
             ValidateForm()
-            _doValidateEvents = True
+            ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
+            ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
+            BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
         Else
             _doValidateEvents = False
         End If

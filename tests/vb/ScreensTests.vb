@@ -60,10 +60,10 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub ImportsAndExportsAreConfiguredInTheirDialogsWithEveryKindOfSettings()
-        Xunit.Assert.Equal("kinds:frmPriretroCreditorImport,frmDirectoryImport,frmExchangeImport,frmImapImport,frmExchangeOnlineImport,frmFtpImport;" &
-                           "port99999:Der,Die,still open;test:nicht erfolgreich;import:FTP Lieferanten,127.0.0.1;" &
-                           "exportkinds:frmDatevFormat2018,frmDatevDocumentPackage,frmDatevDocumentPackage5,frmEloArchive,frmDatevFormat2015;export:DATEV,path;" &
-                           "restart:1 import,127.0.0.1,geheim encrypted,1 export,path",
+        Xunit.Assert.Equal("opened:none;kinds:frmPriretroCreditorImport,frmDirectoryImport,frmExchangeImport,frmImapImport,frmExchangeOnlineImport,frmFtpImport;" &
+                           "port99999:Der,Die,still open;test:nicht erfolgreich;import:FTP Lieferanten,127.0.0.1;exchange:OK,em3@example.org,messages none;" &
+                           "exportopened:none;exportkinds:frmDatevFormat2018,frmDatevDocumentPackage,frmDatevDocumentPackage5,frmEloArchive,frmDatevFormat2015;" &
+                           "nopath:still open;export:DATEV,path;restart:2 imports,127.0.0.1,geheim encrypted,1 export,path",
                            Run(NameOf(ScreensScenarioRunner.ImportsAndExports)))
     End Sub
     <Xunit.Fact>
@@ -630,8 +630,9 @@ Public Class ScreensScenarioRunner
     End Function
 
     ''' <summary>
-    ''' A new import in its dialog: every kind shows its settings form; a wrong FTP port is refused and not stored; the
-    ''' connection test reports a server that does not answer; OK stores it. A new export likewise. Both survive a restart.
+    ''' A new import in its modal dialog: it opens without a message; every kind shows its settings form; a wrong FTP port is
+    ''' refused and not stored; the connection test reports a server that does not answer; OK stores it. An Exchange import
+    ''' (password box unbound) is stored by OK. A new export likewise; without an export folder its OK is refused. All survive a restart.
     ''' </summary>
     Public Function ImportsAndExports() As String
         Dim parts As New List(Of String)
@@ -641,65 +642,80 @@ Public Class ScreensScenarioRunner
         closer.Start()
         Using converter = Start(True)
             Dim session = converter.Session
+            TakeMessages(seen)
             Using dialog As New EM3App.dlgMandateImport(session.MandateImports, -1)
-                dialog.Show()
-                Pump()
-                Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxImportType")
-                Dim kinds As New List(Of String)
-                For Each importType In {EM3App.MandateImportTypes.CreditorsFromPriretro, EM3App.MandateImportTypes.VouchersFromDirectory, EM3App.MandateImportTypes.VouchersFromExchange,
-                                        EM3App.MandateImportTypes.VouchersFromImap, EM3App.MandateImportTypes.VouchersFromExchangeOnline, EM3App.MandateImportTypes.VouchersFromFtp}
-                    Choose(kind, CInt(importType))
-                    Dim settings = FindControl(Of Windows.Forms.Form)(Named(Of Windows.Forms.SplitContainer)(dialog, "SplitContainer1").Panel2)
-                    kinds.Add(If(settings Is Nothing, "none", settings.GetType().Name))
-                Next
-                parts.Add("kinds:" & String.Join(",", kinds))
-                Dim ftp = FindControl(Of EM3App.frmFtpImport)(dialog)
-                Dim ftpRow = DirectCast(ftp.FtpImportRow, EM3App.DataSession.tabFtpImportSettingsRow)
-                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "FTP Lieferanten")
-                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxHostName"), "127.0.0.1")
-                SyncLock seen
-                    seen.Clear()
-                End SyncLock
-                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPort"), "99999")
-                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
-                Pump()
-                SyncLock seen
-                    parts.Add("port99999:" & String.Join(",", seen.Select(Function(m) m.Split(" "c)(0)).Distinct()) & If(dialog.Visible, ",still open", ",closed"))
-                End SyncLock
-                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPort"), "1")
-                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxUsername"), "em3")
-                Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPassword"), "geheim")
-                SyncLock seen
-                    seen.Clear()
-                End SyncLock
-                Named(Of Windows.Forms.Button)(ftp, "TestButton").PerformClick()
-                Pump()
-                SyncLock seen
-                    parts.Add("test:" & If(seen.Any(Function(m) m.Contains("nicht erfolgreich")), "nicht erfolgreich", String.Join(" / ", seen)))
-                End SyncLock
-                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
-                Pump()
+                ShowModal(dialog, Sub()
+                    parts.Add("opened:" & TakeMessages(seen))
+                    Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxImportType")
+                    Dim kinds As New List(Of String)
+                    For Each importType In {EM3App.MandateImportTypes.CreditorsFromPriretro, EM3App.MandateImportTypes.VouchersFromDirectory, EM3App.MandateImportTypes.VouchersFromExchange,
+                                            EM3App.MandateImportTypes.VouchersFromImap, EM3App.MandateImportTypes.VouchersFromExchangeOnline, EM3App.MandateImportTypes.VouchersFromFtp}
+                        Choose(kind, CInt(importType))
+                        Dim settings = FindControl(Of Windows.Forms.Form)(Named(Of Windows.Forms.SplitContainer)(dialog, "SplitContainer1").Panel2)
+                        kinds.Add(If(settings Is Nothing, "none", settings.GetType().Name))
+                    Next
+                    parts.Add("kinds:" & String.Join(",", kinds))
+                    Dim ftp = FindControl(Of EM3App.frmFtpImport)(dialog)
+                    Dim ftpRow = DirectCast(ftp.FtpImportRow, EM3App.DataSession.tabFtpImportSettingsRow)
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "FTP Lieferanten")
+                    Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxHostName"), "127.0.0.1")
+                    SyncLock seen
+                        seen.Clear()
+                    End SyncLock
+                    Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPort"), "99999")
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                    Pump()
+                    SyncLock seen
+                        parts.Add("port99999:" & String.Join(",", seen.Select(Function(m) m.Split(" "c)(0)).Distinct()) & If(dialog.Visible, ",still open", ",closed"))
+                    End SyncLock
+                    Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPort"), "1")
+                    Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxUsername"), "em3")
+                    Enter(Named(Of Windows.Forms.TextBox)(ftp, "TextBoxPassword"), "geheim")
+                    SyncLock seen
+                        seen.Clear()
+                    End SyncLock
+                    Named(Of Windows.Forms.Button)(ftp, "TestButton").PerformClick()
+                    Pump()
+                    SyncLock seen
+                        parts.Add("test:" & If(seen.Any(Function(m) m.Contains("nicht erfolgreich")), "nicht erfolgreich", String.Join(" / ", seen)))
+                    End SyncLock
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                End Sub)
             End Using
             Dim import = session.DataSet.tabMandateImports.Single()
             parts.Add("import:" & import.Description & "," & session.DataSet.tabFtpImportSettings.Single().HostName)
+            Using dialog As New EM3App.dlgMandateImport(session.MandateImports, -1)
+                Dim result = ShowModal(dialog, Sub()
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Postfach")
+                    Choose(Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxImportType"), CInt(EM3App.MandateImportTypes.VouchersFromExchange))
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxEmailAdress"), "em3@example.org")
+                    TakeMessages(seen)
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                    Pump()
+                End Sub)
+                parts.Add("exchange:" & result.ToString & "," & session.DataSet.tabExchangeImportSettings.Single(Function(r) r.ImportID = dialog.ImportID).EMailAdress & ",messages " & TakeMessages(seen))
+            End Using
 
             Using dialog As New EM3App.dlgMandateExport(session.MandateExports, -1)
-                dialog.Show()
-                Pump()
-                Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxExportType")
-                Dim kinds As New List(Of String)
-                For Each exportType In {EM3App.MandateExportTypes.Datev_Format_2018, EM3App.MandateExportTypes.Datev_Unternehmen_Online, EM3App.MandateExportTypes.Datev_Unternehmen_Online_5,
-                                        EM3App.MandateExportTypes.ELO_Archiv, EM3App.MandateExportTypes.Datev_Format_2015}
-                    Choose(kind, CInt(exportType))
-                    Dim settings = FindControl(Of Windows.Forms.Form)(Named(Of Windows.Forms.SplitContainer)(dialog, "SplitContainer1").Panel2)
-                    kinds.Add(If(settings Is Nothing, "none", settings.GetType().Name))
-                Next
-                parts.Add("exportkinds:" & String.Join(",", kinds))
-                Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "DATEV")
-                Dim datev = FindControl(Of EM3App.frmDatevFormat2015)(dialog)
-                Enter(Named(Of Windows.Forms.TextBox)(datev, "TextBoxExportPath"), exportPath)
-                Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
-                Pump()
+                ShowModal(dialog, Sub()
+                    parts.Add("exportopened:" & TakeMessages(seen))
+                    Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxExportType")
+                    Dim kinds As New List(Of String)
+                    For Each exportType In {EM3App.MandateExportTypes.Datev_Format_2018, EM3App.MandateExportTypes.Datev_Unternehmen_Online, EM3App.MandateExportTypes.Datev_Unternehmen_Online_5,
+                                            EM3App.MandateExportTypes.ELO_Archiv, EM3App.MandateExportTypes.Datev_Format_2015}
+                        Choose(kind, CInt(exportType))
+                        Dim settings = FindControl(Of Windows.Forms.Form)(Named(Of Windows.Forms.SplitContainer)(dialog, "SplitContainer1").Panel2)
+                        kinds.Add(If(settings Is Nothing, "none", settings.GetType().Name))
+                    Next
+                    parts.Add("exportkinds:" & String.Join(",", kinds))
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "DATEV")
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                    Pump()
+                    parts.Add("nopath:" & If(dialog.Visible, "still open", "closed"))
+                    Dim datev = FindControl(Of EM3App.frmDatevFormat2015)(dialog)
+                    Enter(Named(Of Windows.Forms.TextBox)(datev, "TextBoxExportPath"), exportPath)
+                    Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                End Sub)
             End Using
             Dim export = session.DataSet.tabMandateExports.Single()
             parts.Add("export:" & export.Description & "," & If(session.DataSet.tabDatevFormat2015Export.Single().ExportPath = exportPath, "path", session.DataSet.tabDatevFormat2015Export.Single().ExportPath))
@@ -708,7 +724,7 @@ Public Class ScreensScenarioRunner
         Using converter = Start(True)
             Dim data = converter.Session.DataSet
             Dim ftpRow = data.tabFtpImportSettings.Single()
-            parts.Add("restart:" & data.tabMandateImports.Count & " import," & ftpRow.HostName & "," & EM3App.Universal.Decrypt(ftpRow.Password) &
+            parts.Add("restart:" & data.tabMandateImports.Count & " imports," & ftpRow.HostName & "," & EM3App.Universal.Decrypt(ftpRow.Password) &
                       If(ftpRow.Password.Contains("geheim"), " plain", " encrypted") & "," & data.tabMandateExports.Count & " export," &
                       If(data.tabDatevFormat2015Export.Single().ExportPath = exportPath, "path", "lost"))
             SaveAndClose(converter)
