@@ -405,7 +405,7 @@ Partial Friend Class FrmMandateZUSA
                         If check = ID Then
                             myCheckOK = True
                         Else
-                            Converter.Messenger.Message(MsgID.InvalidPassword).Show()
+                            Converter.Messenger.Message(MsgID.InvalidPassword).Show(ID)
                             myInputDone = False
                         End If
                     Else

@@ -660,7 +660,7 @@ Friend Class GlobalBookingRules
             ' as empty strings.
             myValidateResult = ValidateValue(globalBookingRuleRow.Item(myColumn).ToString(), myColumn.ColumnName)
             If Not myValidateResult.IsValid Then
-                globalBookingRuleRow.SetColumnError(myColumn.ColumnName, Converter.Messenger.Message(myValidateResult.MessageID).Text)
+                globalBookingRuleRow.SetColumnError(myColumn.ColumnName, Converter.Messenger.Message(myValidateResult.MessageID).Text(myValidateResult.MsgParams))
                 myErrors.Add(myValidateResult)
             End If
         Next

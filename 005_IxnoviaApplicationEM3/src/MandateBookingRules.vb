@@ -751,7 +751,7 @@ Friend Class MandateBookingRules
             validResult = Me.ValidateValue(ruleRow.Item(valueColumn).ToString, valueColumn.ColumnName)
             If Not validResult.IsValid Then
 
-                ruleRow.SetColumnError(valueColumn.ColumnName, Converter.Messenger.Message(validResult.MessageID).Text)
+                ruleRow.SetColumnError(valueColumn.ColumnName, Converter.Messenger.Message(validResult.MessageID).Text(validResult.MsgParams))
 
                 validResultList.Add(validResult)
 
