@@ -132,7 +132,7 @@ Friend Module Universal
         csv.AppendLine(String.Join(";", columns.Select(Function(c) CsvField(c.HeaderText))))
         For Each row As DataGridViewRow In grid.Rows
             If row.IsNewRow OrElse Not row.Visible Then Continue For
-            csv.AppendLine(String.Join(";", columns.Select(Function(c) CsvField(Convert.ToString(row.Cells(c.Index).FormattedValue)))))
+            csv.AppendLine(String.Join(";", columns.Select(Function(c) CsvField(Convert.ToString(If(TypeOf c Is DataGridViewImageColumn, row.Cells(c.Index).Value, row.Cells(c.Index).FormattedValue))))))
         Next
         Dim fileName As String = Path.Combine(Path.GetTempPath(), "EM3_" & grid.Name & "_" & TimeStamp & ".csv")
         File.WriteAllText(fileName, csv.ToString, New UTF8Encoding(True))

@@ -53,7 +53,7 @@ Public Class InvoiceListTests
 
     <Xunit.Fact>
     Public Sub InvoiceOverviewAsTextAndPdfAndTheGridAsExcelFile()
-        Xunit.Assert.Equal("text:title,R-1,2;pdf:title,R-1;excel:header,R-1", RunScenario(NameOf(InvoiceListScenarioRunner.Reports)))
+        Xunit.Assert.Equal("text:title,R-1,2;pdf:title,R-1;excel:header,R-1,status 1", RunScenario(NameOf(InvoiceListScenarioRunner.Reports)))
     End Sub
 
     <Xunit.Fact>
@@ -448,7 +448,8 @@ Public Class InvoiceListScenarioRunner
         ShowList(New Date(2024, 3, 1))
         Dim csv As String = IO.File.ReadAllText(EM3App.Universal.DataGridViewToExcel(_form.DataGridViewZUSA, False))
         parts.Add("excel:" & If(csv.TrimStart(ChrW(&HFEFF)).StartsWith("Status;Status-Info"), "header", "no header " & csv.Split(ChrW(10))(0)) &
-                  If(csv.Split(ChrW(10)).Any(Function(l) l.Contains(";R-1;") AndAlso l.Contains("1.234,50")), ",R-1", ",no row"))
+                  If(csv.Split(ChrW(10)).Any(Function(l) l.Contains(";R-1;") AndAlso l.Contains("1.234,50")), ",R-1", ",no row") &
+                  ",status " & System.Text.RegularExpressions.Regex.Match(csv, "(?m)^([^;\r\n]*);""Die Rechnung").Groups(1).Value)
         Return String.Join(";", parts)
     End Function
 
