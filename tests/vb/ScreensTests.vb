@@ -71,6 +71,11 @@ Public Class ScreensTests
         Xunit.Assert.Equal("empty:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;trimmode:TrimStart;restart:Ware,1 subrule",
                            Run(NameOf(ScreensScenarioRunner.GlobalRuleDialogs)))
     End Sub
+    <Xunit.Fact>
+    Public Sub Zugferd2OffersTheTaxRateAndRuleAndBookingMessagesFillTheirPlaceholders()
+        Xunit.Assert.Equal("zugferd2:positionsebene.positions-steuersatz;59:ok;59:ok;219:ok;222:ok",
+                           Run(NameOf(ScreensScenarioRunner.Zugferd2FieldsAndMessages)))
+    End Sub
 End Class
 
 ''' <summary>
@@ -775,6 +780,25 @@ Public Class ScreensScenarioRunner
             converter.Dispose()
         End Using
         closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' The sub-rule fields of ZUGFeRD2 (106) include a tax rate; the messages for an empty rule name and an empty
+    ''' (contra) account of a booking set show no unfilled placeholder.
+    ''' </summary>
+    Public Function Zugferd2FieldsAndMessages() As String
+        Dim parts As New List(Of String)
+        Using converter = Start(True)
+            Dim fields = converter.Session.MandateBookingRules.FieldNameView(106).Values.Where(Function(l) l IsNot Nothing).SelectMany(Function(l) l)
+            parts.Add("zugferd2:" & String.Join(",", fields.Select(Function(f) f.NameShown).Where(Function(n) n.Contains("steuersatz"))))
+            Dim bookings = converter.Session.MandateBookings
+            For Each result In {converter.GlobalBookingRules.ValidateValue("", "WholeRuleName"), converter.Session.MandateBookingRules.ValidateValue("", "WholeRuleName"),
+                                bookings.ValidateValue("", "Account", -1), bookings.ValidateValue("", "ContraAccount", -1)}
+                parts.Add(result.MessageID & If(EM3App.Converter.Messenger.Message(result.MessageID).Text(result.MsgParams).Contains("{"), ":unfilled", ":ok"))
+            Next
+            converter.Dispose()
+        End Using
         Return String.Join(";", parts)
     End Function
 End Class

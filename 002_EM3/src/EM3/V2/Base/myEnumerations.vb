@@ -694,7 +694,6 @@ Public Enum EM3MappingType
     Leistungsbeginn
     Leistungsende
     LF2
-    Lieferantenartikelnummer
     LineItemAmount
     LineItemAmountWithTax
     LineItem_DeliveryDate
@@ -712,8 +711,6 @@ Public Enum EM3MappingType
     MANDANT
     MANDANTENID
     ManufactoredByWholesaler
-    Mehrwertsteuer
-    Mengeneinheit
     MwStBetrag
     MwStSatz
     NetAmount_1
@@ -1110,6 +1107,9 @@ Public Enum EM3MappingType
     itemQuantity = InvoiceItem_Quantity
     itemTaxrate = InvoiceItem_TaxRate
     itemUnitPriceNet = InvoiceItem_UnitPriceNet
+    Lieferantenartikelnummer = ArticleNumberType_SenderArticleNumber
+    Mehrwertsteuer = InvoiceItem_TaxRate
+    Mengeneinheit = InvoiceItem_PriceUnit
     netAmount = InvoiceItem_TotalPriceNet
     Nettobetrag = InvoiceItem_TotalPriceNet
     orderNo = InvoiceItem_OrderNo
