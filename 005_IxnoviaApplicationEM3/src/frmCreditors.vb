@@ -523,7 +523,8 @@ Public Class frmCreditors
 
                     creditorID = CInt(selectedRow.Cells!CreditorID.Value)
                     If Not _creditors.IsCreditorUsed(creditorID) Then
-                        DataGridViewCreditors.Rows.Remove(selectedRow)
+                        ' Deletes the data row behind the grid row (on Mono, Rows.Remove takes only the grid row away).
+                        CType(selectedRow.DataBoundItem, DataRowView).Delete()
                         deletedCount = deletedCount + 1
                     Else
                         maxCount = maxCount + 1

@@ -403,7 +403,8 @@ Public Class frmMandateExports
                 rowsCount = Me.DataGridViewMandateExports.SelectedRows.Count
 
                 For Each currentRow As DataGridViewRow In Me.DataGridViewMandateExports.SelectedRows
-                    Me.DataGridViewMandateExports.Rows.Remove(currentRow)
+                    ' The data row behind the grid row is deleted (on Mono, Rows.Remove takes only the grid row away).
+                    CType(currentRow.DataBoundItem, DataRowView).Delete()
                 Next
 
                 ' The grid is rebound after removal so it shows MandateExportsView again.

@@ -440,9 +440,10 @@ Public Class frmMandateImports
 
 
                 For Each currentGridRow As DataGridViewRow In DataGridViewMandateImports.SelectedRows
-                    ' Removing a row from a bound grid removes the item from the bound list. The
-                    ' grid is then rebound and the controls are updated for a possibly empty list.
-                    DataGridViewMandateImports.Rows.Remove(currentGridRow)
+                    ' Deletes the data row behind the grid row (on Mono, Rows.Remove takes only the
+                    ' grid row away). The grid is then rebound and the controls are updated for a
+                    ' possibly empty list.
+                    CType(currentGridRow.DataBoundItem, DataRowView).Delete()
                 Next
 
 
