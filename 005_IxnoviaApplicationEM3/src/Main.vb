@@ -593,8 +593,10 @@ Public Class Main
             Me._zusaTimePeriod = Date.MaxValue
         End If
 
-        Me.SplitContainer1.Panel2.Controls.Add(frm)
+        ' Shown before it is added: on Mono a form shown again after being hidden and re-added raises no VisibleChanged,
+        ' so the list forms, which unbind their grids when hidden, would stay empty.
         frm.Show()
+        Me.SplitContainer1.Panel2.Controls.Add(frm)
 
     End Sub
 
