@@ -998,9 +998,8 @@ Friend Class frmMandateBookingRules
     End Sub
 
     ''' <summary>
-    ''' Copies the current rule and opens the editor on the copy straight away. The grid is only
-    ''' refreshed, not rebound, so the editor opens only if the copied row already appears in the
-    ''' bound data.
+    ''' Copies the current rule and opens the editor on the copy straight away. The grid is
+    ''' rebound to the format's rules, so the copied row is found (Refresh alone does not show it on Mono).
     ''' </summary>
     Private Sub CopyBookingRule()
 
@@ -1017,7 +1016,7 @@ Friend Class frmMandateBookingRules
                 invoiceFormatIxnoviaID = CInt(Me.DataGridViewInvoiceFormats.CurrentRow.Cells("InvoiceFormatIxnoviaID").Value)
                 ' CopyWholeRule returns the ID of the new rule, which is used to locate its row.
                 Dim copiedRuleID As Integer = _bookingRules.CopyWholeRule(CInt(Me.DataGridviewBookingRules.CurrentRow.Cells("WholeRuleID").Value))
-                Me.DataGridviewBookingRules.Refresh()
+                SetDataSource(invoiceFormatIxnoviaID)
                 ShowControls()
                 Dim indexList As List(Of Integer) =
                         (
