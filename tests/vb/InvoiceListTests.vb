@@ -46,6 +46,11 @@ Public Class InvoiceListTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub ListChosenAgainInMainShowsItsRowsAgain()
+        Xunit.Assert.Equal("first=2;again=2", RunScenario(NameOf(InvoiceListScenarioRunner.ChosenAgain)))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub VoucherWindowPagesZoomsAndExportsTheVoucher()
         Xunit.Assert.Equal("pages=2;shown=2;prev=1;count enter=2;zoom+;none:label;exported=%PDF;internal=R-1",
                            RunScenario(NameOf(InvoiceListScenarioRunner.VoucherWindow)))
@@ -362,6 +367,21 @@ Public Class InvoiceListScenarioRunner
         _form.ToolStripButtonShowHideAllInvoiceData.PerformClick()
         parts.Add("columns " & standard & ">" & grid.Columns.Cast(Of Windows.Forms.DataGridViewColumn).Count(Function(c) c.Visible))
         Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>The list in Main's panel, chosen again after the month overview, shows its rows again.</summary>
+    Public Function ChosenAgain() As String
+        AddInvoice("R-1", New Date(2024, 3, 5), 100D)
+        AddInvoice("R-2", New Date(2024, 3, 6), 50D)
+        _form = New EM3App.FrmMandateZUSA(_session.MandateZusa)
+        Using host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}, main = ScreensScenarioRunner.MainPanel(host),
+              months As New EM3App.frmPeriodZUSA(New EM3App.PeriodZusaLogic(_session))
+            ScreensScenarioRunner.LoadPanel(main, _form)
+            Dim first As Integer = _form.DataGridViewZUSA.Rows.Count
+            ScreensScenarioRunner.LoadPanel(main, months)
+            ScreensScenarioRunner.LoadPanel(main, _form)
+            Return "first=" & first & ";again=" & _form.DataGridViewZUSA.Rows.Count
+        End Using
     End Function
 
     ''' <summary>Types a comment into the invoice's row and moves on to the row of another invoice, as the user does;

@@ -49,6 +49,11 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.MappingTables)))
     End Sub
     <Xunit.Fact>
+    Public Sub ListScreensShowTheirRowsAgainDeleteTheRowsBehindAndOpenACopiedRule()
+        Xunit.Assert.Equal("shown:1,1,2,1,1;again:1,1,2,1,1;deleted:0 imports,0 exports,1 creditor;copy:Neue Buchungsregel,2 rules",
+                           Run(NameOf(ScreensScenarioRunner.ListScreens)))
+    End Sub
+    <Xunit.Fact>
     Public Sub EveryScreenOfTheMainTreeOpensWithoutAnError()
         Xunit.Assert.Equal("Rechnungsformate,Allgemeine Einstellungen|ZUSA,Rechnungsliste,Allgemeine Einstellungen,Import,Export,Kreditoren,Buchungsregeln,Umsetztabellen,Importe,Abrechnungsdaten",
                            Run(NameOf(ScreensScenarioRunner.OpenEveryScreen)))
@@ -397,8 +402,8 @@ Public Class ScreensScenarioRunner
         Return String.Join(";", parts)
     End Function
     ''' <summary>
-    ''' Builds the settings tree and the mandate tree as Main does and shows the form of every node in a panel, as
-    ''' Main.LoadPanel does. A node whose form shows a message (an error) is listed with the message's text.
+    ''' Builds the settings tree and the mandate tree as Main does and shows the form of every node through Main.LoadPanel.
+    ''' A node whose form shows a message (an error) is listed with the message's text.
     ''' </summary>
     Public Function OpenEveryScreen() As String
         Dim basePath As String = NewFolder("em3-base-")
@@ -409,14 +414,13 @@ Public Class ScreensScenarioRunner
         Using converter = Start(True)
             converter.Session.MandateSettings.MandateSettingsRow.BasePath = basePath
             converter.Session.MandateSettings.ValidateValue(basePath, "BasePath")
-            Using host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}
+            Using host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}, main = MainPanel(host)
                 Dim tree As New EM3App.MainTreeView()
                 host.Controls.Add(tree)
-                host.Show()
                 tree.BuildSettingsTree(converter)
-                trees.Add(OpenNodes(host, tree.Nodes, seen))
+                trees.Add(OpenNodes(main, tree.Nodes, seen))
                 tree.BuildMandateTree(converter.Session)
-                trees.Add(OpenNodes(host, tree.Nodes, seen))
+                trees.Add(OpenNodes(main, tree.Nodes, seen))
                 tree.RemoveForms(Nothing)
             End Using
             SaveAndClose(converter)
@@ -425,7 +429,7 @@ Public Class ScreensScenarioRunner
         Return String.Join("|", trees)
     End Function
 
-    Private Shared Function OpenNodes(host As Windows.Forms.Form, nodes As Windows.Forms.TreeNodeCollection, seen As List(Of String)) As String
+    Private Shared Function OpenNodes(main As EM3App.Main, nodes As Windows.Forms.TreeNodeCollection, seen As List(Of String)) As String
         Dim opened As New List(Of String)
         For Each node As Windows.Forms.TreeNode In nodes
             Dim form As Windows.Forms.Form = DirectCast(node.Tag, EM3App.NodeTagInfo).Form
@@ -433,22 +437,97 @@ Public Class ScreensScenarioRunner
                 SyncLock seen
                     seen.Clear()
                 End SyncLock
-                host.Controls.Add(form)
-                form.Show()
-                For i As Integer = 1 To 20
-                    Windows.Forms.Application.DoEvents()
-                    Threading.Thread.Sleep(25)
-                Next
-                form.Hide()
-                host.Controls.Remove(form)
+                LoadPanel(main, form)
+                Pump()
                 SyncLock seen
                     opened.Add(node.Name & If(seen.Count = 0, "", "=" & String.Join(" / ", seen)))
                 End SyncLock
             End If
-            Dim inner As String = OpenNodes(host, node.Nodes, seen)
+            Dim inner As String = OpenNodes(main, node.Nodes, seen)
             If inner <> "" Then opened.Add(inner)
         Next
         Return String.Join(",", opened)
+    End Function
+
+    ''' <summary>Main with its panel in a plain window shown (Main's own start reads the data folder and the licence).</summary>
+    Friend Shared Function MainPanel(host As Windows.Forms.Form) As EM3App.Main
+        Dim main As New EM3App.Main()
+        host.Controls.Add(main.SplitContainer1)
+        host.Show()
+        Return main
+    End Function
+
+    ''' <summary>Shows a screen as choosing its node does: Main.LoadPanel hides and removes the one before.</summary>
+    Friend Shared Sub LoadPanel(main As EM3App.Main, form As Windows.Forms.Form)
+        GetType(EM3App.Main).GetMethod("LoadPanel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {form})
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' The list screens in Main's panel: each shows its rows again when its node is chosen a second time; the delete
+    ''' buttons (answered Yes) delete the import, the export and the current creditor from the data; a copied mandate rule
+    ''' is shown and opens in its dialog (cancelled).
+    ''' </summary>
+    Public Function ListScreens() As String
+        Dim parts As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(New List(Of String))) With {.IsBackground = True}
+        closer.Start()
+        Using converter = Start(True), host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}, main = MainPanel(host)
+            Dim session = converter.Session
+            Dim data = session.DataSet
+            With session.MandateImports.ImportRow(-1)
+                .Description = "FTP" : .ImportType = EM3App.MandateImportTypes.VouchersFromFtp : .AcceptChanges()
+            End With
+            With session.MandateExports(-1)
+                .Description = "DATEV" : .ExportType = EM3App.MandateExportTypes.Datev_Format_2015 : .AcceptChanges()
+                session.MandateExports.DatevFormat2015Export(.ExportID).ExportPath = NewFolder("em3-export-")
+            End With
+            data.tabCreditors.AddtabCreditorsRow("Müller GmbH", 70001, "", 0, "")
+            data.tabCreditors.AddtabCreditorsRow("Schmitz", 70002, "", 0, "")
+            data.tabCreditors.AcceptChanges()
+            Dim rules = session.MandateBookingRules
+            ImportMandateRule(rules, NewRule("Miete", CInt(rules.InvoiceFormatsView(0)("InvoiceFormatIxnoviaID")), 5))
+            session.MappingTables.AddTable(session.MappingTables.FieldNamesView().Cast(Of DataRowView).Last()("FieldName").ToString, "Filialen")
+            Dim importsForm As New EM3App.frmMandateImports(session.MandateImports)
+            Dim exportsForm As New EM3App.frmMandateExports(session.MandateExports)
+            Dim creditorsForm As New EM3App.frmCreditors(session.Creditors)
+            Dim rulesForm As New EM3App.frmMandateBookingRules(rules)
+            Dim screens As Windows.Forms.Form() = {importsForm, exportsForm, creditorsForm, rulesForm, New EM3App.frmMappingTables(session.MappingTables)}
+            Dim grids = {"DataGridViewMandateImports", "DataGridViewMandateExports", "DataGridViewCreditors", "DataGridviewBookingRules", "DataGridViewTables"}
+            For Each pass In {"shown:", "again:"}
+                Dim rows As New List(Of Integer)
+                For i As Integer = 0 To screens.Length - 1
+                    LoadPanel(main, screens(i))
+                    rows.Add(Named(Of Windows.Forms.DataGridView)(screens(i), grids(i)).Rows.Count)
+                Next
+                parts.Add(pass & String.Join(",", rows))
+            Next
+            Dim deleteButtons = {importsForm.ToolStripButtonDeleteImport, exportsForm.ToolStripButtonDeleteExport, creditorsForm.ToolStripButtonDeleteCreditor}
+            For i As Integer = 0 To deleteButtons.Length - 1
+                LoadPanel(main, screens(i))
+                deleteButtons(i).PerformClick()
+                Pump()
+            Next
+            parts.Add("deleted:" & data.tabMandateImports.Where(Function(r) r.RowState <> DataRowState.Deleted).Count() & " imports," &
+                      data.tabMandateExports.Where(Function(r) r.RowState <> DataRowState.Deleted).Count() & " exports," &
+                      data.tabCreditors.Where(Function(r) r.RowState <> DataRowState.Deleted AndAlso r.CreditorID <> -1).Count() & " creditor")
+            LoadPanel(main, rulesForm)
+            Dim opened As String = "no dialog"
+            Using timer As New Windows.Forms.Timer With {.Interval = 200}
+                AddHandler timer.Tick, Sub()
+                                           For Each dialog In Windows.Forms.Application.OpenForms.OfType(Of EM3App.dlgMandateBookingRule).ToList
+                                               opened = Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription").Text
+                                               Named(Of Windows.Forms.Button)(dialog, "Cancel_Button").PerformClick()
+                                           Next
+                                       End Sub
+                timer.Start()
+                rulesForm.ToolStripButtonCopyRule.PerformClick()
+            End Using
+            parts.Add("copy:" & opened & "," & rulesForm.DataGridviewBookingRules.Rows.Count & " rules")
+            SaveAndClose(converter)
+        End Using
+        closer.Abort()
+        Return String.Join(";", parts)
     End Function
 
     ''' <summary>Notes the text of each message box the program shows and answers it as a user would: Yes where asked, else OK.</summary>
