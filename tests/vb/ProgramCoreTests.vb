@@ -209,8 +209,6 @@ Public NotInheritable Class ProgramScenarios
     Implements IDisposable
 
     Private ReadOnly _domain As AppDomain
-    Private ReadOnly _xvfb As Process = Nothing
-    Private ReadOnly _oldDisplay As String = Environment.GetEnvironmentVariable("DISPLAY")
     Private ReadOnly _registryLock As IO.FileStream
 
     Public Sub New()
@@ -226,15 +224,8 @@ Public NotInheritable Class ProgramScenarios
                 Threading.Thread.Sleep(200)
             End Try
         Loop
-        If String.IsNullOrEmpty(_oldDisplay) Then
-            Dim number As Integer = 90 + New Random().Next(0, 400)
-            Do While IO.File.Exists("/tmp/.X11-unix/X" & number) OrElse IO.File.Exists("/tmp/.X" & number & "-lock")
-                number += 1
-            Loop
-            _xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False})
-            Threading.Thread.Sleep(1500)
-            Environment.SetEnvironmentVariable("DISPLAY", ":" & number)
-        End If
+        ' The display must not change during the test run (the native drawing library stays bound to the first one).
+        ScreensScenarios.UseOneDisplay()
         Environment.SetEnvironmentVariable("EM3_CENTRALSERVER_FOLDER", IO.Path.Combine(IO.Path.GetTempPath(), "em3-central-" & Guid.NewGuid().ToString("N")))
         Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(GetType(ProgramScenarios).Assembly.Location)}
         _domain = AppDomain.CreateDomain("EM3-" & Guid.NewGuid().ToString("N"), Nothing, setup)
@@ -252,11 +243,6 @@ Public NotInheritable Class ProgramScenarios
 
     Public Sub Dispose() Implements IDisposable.Dispose
         AppDomain.Unload(_domain)
-        If _xvfb IsNot Nothing Then
-            If Not _xvfb.HasExited Then _xvfb.Kill()
-            _xvfb.WaitForExit()
-            Environment.SetEnvironmentVariable("DISPLAY", _oldDisplay)
-        End If
         _registryLock.Unlock(0, 1)
         _registryLock.Dispose()
     End Sub

@@ -98,19 +98,24 @@ Public NotInheritable Class ScreensScenarios
     ''' library stays bound to the first display a window was shown on, so the display must not change between scenarios.
     ''' </summary>
     Public Sub New()
+        UseOneDisplay()
+        Environment.SetEnvironmentVariable("EM3_CENTRALSERVER_FOLDER", IO.Path.Combine(IO.Path.GetTempPath(), "em3-central-" & Guid.NewGuid().ToString("N")))
+        Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(GetType(ScreensScenarios).Assembly.Location)}
+        _domain = AppDomain.CreateDomain("EM3-" & Guid.NewGuid().ToString("N"), Nothing, setup)
+    End Sub
+
+    ''' <summary>The display of DISPLAY, or the one Xvfb of this test run (ProgramScenarios uses it too).</summary>
+    Friend Shared Sub UseOneDisplay()
         If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")) AndAlso s_xvfb Is Nothing Then
             Dim number As Integer = 500 + New Random().Next(0, 400)
             Do While IO.File.Exists("/tmp/.X11-unix/X" & number) OrElse IO.File.Exists("/tmp/.X" & number & "-lock")
                 number += 1
             Loop
-            s_xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False})
+            s_xvfb = Process.Start(New ProcessStartInfo("Xvfb", ":" & number & " -screen 0 1280x1024x24") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() s_xvfb.Kill()
             Threading.Thread.Sleep(1500)
             Environment.SetEnvironmentVariable("DISPLAY", ":" & number)
         End If
-        Environment.SetEnvironmentVariable("EM3_CENTRALSERVER_FOLDER", IO.Path.Combine(IO.Path.GetTempPath(), "em3-central-" & Guid.NewGuid().ToString("N")))
-        Dim setup As New AppDomainSetup With {.ApplicationBase = IO.Path.GetDirectoryName(GetType(ScreensScenarios).Assembly.Location)}
-        _domain = AppDomain.CreateDomain("EM3-" & Guid.NewGuid().ToString("N"), Nothing, setup)
     End Sub
 
     Public Function Run(scenario As String) As String
@@ -530,6 +535,10 @@ Public Class ScreensScenarioRunner
             End Using
             parts.Add("copy:" & opened & "," & rulesForm.DataGridviewBookingRules.Rows.Count & " rules")
             SaveAndClose(converter)
+            ' Disposed here: a screen left to the garbage collector fails in its Dispose on Mono and ends the test run.
+            For Each screen In screens
+                screen.Dispose()
+            Next
         End Using
         closer.Abort()
         Return String.Join(";", parts)
