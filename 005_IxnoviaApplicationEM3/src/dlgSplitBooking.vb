@@ -303,7 +303,8 @@ Friend Class dlgSplitBooking
             MESSENGER.Message(278).Show()
         Else
             For Each dgvr As DataGridViewRow In Me.DataGridViewSplitBookings.Rows
-                If Not dgvr.IsNewRow Then
+                ' A row without an amount is no split booking (Mono's bound grid adds empty rows on a click).
+                If Not dgvr.IsNewRow AndAlso IsNumeric(dgvr.Cells("SplitAmount").Value) Then
                     Dim SpBooking As New SplitBooking
                     With SpBooking
                         .SplitAccountName = Me._splittingAccount

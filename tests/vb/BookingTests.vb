@@ -32,7 +32,7 @@ Public Class BookingTests
 
     <Xunit.Fact>
     Public Sub SplitBookingReplacesTheSetAndUndoRemovesAllSets()
-        Xunit.Assert.Equal("split=2:H 200,00 3400 key9|H 38,00 3410 key9;sum=452,00;undo:sets=0,status=1",
+        Xunit.Assert.Equal("split=2:H 38,00 3410 key9|H 200,00 3400 key9;sum=452,00;undo:sets=0,status=1",
                            RunScenario(NameOf(BookingScenarioRunner.SplitAndUndo)))
     End Sub
 
@@ -177,16 +177,30 @@ Public Class BookingScenarioRunner
         Return $"status={row.Status};sets={Sets(credit).Count};error={If(row.RowError.Contains("keine Regeln"), "keine Regeln", row.RowError)}"
     End Function
 
-    ''' <summary>Books G-1, splits its 19 % set on two contra accounts as the split dialog hands it to the invoice list
-    ''' (Ctrl+A), then undoes the booking.</summary>
+    ''' <summary>Books G-1 and splits its 19 % set on two contra accounts in the split dialog as a user does on Mono: a
+    ''' click into the grid's new row (Mono's bound grid then shows two rows with the rest), the first split typed into the
+    ''' current row, the second over the other row (the click there adds an empty row on Mono), OK; the splits go on as the
+    ''' invoice list hands them on; then the booking is undone.</summary>
     Public Function SplitAndUndo() As String
         Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 7D, 214D, 19D, 238D)
         _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks})
         Dim toSplit = Sets(drinks).Single(Function(s) s.TaxRate = 19D).BookingSetID
 
-        Dim splits = {(200D, 3400), (38D, 3410)}.Select(Function(p) New EM3App.SplitBooking With {
-            .SplitAccountName = "Gegenkonto", .Amount = p.Item1, .SplitAccount = p.Item2, .BookingKEy = 9, .BookingText = "Getränke"}).ToList()
-        Dim transfer = _session.MandateBookings.TransferSplittedBookings(splits, toSplit, "Gegenkonto")
+        Dim closer As New Threading.Thread(AddressOf ProgramScenarioRunner.CloseMessageBoxes) With {.IsBackground = True}
+        closer.Start()
+        Dim dialog As New EM3App.dlgSplitBooking(_session.MandateBookings, toSplit, "Gegenkonto")
+        dialog.Show()
+        ScreensScenarioRunner.Pump()
+        Dim grid = dialog.DataGridViewSplitBookings
+        ClickCell(grid, grid.Rows.Count - 1, "SplitAmount")
+        For Each entry In {(grid.CurrentCell.RowIndex, "200,00", "3400"), (0, "38,00", "3410")}
+            TypeInto(grid, entry.Item1, "SplitAmount", entry.Item2)
+            TypeInto(grid, entry.Item1, "SplitAccount", entry.Item3)
+            TypeInto(grid, entry.Item1, "BookingKey", "9")
+        Next
+        dialog.OK_Button.PerformClick()
+        closer.Abort()
+        Dim transfer = _session.MandateBookings.TransferSplittedBookings(dialog.SplittedBookings, toSplit, "Gegenkonto")
 
         Dim parts As New List(Of String)
         parts.Add($"split={transfer.TransferredSplittingBookings}:" & String.Join("|", Sets(drinks).Where(Function(s) s.TaxRate = 19D).
@@ -213,6 +227,24 @@ Public Class BookingScenarioRunner
         Return $"booked={result.BookedInvoices.Count};first=status {Status(first)};second=status {Status(second)},sets={Sets(second).Count}" &
                If(ended, ";progress ended", "")
     End Function
+
+    ''' <summary>Clicks into a cell of the grid as the user does (the grid's own mouse handling).</summary>
+    Private Shared Sub ClickCell(grid As Windows.Forms.DataGridView, row As Integer, column As String)
+        Dim cell = grid.GetCellDisplayRectangle(grid.Columns(column).Index, row, False)
+        Dim click As New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
+        For Each handler In {"OnMouseDown", "OnMouseUp"}
+            GetType(Windows.Forms.DataGridView).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {click})
+        Next
+        ScreensScenarioRunner.Pump()
+    End Sub
+
+    ''' <summary>Clicks into the cell and types the text; the grid takes it when the next cell is clicked or OK ends the edit.</summary>
+    Private Shared Sub TypeInto(grid As Windows.Forms.DataGridView, row As Integer, column As String, text As String)
+        ClickCell(grid, row, column)
+        If Not grid.IsCurrentCellInEditMode Then grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.NotifyCurrentCellDirty(True)
+    End Sub
 
 #End Region
 

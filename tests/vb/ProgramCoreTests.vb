@@ -421,7 +421,7 @@ Public Class ProgramScenarioRunner
     End Function
 
     ''' <summary>Answers the message boxes a scenario shows (the update's closing message) as a user would, with OK.</summary>
-    Private Shared Sub CloseMessageBoxes()
+    Friend Shared Sub CloseMessageBoxes()
         Do
             Threading.Thread.Sleep(300)
             For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList

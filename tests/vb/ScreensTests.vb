@@ -582,7 +582,7 @@ Public Class ScreensScenarioRunner
         Return DirectCast(parent.Controls.Find(name, True)(0), T)
     End Function
 
-    Private Shared Sub Pump()
+    Friend Shared Sub Pump()
         For i As Integer = 1 To 10
             Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(20)
