@@ -160,7 +160,8 @@ Public Class Main
                 Converter.Messenger.Message(16).Show(ex.Message & vbNewLine & ex.StackTrace)
             End If
 
-            Me.Close()
+            '' Erst nach dem Laden schliessen (ein Close im Load gibt unter Mono das schon entsorgte Formular zum Anzeigen)
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
 
         End Try
 
@@ -217,6 +218,9 @@ Public Class Main
 
             System.GC.Collect()
 
+        ElseIf Me._converter IsNot Nothing Then
+            '' Start abgebrochen: die Datenbank ohne Speichern freigeben (Sperrdatei)
+            Me._converter.Dispose()
         End If
 
     End Sub

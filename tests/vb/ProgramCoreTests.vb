@@ -184,6 +184,13 @@ Public Class ProgramCoreTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub NoAtTheLicenceQuestionEndsTheStartCleanly()
+        Using scenarios As New ProgramScenarios()
+            Xunit.Assert.Equal("(9),(104),(17);closed;unlocked", scenarios.Run(NameOf(ProgramScenarioRunner.LicenceQuestionAnsweredNo)))
+        End Using
+    End Sub
+
+    <Xunit.Fact>
     Public Sub OlderDataBaseIsUpdatedOnStart()
         Using scenarios As New ProgramScenarios()
             Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.UpdateOlderDataBase))
@@ -280,6 +287,7 @@ Public Class ProgramScenarioRunner
                 Case NameOf(LicenceRefused) : Return LicenceRefused(dataFolder)
                 Case NameOf(UpdateOlderDataBase) : Return UpdateOlderDataBase(dataFolder)
                 Case NameOf(CrashLog) : Return CrashLog(dataFolder)
+                Case NameOf(LicenceQuestionAnsweredNo) : Return LicenceQuestionAnsweredNo(dataFolder)
                 Case Else : Throw New ArgumentException(scenario)
             End Select
         Catch ex As Exception
@@ -369,6 +377,22 @@ Public Class ProgramScenarioRunner
         End Try
     End Function
 
+    ''' <summary>The start as the program makes it (its main window) on a new data folder, the licence question answered
+    ''' with no (a message box closed, not answered with yes): message 17, the window closes by itself and the data base
+    ''' lock is released.</summary>
+    Public Function LicenceQuestionAnsweredNo(dataFolder As String) As String
+        Dim main As New EM3App.Main()
+        main.Show()
+        Dim waitUntil As Date = Now.AddSeconds(30)
+        Do While Not main.IsDisposed AndAlso Now < waitUntil
+            Windows.Forms.Application.DoEvents()
+        Loop
+        SyncLock ClosedMessages
+            Return String.Join(",", ClosedMessages.Select(Function(caption) caption.Substring(caption.LastIndexOf("("c))).Distinct()) &
+                   If(main.IsDisposed, ";closed", ";open") & If(IO.File.Exists(IO.Path.Combine(dataFolder, "EM3-DataLock.XML")), ";locked", ";unlocked")
+        End SyncLock
+    End Function
+
     ''' <summary>An exception nobody handles is written to EM3ExLog.txt beside the program (the handler Converter registers).</summary>
     Public Function CrashLog(dataFolder As String) As String
         Dim logFile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EM3ExLog.txt")
@@ -420,12 +444,19 @@ Public Class ProgramScenarioRunner
         Return data.Tables("tabDataBaseVersion").Rows(0)("Version").ToString
     End Function
 
+    ''' <summary>The captions of the message boxes closed, e.g. "EM3 (17)".</summary>
+    Friend Shared ReadOnly ClosedMessages As New List(Of String)
+
     ''' <summary>Answers the message boxes a scenario shows (the update's closing message) as a user would, with OK.</summary>
     Friend Shared Sub CloseMessageBoxes()
         Do
             Threading.Thread.Sleep(300)
             For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-                If form.GetType().Name.Contains("MessageBox") Then form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf form.Close))
+                If Not form.GetType().Name.Contains("MessageBox") Then Continue For
+                SyncLock ClosedMessages
+                    ClosedMessages.Add(form.Text)
+                End SyncLock
+                form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf form.Close))
             Next
         Loop
     End Sub
