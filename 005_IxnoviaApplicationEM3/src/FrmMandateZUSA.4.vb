@@ -438,6 +438,7 @@ Partial Friend Class FrmMandateZUSA
                         SetLabels()
                         Converter.Messenger.Message(MsgID.InvoicesCompleted).Show()
                     End If
+                    setInvoicesCompleted.Dispose()
 
 
                 Catch ex As System.Exception

@@ -211,15 +211,14 @@ Partial Class FrmMandateZUSA
                     ' original booking unchanged.
                     result = _mandateZUSA.Parent.MandateBookings.TransferSplittedBookings(splittingForm.SplittedBookings, nBookingSetID, splitAccount)
 
-                    splittingForm.Close()
-                    splittingForm.Dispose()
-
                     If result.Transferred Then
                         Converter.Messenger.Message(273).Show(result.TransferredSplittingBookings.ToString)
                     Else
                         Converter.Messenger.Message(274).Show(result.Message)
                     End If
                 End If
+                splittingForm.Close()
+                splittingForm.Dispose()
 
                 ' This runs whether or not the dialog was confirmed, so the invoice's formal
                 ' checks and the controls reflect the bookings as they now stand.

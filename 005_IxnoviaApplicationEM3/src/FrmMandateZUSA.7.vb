@@ -53,6 +53,7 @@ Partial Class FrmMandateZUSA
 
         Dim InvoiceInternalForm As New frmInvoiceInternal(invoice.AsFormulaFields, invoice.AsText, invoice.AsJson)
         InvoiceInternalForm.ShowDialog()
+        InvoiceInternalForm.Dispose()
 
     End Sub
 
@@ -161,6 +162,7 @@ Partial Class FrmMandateZUSA
                 If formPeriod.ShowDialog <> DialogResult.OK Then
                     DoIt = False
                 End If
+                formPeriod.Dispose()
 
             End If
 
@@ -408,6 +410,7 @@ Partial Class FrmMandateZUSA
                 'Update des Grid mit neuem Zeitraum
                 UpdateGrid(_timePeriod, _currentViewFilter, nextInvoiceToSelectID)
             End If
+            formInvoiceInformation.Dispose()
 
         End If
 
@@ -431,6 +434,7 @@ Partial Class FrmMandateZUSA
             Converter.Messenger.Message(302).Show(updateResult.Updated.ToString, updateResult.NotUpdated.ToString)
 
         End If
+        formCreditor.Dispose()
 
     End Sub
 

@@ -513,6 +513,7 @@ Public Class Main
         Dim frm As New SplashForm(Me._converter.ProductName, Me._converter.SerialNo, My.Application.Info.Version.ToString, Me._converter.DataBaseVersion, strDesc.ToString, autoCloseSeconds, moduleName, Me._converter.DataPath)
 
         frm.ShowDialog(Me)
+        frm.Dispose()
 
     End Sub
 

@@ -201,6 +201,7 @@ Public Class dlgChooseCreditor
         Try
             Dim frm As New dlgCreditor(_logicObject, -1)
             frm.ShowDialog()
+            frm.Dispose()
             ' Rebinding brings the new creditor into the grid. Clearing the filter text then
             ' resets RowFilter so the row can be found below.
             SetDataSource()

@@ -732,6 +732,7 @@ Friend Class frmGlobalbookingRules
                     ' the dataset.
                     rowInvoiceFormat.AcceptChanges()
                 End If
+                dlgInvoiceFormat.Dispose()
             End If
         Catch ex As Exception
             Messenger.Message(299).Show(ex.Message + ControlChars.CrLf + ex.StackTrace)

@@ -21,7 +21,7 @@ Public Class InvoiceListTests
 
     <Xunit.Fact>
     Public Sub CompletedByHandAfterTheConfirmationCodeWithEntryDateAndComment()
-        Xunit.Assert.Equal("wrong code:open;status=2;fibu=05.04.2024;comment=per Hand;manual", RunScenario(NameOf(InvoiceListScenarioRunner.CompleteInvoices)))
+        Xunit.Assert.Equal("wrong code:open;status=2;fibu=05.04.2024;comment=per Hand;manual;dialog disposed", RunScenario(NameOf(InvoiceListScenarioRunner.CompleteInvoices)))
     End Sub
 
     <Xunit.Fact>
@@ -47,7 +47,7 @@ Public Class InvoiceListTests
 
     <Xunit.Fact>
     Public Sub VoucherWindowPagesZoomsAndExportsTheVoucher()
-        Xunit.Assert.Equal("pages=2;shown=2;prev=1;count enter=2;zoom+;none:label;exported=%PDF;internal=R-1",
+        Xunit.Assert.Equal("pages=2;shown=2;prev=1;count enter=2;zoom+;none:label;exported=%PDF;internal=R-1,disposed",
                            RunScenario(NameOf(InvoiceListScenarioRunner.VoucherWindow)))
     End Sub
 
@@ -259,9 +259,10 @@ Public Class InvoiceListScenarioRunner
         Dim id = AddInvoice("R-1", New Date(2024, 3, 5), 100D)
         ShowList(New Date(2024, 3, 1))
         SelectInvoices(id)
+        Dim dialog As EM3App.dlgSetInvoicesCompleted = Nothing
         _dialogs(NameOf(EM3App.dlgSetInvoicesCompleted)) =
             Sub(f)
-                Dim dialog = DirectCast(f, EM3App.dlgSetInvoicesCompleted)
+                dialog = DirectCast(f, EM3App.dlgSetInvoicesCompleted)
                 dialog.TextBoxFibuEntryDate.Text = "05.04.2024"
                 dialog.TextBoxComment.Text = "per Hand"
                 dialog.OK_Button.PerformClick()
@@ -276,6 +277,8 @@ Public Class InvoiceListScenarioRunner
         parts.Add("fibu=" & Row(id).FibuEntryDate.ToString("dd.MM.yyyy"))
         parts.Add("comment=" & Row(id).Comment)
         If Row(id).StatusInfo.Contains("Manuell gesetzt am") Then parts.Add("manual")
+        ' A dialog left to the garbage collector fails in its Dispose on Mono (an error box when the program ends).
+        If dialog.IsDisposed Then parts.Add("dialog disposed")
         Return String.Join(";", parts)
     End Function
 
@@ -415,13 +418,15 @@ Public Class InvoiceListScenarioRunner
         parts.Add("exported=" & If(IO.File.Exists(target), Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(target), 0, 4), "none"))
 
         Dim internalText As String = ""
+        Dim internal As Windows.Forms.Form = Nothing
         _dialogs(NameOf(EM3App.frmInvoiceInternal)) =
             Sub(f)
+                internal = f
                 internalText = DirectCast(f, EM3App.frmInvoiceInternal).TextBoxJson.Text
                 f.Close()
             End Sub
         _form.GetType().GetMethod("ShowInvoiceInternal", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(_form, {_form.DataGridViewZUSA.CurrentRow})
-        parts.Add("internal=" & If(internalText.Contains("""R-1"""), "R-1", internalText))
+        parts.Add("internal=" & If(internalText.Contains("""R-1"""), "R-1", internalText) & If(internal.IsDisposed, ",disposed", ",not disposed"))
         Return String.Join(";", parts)
     End Function
 
