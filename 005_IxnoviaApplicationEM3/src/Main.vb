@@ -196,6 +196,7 @@ Public Class Main
 
                 '' Unterfenster schliessen
                 Me.UnloadPanel()
+                Me._mainTreeView.RemoveForms(Nothing)
 
                 '' Aufräumen
                 If Me._converter IsNot Nothing Then

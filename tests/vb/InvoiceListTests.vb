@@ -210,7 +210,7 @@ Public Class InvoiceListScenarioRunner
         _answering.Start()
     End Sub
 
-    Private Shared Sub ClickButton(form As Windows.Forms.Control, ParamArray texts As String())
+    Friend Shared Sub ClickButton(form As Windows.Forms.Control, ParamArray texts As String())
         If Not form.Visible Then Return
         Dim button = AllControls(form).OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) texts.Contains(b.Text.Replace("&", "")))
         If button IsNot Nothing Then button.PerformClick()

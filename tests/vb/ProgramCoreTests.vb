@@ -191,6 +191,13 @@ Public Class ProgramCoreTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub QuitDisposesTheScreensOfTheTreeAndReleasesTheDataBase()
+        Using scenarios As New ProgramScenarios()
+            Xunit.Assert.Equal("(9),(104);screens=2,disposed=2;closed;unlocked", scenarios.Run(NameOf(ProgramScenarioRunner.StartAndQuit)))
+        End Using
+    End Sub
+
+    <Xunit.Fact>
     Public Sub OlderDataBaseIsUpdatedOnStart()
         Using scenarios As New ProgramScenarios()
             Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.UpdateOlderDataBase))
@@ -288,6 +295,7 @@ Public Class ProgramScenarioRunner
                 Case NameOf(UpdateOlderDataBase) : Return UpdateOlderDataBase(dataFolder)
                 Case NameOf(CrashLog) : Return CrashLog(dataFolder)
                 Case NameOf(LicenceQuestionAnsweredNo) : Return LicenceQuestionAnsweredNo(dataFolder)
+                Case NameOf(StartAndQuit) : Return StartAndQuit(dataFolder)
                 Case Else : Throw New ArgumentException(scenario)
             End Select
         Catch ex As Exception
@@ -383,6 +391,26 @@ Public Class ProgramScenarioRunner
     Public Function LicenceQuestionAnsweredNo(dataFolder As String) As String
         Dim main As New EM3App.Main()
         main.Show()
+        Return WaitUntilClosed(main, dataFolder)
+    End Function
+
+    ''' <summary>The start with the licence question answered yes and the file dialog cancelled (the program goes on), then
+    ''' "Beenden": the screens of the tree are disposed with the main window (one left to the garbage collector fails in
+    ''' its Dispose on Mono, an error box at the end) and the data base lock is released.</summary>
+    Public Function StartAndQuit(dataFolder As String) As String
+        YesTo = "(104)"
+        Dim main As New EM3App.Main()
+        main.Show()
+        Dim tree = main.SplitContainer1.Panel1.Controls.OfType(Of EM3App.MainTreeView).Single()
+        Dim screens = tree.Nodes.Cast(Of Windows.Forms.TreeNode).SelectMany(Function(node) {node}.Concat(node.Nodes.Cast(Of Windows.Forms.TreeNode))).
+            Select(Function(node) DirectCast(node.Tag, EM3App.NodeTagInfo).Form).Where(Function(form) form IsNot Nothing).ToList()
+        main.ToolStripButtonQuit.PerformClick()
+        Dim closed As String = WaitUntilClosed(main, dataFolder)
+        Return closed.Insert(closed.IndexOf(";"c), $";screens={screens.Count},disposed={screens.Where(Function(form) form.IsDisposed).Count}")
+    End Function
+
+    ''' <summary>Pumps until the main window is gone; the messages closed, whether the window closed and the lock is released.</summary>
+    Private Shared Function WaitUntilClosed(main As EM3App.Main, dataFolder As String) As String
         Dim waitUntil As Date = Now.AddSeconds(30)
         Do While Not main.IsDisposed AndAlso Now < waitUntil
             Windows.Forms.Application.DoEvents()
@@ -446,17 +474,26 @@ Public Class ProgramScenarioRunner
 
     ''' <summary>The captions of the message boxes closed, e.g. "EM3 (17)".</summary>
     Friend Shared ReadOnly ClosedMessages As New List(Of String)
+    ''' <summary>The message answered with yes, e.g. "(104)"; every other one is closed.</summary>
+    Private Shared YesTo As String = "-"
 
-    ''' <summary>Answers the message boxes a scenario shows (the update's closing message) as a user would, with OK.</summary>
+    ''' <summary>Answers the message boxes a scenario shows (the update's closing message) as a user would, with OK (or yes,
+    ''' see YesTo); a file dialog is cancelled.</summary>
     Friend Shared Sub CloseMessageBoxes()
         Do
             Threading.Thread.Sleep(300)
             For Each form As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-                If Not form.GetType().Name.Contains("MessageBox") Then Continue For
+                Dim box = form
+                If box.GetType().Name = "DialogForm" Then box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf box.Close))
+                If Not box.GetType().Name.Contains("MessageBox") Then Continue For
                 SyncLock ClosedMessages
-                    ClosedMessages.Add(form.Text)
+                    ClosedMessages.Add(box.Text)
                 End SyncLock
-                form.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf form.Close))
+                If box.Text.EndsWith(YesTo) Then
+                    box.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() InvoiceListScenarioRunner.ClickButton(box, "Yes", "Ja")))
+                Else
+                    box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf box.Close))
+                End If
             Next
         Loop
     End Sub
