@@ -160,7 +160,8 @@ Public Class Main
                 Converter.Messenger.Message(16).Show(ex.Message & vbNewLine & ex.StackTrace)
             End If
 
-            Me.Close()
+            '' Erst nach dem Laden schliessen (ein Close im Load gibt unter Mono das schon entsorgte Formular zum Anzeigen)
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
 
         End Try
 
@@ -195,6 +196,7 @@ Public Class Main
 
                 '' Unterfenster schliessen
                 Me.UnloadPanel()
+                Me._mainTreeView.RemoveForms(Nothing)
 
                 '' Aufräumen
                 If Me._converter IsNot Nothing Then
@@ -217,6 +219,9 @@ Public Class Main
 
             System.GC.Collect()
 
+        ElseIf Me._converter IsNot Nothing Then
+            '' Start abgebrochen: die Datenbank ohne Speichern freigeben (Sperrdatei)
+            Me._converter.Dispose()
         End If
 
     End Sub
@@ -509,6 +514,7 @@ Public Class Main
         Dim frm As New SplashForm(Me._converter.ProductName, Me._converter.SerialNo, My.Application.Info.Version.ToString, Me._converter.DataBaseVersion, strDesc.ToString, autoCloseSeconds, moduleName, Me._converter.DataPath)
 
         frm.ShowDialog(Me)
+        frm.Dispose()
 
     End Sub
 
