@@ -199,6 +199,7 @@ Friend Class frmMandateSettings
             ' values pushed in by the bindings do not fire Validating or CheckedChanged logic. It
             ' is switched on even when binding failed.
             Me._doValidateEvents = True
+            Me._hasShown = True
         End If
 
         ' Disable validation events when hiding the form 

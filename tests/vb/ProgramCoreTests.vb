@@ -193,7 +193,7 @@ Public Class ProgramCoreTests
     <Xunit.Fact>
     Public Sub QuitDisposesTheScreensOfTheTreeAndReleasesTheDataBase()
         Using scenarios As New ProgramScenarios()
-            Xunit.Assert.Equal("(9),(104);screens=2,disposed=2;closed;unlocked", scenarios.Run(NameOf(ProgramScenarioRunner.StartAndQuit)))
+            Xunit.Assert.Equal("(9),(104),(11);screens=10,disposed=10;closed;unlocked", scenarios.Run(NameOf(ProgramScenarioRunner.StartAndQuit)))
         End Using
     End Sub
 
@@ -380,15 +380,23 @@ Public Class ProgramScenarioRunner
         Return WaitUntilClosed(main, dataFolder)
     End Function
 
-    ''' <summary>The start with the licence question answered yes and the file dialog cancelled (the program goes on), then
-    ''' "Beenden": the screens of the tree are disposed with the main window (one left to the garbage collector fails in
-    ''' its Dispose on Mono, an error box at the end) and the data base lock is released.</summary>
+    ''' <summary>The start with the licence question answered yes and the file dialog cancelled (the program goes on), the
+    ''' mandates (a first one is made), its settings (not yet valid) and its import list, then "Beenden": the screens of
+    ''' the tree are disposed with the main window (one left to the garbage collector fails in its Dispose on Mono, an
+    ''' error box at the end) without checking the hidden settings again, and the data base lock is released.</summary>
     Public Function StartAndQuit(dataFolder As String) As String
         YesTo = "(104)"
         Dim main As New EM3App.Main()
         main.Show()
+        ' The scope chosen as by the user (SelectionChangeCommitted is raised by the mouse or keys only).
+        main.ToolStripComboBoxScope.SelectedIndex = 1
+        main.GetType().GetMethod("_ScopeInnerComboBox_SelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {Nothing, EventArgs.Empty})
         Dim tree = main.SplitContainer1.Panel1.Controls.OfType(Of EM3App.MainTreeView).Single()
-        Dim screens = tree.Nodes.Cast(Of Windows.Forms.TreeNode).SelectMany(Function(node) {node}.Concat(node.Nodes.Cast(Of Windows.Forms.TreeNode))).
+        For Each screen In {"Allgemeine Einstellungen", "Import"}
+            tree.SelectedNode = tree.Nodes(0).Nodes("Einstellungen").Nodes(screen)
+        Next
+        Dim screens = tree.Nodes.Cast(Of Windows.Forms.TreeNode).SelectMany(Function(node) {node}.Concat(node.Nodes.Cast(Of Windows.Forms.TreeNode).
+            SelectMany(Function(child) {child}.Concat(child.Nodes.Cast(Of Windows.Forms.TreeNode))))).
             Select(Function(node) DirectCast(node.Tag, EM3App.NodeTagInfo).Form).Where(Function(form) form IsNot Nothing).ToList()
         main.ToolStripButtonQuit.PerformClick()
         Dim closed As String = WaitUntilClosed(main, dataFolder)
