@@ -59,7 +59,7 @@ Friend Class ProtocolWriter
         'letzten Zeilenumbruch ausführen
         If line.Length > 0 Then
             ' AppendLine ends each line with Environment.NewLine, which is why callers split
-            ' on vbCrLf. Empty or blank input returns "".
+            ' on Environment.NewLine. Empty or blank input returns "".
             result.AppendLine(line)
         End If
 
@@ -203,7 +203,7 @@ Friend Class ProtocolWriter
             ' The name is wrapped to the 20-character column. The first piece goes into the
             ' main row and the rest into continuation lines.
             Dim creditorNameSplitted As String() = WrapString(creditorName, 20).Split(
-                New String() {vbCrLf},
+                New String() {Environment.NewLine},
                 StringSplitOptions.RemoveEmptyEntries)
             ' An empty name yields no pieces. The single "" keeps First and the row count
             ' working.
@@ -236,7 +236,7 @@ Friend Class ProtocolWriter
 
             'Bemerkung in mehrere Zeilen wrappen
             Dim commentSplitted As String() = WrapString(invoice.Comment, 20).Split(
-                New String() {vbCrLf},
+                New String() {Environment.NewLine},
                 StringSplitOptions.RemoveEmptyEntries)
             ' Same guard as for the name: there is always at least one comment piece.
             If commentSplitted Is Nothing OrElse commentSplitted.Count = 0 Then

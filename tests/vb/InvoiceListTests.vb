@@ -58,7 +58,7 @@ Public Class InvoiceListTests
 
     <Xunit.Fact>
     Public Sub InvoiceOverviewAsTextAndPdfAndTheGridAsExcelFile()
-        Xunit.Assert.Equal("text:title,R-1,2;pdf:title,R-1;excel:header,R-1,status 1", RunScenario(NameOf(InvoiceListScenarioRunner.Reports)))
+        Xunit.Assert.Equal("text:title,R-1,2,comment wrapped;pdf:title,R-1;excel:header,R-1,status 1", RunScenario(NameOf(InvoiceListScenarioRunner.Reports)))
     End Sub
 
     <Xunit.Fact>
@@ -459,12 +459,13 @@ Public Class InvoiceListScenarioRunner
 
     Public Function Reports() As String
         Dim parts As New List(Of String)
-        AddInvoice("R-1", New Date(2024, 3, 5), 1234.5D)
+        Row(AddInvoice("R-1", New Date(2024, 3, 5), 1234.5D)).Comment = "Lieferung ohne Lieferschein"
         AddInvoice("R-2", New Date(2024, 3, 6), 50D)
         Dim writer = _session.MandateZusa.ProtocolWriter
         Dim text As String = IO.File.ReadAllText(writer.WriteInvoiceProtocollAsTextFile(New Date(2024, 3, 1)))
         parts.Add("text:" & If(text.Contains("EM3 - Rechnungsübersicht für den Zeitraum März 2024"), "title", "no title") &
-                  If(text.Contains("R-1") AndAlso text.Contains("1.234,50"), ",R-1", ",no row") & "," & System.Text.RegularExpressions.Regex.Match(text, "Anzahl Rechnungen:\s+(\d+)").Groups(1).Value)
+                  If(text.Contains("R-1") AndAlso text.Contains("1.234,50"), ",R-1", ",no row") & "," & System.Text.RegularExpressions.Regex.Match(text, "Anzahl Rechnungen:\s+(\d+)").Groups(1).Value &
+                  If(System.Text.RegularExpressions.Regex.IsMatch(text, "Lieferung ohne *\r?\n {100,}Lieferschein *\r?\n"), ",comment wrapped", ",comment " & text))
         Using pdf = UglyToad.PdfPig.PdfDocument.Open(writer.WriteInvoiceProtocolAsPdf(New Date(2024, 3, 1)))
             Dim words = String.Join(" ", pdf.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text))
             parts.Add("pdf:" & If(words.Contains("Rechnungsübersicht für den Zeitraum März 2024"), "title", "no title " & words) &
