@@ -462,6 +462,8 @@ Partial Class FrmMandateZUSA
         ' The separators follow the current culture, so 1234.5 shows as 1.234,50 under German
         ' settings. A negative sum gets a leading minus.
         ToolStripStatusTextControlSum.Text = sum.ToString("###,###,##0.00")
+        ' The label's width follows the figure.
+        AdjustSumbox()
 
     End Sub
 
@@ -476,7 +478,7 @@ Partial Class FrmMandateZUSA
             If DataGridviewBookingSets.Columns.Count > 0 Then
                 'Fürs Hintergrundbild
 
-                If Not DataGridviewBookingSets.FirstDisplayedCell Is Nothing Then
+                If DataGridviewBookingSets.FirstDisplayedScrollingRowIndex >= 0 Then
 
                     'Quellzeile ermitteln
                     Dim bsIndex As Integer = DataGridviewBookingSets.Columns("BookingSetAmountEUR").Index
@@ -489,7 +491,7 @@ Partial Class FrmMandateZUSA
                     With DataGridviewBookingSets
                         Dim Recta As Rectangle
                         'Das Label entspricht entspricht der Zelle unterhalb des Datums
-                        Recta = .GetCellDisplayRectangle(bsIndex, .FirstDisplayedCell.RowIndex, True)
+                        Recta = .GetCellDisplayRectangle(bsIndex, .FirstDisplayedScrollingRowIndex, True)
                         AbsStart = Recta.Left + DataGridviewBookingSets.Left
                         AbsEnd = Recta.Right + DataGridviewBookingSets.Left
                         'Nun kann die Relativ-Positionierung und Verschiebung erfolgen
@@ -499,7 +501,8 @@ Partial Class FrmMandateZUSA
                     StartLeft = ToolStripStatusLabelControlSum.Bounds.Right
                     EndRight = AbsEnd
 
-                    Dim labelsize As Integer = 45
+                    ' At least 45, and as wide as the figure in the label's font needs (Mono's font is wider).
+                    Dim labelsize As Integer = System.Math.Max(45, TextRenderer.MeasureText(ToolStripStatusTextControlSum.Text, ToolStripStatusTextControlSum.Font).Width)
 
                     Dim LeftPos As Integer = AbsStart
                     ' The left edge never moves past the caption label. Its width is at least 45.

@@ -26,6 +26,11 @@ Public Class BookingTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub TheInvoiceListShowsTheWholeCheckSumOfTheBookings()
+        Xunit.Assert.Equal("452,00 whole", RunScenario(NameOf(BookingScenarioRunner.CheckSumInTheInvoiceList)))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub WithoutMatchingRuleTheInvoiceIsBookedAsFaulty()
         Xunit.Assert.Equal("status=3;sets=0;error=keine Regeln", RunScenario(NameOf(BookingScenarioRunner.NoRuleMatches)))
     End Sub
@@ -165,6 +170,20 @@ Public Class BookingScenarioRunner
         Return String.Join(";", {drinks, credit}.Select(Function(id) $"{_session.InvoiceDataSet.tabZUSA.FindByInvoiceID(id).InvoiceNo} status={Status(id)}:" &
                                                         String.Join("|", Sets(id).Select(AddressOf Describe)))) &
                $";log={If(_session.SessionLog.HasEntries, 1, 0)}"
+    End Function
+
+    ''' <summary>The invoice list's detail view shows the check sum of the booked invoice's sets in full.</summary>
+    Public Function CheckSumInTheInvoiceList() As String
+        Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 7D, 214D, 19D, 238D)
+        _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks})
+        Using form As New EM3App.FrmMandateZUSA(_session.MandateZusa) With {.ExternalTimePeriod = New Date(2024, 3, 1), .Width = 1200, .Height = 800}
+            form.Show()
+            form.ToolStripButtonSplitView.PerformClick()
+            form.DataGridViewZUSA.CurrentCell = form.DataGridViewZUSA.Rows(0).Cells("InvoiceNo")
+            ScreensScenarioRunner.Pump()
+            Dim label = form.ToolStripStatusTextControlSum
+            Return label.Text & If(label.Width >= Windows.Forms.TextRenderer.MeasureText(label.Text, label.Font).Width, " whole", " cut at " & label.Width)
+        End Using
     End Function
 
     Public Function NoRuleMatches() As String
