@@ -77,6 +77,8 @@ Friend Class dlgSplitBooking
             Me.DataGridViewSplitBookings.Columns.Add(New DataGridViewTextBoxColumn With {.Name = splitColumn.ColumnName, .DataPropertyName = splitColumn.ColumnName, .ValueType = splitColumn.DataType})
         Next
         Me.DataGridViewSplitBookings.DataSource = _dtSplit
+        ' Mono raises no RowValidated: the finish question is also asked when the grid moves to another row.
+        AddHandler Me.BindingContext(_dtSplit).PositionChanged, Sub() DataGridViewSplitBookings_RowValidated(Nothing, Nothing)
         With Me.DataGridViewSplitBookings
             .AutoGenerateColumns = False
             .AllowUserToAddRows = True
@@ -183,8 +185,9 @@ Friend Class dlgSplitBooking
 
     End Sub
 
-    Private Sub DataGridViewSplitBookings_CellValidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewSplitBookings.CellValidated
+    Private Sub DataGridViewSplitBookings_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewSplitBookings.CellEndEdit
 
+        ' Summed after the edit ends: on Mono the typed value reaches the cell only after CellValidated.
         If DataGridViewSplitBookings.Columns(e.ColumnIndex).Name = "SplitAmount" Then
             CalcSplittableAmount()
         End If

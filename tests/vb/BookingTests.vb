@@ -32,7 +32,7 @@ Public Class BookingTests
 
     <Xunit.Fact>
     Public Sub SplitBookingReplacesTheSetAndUndoRemovesAllSets()
-        Xunit.Assert.Equal("split=2:H 38,00 3410 key9|H 200,00 3400 key9;sum=452,00;undo:sets=0,status=1",
+        Xunit.Assert.Equal("rest=-200,00|0,00;asked=279;split=2:H 38,00 3410 key9|H 200,00 3400 key9;sum=452,00;undo:sets=0,status=1",
                            RunScenario(NameOf(BookingScenarioRunner.SplitAndUndo)))
     End Sub
 
@@ -179,8 +179,9 @@ Public Class BookingScenarioRunner
 
     ''' <summary>Books G-1 and splits its 19 % set on two contra accounts in the split dialog as a user does on Mono: a
     ''' click into the grid's new row (Mono's bound grid then shows two rows with the rest), the first split typed into the
-    ''' current row, the second over the other row (the click there adds an empty row on Mono), OK; the splits go on as the
-    ''' invoice list hands them on; then the booking is undone.</summary>
+    ''' current row, the second over the other row (the click there adds an empty row on Mono), the rest shown after each;
+    ''' leaving the row at rest 0 asks whether to take the split over (279, closed); OK; the splits go on as the invoice
+    ''' list hands them on; then the booking is undone.</summary>
     Public Function SplitAndUndo() As String
         Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 7D, 214D, 19D, 238D)
         _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks})
@@ -193,16 +194,20 @@ Public Class BookingScenarioRunner
         ScreensScenarioRunner.Pump()
         Dim grid = dialog.DataGridViewSplitBookings
         ClickCell(grid, grid.Rows.Count - 1, "SplitAmount")
+        Dim rests As New List(Of String)
         For Each entry In {(grid.CurrentCell.RowIndex, "200,00", "3400"), (0, "38,00", "3410")}
             TypeInto(grid, entry.Item1, "SplitAmount", entry.Item2)
             TypeInto(grid, entry.Item1, "SplitAccount", entry.Item3)
+            rests.Add(dialog.LabelRest.Text)
             TypeInto(grid, entry.Item1, "BookingKey", "9")
         Next
+        ClickCell(grid, 1, "SplitAmount")
+        Dim asked = ProgramScenarioRunner.ClosedMessages.Any(Function(caption) caption.EndsWith("(279)"))
         dialog.OK_Button.PerformClick()
         closer.Abort()
         Dim transfer = _session.MandateBookings.TransferSplittedBookings(dialog.SplittedBookings, toSplit, "Gegenkonto")
 
-        Dim parts As New List(Of String)
+        Dim parts As New List(Of String) From {"rest=" & String.Join("|", rests), If(asked, "asked=279", "not asked")}
         parts.Add($"split={transfer.TransferredSplittingBookings}:" & String.Join("|", Sets(drinks).Where(Function(s) s.TaxRate = 19D).
                   Select(Function(s) $"{s.DebitCredit} {s.BookingSetAmountEUR:N2} {s.ContraAccount} key{s.BookingKey}")))
         parts.Add($"sum={Sets(drinks).Sum(Function(s) s.BookingSetAmountEUR):N2}")
