@@ -402,10 +402,14 @@ Public Class frmMandateExports
             Try
                 rowsCount = Me.DataGridViewMandateExports.SelectedRows.Count
 
+                ' On Mono the grid raises SelectionChanged while it takes the deleted row away, with that row
+                ' still current; the handler then fails. Rebinding below fills the info pane again.
+                Me._doGridEvents = False
                 For Each currentRow As DataGridViewRow In Me.DataGridViewMandateExports.SelectedRows
                     ' The data row behind the grid row is deleted (on Mono, Rows.Remove takes only the grid row away).
                     CType(currentRow.DataBoundItem, DataRowView).Delete()
                 Next
+                Me._doGridEvents = True
 
                 ' The grid is rebound after removal so it shows MandateExportsView again.
                 SetDataSource()

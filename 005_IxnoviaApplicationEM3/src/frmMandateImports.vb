@@ -438,6 +438,9 @@ Public Class frmMandateImports
 
                 selectedRowsCount = DataGridViewMandateImports.SelectedRows.Count
 
+                ' On Mono the grid raises SelectionChanged while it takes the deleted row away, with that row
+                ' still current; the handler then fails. Rebinding below fills the info pane again.
+                Me._doGridEvents = False
 
                 For Each currentGridRow As DataGridViewRow In DataGridViewMandateImports.SelectedRows
                     ' Deletes the data row behind the grid row (on Mono, Rows.Remove takes only the
@@ -445,6 +448,7 @@ Public Class frmMandateImports
                     ' possibly empty list.
                     CType(currentGridRow.DataBoundItem, DataRowView).Delete()
                 Next
+                Me._doGridEvents = True
 
 
                 SetDataSource()

@@ -50,7 +50,8 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub ListScreensShowTheirRowsAgainDeleteTheRowsBehindAndOpenACopiedRule()
-        Xunit.Assert.Equal("shown:1,1,2,1,1;again:1,1,2,1,1;deleted:0 imports,0 exports,1 creditor;copy:Neue Buchungsregel,2 rules",
+        Xunit.Assert.Equal("shown:2,2,2,1,1;again:2,2,2,1,1;after:FTP=none,DATEV=none,Es wurden 1 Kreditoren gelöscht. 0 Kreditoren werden noch verwendet und bleiben erhalten.;" &
+                           "deleted:1 imports,1 exports,1 creditor;copy:Neue Buchungsregel,2 rules",
                            Run(NameOf(ScreensScenarioRunner.ListScreens)))
     End Sub
     <Xunit.Fact>
@@ -475,23 +476,27 @@ Public Class ScreensScenarioRunner
 
     ''' <summary>
     ''' The list screens in Main's panel: each shows its rows again when its node is chosen a second time; the delete
-    ''' buttons (answered Yes) delete the import, the export and the current creditor from the data; a copied mandate rule
-    ''' is shown and opens in its dialog (cancelled).
+    ''' buttons (answered Yes) delete the last import, export and creditor from the data, with no error after the question,
+    ''' the info pane on the row left and the creditors' count message; a copied mandate rule is shown and opens in its
+    ''' dialog (cancelled).
     ''' </summary>
     Public Function ListScreens() As String
         Dim parts As New List(Of String)
-        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(New List(Of String))) With {.IsBackground = True}
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
         closer.Start()
         Using converter = Start(True), host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}, main = MainPanel(host)
             Dim session = converter.Session
             Dim data = session.DataSet
-            With session.MandateImports.ImportRow(-1)
-                .Description = "FTP" : .ImportType = EM3App.MandateImportTypes.VouchersFromFtp : .AcceptChanges()
-            End With
-            With session.MandateExports(-1)
-                .Description = "DATEV" : .ExportType = EM3App.MandateExportTypes.Datev_Format_2015 : .AcceptChanges()
-                session.MandateExports.DatevFormat2015Export(.ExportID).ExportPath = NewFolder("em3-export-")
-            End With
+            For Each name In {"FTP", "FTP Zwei"}
+                With session.MandateImports.ImportRow(-1)
+                    .Description = name : .ImportType = EM3App.MandateImportTypes.VouchersFromFtp : .AcceptChanges()
+                End With
+                With session.MandateExports(-1)
+                    .Description = name.Replace("FTP", "DATEV") : .ExportType = EM3App.MandateExportTypes.Datev_Format_2015 : .AcceptChanges()
+                    session.MandateExports.DatevFormat2015Export(.ExportID).ExportPath = NewFolder("em3-export-")
+                End With
+            Next
             data.tabCreditors.AddtabCreditorsRow("Müller GmbH", 70001, "", 0, "")
             data.tabCreditors.AddtabCreditorsRow("Schmitz", 70002, "", 0, "")
             data.tabCreditors.AcceptChanges()
@@ -513,11 +518,22 @@ Public Class ScreensScenarioRunner
                 parts.Add(pass & String.Join(",", rows))
             Next
             Dim deleteButtons = {importsForm.ToolStripButtonDeleteImport, exportsForm.ToolStripButtonDeleteExport, creditorsForm.ToolStripButtonDeleteCreditor}
+            Dim infoLabels = {importsForm.ToolStripLabelImportInfo, exportsForm.ToolStripLabelExportInfo}
+            Dim after As New List(Of String)
             For i As Integer = 0 To deleteButtons.Length - 1
                 LoadPanel(main, screens(i))
+                Dim grid = Named(Of Windows.Forms.DataGridView)(screens(i), grids(i))
+                grid.CurrentCell = grid.Rows(grid.Rows.Count - 1).Cells(0)
+                TakeMessages(seen)
                 deleteButtons(i).PerformClick()
                 Pump()
+                ' The first message is the question (answered Yes); after it only the creditors' count may come.
+                SyncLock seen
+                    seen.RemoveAt(0)
+                End SyncLock
+                after.Add(If(i < infoLabels.Length, infoLabels(i).Text & "=", "") & TakeMessages(seen))
             Next
+            parts.Add("after:" & String.Join(",", after))
             parts.Add("deleted:" & data.tabMandateImports.Where(Function(r) r.RowState <> DataRowState.Deleted).Count() & " imports," &
                       data.tabMandateExports.Where(Function(r) r.RowState <> DataRowState.Deleted).Count() & " exports," &
                       data.tabCreditors.Where(Function(r) r.RowState <> DataRowState.Deleted AndAlso r.CreditorID <> -1).Count() & " creditor")
