@@ -77,6 +77,11 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.GlobalRuleDialogs)))
     End Sub
     <Xunit.Fact>
+    Public Sub CancelInTheRuleDialogsLeavesTheRulesAsTheyWere()
+        Xunit.Assert.Equal("global:Ware,Miete;global:Ware,Miete;mandate:Ware,Miete;mandate:Ware,Miete",
+                           Run(NameOf(ScreensScenarioRunner.RuleDialogsCancel)))
+    End Sub
+    <Xunit.Fact>
     Public Sub Zugferd2OffersTheTaxRateAndRuleAndBookingMessagesFillTheirPlaceholders()
         Xunit.Assert.Equal("zugferd2:positionsebene.positions-steuersatz;59:ok;59:ok;219:ok;222:ok",
                            Run(NameOf(ScreensScenarioRunner.Zugferd2FieldsAndMessages)))
@@ -909,6 +914,41 @@ Public Class ScreensScenarioRunner
             converter.Dispose()
         End Using
         closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' Two existing rules of a format (with the new rule's defaults), each opened in its modal dialog, renamed as a user
+    ''' types and cancelled: both keep their names, the first also after the second is cancelled. The same with two mandate rules.
+    ''' </summary>
+    Public Function RuleDialogsCancel() As String
+        Dim parts As New List(Of String)
+        Using converter = Start(True)
+            Dim globalRules = converter.GlobalBookingRules
+            Dim mandateRules = converter.Session.MandateBookingRules
+            Dim globalRows As New List(Of EM3App.DataBase.tabGlobalBookingRulesRow)
+            Dim mandateRows As New List(Of EM3App.DataSession.tabMandateBookingRulesRow)
+            For Each name In {"Ware", "Miete"}
+                globalRows.Add(globalRules(-1, 1))
+                mandateRows.Add(mandateRules(-1, 1))
+                For Each row As DataRow In {globalRows.Last(), mandateRows.Last()}
+                    row("WholeRuleName") = name : row("ExpenseAccountA") = "4900" : row.AcceptChanges()
+                Next
+            Next
+            For Each row In globalRows
+                Using dialog As New EM3App.dlgGlobalBookingRules(globalRules, row.WholeRuleID, 1)
+                    ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Kopie"))
+                End Using
+                parts.Add("global:" & String.Join(",", globalRows.Select(Function(r) r.WholeRuleName)))
+            Next
+            For Each row In mandateRows
+                Using dialog As New EM3App.dlgMandateBookingRule(mandateRules, row.WholeRuleID, 1)
+                    ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Kopie"))
+                End Using
+                parts.Add("mandate:" & String.Join(",", mandateRows.Select(Function(r) r.WholeRuleName)))
+            Next
+            converter.Dispose()
+        End Using
         Return String.Join(";", parts)
     End Function
 
