@@ -302,6 +302,7 @@ Friend Class dlgGlobalBookingRules
         ' Button_Cancel
         If e.KeyCode = Keys.Escape Then
             e.Handled = True
+            _formClosing = True
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
         End If
@@ -467,6 +468,8 @@ Friend Class dlgGlobalBookingRules
         If Me.DialogResult = DialogResult.OK Then Me.Close()
     End Sub
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
+        ' On Mono, Close checks every box (Form.WmClose calls ValidateChildren), so the flag is set first.
+        _formClosing = True
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub

@@ -399,6 +399,7 @@ Friend Class dlgMandateBookingRule
         'Abbruch mit ESC (Return = Cancel)
         If e.KeyCode = Keys.Escape Then
             e.Handled = True
+            Me._formClosing = True
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
             Me.Close()
         End If
@@ -637,6 +638,8 @@ Friend Class dlgMandateBookingRule
     ''' this click.
     ''' </summary>
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
+        ' On Mono, Close checks every box (Form.WmClose calls ValidateChildren), so the flag is set first.
+        Me._formClosing = True
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub

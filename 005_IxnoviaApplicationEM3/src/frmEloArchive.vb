@@ -62,6 +62,9 @@ Public Class frmEloArchive
             ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
             ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
             BeginInvoke(New MethodInvoker(Sub() _doValidateEvents = True))
+            ' On Mono, Close runs the checks of every box even after Cancel or Escape has closed the dialog (Form.WmClose calls
+            ' ValidateChildren; .NET checks no box when a modal dialog closes): this form then checks none.
+            AddHandler ParentForm.FormClosed, Sub(dialog, args) _formClosing = (DirectCast(dialog, Form).DialogResult = DialogResult.Cancel)
         Else
             _doValidateEvents = False
         End If

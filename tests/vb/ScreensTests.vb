@@ -72,6 +72,11 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.ImportsAndExports)))
     End Sub
     <Xunit.Fact>
+    Public Sub CancelAndEscapeCloseNewImportExportAndRuleDialogsWithoutAMessage()
+        Xunit.Assert.Equal("import:none,Cancel,0;export:none,Cancel,0;globalrule:none,Cancel,0;mandaterule:none,Cancel,0",
+                           Run(NameOf(ScreensScenarioRunner.DialogsCancelled)))
+    End Sub
+    <Xunit.Fact>
     Public Sub GlobalRuleIsCreatedInItsDialogWithASubRule()
         Xunit.Assert.Equal("empty:refused,still open;nofield:refused,still open;created:Ware,1 subrule,'belegebene.rechnungsnummer' = 'R-1';cancelled:1 rule;trimmode:TrimStart;restart:Ware,1 subrule",
                            Run(NameOf(ScreensScenarioRunner.GlobalRuleDialogs)))
@@ -821,6 +826,49 @@ Public Class ScreensScenarioRunner
                       If(ftpRow.Password.Contains("geheim"), " plain", " encrypted") & "," & data.tabMandateExports.Count & " export," &
                       If(data.tabDatevFormat2015Export.Single().ExportPath = exportPath, "path", "lost"))
             SaveAndClose(converter)
+        End Using
+        closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' New import, export and rule dialogs closed with their boxes empty: a click on Cancel (focus on the button, then the
+    ''' click) or Escape closes them without a message and stores nothing.
+    ''' </summary>
+    Public Function DialogsCancelled() As String
+        Dim parts As New List(Of String)
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Dim cancel = Sub(dialog As Windows.Forms.Form) Named(Of Windows.Forms.Button)(dialog, "Cancel_Button").Focus()
+        Dim escape = Sub(dialog As Windows.Forms.Form) GetType(Windows.Forms.Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Escape)})
+        Using converter = Start(True)
+            Dim session = converter.Session
+            TakeMessages(seen)
+            Using dialog As New EM3App.dlgMandateImport(session.MandateImports, -1)
+                Dim result = ShowModal(dialog, Sub()
+                    Named(Of Windows.Forms.TextBox)(dialog, "TextBoxHostName").Focus()
+                    cancel(dialog)
+                End Sub)
+                parts.Add("import:" & TakeMessages(seen) & "," & result.ToString & "," & session.DataSet.tabMandateImports.Count)
+            End Using
+            Using dialog As New EM3App.dlgMandateExport(session.MandateExports, -1)
+                Dim result = ShowModal(dialog, Sub()
+                    Choose(Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxExportType"), CInt(EM3App.MandateExportTypes.Datev_Format_2018))
+                    Named(Of Windows.Forms.TextBox)(FindControl(Of EM3App.frmDatevFormat2018)(dialog), "TextBoxExportPath").Focus()
+                    escape(dialog)
+                End Sub)
+                parts.Add("export:" & TakeMessages(seen) & "," & result.ToString & "," & session.DataSet.tabMandateExports.Count)
+            End Using
+            Using dialog As New EM3App.dlgGlobalBookingRules(converter.GlobalBookingRules, -1, 1)
+                Dim result = ShowModal(dialog, Sub() cancel(dialog))
+                parts.Add("globalrule:" & TakeMessages(seen) & "," & result.ToString & "," & converter.GlobalBookingRules.BaseDataSet.tabGlobalBookingRules.Count)
+            End Using
+            Using dialog As New EM3App.dlgMandateBookingRule(session.MandateBookingRules, -1, 1)
+                Dim result = ShowModal(dialog, Sub() escape(dialog))
+                parts.Add("mandaterule:" & TakeMessages(seen) & "," & result.ToString & "," & session.DataSet.tabMandateBookingRules.Count)
+            End Using
+            converter.Dispose()
         End Using
         closer.Abort()
         Return String.Join(";", parts)
