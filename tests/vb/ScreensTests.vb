@@ -88,6 +88,11 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.RuleDialogsCancel)))
     End Sub
     <Xunit.Fact>
+    Public Sub CancelInTheImportExportCreditorSubRuleAndBookingDialogsLeavesTheRowsAsTheyWere()
+        Xunit.Assert.Equal("import:FTP,ftp.example.org;export:path;creditor:Müller GmbH;subrule:R-1;booking:Ware",
+                           Run(NameOf(ScreensScenarioRunner.EditDialogsCancel)))
+    End Sub
+    <Xunit.Fact>
     Public Sub Zugferd2OffersTheTaxRateAndRuleAndBookingMessagesFillTheirPlaceholders()
         Xunit.Assert.Equal("zugferd2:positionsebene.positions-steuersatz;59:ok;59:ok;219:ok;222:ok",
                            Run(NameOf(ScreensScenarioRunner.Zugferd2FieldsAndMessages)))
@@ -1011,6 +1016,61 @@ Public Class ScreensScenarioRunner
                 End Using
                 parts.Add("mandate:" & String.Join(",", mandateRows.Select(Function(r) r.WholeRuleName)))
             Next
+            converter.Dispose()
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' An existing FTP import renamed and its server changed, an existing export's folder, creditor's name, sub-rule's value
+    ''' and booking's text changed, each in its modal dialog as a user types, and cancelled: they keep their values.
+    ''' </summary>
+    Public Function EditDialogsCancel() As String
+        Dim parts As New List(Of String)
+        Using converter = Start(True)
+            Dim session = converter.Session
+            Dim import = session.MandateImports.ImportRow(-1)
+            import.Description = "FTP" : import.ImportType = EM3App.MandateImportTypes.VouchersFromFtp : import.AcceptChanges()
+            Dim ftp = session.MandateImports.FtpImport(import.ImportID)
+            ftp.HostName = "ftp.example.org" : ftp.AcceptChanges()
+            Using dialog As New EM3App.dlgMandateImport(session.MandateImports, import.ImportID)
+                ShowModal(dialog, Sub()
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Kopie")
+                    Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxHostName"), "127.0.0.1")
+                End Sub)
+            End Using
+            parts.Add("import:" & import.Description & "," & ftp.HostName)
+            Dim export = session.MandateExports(-1)
+            export.Description = "DATEV" : export.ExportType = EM3App.MandateExportTypes.Datev_Format_2015 : export.AcceptChanges()
+            Dim datev = session.MandateExports.DatevFormat2015Export(export.ExportID)
+            Dim path As String = NewFolder("em3-export-")
+            datev.ExportPath = path : datev.AcceptChanges()
+            Using dialog As New EM3App.dlgMandateExport(session.MandateExports, export.ExportID)
+                ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxExportPath"), NewFolder("em3-export-")))
+            End Using
+            parts.Add("export:" & If(datev.ExportPath = path, "path", datev.ExportPath))
+            Dim creditor = session.DataSet.tabCreditors.AddtabCreditorsRow("Müller GmbH", 70001, "", 0, "")
+            creditor.AcceptChanges()
+            Using dialog As New EM3App.dlgCreditor(session.Creditors, creditor.CreditorID)
+                ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxCreditorName"), "Kopie"))
+            End Using
+            parts.Add("creditor:" & creditor.CreditorName)
+            Dim rules = converter.GlobalBookingRules
+            Dim rule = rules(-1, 1)
+            rule.WholeRuleName = "Ware" : rule.ExpenseAccountA = "4900" : rule.AcceptChanges()
+            Dim subRule = DirectCast(rules, EM3App.ISubRules)(-1, rule.WholeRuleID, 1)
+            subRule("FieldName") = "belegebene.rechnungsnummer" : subRule("FieldOperator") = "=" : subRule("FieldValue") = "R-1" : subRule.AcceptChanges()
+            Using dialog As New EM3App.dlgAddAndEditSubRule(rules, CInt(subRule("SubRuleID")), rule.WholeRuleID, 1)
+                ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxFieldValue"), "R-2"))
+            End Using
+            parts.Add("subrule:" & subRule("FieldValue").ToString)
+            Dim invoiceID = AddInvoice(session.InvoiceDataSet, "R-1", New Date(2026, 3, 2), Global.EM3.V2.Base.EM3Invoice.InvoiceStatus.Working)
+            Dim booking = session.MandateBookings.CreateBookingSet(invoiceID)
+            booking.BookingText = "Ware" : booking.AcceptChanges()
+            Using dialog As New EM3App.dlgBookingSet(session.MandateBookings, booking.BookingSetID, invoiceID)
+                ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxBookingText"), "Kopie"))
+            End Using
+            parts.Add("booking:" & booking.BookingText)
             converter.Dispose()
         End Using
         Return String.Join(";", parts)
