@@ -146,6 +146,9 @@ Public Class dlgMandateExport
                     End If
 
                     If isValid Then
+                        ' On Mono a box of the dialog left for a box of the settings form is validated
+                        ' only by the Close after this: its binding would write its text after the accept.
+                        Me.ValidateChildren()
                         ' After this the edits are the row's original values, so a later
                         ' RejectChanges can no longer undo them.
                         _currentExportRow.AcceptChanges()

@@ -122,6 +122,9 @@ Public Class dlgMandateImport
                     End If
 
                     If ok Then
+                        ' On Mono a box of the dialog left for a box of the settings form is validated
+                        ' only by the Close after this: its binding would write its text after the accept.
+                        ValidateChildren()
                         ' AcceptChanges commits the edits in the DataSet, so a later RejectChanges
                         ' cannot undo them.
                         _currentImportRow.AcceptChanges()

@@ -89,7 +89,7 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub CancelInTheImportExportCreditorSubRuleAndBookingDialogsLeavesTheRowsAsTheyWere()
-        Xunit.Assert.Equal("import:FTP,ftp.example.org;export:path;creditor:Müller GmbH;subrule:R-1;booking:Ware",
+        Xunit.Assert.Equal("import:FTP Neu,ftp.example.org;export:DATEV Neu,path;creditor:Müller GmbH;subrule:R-1;booking:Ware",
                            Run(NameOf(ScreensScenarioRunner.EditDialogsCancel)))
     End Sub
     <Xunit.Fact>
@@ -1022,17 +1022,31 @@ Public Class ScreensScenarioRunner
     End Function
 
     ''' <summary>
-    ''' An existing FTP import renamed and its server changed, an existing export's folder, creditor's name, sub-rule's value
-    ''' and booking's text changed, each in its modal dialog as a user types, and cancelled: they keep their values.
+    ''' An existing FTP import and export renamed, then a click into the settings form and on OK: they take the name. Then
+    ''' the import renamed and its server changed, the export's folder, creditor's name, sub-rule's value and booking's text
+    ''' changed, each in its modal dialog as a user types, and cancelled: they keep their values.
     ''' </summary>
     Public Function EditDialogsCancel() As String
         Dim parts As New List(Of String)
+        Dim renameAndOk = Sub(dialog As Windows.Forms.Form, name As String, settingsBox As String)
+                              ShowModal(dialog, Sub()
+                                  Dim box = Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription")
+                                  box.Focus() : box.Text = name
+                                  Named(Of Windows.Forms.TextBox)(dialog, settingsBox).Focus()
+                                  Pump()
+                                  Named(Of Windows.Forms.Button)(dialog, "OK_Button").Focus()
+                                  Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                              End Sub)
+                          End Sub
         Using converter = Start(True)
             Dim session = converter.Session
             Dim import = session.MandateImports.ImportRow(-1)
             import.Description = "FTP" : import.ImportType = EM3App.MandateImportTypes.VouchersFromFtp : import.AcceptChanges()
             Dim ftp = session.MandateImports.FtpImport(import.ImportID)
             ftp.HostName = "ftp.example.org" : ftp.AcceptChanges()
+            Using dialog As New EM3App.dlgMandateImport(session.MandateImports, import.ImportID)
+                renameAndOk(dialog, "FTP Neu", "TextBoxHostName")
+            End Using
             Using dialog As New EM3App.dlgMandateImport(session.MandateImports, import.ImportID)
                 ShowModal(dialog, Sub()
                     Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Kopie")
@@ -1046,9 +1060,12 @@ Public Class ScreensScenarioRunner
             Dim path As String = NewFolder("em3-export-")
             datev.ExportPath = path : datev.AcceptChanges()
             Using dialog As New EM3App.dlgMandateExport(session.MandateExports, export.ExportID)
+                renameAndOk(dialog, "DATEV Neu", "TextBoxExportPath")
+            End Using
+            Using dialog As New EM3App.dlgMandateExport(session.MandateExports, export.ExportID)
                 ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxExportPath"), NewFolder("em3-export-")))
             End Using
-            parts.Add("export:" & If(datev.ExportPath = path, "path", datev.ExportPath))
+            parts.Add("export:" & export.Description & "," & If(datev.ExportPath = path, "path", datev.ExportPath))
             Dim creditor = session.DataSet.tabCreditors.AddtabCreditorsRow("Müller GmbH", 70001, "", 0, "")
             creditor.AcceptChanges()
             Using dialog As New EM3App.dlgCreditor(session.Creditors, creditor.CreditorID)
