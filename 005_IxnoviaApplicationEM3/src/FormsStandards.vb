@@ -194,4 +194,16 @@ Public Class FormsStandards
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Called where a cancelled dialog undoes its row with RejectChanges. On Mono the Cancel button's DialogResult (or
+    ''' Escape) already raises FormClosing, and the Close after it validates every box (Form.WmClose calls
+    ''' ValidateChildren): the bindings of the row in this form would write the edits back into the rejected row. From
+    ''' here on they write nothing.
+    ''' </summary>
+    Public Shared Sub StopWritingBack(form As Control, row As Object)
+        For Each rowBinding As Binding In form.BindingContext(row).Bindings
+            rowBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
+    End Sub
+
 End Class

@@ -209,12 +209,8 @@ Public Class dlgAddAndEditSubRule
                     Case Else
                         '   Feldname zurücksetzen, indem der ursprüngliche Wert geladen wird.
                         Call _subRules.SaveFieldName(CInt(_currentSubRule.Item("SubRuleID")), _originalFieldName)
-                        ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                        ' after it validates every box: the bindings would write the edits back into
-                        ' the rejected row. From here on they write nothing.
-                        For Each subRuleBinding As Binding In Me.BindingContext(_currentSubRule).Bindings
-                            subRuleBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                        Next
+                        ' The bound boxes write nothing more into the row (Mono validates them after this).
+                        FormsStandards.StopWritingBack(Me, _currentSubRule)
                         _currentSubRule.RejectChanges()
                 End Select
         End Select

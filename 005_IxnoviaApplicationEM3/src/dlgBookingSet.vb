@@ -457,12 +457,8 @@ Friend Class dlgBookingSet
                             _logicObject.Parent.DataSet.tabDatevBookingSets.Rows.Remove(_bookingSetRow)
                             _logicObject.Parent.DataSet.AcceptChanges()
                         Case Else
-                            ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                            ' after it validates every box: the bindings would write the edits back into
-                            ' the rejected row. From here on they write nothing.
-                            For Each bookingSetBinding As Binding In BindingContext(_bookingSetRow).Bindings
-                                bookingSetBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                            Next
+                            ' The bound boxes write nothing more into the row (Mono validates them after this).
+                            FormsStandards.StopWritingBack(Me, _bookingSetRow)
                             ' Restores the values as they were at the last AcceptChanges.
                             _bookingSetRow.RejectChanges()
                     End Select

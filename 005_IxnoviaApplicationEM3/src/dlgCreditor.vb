@@ -141,12 +141,8 @@ Public Class dlgCreditor
                             ' in the whole DataSet, not just this table.
                             _logicObject.Parent.DataSet.AcceptChanges()
                         Case Else
-                            ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                            ' after it validates every box: the bindings would write the edits back into
-                            ' the rejected row. From here on they write nothing.
-                            For Each creditorBinding As Binding In Me.BindingContext(_currentCreditorRow).Bindings
-                                creditorBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                            Next
+                            ' The bound boxes write nothing more into the row (Mono validates them after this).
+                            FormsStandards.StopWritingBack(Me, _currentCreditorRow)
                             ' This restores the row to its state at its last AcceptChanges,
                             ' discarding the edits made in this dialog.
                             _currentCreditorRow.RejectChanges()

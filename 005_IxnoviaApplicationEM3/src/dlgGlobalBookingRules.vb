@@ -372,12 +372,8 @@ Friend Class dlgGlobalBookingRules
                         Case -1 ' Neuanlage: Regel kann gelöscht werden
                             _logicObject.DeleteWholeRule(_currentRule.WholeRuleID)
                         Case Else ' Änderung:
-                            ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                            ' after it validates every box: the bindings would write the edits back into
-                            ' the rejected row. From here on they write nothing.
-                            For Each ruleBinding As Binding In Me.BindingContext(_currentRule).Bindings
-                                ruleBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                            Next
+                            ' The bound boxes write nothing more into the row (Mono validates them after this).
+                            FormsStandards.StopWritingBack(Me, _currentRule)
                             _logicObject.BaseDataSet.tabGlobalBookingRules.RejectChanges()
                             _logicObject.BaseDataSet.tabBookingSubRules.RejectChanges()
 

@@ -513,12 +513,8 @@ Friend Class dlgMandateBookingRule
 
                         Case Else
                             'Bestehende Regel - Änderungen verwerfen d.h. rejectChanges
-                            ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                            ' after it validates every box: the bindings would write the edits back into
-                            ' the rejected row. From here on they write nothing.
-                            For Each ruleBinding As Binding In Me.BindingContext(Me._currentRule).Bindings
-                                ruleBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                            Next
+                            ' The bound boxes write nothing more into the row (Mono validates them after this).
+                            FormsStandards.StopWritingBack(Me, Me._currentRule)
                             Me._logicObject.SessionDataSet.tabMandateBookingRules.RejectChanges()
                             ' RejectChanges reverts every pending change in both tables, not only
                             ' this rule's rows. Anything already accepted in this dialog, such as

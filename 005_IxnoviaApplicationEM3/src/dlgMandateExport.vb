@@ -168,16 +168,11 @@ Public Class dlgMandateExport
                             ' session data set, not only the removal.
                             _logicObject.SessionDataSet.AcceptChanges()
                         Case Else
-                            ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                            ' after it validates every box, also those of the settings form: the bindings
-                            ' would write the edits back into the rejected rows. From here on they write nothing.
-                            For Each exportBinding As Binding In Me.BindingContext(_currentExportRow).Bindings
-                                exportBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                            Next
+                            ' The bound boxes, also those of the settings form, write nothing more into the rows (Mono validates
+                            ' them after this).
+                            FormsStandards.StopWritingBack(Me, _currentExportRow)
                             For Each settingsForm As Form In SplitContainer1.Panel2.Controls.OfType(Of Form)
-                                For Each settingsBinding As Binding In settingsForm.BindingContext(_currentExportSettingsRow).Bindings
-                                    settingsBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                                Next
+                                FormsStandards.StopWritingBack(settingsForm, _currentExportSettingsRow)
                             Next
                             ' This restores the values as of the row's last AcceptChanges.
                             _currentExportRow.RejectChanges()

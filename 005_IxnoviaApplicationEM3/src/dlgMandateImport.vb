@@ -141,16 +141,11 @@ Public Class dlgMandateImport
                             _mandateImports.SessionDataSet.tabMandateImports.Rows.Remove(_currentImportRow)
                             _mandateImports.SessionDataSet.AcceptChanges()
                         Case Else
-                            ' On Mono the Cancel button's DialogResult already raises this, and the Close
-                            ' after it validates every box, also those of the settings form: the bindings
-                            ' would write the edits back into the rejected rows. From here on they write nothing.
-                            For Each importBinding As Binding In BindingContext(_currentImportRow).Bindings
-                                importBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                            Next
+                            ' The bound boxes, also those of the settings form, write nothing more into the rows (Mono validates
+                            ' them after this).
+                            FormsStandards.StopWritingBack(Me, _currentImportRow)
                             For Each settingsForm As Form In SplitContainer1.Panel2.Controls.OfType(Of Form)
-                                For Each settingsBinding As Binding In settingsForm.BindingContext(_currentImportSettingsRow).Bindings
-                                    settingsBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
-                                Next
+                                FormsStandards.StopWritingBack(settingsForm, _currentImportSettingsRow)
                             Next
                             ' An existing row gets its original values back.
                             _currentImportRow.RejectChanges()
