@@ -141,6 +141,22 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub DocumentPackages_OfAPdfLayoutInvoiceHoldItsTaxLine()
+        ' Issue 30: a PDF layout's (008 InvoiceParser) total row without a tax rate was taken as a tax line (message 259).
+        Dim run = Export("PdfLayoutPackages")
+        Try
+            Assert.Equal("status=2", run.Outcome)
+            For Each version In {("DatevDocumentPackage_", "v030"), ("DatevDocumentPackage5_", "v050")}
+                Dim inv As XNamespace = "http://xml.datev.de/bedi/tps/invoice/" & version.Item2
+                Dim taxLine = Assert.Single(ZipXml(Only(Path.Combine(run.Root, "Export", "Zielverzeichnis"), version.Item1 & "4711_*.zip"), "Rechnung_0.xml").Descendants(inv + "tax_line"))
+                Assert.Equal({"19.00", "119.00"}, {taxLine.Attribute("tax").Value, taxLine.Attribute("gross_price_line_amount").Value})
+            Next
+        Finally
+            Directory.Delete(run.Root, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Elo_RunsThroughExportBookingsWithVoucherAndIndexXml()
         Dim run = Export("EloThroughExportBookings")
         Try
@@ -216,6 +232,25 @@ Public Class ExportTests
                             Dim export = session.DataSet.tabMandateExports.AddtabMandateExportsRow("DATEV Unternehmen online 5", 4, "", True)
                             session.DataSet.tabDatevDocumentPackage5Export.AddtabDatevDocumentPackage5ExportRow(export, exportFolder, "Filiale Nord", "Hauptstr. 1", "20095", "Hamburg", False, False)
                             exports.DatevDocumentPackage5Export.Export(export.ExportID, invoices, sum)
+                        Case "PdfLayoutPackages"
+                            ' A Burger King invoice (PDF layout) from a folder import, booked by the format's default rule.
+                            Dim inbox = Directory.CreateDirectory(Path.Combine(root, "Eingang")).FullName
+                            ImportScenarioRunner.WriteInvoice(inbox, "RE-4713")
+                            Directory.CreateDirectory(session.MandateSettings.WorkPath)
+                            session.DataSet.tabDirectoryImportSettings.AddtabDirectoryImportSettingsRow(session.DataSet.tabMandateImports.AddtabMandateImportsRow("Eingang", 2, "", True), inbox)
+                            session.DataSet.tabCreditors.AddtabCreditorsRow("Burger King Europe GmbH", 70002, "", 0, "")
+                            session.MandateZusa.ExecuteAllImports()
+                            Dim burgerKing = session.InvoiceDataSet.tabZUSA.Where(Function(i) i.InvoiceNo = "RE-4713").ToList()
+                            converter.DataSet.tabGlobalBookingRules.AddtabGlobalBookingRulesRow("Standard", 0, 0, "", "<Kreditorname>", "", False, burgerKing(0).InvoiceTypeIxnoviaID, 1, 2024,
+                                                                                                0, Date.Today, "", 1, "", True, True, -1, True, "<Kreditornummer>", "3400")
+                            Dim export3 = session.DataSet.tabMandateExports.AddtabMandateExportsRow("DATEV Unternehmen online", 1, "", True)
+                            session.DataSet.tabDatevDocumentPackageExport.AddtabDatevDocumentPackageExportRow(export3, exportFolder, "Filiale Nord", "Hauptstr. 1", "20095", "Hamburg", False, False)
+                            Dim export5 = session.DataSet.tabMandateExports.AddtabMandateExportsRow("DATEV Unternehmen online 5", 4, "", True)
+                            session.DataSet.tabDatevDocumentPackage5Export.AddtabDatevDocumentPackage5ExportRow(export5, exportFolder, "Filiale Nord", "Hauptstr. 1", "20095", "Hamburg", False, False)
+                            session.MandateZusa.BookInvoices({burgerKing(0).InvoiceID}.ToList())
+                            exports.DatevDocumentPackageExport.Export(export3.ExportID, burgerKing, 119D)
+                            exports.DatevDocumentPackage5Export.Export(export5.ExportID, burgerKing, 119D)
+                            Return {root, Status(burgerKing)}
                         Case "EloThroughExportBookings"
                             Dim export = session.DataSet.tabMandateExports.AddtabMandateExportsRow("ELO", 5, "", True)
                             session.DataSet.tabEloExport.AddtabEloExportRow(export, Path.Combine(root, "ELO"), "¶Eingangsrechnungen¶")

@@ -71,8 +71,9 @@ Public Class EM3Invoice
         Charge = None
         Discount = None
         InvoiceTotals = None
-        ' The total without the amount changing items.
-        BasicSum = WithOutChangingPositionAmount
+        ' The total without the amount changing items (tax rate -1), a total like Parser2Helper's NotSet row: the
+        ' document package writers take rows of type 1 as tax lines.
+        BasicSum = None
         ' The total with the amount changing items, the one the booking takes.
         SumAmountIncludingChangingItems = WithChangingPositionAmount
         DocumentAmountChangingItems = WithChangingPositionAmount
