@@ -194,6 +194,8 @@ Public Class InvoiceLayouts2Tests
              L(42, 792, "IBAN DE12 3456 7890 1234 5678 90")})
 
         AssertInvoice(data, "4711", New Date(2024, 3, 15), 11.9D, "Hundefutter", 10D)
+        ' Its per-rate sum is the one that the rules (Belegebene_Brutto) and the booking by voucher sums read.
+        Xunit.Assert.Contains(data.tabSumAmounts, Function(s) s.SumAmountTaxRate = 19D AndAlso s.SumAmountChangingItemType = 0 AndAlso s.SumAmountGross = 11.9D)
     End Sub
 
     <Xunit.Fact>

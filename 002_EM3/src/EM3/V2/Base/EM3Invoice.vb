@@ -71,6 +71,7 @@ Public Class EM3Invoice
         Charge = None
         Discount = None
         InvoiceTotals = None
+        Invoice_Total = None
         ' The total without the amount changing items (tax rate -1), a total like Parser2Helper's NotSet row: the
         ' document package writers take rows of type 1 as tax lines.
         BasicSum = None
@@ -78,7 +79,6 @@ Public Class EM3Invoice
         SumAmountIncludingChangingItems = WithChangingPositionAmount
         DocumentAmountChangingItems = WithChangingPositionAmount
         Invoice = WithChangingPositionAmount
-        Invoice_Total = WithChangingPositionAmount
     End Enum
 
     ''' <summary>
