@@ -257,7 +257,7 @@ Public Class DeliveryHero
         ' Billing and delivery addresses copy the same recipient data and differ only in
         ' address type. Postal code and city are passed in the order GetRecipientAdress stored
         ' them.
-        Dim billingAdress = New ParserAddress(AddressTypeEnum.Recipient, _recipientAdress.AddressName, _recipientAdress.PostalCode, _recipientAdress.City, "", "")
+        Dim billingAdress = New ParserAddress(AddressTypeEnum.InvoiceAddress, _recipientAdress.AddressName, _recipientAdress.PostalCode, _recipientAdress.City, "", "")
 
         billingAdress.AdditionalAddressName = _recipientAdress.AdditionalAddressName
         billingAdress.Address = _recipientAdress.Address

@@ -204,7 +204,7 @@ Public Class Facebook
         Dim senderPostcode As String = _senderAddressLine(1)
 
 
-        Dim sendingParserAddress As New ParserAddress(AddressTypeEnum.Invoice, sender, senderPostcode, senderCity.Trim, "", vatIdSender) With {
+        Dim sendingParserAddress As New ParserAddress(AddressTypeEnum.Sender, sender, senderPostcode, senderCity.Trim, "", vatIdSender) With {
             .Address = senderCompany}
         senderAddresses.Add(sendingParserAddress)
         Return senderAddresses

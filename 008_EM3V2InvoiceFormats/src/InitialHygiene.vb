@@ -265,7 +265,7 @@ Partial Public Class InitialHygiene
         InvoiceAddress.Address = Department
         Addresses.Add(InvoiceAddress)
 
-        Dim pdfBilling As New ParserAddress(AddressTypeEnum.Billing, Company, PlaceZip, Street, "", "")
+        Dim pdfBilling As New ParserAddress(AddressTypeEnum.DeliveryAddress, Company, PlaceZip, Street, "", "")
         pdfBilling.AdditionalAddressName = Name
         pdfBilling.Address = Department
         Addresses.Add(pdfBilling)

@@ -257,13 +257,13 @@ Public Class InitialHygiene2
         End Select
 
         ' The same address is returned twice, once as the invoice address and once as the
-        ' billing address.
+        ' delivery address.
         Dim InvoiceAddress As New ParserAddress(AddressTypeEnum.Invoice, company1, street, postalCodeCity, "", "")
         InvoiceAddress.AdditionalAddressName = contact
         InvoiceAddress.Address = company2
         InvoiceItems.Add(InvoiceAddress)
 
-        Dim BillingAdress As New ParserAddress(AddressTypeEnum.Billing, company1, street, postalCodeCity, "", "")
+        Dim BillingAdress As New ParserAddress(AddressTypeEnum.Delivery, company1, street, postalCodeCity, "", "")
         BillingAdress.AdditionalAddressName = contact
         BillingAdress.Address = company2
         InvoiceItems.Add(BillingAdress)

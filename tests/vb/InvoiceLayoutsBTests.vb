@@ -15,6 +15,13 @@ Public Class InvoiceLayoutsBTests
         Return PdfTestHelper.WritePdf(fileName, umlauts, width, fontSize, lines)
     End Function
 
+    ''' <summary>The names of the sender, invoice and delivery address (Nothing where there is none) as the booking reads
+    ''' the invoice back: InvoiceDatasetConverter.ReadInvoice, which refuses two addresses of one type for an invoice.</summary>
+    Private Shared Function BookedAddresses(data As EM3.V2.Base.InvoiceDataSet) As String()
+        Dim invoice = EM3.V2.Base.InvoiceDatasetConverter.ReadInvoice(data, data.tabZUSA(0).InvoiceID)
+        Return {invoice.SenderAddress, invoice.InvoiceAddress, invoice.DeliveryAddress}.Select(Function(a) If(a Is Nothing, Nothing, a.Name.Trim())).ToArray()
+    End Function
+
     ''' <summary>Identifies the parser of the PDF and converts the invoice into a new dataset.</summary>
     Private Shared Function Import(expectedParser As String, path As String) As EM3.V2.Base.InvoiceDataSet
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
@@ -67,6 +74,7 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(59.5D, head.TotalInvoiceAmount)
         Xunit.Assert.Equal("Kaffeebohnen", data.tabInvoiceItems(0).ArticleDescription)
         Xunit.Assert.Equal(50D, data.tabInvoiceItems(0).TotalPriceNet)
+        Xunit.Assert.Equal({"SoBo Deutschland GmbH KG", "Burger Store GmbH", ""}, BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>

@@ -39,10 +39,12 @@ Public Enum AddressTypeEnum
     DeliveryAddress = 1
     InvoiceAddress = 2
     ' The names the parsers use: the issuer of the invoice is the sender, the receiving store the
-    ' delivery address ("Empfänger"), the party billed the invoice address.
+    ' delivery address ("Empfänger"), the party billed the invoice address. Each name has the value of
+    ' the address its layouts give under it, as the booking reads one address of each type per invoice:
+    ' Carbo's "rechnungssteller" and Rentokil's "Receiver" are the party billed, SoBo's
+    ' "Liefereinkaufsstelle" and Burgerware's "VendeeAddress" the sender.
     Sender = SenderAddress
     absender = SenderAddress
-    rechnungssteller = SenderAddress
     Seller = SenderAddress
     Supplier = SenderAddress
     SupplierAddress = SenderAddress
@@ -52,13 +54,13 @@ Public Enum AddressTypeEnum
     Creditor = SenderAddress
     Correspondence = SenderAddress
     PostalAddress = SenderAddress
+    Liefereinkaufsstelle = SenderAddress
+    VendeeAddress = SenderAddress
     Delivery = DeliveryAddress
     DeliverAddress = DeliveryAddress
     DeliveredTo = DeliveryAddress
     Consignee = DeliveryAddress
     Lieferadresse = DeliveryAddress
-    Liefereinkaufsstelle = DeliveryAddress
-    Receiver = DeliveryAddress
     Recipient = DeliveryAddress
     RecipientAddress = DeliveryAddress
     empfaenger = DeliveryAddress
@@ -70,7 +72,8 @@ Public Enum AddressTypeEnum
     Rechnungsadresse = InvoiceAddress
     Debitor = InvoiceAddress
     CustomerAddress = InvoiceAddress
-    VendeeAddress = InvoiceAddress
+    Receiver = InvoiceAddress
+    rechnungssteller = InvoiceAddress
 End Enum
 
 ''' <summary>
