@@ -645,7 +645,8 @@ Partial Public Class Rentokil
         End If
 
         res.InvoiceItems = positions
-        res.DeliveryAdresses = serviceAdresses
+        ' A store that several positions serve is one delivery address: the booking reads one per invoice.
+        res.DeliveryAdresses = serviceAdresses.GroupBy(Function(a) String.Join("|", a.AddressName, a.AdditionalAddressName, a.Address, a.PostalCode, a.City)).Select(Function(g) g.First).ToList
 
         Return res
     End Function

@@ -33,15 +33,6 @@ Public Class InvoiceLayoutsATests
         End Try
     End Function
 
-    ''' <summary>
-    ''' The names of the sender, invoice and delivery address (Nothing where there is none) as the booking reads the
-    ''' invoice back: InvoiceDatasetConverter.ReadInvoice, which refuses two addresses of one type for an invoice.
-    ''' </summary>
-    Private Shared Function BookedAddresses(data As EM3.V2.Base.InvoiceDataSet) As String()
-        Dim invoice = EM3.V2.Base.InvoiceDatasetConverter.ReadInvoice(data, data.tabZUSA.Single().InvoiceID)
-        Return {invoice.SenderAddress, invoice.InvoiceAddress, invoice.DeliveryAddress}.Select(Function(a) If(a Is Nothing, Nothing, a.Name.Trim())).ToArray()
-    End Function
-
     Private Shared Function Line(x As Double, y As Double, text As String) As PdfTestHelper.TextLine
         Return PdfTestHelper.Line(x, y, text)
     End Function
@@ -192,7 +183,7 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal("Lieferungen Maerz", item.ArticleDescription)
         Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
-        Xunit.Assert.Equal({"Delivery Hero Germany GmbH", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, BookedAddresses(data))
+        Xunit.Assert.Equal({"Delivery Hero Germany GmbH", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>
@@ -274,7 +265,7 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal("1234", item.InvoiceItemStoreNo)
         Xunit.Assert.Equal(2D, item.Quantity)
         Xunit.Assert.Equal(23.8D, item.TotalPriceGross)
-        Xunit.Assert.Equal({"Initial Hygieneservice GmbH", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, BookedAddresses(data))
+        Xunit.Assert.Equal({"Initial Hygieneservice GmbH", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>
@@ -313,7 +304,7 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(2D, item.Quantity)
         Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
         Xunit.Assert.Equal(59.5D, item.TotalPriceGross)
-        Xunit.Assert.Equal({"CARBO Kohlensaeurewerke GmbH & Co. KG", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, BookedAddresses(data))
+        Xunit.Assert.Equal({"CARBO Kohlensaeurewerke GmbH & Co. KG", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>
@@ -357,7 +348,7 @@ Public Class InvoiceLayoutsATests
         Dim item = data.tabInvoiceItems.Single()
         Xunit.Assert.Equal("Kampagne Fruehling", item.ArticleDescription)
         Xunit.Assert.Equal(100D, item.TotalPriceGross)
-        Xunit.Assert.Equal({"Meta Platforms Ireland Limited", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, BookedAddresses(data))
+        Xunit.Assert.Equal({"Meta Platforms Ireland Limited", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>
@@ -430,7 +421,7 @@ Public Class InvoiceLayoutsATests
         Dim item = data.tabInvoiceItems.Single()
         Xunit.Assert.Equal("Burger Boxen", item.ArticleDescription)
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
-        Xunit.Assert.Equal({"BURGERWARE GmbH", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, BookedAddresses(data))
+        Xunit.Assert.Equal({"BURGERWARE GmbH", "Muster Restaurant GmbH", "Muster Restaurant GmbH"}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
 End Class

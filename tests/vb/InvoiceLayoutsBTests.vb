@@ -15,13 +15,6 @@ Public Class InvoiceLayoutsBTests
         Return PdfTestHelper.WritePdf(fileName, umlauts, width, fontSize, lines)
     End Function
 
-    ''' <summary>The names of the sender, invoice and delivery address (Nothing where there is none) as the booking reads
-    ''' the invoice back: InvoiceDatasetConverter.ReadInvoice, which refuses two addresses of one type for an invoice.</summary>
-    Private Shared Function BookedAddresses(data As EM3.V2.Base.InvoiceDataSet) As String()
-        Dim invoice = EM3.V2.Base.InvoiceDatasetConverter.ReadInvoice(data, data.tabZUSA(0).InvoiceID)
-        Return {invoice.SenderAddress, invoice.InvoiceAddress, invoice.DeliveryAddress}.Select(Function(a) If(a Is Nothing, Nothing, a.Name.Trim())).ToArray()
-    End Function
-
     ''' <summary>Identifies the parser of the PDF and converts the invoice into a new dataset.</summary>
     Private Shared Function Import(expectedParser As String, path As String) As EM3.V2.Base.InvoiceDataSet
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
@@ -74,7 +67,7 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(59.5D, head.TotalInvoiceAmount)
         Xunit.Assert.Equal("Kaffeebohnen", data.tabInvoiceItems(0).ArticleDescription)
         Xunit.Assert.Equal(50D, data.tabInvoiceItems(0).TotalPriceNet)
-        Xunit.Assert.Equal({"SoBo Deutschland GmbH KG", "Burger Store GmbH", ""}, BookedAddresses(data))
+        Xunit.Assert.Equal({"SoBo Deutschland GmbH KG", "Burger Store GmbH", ""}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>
@@ -206,10 +199,11 @@ Public Class InvoiceLayoutsBTests
             L(40, 345, "Bahnhofstr. 9"),
             L(40, 360, "65432 Musterdorf"),
             L(40, 380, "Monitoring"), L(385, 380, "19"), L(430, 380, "19,00"), L(510, 380, "100,00"),
-            L(40, 420, "Valuta: 30 Tage netto"),
-            L(300, 440, "Nettobetrag EUR 200,00"),
-            L(300, 455, "Mwst. 19% EUR 38,00"),
-            L(300, 470, "Rechnungsbetrag EUR 238,00"),
+            L(40, 392, "Burger Store"), L(40, 404, "Filiale 4711"), L(40, 416, "Bahnhofstr. 9"), L(40, 428, "65432 Musterdorf"),
+            L(40, 450, "Valuta: 30 Tage netto"),
+            L(300, 470, "Nettobetrag EUR 200,00"),
+            L(300, 485, "Mwst. 19% EUR 38,00"),
+            L(300, 500, "Rechnungsbetrag EUR 238,00"),
             L(40, 780, "UST-IdNR. DE123456789 Steuer-Nr.: 61/200/12345"),
             L(40, 795, "IBAN: DE12 3456 7890 BIC: ABCDEF")}))
 
@@ -222,6 +216,8 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal("Filiale 4711", items(0).InvoiceItemStoreNo)
         Xunit.Assert.Equal(New Decimal() {19D, 19D}, items.Select(Function(i) i.InvoiceItemTaxRate).ToArray())
         Xunit.Assert.Equal(100D, items(0).TotalPriceNet)
+        ' Both positions serve one store: one delivery address, so the booking reads the invoice.
+        Xunit.Assert.Equal({"Rentokil Initial GmbH", "Burger Store GmbH", "Burger Store"}, PdfTestHelper.BookedAddresses(data))
     End Sub
 
     <Xunit.Fact>

@@ -20,6 +20,13 @@ Public Class PdfTestHelper
         Return New TextLine(x, y, text)
     End Function
 
+    ''' <summary>The names of the sender, invoice and delivery address (Nothing where there is none) as the booking reads
+    ''' the invoice back: InvoiceDatasetConverter.ReadInvoice, which refuses two addresses of one type for an invoice.</summary>
+    Public Shared Function BookedAddresses(data As EM3.V2.Base.InvoiceDataSet) As String()
+        Dim invoice = EM3.V2.Base.InvoiceDatasetConverter.ReadInvoice(data, data.tabZUSA(0).InvoiceID)
+        Return {invoice.SenderAddress, invoice.InvoiceAddress, invoice.DeliveryAddress}.Select(Function(a) If(a Is Nothing, Nothing, a.Name.Trim())).ToArray()
+    End Function
+
     ''' <summary>Writes the pages to a new PDF file in a temporary folder and returns its path.</summary>
     Public Shared Function WritePdf(fileName As String, ParamArray pages As TextLine()()) As String
         Return WritePdf(fileName, False, 0, 9, pages)
