@@ -380,6 +380,12 @@ Partial Friend Class FrmMandateZUSA
         End If
     End Sub
 
+    Private Sub FrmZUSA_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
+        ' Mono makes the form's windows anew when it is added to the panel again and leaves the old windows of its
+        ' controls in place (the sums of the last visit stood under the new ones); taken out, the form lets them go.
+        If Me.Parent Is Nothing AndAlso Me.IsHandleCreated Then Me.DestroyHandle()
+    End Sub
+
     ''' <summary>
     ''' The two view buttons behave as a pair. Unchecking one checks the other, so exactly one view
     ''' mode is always active.

@@ -46,8 +46,8 @@ Public Class InvoiceListTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub ListChosenAgainInMainShowsItsRowsAgain()
-        Xunit.Assert.Equal("first=2;again=2", RunScenario(NameOf(InvoiceListScenarioRunner.ChosenAgain)))
+    Public Sub ListChosenAgainInMainShowsItsRowsAgainAndOneSetOfSums()
+        Xunit.Assert.Equal("first=2;again=2;sum labels=1", RunScenario(NameOf(InvoiceListScenarioRunner.ChosenAgain)))
     End Sub
 
     <Xunit.Fact>
@@ -372,7 +372,7 @@ Public Class InvoiceListScenarioRunner
         Return String.Join(";", parts)
     End Function
 
-    ''' <summary>The list in Main's panel, chosen again after the month overview, shows its rows again.</summary>
+    ''' <summary>The list in Main's panel, chosen again after the month overview, shows its rows again and its sums once.</summary>
     Public Function ChosenAgain() As String
         AddInvoice("R-1", New Date(2024, 3, 5), 100D)
         AddInvoice("R-2", New Date(2024, 3, 6), 50D)
@@ -383,7 +383,9 @@ Public Class InvoiceListScenarioRunner
             Dim first As Integer = _form.DataGridViewZUSA.Rows.Count
             ScreensScenarioRunner.LoadPanel(main, months)
             ScreensScenarioRunner.LoadPanel(main, _form)
-            Return "first=" & first & ";again=" & _form.DataGridViewZUSA.Rows.Count
+            ' Its windows hold one set of sum labels (Mono, making them anew, had left those of the first visit).
+            Dim tree = Process.Start(New ProcessStartInfo("xwininfo", "-tree -id " & _form.Handle.ToInt64()) With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+            Return "first=" & first & ";again=" & _form.DataGridViewZUSA.Rows.Count & ";sum labels=" & Text.RegularExpressions.Regex.Matches(tree, """Kontrollsumme \[alle\]:""").Count
         End Using
     End Function
 
