@@ -671,6 +671,14 @@ Partial Friend Class FrmMandateZUSA
         End Try
     End Sub
 
+    Private Sub DataGridViewZUSA_RowLeave(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridViewZUSA.RowLeave
+        ' Mono's grid raises no RowValidating/RowValidated: the invoice left is checked here as they check it on .NET.
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim validating As New DataGridViewCellCancelEventArgs(e.ColumnIndex, e.RowIndex)
+        DataGridviewZUSA_RowValidating(sender, validating)
+        If Not validating.Cancel Then DataGridViewZUSA_RowValidated(sender, e)
+    End Sub
+
 #End Region
 
 #End Region

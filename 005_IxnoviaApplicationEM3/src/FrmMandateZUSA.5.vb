@@ -657,6 +657,8 @@ Partial Class FrmMandateZUSA
         _mandateZUSA.Parent.MandateBookings.ValidateInvoiceBookingsFormal(_currentInvoiceID)
 
         DataGridviewBookingSets.Refresh()
+        ' The check sum follows the booking set just edited (on Mono the booking grid raises no RowValidated).
+        CalcSum()
 
     End Sub
 

@@ -51,6 +51,11 @@ Public Class InvoiceListTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub AnEditedBookingSetMovesTheCheckSumAndLeavingTheInvoiceChecksItsBookings()
+        Xunit.Assert.Equal("before=korrekt;sum=100,00;left=fehlerhaft", RunScenario(NameOf(InvoiceListScenarioRunner.EditBookingSet)))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub VoucherWindowPagesZoomsAndExportsTheVoucher()
         Xunit.Assert.Equal("pages=2;shown=2;prev=1;count enter=2;zoom+;none:label;exported=%PDF;internal=R-1,disposed",
                            RunScenario(NameOf(InvoiceListScenarioRunner.VoucherWindow)))
@@ -387,6 +392,36 @@ Public Class InvoiceListScenarioRunner
             Dim tree = Process.Start(New ProcessStartInfo("xwininfo", "-tree -id " & _form.Handle.ToInt64()) With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
             Return "first=" & first & ";again=" & _form.DataGridViewZUSA.Rows.Count & ";sum labels=" & Text.RegularExpressions.Regex.Matches(tree, """Kontrollsumme \[alle\]:""").Count
         End Using
+    End Function
+
+    ''' <summary>In the detail view the user opens the booking set of an invoice booked right (as its double-click does),
+    ''' types another amount and clicks OK; the check sum shows the new amount; choosing the next invoice checks the bookings of the one left.</summary>
+    Public Function EditBookingSet() As String
+        Dim export = _session.DataSet.tabMandateExports.AddtabMandateExportsRow("ELO", EM3App.MandateExportTypes.ELO_Archiv, "", True)
+        _session.DataSet.tabEloExport.AddtabEloExportRow(export, _session.MandateSettings.ArchivePath, "EM3")
+        Dim ids = {AddInvoice("LV-3001", New Date(2024, 3, 5), 119D), AddInvoice("LV-3002", New Date(2024, 3, 6), 50D)}
+        For Each id In ids
+            With _session.MandateBookings.CreateBookingSet(id)
+                .Account = 70001 : .ContraAccount = 3200 : .TaxRate = 19
+            End With
+            If _session.MandateBookings.ValidateInvoice(id, True, True) Then _session.MandateBookings.SetInvoiceToBooked(id)
+        Next
+        _session.DataSet.AcceptChanges()
+        Dim before = If(Row(ids(0)).StatusInfo.Contains("wurde korrekt verbucht."), "korrekt", Row(ids(0)).StatusInfo)
+        ShowList(New Date(2024, 3, 1))
+        _form.ToolStripButtonSplitView.PerformClick()
+        SelectInvoices(ids(0))
+        ScreensScenarioRunner.Pump()
+        Click(_form.ToolStripButtonEditBookingSet)
+        ScreensScenarioRunner.Pump()
+        Dim dialog = Windows.Forms.Application.OpenForms.OfType(Of EM3App.dlgBookingSet).Single()
+        ScreensScenarioRunner.Enter(dialog.TextBoxAmountEUR, "100,00")
+        dialog.OK_Button.PerformClick()
+        ScreensScenarioRunner.Pump()
+        Dim sum = _form.ToolStripStatusTextControlSum.Text
+        _form.DataGridViewZUSA.CurrentCell = RowOf(ids(1)).Cells("InvoiceNo")
+        ScreensScenarioRunner.Pump()
+        Return $"before={before};sum={sum};left=" & If(Row(ids(0)).StatusInfo.Contains("ist aber fehlerhaft"), "fehlerhaft", Row(ids(0)).StatusInfo)
     End Function
 
     ''' <summary>Types a comment into the invoice's row and moves on to the row of another invoice, as the user does;

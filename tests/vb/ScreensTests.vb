@@ -714,7 +714,7 @@ Public Class ScreensScenarioRunner
     End Sub
 
     ''' <summary>Types into a box and leaves it, as a user does: its Validating runs, and unless refused its Validated (the binding).</summary>
-    Private Shared Sub Enter(box As Windows.Forms.TextBox, text As String)
+    Friend Shared Sub Enter(box As Windows.Forms.TextBox, text As String)
         box.Text = text
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim validating As New ComponentModel.CancelEventArgs()
