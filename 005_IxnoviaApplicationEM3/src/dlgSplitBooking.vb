@@ -15,6 +15,7 @@ Friend Class dlgSplitBooking
     Private _dtSplit As DataTable
     Private _errorProvider As New ErrorProvider
     Private _askForTakeOver As Boolean = True
+    Private _rowLeft As DataGridViewRow = Nothing
     Private _SplittedBookings As New List(Of SplitBooking)
 
     ''' <summary>
@@ -77,8 +78,9 @@ Friend Class dlgSplitBooking
             Me.DataGridViewSplitBookings.Columns.Add(New DataGridViewTextBoxColumn With {.Name = splitColumn.ColumnName, .DataPropertyName = splitColumn.ColumnName, .ValueType = splitColumn.DataType})
         Next
         Me.DataGridViewSplitBookings.DataSource = _dtSplit
-        ' Mono raises no RowValidated: the finish question is also asked when the grid moves to another row.
-        AddHandler Me.BindingContext(_dtSplit).PositionChanged, Sub() DataGridViewSplitBookings_RowValidated(Nothing, Nothing)
+        ' Mono raises no RowValidating/RowValidated: the row left is also checked and the finish question asked
+        ' when the grid has moved to another row.
+        AddHandler Me.BindingContext(_dtSplit).PositionChanged, Sub() If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf ValidateRowLeft))
         With Me.DataGridViewSplitBookings
             .AutoGenerateColumns = False
             .AllowUserToAddRows = True
@@ -168,6 +170,8 @@ Friend Class dlgSplitBooking
             DataGridViewSplitBookings.CommitEdit(System.Windows.Forms.DataGridViewDataErrorContexts.Commit)
             If DataGridViewSplitBookings.CurrentRow.Index = i Then
                 DataGridViewSplitBookings.Rows.Remove(DataGridViewSplitBookings.CurrentRow)
+                ' The removed row is no row left to check (ValidateRowLeft).
+                Me._rowLeft = Nothing
             End If
 
             CalcSplittableAmount()
@@ -197,8 +201,9 @@ Friend Class dlgSplitBooking
     Private Sub DataGridViewSplitBookings_CellValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles DataGridViewSplitBookings.CellValidating
         e.Cancel = False
         ' Only edited cells are checked, so leaving an untouched cell does not show a message
-        ' again. IsCellValid shows its own message.
-        If Me.DataGridViewSplitBookings.IsCurrentCellDirty Then
+        ' again. IsCellValid shows its own message. Mono never marks the cell dirty: there the edit
+        ' is seen by its text.
+        If Me.DataGridViewSplitBookings.IsCurrentCellDirty OrElse Not Object.Equals(Me.DataGridViewSplitBookings.CurrentCell.EditedFormattedValue, Me.DataGridViewSplitBookings.CurrentCell.FormattedValue) Then
             If IsCellValid(Me.DataGridViewSplitBookings.CurrentCell) > 0 Then
                 e.Cancel = True
             End If
@@ -213,7 +218,9 @@ Friend Class dlgSplitBooking
         ' Reset on every row change. It is cleared again on failure so that RowValidated does not
         ' offer to finish after an invalid row.
         Me._askForTakeOver = True
-        Dim msgid As Integer = IsRowValid()
+        ' Where the grid raises this, the row needs no check of ValidateRowLeft.
+        Me._rowLeft = Nothing
+        Dim msgid As Integer = IsRowValid(Me.DataGridViewSplitBookings.Rows(e.RowIndex))
         If msgid > -1 Then
             Me._askForTakeOver = False
             e.Cancel = True
@@ -264,12 +271,63 @@ Friend Class dlgSplitBooking
         Try
             ' Puts the cursor into the amount of the last row, normally the new row, so typing
             ' starts the first split at once. Failures are ignored.
-            Me.DataGridViewSplitBookings.CurrentCell = Me.DataGridViewSplitBookings.Rows(Me.DataGridViewSplitBookings.Rows.GetLastRow(DataGridViewElementStates.None)).Cells("SplitAmount")
+            Me.DataGridViewSplitBookings.CurrentCell = Me.DataGridViewSplitBookings.Rows(Me.DataGridViewSplitBookings.Rows.Count - 1).Cells("SplitAmount")
             Me.DataGridViewSplitBookings.BeginEdit(True)
         Catch ex As Exception
 
         End Try
 
+
+    End Sub
+
+    Private Sub DataGridViewSplitBookings_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewSplitBookings.RowEnter
+
+        ' Mono's bound grid begins one new row at a time only so: a row begun before is taken into the table when
+        ' the new row is entered (beginning the next one would cancel it), and when the grid drops its new row
+        ' while it begins a row in the binding, the new row is set up again below the begun row (following the
+        ' binding to that row, the grid would begin a second one there).
+        If Me.DataGridViewSplitBookings.Rows(e.RowIndex).IsNewRow Then
+            If Me.DataGridViewSplitBookings.Rows(e.RowIndex).DataBoundItem Is Nothing Then
+                Me.BindingContext(_dtSplit).EndCurrentEdit()
+            Else
+                Me.DataGridViewSplitBookings.AllowUserToAddRows = False
+                Me.DataGridViewSplitBookings.AllowUserToAddRows = True
+            End If
+        End If
+
+    End Sub
+
+    Private Sub DataGridViewSplitBookings_RowLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewSplitBookings.RowLeave
+
+        ' Mono raises RowLeave also between the cells of one row: the row is checked when the binding has moved.
+        ' A row without an amount is no split booking (see FillSplitBookings).
+        If Not Me.DataGridViewSplitBookings.Rows(e.RowIndex).IsNewRow Then
+            Me._rowLeft = If(IsNumeric(Me.DataGridViewSplitBookings.Rows(e.RowIndex).Cells("SplitAmount").Value), Me.DataGridViewSplitBookings.Rows(e.RowIndex), Nothing)
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Runs after the move: while Mono's binding takes a begun row into the table, it moves the grid
+    ''' on and back. The row left is checked once; as Mono cannot refuse the move, the grid goes back
+    ''' to a refused row (a row begun meanwhile is dropped), which leaves no row to check. Nothing is
+    ''' done once the dialog is closed.
+    ''' </summary>
+    Private Sub ValidateRowLeft()
+
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.None Then Return
+        Dim rowLeft As DataGridViewRow = Me._rowLeft
+        Me._rowLeft = Nothing
+        If rowLeft IsNot Nothing AndAlso rowLeft.Index > -1 AndAlso rowLeft IsNot Me.DataGridViewSplitBookings.CurrentRow Then
+            Dim rowCheck As New DataGridViewCellCancelEventArgs(0, rowLeft.Index)
+            DataGridViewSplitBookings_RowValidating(Nothing, rowCheck)
+            If rowCheck.Cancel Then
+                Me.BindingContext(_dtSplit).CancelCurrentEdit()
+                Me.DataGridViewSplitBookings.CurrentCell = rowLeft.Cells("SplitAmount")
+                Me._rowLeft = Nothing
+            End If
+        End If
+        DataGridViewSplitBookings_RowValidated(Nothing, Nothing)
 
     End Sub
 
@@ -308,6 +366,13 @@ Friend Class dlgSplitBooking
             For Each dgvr As DataGridViewRow In Me.DataGridViewSplitBookings.Rows
                 ' A row without an amount is no split booking (Mono's bound grid adds empty rows on a click).
                 If Not dgvr.IsNewRow AndAlso IsNumeric(dgvr.Cells("SplitAmount").Value) Then
+                    ' Mono raises no RowValidating: a row that its check refuses is not taken over.
+                    Dim rowCheck As New DataGridViewCellCancelEventArgs(0, dgvr.Index)
+                    DataGridViewSplitBookings_RowValidating(Nothing, rowCheck)
+                    If rowCheck.Cancel Then
+                        Me.SplittedBookings.Clear()
+                        Return False
+                    End If
                     Dim SpBooking As New SplitBooking
                     With SpBooking
                         .SplitAccountName = Me._splittingAccount
@@ -384,13 +449,13 @@ Friend Class dlgSplitBooking
     ''' Returns -1 when the row passes. Otherwise it returns a message number; 276 and 277 are shown
     ''' by RowValidating.
     ''' </summary>
-    Friend Function IsRowValid() As Integer
+    Friend Function IsRowValid(ByVal dgvr As DataGridViewRow) As Integer
 
         Dim result As Integer = -1
         Dim isValid As Boolean = True
 
         Try
-            If Not Me.DataGridViewSplitBookings.CurrentRow.DataBoundItem Is Nothing Then
+            If Not dgvr.DataBoundItem Is Nothing Then
                 isValid = True
             End If
         Catch ex As Exception
@@ -400,7 +465,7 @@ Friend Class dlgSplitBooking
         If isValid Then
             If Me.DataGridViewSplitBookings.IsCurrentRowDirty Then
                 Try
-                    For Each dgvc As DataGridViewCell In Me.DataGridViewSplitBookings.CurrentRow.Cells
+                    For Each dgvc As DataGridViewCell In dgvr.Cells
                         result = Me.IsCellValid(dgvc)
                         If result > -1 Then
                             dgvc.Selected = True
@@ -415,18 +480,18 @@ Friend Class dlgSplitBooking
         End If
         If isValid Then
             ' A split amount of zero is rejected with 276.
-            Select Case System.Convert.ToDecimal(Me.DataGridViewSplitBookings.CurrentRow.Cells("SplitAmount").Value)
+            Select Case System.Convert.ToDecimal(dgvr.Cells("SplitAmount").Value)
                 Case 0
-                    Me.DataGridViewSplitBookings.CurrentRow.Cells("SplitAmount").Selected = True
+                    dgvr.Cells("SplitAmount").Selected = True
                     result = 276
             End Select
 
-            If result = 0 Then
+            If result = -1 Then
                 ' An account of zero is rejected with 277, which is shown together with the name
                 ' of the splitting account.
-                Select Case System.Convert.ToInt32(Me.DataGridViewSplitBookings.CurrentRow.Cells("SplitAccount").Value)
+                Select Case System.Convert.ToInt32(dgvr.Cells("SplitAccount").Value)
                     Case 0
-                        Me.DataGridViewSplitBookings.CurrentRow.Cells("SplitAccount").Selected = True
+                        dgvr.Cells("SplitAccount").Selected = True
                         result = 277
                 End Select
             End If

@@ -37,7 +37,7 @@ Public Class BookingTests
 
     <Xunit.Fact>
     Public Sub SplitBookingReplacesTheSetAndUndoRemovesAllSets()
-        Xunit.Assert.Equal("rest=-200,00|0,00;asked=279;split=2:H 38,00 3410 key9|H 200,00 3400 key9;sum=452,00;undo:sets=0,status=1",
+        Xunit.Assert.Equal("rest=38,00|0,00;rows=3;refused=222,277;back in row 1;taken 0;asked=279;split=2:H 200,00 3400 key9|H 38,00 3410 key9;sum=452,00;undo:sets=0,status=1",
                            RunScenario(NameOf(BookingScenarioRunner.SplitAndUndo)))
     End Sub
 
@@ -196,11 +196,12 @@ Public Class BookingScenarioRunner
         Return $"status={row.Status};sets={Sets(credit).Count};error={If(row.RowError.Contains("keine Regeln"), "keine Regeln", row.RowError)}"
     End Function
 
-    ''' <summary>Books G-1 and splits its 19 % set on two contra accounts in the split dialog as a user does on Mono: a
-    ''' click into the grid's new row (Mono's bound grid then shows two rows with the rest), the first split typed into the
-    ''' current row, the second over the other row (the click there adds an empty row on Mono), the rest shown after each;
-    ''' leaving the row at rest 0 asks whether to take the split over (279, closed); OK; the splits go on as the invoice
-    ''' list hands them on; then the booking is undone.</summary>
+    ''' <summary>Books G-1 and splits its 19 % set on two contra accounts in the split dialog as a user does on Mono: the
+    ''' first amount typed at once (the cursor is in the new row's amount on opening), the rest shown after each amount; a
+    ''' click into the new row begins one row with the rest; its contra account "-5" is refused by the cell check (222),
+    ''' left at 0 when the row is left (277, back in the row) and at OK (277, nothing taken over); with its contra account,
+    ''' leaving the row at rest 0 asks whether to take the split over (279, closed); OK; the splits go on as the invoice list
+    ''' hands them on; then the booking is undone.</summary>
     Public Function SplitAndUndo() As String
         Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 7D, 214D, 19D, 238D)
         _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks})
@@ -212,21 +213,30 @@ Public Class BookingScenarioRunner
         dialog.Show()
         ScreensScenarioRunner.Pump()
         Dim grid = dialog.DataGridViewSplitBookings
-        ClickCell(grid, grid.Rows.Count - 1, "SplitAmount")
         Dim rests As New List(Of String)
-        For Each entry In {(grid.CurrentCell.RowIndex, "200,00", "3400"), (0, "38,00", "3410")}
-            TypeInto(grid, entry.Item1, "SplitAmount", entry.Item2)
-            TypeInto(grid, entry.Item1, "SplitAccount", entry.Item3)
-            rests.Add(dialog.LabelRest.Text)
-            TypeInto(grid, entry.Item1, "BookingKey", "9")
-        Next
-        ClickCell(grid, 1, "SplitAmount")
-        Dim asked = ProgramScenarioRunner.ClosedMessages.Any(Function(caption) caption.EndsWith("(279)"))
+        grid.EditingControl.Text = "200,00"
+        TypeInto(grid, 0, "SplitAccount", "3400")
+        rests.Add(dialog.LabelRest.Text)
+        TypeInto(grid, 0, "BookingKey", "9")
+        ClickCell(grid, grid.Rows.Count - 1, "SplitAmount")
+        Dim parts As New List(Of String) From {$"rows={grid.Rows.Count}"}
+        TypeInto(grid, 1, "SplitAccount", "-5")
+        ClickCell(grid, 0, "SplitAmount")
+        grid.EditingControl.Text = "0"
+        ClickCell(grid, 0, "SplitAmount")
+        dialog.OK_Button.PerformClick()
+        ScreensScenarioRunner.Pump()
+        parts.Add($"refused={Messages()};back in row {grid.CurrentCell.RowIndex};taken {dialog.SplittedBookings.Count}")
+        TypeInto(grid, 1, "SplitAccount", "3410")
+        rests.Add(dialog.LabelRest.Text)
+        TypeInto(grid, 1, "BookingKey", "9")
+        ClickCell(grid, 0, "SplitAmount")
+        parts.Add("asked=" & Messages())
         dialog.OK_Button.PerformClick()
         closer.Abort()
         Dim transfer = _session.MandateBookings.TransferSplittedBookings(dialog.SplittedBookings, toSplit, "Gegenkonto")
 
-        Dim parts As New List(Of String) From {"rest=" & String.Join("|", rests), If(asked, "asked=279", "not asked")}
+        parts.Insert(0, "rest=" & String.Join("|", rests))
         parts.Add($"split={transfer.TransferredSplittingBookings}:" & String.Join("|", Sets(drinks).Where(Function(s) s.TaxRate = 19D).
                   Select(Function(s) $"{s.DebitCredit} {s.BookingSetAmountEUR:N2} {s.ContraAccount} key{s.BookingKey}")))
         parts.Add($"sum={Sets(drinks).Sum(Function(s) s.BookingSetAmountEUR):N2}")
@@ -250,6 +260,16 @@ Public Class BookingScenarioRunner
 
         Return $"booked={result.BookedInvoices.Count};first=status {Status(first)};second=status {Status(second)},sets={Sets(second).Count}" &
                If(ended, ";progress ended", "")
+    End Function
+
+    ''' <summary>The numbers of the messages closed since the last call, e.g. "222,277".</summary>
+    Private Shared Function Messages() As String
+        Threading.Thread.Sleep(400)
+        SyncLock ProgramScenarioRunner.ClosedMessages
+            Dim ids = ProgramScenarioRunner.ClosedMessages.Select(Function(caption) caption.Substring(caption.LastIndexOf("("c) + 1).TrimEnd(")"c)).Distinct().ToList()
+            ProgramScenarioRunner.ClosedMessages.Clear()
+            Return String.Join(",", ids)
+        End SyncLock
     End Function
 
     ''' <summary>Clicks into a cell of the grid as the user does (the grid's own mouse handling).</summary>
