@@ -399,6 +399,9 @@ Friend Class dlgBookingSet
 
                 Case DialogResult.OK
 
+                    ' Mono checks every bound box before closing and hands a refusal on in e.Cancel (the 13b box
+                    ' can't write back a code its list leaves out); .NET checks none here, only ValidateForm decides.
+                    e.Cancel = False
                     Dim goOn As Boolean = True
 
                     If Not ValidateForm() Then
@@ -450,6 +453,7 @@ Friend Class dlgBookingSet
 
                 Case DialogResult.Cancel
 
+                    e.Cancel = False
                     Select Case _bookingSetID
                         Case -1
                             ' A new row is removed on cancel. AcceptChanges on the whole DataSet

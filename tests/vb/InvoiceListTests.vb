@@ -52,7 +52,7 @@ Public Class InvoiceListTests
 
     <Xunit.Fact>
     Public Sub AnEditedBookingSetMovesTheCheckSumAndLeavingTheInvoiceChecksItsBookings()
-        Xunit.Assert.Equal("before=korrekt;sum=100,00;left=fehlerhaft", RunScenario(NameOf(InvoiceListScenarioRunner.EditBookingSet)))
+        Xunit.Assert.Equal("before=korrekt;ok=closed,100,00,-2;sum=100,00;cancel=closed,100,00;left=fehlerhaft", RunScenario(NameOf(InvoiceListScenarioRunner.EditBookingSet)))
     End Sub
 
     <Xunit.Fact>
@@ -395,14 +395,15 @@ Public Class InvoiceListScenarioRunner
     End Function
 
     ''' <summary>In the detail view the user opens the booking set of an invoice booked right (as its double-click does),
-    ''' types another amount and clicks OK; the check sum shows the new amount; choosing the next invoice checks the bookings of the one left.</summary>
+    ''' types another amount and clicks OK; the check sum shows the new amount; choosing the next invoice checks the bookings of the one left.
+    ''' Its 13b code "wie eingestellt" (-2, from a rule), which the dialog's list leaves out, stays; Cancel after another edit closes at once.</summary>
     Public Function EditBookingSet() As String
         Dim export = _session.DataSet.tabMandateExports.AddtabMandateExportsRow("ELO", EM3App.MandateExportTypes.ELO_Archiv, "", True)
         _session.DataSet.tabEloExport.AddtabEloExportRow(export, _session.MandateSettings.ArchivePath, "EM3")
         Dim ids = {AddInvoice("LV-3001", New Date(2024, 3, 5), 119D), AddInvoice("LV-3002", New Date(2024, 3, 6), 50D)}
         For Each id In ids
             With _session.MandateBookings.CreateBookingSet(id)
-                .Account = 70001 : .ContraAccount = 3200 : .TaxRate = 19
+                .Account = 70001 : .ContraAccount = 3200 : .TaxRate = 19 : .Datev_L_L_Code = -2
             End With
             If _session.MandateBookings.ValidateInvoice(id, True, True) Then _session.MandateBookings.SetInvoiceToBooked(id)
         Next
@@ -418,10 +419,20 @@ Public Class InvoiceListScenarioRunner
         ScreensScenarioRunner.Enter(dialog.TextBoxAmountEUR, "100,00")
         dialog.OK_Button.PerformClick()
         ScreensScenarioRunner.Pump()
+        Dim booking = _session.DataSet.tabDatevBookingSets.First(Function(b) b.InvoiceID = ids(0))
+        Dim closed = Function(form As Windows.Forms.Form) If(form.Visible, "open", "closed")
+        Dim ok = $"{closed(dialog)},{booking.BookingSetAmountEUR:#,##0.00},{booking.Datev_L_L_Code}"
         Dim sum = _form.ToolStripStatusTextControlSum.Text
+        Click(_form.ToolStripButtonEditBookingSet)
+        ScreensScenarioRunner.Pump()
+        dialog = Windows.Forms.Application.OpenForms.OfType(Of EM3App.dlgBookingSet).Last()
+        ScreensScenarioRunner.Enter(dialog.TextBoxAmountEUR, "80,00")
+        dialog.Cancel_Button.PerformClick()
+        ScreensScenarioRunner.Pump()
+        Dim cancel = $"{closed(dialog)},{booking.BookingSetAmountEUR:#,##0.00}"
         _form.DataGridViewZUSA.CurrentCell = RowOf(ids(1)).Cells("InvoiceNo")
         ScreensScenarioRunner.Pump()
-        Return $"before={before};sum={sum};left=" & If(Row(ids(0)).StatusInfo.Contains("ist aber fehlerhaft"), "fehlerhaft", Row(ids(0)).StatusInfo)
+        Return $"before={before};ok={ok};sum={sum};cancel={cancel};left=" & If(Row(ids(0)).StatusInfo.Contains("ist aber fehlerhaft"), "fehlerhaft", Row(ids(0)).StatusInfo)
     End Function
 
     ''' <summary>Types a comment into the invoice's row and moves on to the row of another invoice, as the user does;
