@@ -195,8 +195,8 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
 
             CSVModelMapping euTaxRateMapping = new CSVModelMapping("EU-Steuersatz", "EuTaxRate");
 
-            AddFieldVersionInfo(euTaxRateMapping, CSVFormatVersionNumber.v5_10, 41, DatevCSVFieldType.Number);
-            AddFieldVersionInfo(euTaxRateMapping, CSVFormatVersionNumber.v7_00, 41, DatevCSVFieldType.Number);
+            AddFieldVersionInfo(euTaxRateMapping, CSVFormatVersionNumber.v5_10, 41, DatevCSVFieldType.Decimal_2DPs);
+            AddFieldVersionInfo(euTaxRateMapping, CSVFormatVersionNumber.v7_00, 41, DatevCSVFieldType.Decimal_2DPs);
 
             CSVModelMappings.Add(euTaxRateMapping);
 

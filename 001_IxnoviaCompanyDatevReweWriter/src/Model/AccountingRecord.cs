@@ -28,7 +28,7 @@ namespace Ixnovia.Company.Datev.Rewe.Model.V1
         public string Cost2Field { get; set; } = null;
         public decimal? CostQuantity { get; set; } = null;
         public string EuVatId { get; set; } = null;
-        public int? EuTaxRate { get; set; } = null;
+        public decimal? EuTaxRate { get; set; } = null;
         public int? CasesRelatedToGoodsAndServices { get; set; } = null;
         public int? AdditionalFunctionsForGoodsAndServices { get; set; } = null;
         public List<AccountingRecordInfo> AdditionalInfos { get; set; } = new List<AccountingRecordInfo>();
