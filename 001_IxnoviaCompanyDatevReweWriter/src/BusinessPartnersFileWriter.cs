@@ -160,7 +160,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
             AddFieldVersionInfo(csvModelMapping27, CSVFormatVersionNumber.v7_00, 27, DatevCSVFieldType.Date);
             CSVModelMappings.Add(csvModelMapping27);
 
-            CSVModelMapping csvModelMapping28 = new CSVModelMapping("Adresse Gültig bis", "ValidFrom");
+            CSVModelMapping csvModelMapping28 = new CSVModelMapping("Adresse Gültig bis", "ValidTo");
             AddFieldVersionInfo(csvModelMapping28, CSVFormatVersionNumber.v5_10, 28, DatevCSVFieldType.Date);
             AddFieldVersionInfo(csvModelMapping28, CSVFormatVersionNumber.v7_00, 28, DatevCSVFieldType.Date);
             CSVModelMappings.Add(csvModelMapping28);
@@ -457,7 +457,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
             AddFieldVersionInfo(csvModelMapping158, CSVFormatVersionNumber.v7_00, 158);
             CSVModelMappings.Add(csvModelMapping158);
 
-            CSVModelMapping csvModelMapping159 = new CSVModelMapping("Versandzusatz (Rechnungsadresse)", "IndividualShippingInformation");
+            CSVModelMapping csvModelMapping159 = new CSVModelMapping("Versandzusatz (Rechnungsadresse)", "IndividualShippingInformationInvoice");
             AddFieldVersionInfo(csvModelMapping159, CSVFormatVersionNumber.v5_10, 159);
             AddFieldVersionInfo(csvModelMapping159, CSVFormatVersionNumber.v7_00, 159);
             CSVModelMappings.Add(csvModelMapping159);
@@ -590,7 +590,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
             AddFieldVersionInfo(csvModelMapping250, CSVFormatVersionNumber.v7_00, 250);
             CSVModelMappings.Add(csvModelMapping250);
 
-            CSVModelMapping csvModelMapping251 = new CSVModelMapping("Mahnfrist 1", "DunningPeriodDays2");
+            CSVModelMapping csvModelMapping251 = new CSVModelMapping("Mahnfrist 1", "DunningPeriodDays1");
             AddFieldVersionInfo(csvModelMapping251, CSVFormatVersionNumber.v7_00, 251, DatevCSVFieldType.Number);
             CSVModelMappings.Add(csvModelMapping251);
 
@@ -848,7 +848,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
                     }
                     if (cSVFieldInfo.CSVFieldName.Contains("Gültig bis"))
                     {
-                        objectTable = bank.ValidFrom;
+                        objectTable = bank.ValidTo;
                     }
                     csvValue = GetCSVValue(objectTable, cSVFieldInfo.CSVFieldType);
                 }

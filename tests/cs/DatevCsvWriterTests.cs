@@ -182,6 +182,25 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
+        public void PartnerColumnsCarryTheirOwnValues()
+        {
+            var header = new FileHeader { ClientNumber = 12345, AdvisorNumber = 1001, CSVFormatVersionNumber = CSVFormatVersionNumber.V1, FormatVersion = 5,
+                DataCategoryID = DataCategoryID.creditors, FiscalYearBegin = new DateTime(2026, 1, 1), LedgerAccountsLength = 4 };
+            var partner = new BusinessPartner { AccountNo = 70001, NameEnterprise = "Alpha", ValidFrom = new DateTime(2026, 1, 1), ValidTo = new DateTime(2026, 12, 31),
+                IndividualShippingInformation = "z. Hd. Einkauf", IndividualShippingInformationInvoice = "z. Hd. Buchhaltung", DunningPeriodDays1 = 10, DunningPeriodDays2 = 20 };
+            partner.Banks.Add(new Bank { Iban = "DE02120300000000202051", ValidFrom = new DateTime(2026, 1, 1), ValidTo = new DateTime(2026, 6, 30) });
+
+            new BusinessPartnersFileWriter().WriteFile(_dir, "EXTF_p.csv", header, new List<BusinessPartner> { partner });
+
+            var rows = ReadCsv(Path.Combine(_dir, "EXTF_p.csv"));
+            string Field(string name) => rows[2][Array.IndexOf(rows[1], name)];
+            Assert.Equal("31122026", Field("Adresse Gültig bis"));
+            Assert.Equal("30062026", Field("Bankverb. 1 Gültig bis"));
+            Assert.Equal("z. Hd. Buchhaltung", Field("Versandzusatz (Rechnungsadresse)"));
+            Assert.Equal("10", Field("Mahnfrist 1"));
+        }
+
+        [Fact]
         public void AccountDescriptionsFileIsWritten()
         {
             var header = new FileHeader { ClientNumber = 12345, AdvisorNumber = 1001, CSVFormatVersionNumber = CSVFormatVersionNumber.v5_10, FormatVersion = 2,

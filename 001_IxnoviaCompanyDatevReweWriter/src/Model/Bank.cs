@@ -16,5 +16,6 @@ namespace Ixnovia.Company.Datev.Rewe.Model.V1
         public string DifferingAccountHolder { get; set; } = null;
         public string SignMaingBankingConnection { get; set; } = null;
         public DateTime? ValidFrom { get; set; } = null;
+        public DateTime? ValidTo { get; set; } = null;
     }
 }

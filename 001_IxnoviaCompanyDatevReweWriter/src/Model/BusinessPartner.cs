@@ -35,6 +35,7 @@ namespace Ixnovia.Company.Datev.Rewe.Model.V1
         public string AdditionalDeliveryText2 { get; set; } = null;
         public int? IsCorrespondenceAddress { get; set; } = null;
         public DateTime? ValidFrom { get; set; } = null;
+        public DateTime? ValidTo { get; set; } = null;
         public string TelephoneNumber { get; set; } = null;
         public string TelephoneNumberRemarks { get; set; } = null;
         public string TelephoneNumberManagement { get; set; } = null;
@@ -91,6 +92,7 @@ namespace Ixnovia.Company.Datev.Rewe.Model.V1
         public string PostalCodeInvoice { get; set; } = null;
         public string CityInvoice { get; set; } = null;
         public string CountryCodeInvoice { get; set; } = null;
+        public string IndividualShippingInformationInvoice { get; set; } = null;
         public string AddressAppendixInvoice { get; set; } = null;
         public string AdditionalDeliveryTextInvoice1 { get; set; } = null;
         public string AdditionalDeliveryTextInvoice2 { get; set; } = null;
@@ -117,6 +119,7 @@ namespace Ixnovia.Company.Datev.Rewe.Model.V1
         public int? InvoiceAddressChangedManual { get; set; } = null;
         public string IndividualInvoiceAddress { get; set; } = null;
         public string DebtorPeriodCalculationMode { get; set; } = null;
+        public int? DunningPeriodDays1 { get; set; } = null;
         public int? DunningPeriodDays2 { get; set; } = null;
         public int? DunningPeriodDays3 { get; set; } = null;
 
