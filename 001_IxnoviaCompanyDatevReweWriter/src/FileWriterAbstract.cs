@@ -441,7 +441,8 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
             //always add quotes to string values only - value is always intialized to ""
             if (datevCSVFieldType == DatevCSVFieldType.Text)
             {
-                CSVValue = "\"" + CSVValue + "\"";
+                //double embedded quotes; a pair the caller doubled already (document link BEDI ""guid"") stays a pair
+                CSVValue = "\"" + Regex.Replace(CSVValue, "\"\"?", "\"\"") + "\"";
             }
             return CSVValue;
         }

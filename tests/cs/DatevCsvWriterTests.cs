@@ -110,6 +110,20 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
+        public void QuotedBookingTextAndFractionalEuTaxRateAreWrittenWhole()
+        {
+            var records = new List<AccountingRecord> { new AccountingRecord { Amount = 10m, DebitCreditIdentifier = "S", AccountNo = 4930, ContraAccountNo = 70001,
+                Date = new DateTime(2026, 3, 5), Text = "Rechnung \"Mai\"", EuVatId = "FR12345678901", EuTaxRate = 5.5m, Committed = 0 } };
+
+            new AccountingFileWriter().WriteFile(_dir, "EXTF_q.csv", BookingHeader(), records);
+
+            string[] row = ReadCsv(Path.Combine(_dir, "EXTF_q.csv"))[2];
+            Assert.Equal(120, row.Length);
+            Assert.Equal("Rechnung \"Mai\"", row[13]);
+            Assert.Equal("5,50", row[40]); // EU-Steuersatz
+        }
+
+        [Fact]
         public void BookingHeaderAndFileNameThatDatevWouldRefuseAreRejected()
         {
             var records = new List<AccountingRecord> { new AccountingRecord { Amount = 1m, DebitCreditIdentifier = "S", AccountNo = 4930, ContraAccountNo = 70001, Date = new DateTime(2026, 3, 5) } };
