@@ -106,6 +106,63 @@ namespace EM3.CS.Tests
             });
         }
 
+        static FactoryInvoice.InvoiceItem NewItem(decimal gross, params int[] accounts)
+        {
+            var item = new FactoryInvoice.InvoiceItem("Ware", 1m, new List<FactoryInvoice.PriceLineAmount> { new FactoryInvoice.PriceLineAmount(19m) { GrossAmount = gross } });
+            if (accounts.Length > 0)
+                item.AccountingInfos = accounts.Select(a => new FactoryInvoice.AccountingInfo("Wareneingang") { Account = a, BUCode = 9 }).ToList();
+            return item;
+        }
+
+        static FactoryInvoice NewInvoice(List<FactoryInvoice.InvoiceItem> items, decimal totalGross, bool compress)
+        {
+            var taxLine = new FactoryInvoice.TaxLine(19m) { GrossAmount = totalGross };
+            var footer = new FactoryInvoice.FooterInfo(new List<FactoryInvoice.TotalAmount> { new FactoryInvoice.TotalAmount(new List<FactoryInvoice.TaxLine> { taxLine }, totalGross, "EUR") });
+            return new FactoryInvoice(FactoryInvoice.InvoiceType.Incoming, new FactoryInvoice.HeaderInfo("R3", new DateTime(2026, 6, 1), FactoryInvoice.HeaderInfo.InvoiceType.BUCHUNGSVORLAGE, new DateTime(2026, 5, 31)),
+                                      footer, new FactoryInvoice.InvoiceParty("Filiale 1", "20095", "Hamburg"), new FactoryInvoice.SupplierParty("Lieferant GmbH", "10115", "Berlin"), items, compress);
+        }
+
+        [Fact]
+        public void ZeroGrossItemsAndItemsPartlyMatchingACompressedGroupAreExportedAndMixedAccountingIsRefused()
+        {
+            InPackageFolders((vouchers, work, target) =>
+            {
+                var invoice = NewInvoice(new List<FactoryInvoice.InvoiceItem> { NewItem(100m, 3400, 4400), NewItem(19m, 3400, 4900), NewItem(0m, 3400) }, 119m, true);
+                string voucher = Path.Combine(vouchers, "R3.pdf"); File.WriteAllText(voucher, "%PDF");
+                invoice.Files = new List<FactoryFile> { new FactoryFile(voucher) };
+
+                new DatevXMLFactory(NewDocument(), new List<FactoryInvoice> { invoice }, work, target, "Paket5.zip").CreateDatevDocumentPackage();
+
+                using (var zip = ZipFile.OpenRead(Path.Combine(target, "Paket5.zip")))
+                    Assert.Equal(new[] { "100.00", "19.00", null }, XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Elements(InvNs + "invoice_item_list")
+                                 .Select(i => (string)i.Element(InvNs + "price_line_amount").Attribute("gross_price_line_amount")).ToArray());
+                Assert.Throws<DatevXMLFactory.DatevXMLValidationFailedException>(() => NewInvoice(new List<FactoryInvoice.InvoiceItem> { NewItem(100m, 3400), NewItem(19m) }, 119m, false));
+            });
+        }
+
+        [Fact]
+        public void ExchangeRateAndUnitPriceBelowOneAndCostAmountsAreExported()
+        {
+            InPackageFolders((vouchers, work, target) =>
+            {
+                string voucher = Path.Combine(vouchers, "R4.pdf"); File.WriteAllText(voucher, "%PDF");
+                var invoice = NewInvoice("R4", FactoryInvoice.HeaderInfo.InvoiceType.BUCHUNGSVORLAGE, 119m, 119m, voucher);
+                invoice.InvoiceItems[0].NetProductPrice = 0.5m;
+                invoice.InvoiceItems[0].AccountingInfos[0].ExchangeRate = 0.85m;
+                invoice.InvoiceItems[0].AccountingInfos[0].CostAmount = 12.5m;
+
+                new DatevXMLFactory(NewDocument(), new List<FactoryInvoice> { invoice }, work, target, "Paket5.zip").CreateDatevDocumentPackage();
+
+                using (var zip = ZipFile.OpenRead(Path.Combine(target, "Paket5.zip")))
+                {
+                    var item = XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Element(InvNs + "invoice_item_list");
+                    Assert.Equal("0.50", (string)item.Attribute("net_product_price"));
+                    Assert.Equal("0.85", (string)item.Element(InvNs + "accounting_info").Attribute("exchange_rate"));
+                    Assert.Equal("12.5", (string)item.Element(InvNs + "accounting_info").Attribute("cost_amount"));
+                }
+            });
+        }
+
         [Fact]
         public void ValidationRefusesEmptyNumberMissingTypesAndItemsNotMatchingTheTotal()
         {

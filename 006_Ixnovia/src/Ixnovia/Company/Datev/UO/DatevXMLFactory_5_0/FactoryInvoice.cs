@@ -58,7 +58,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
             }
 
             //Pro Rechnung können mit Hilfe von Buchungsinformationen entweder alle Rechnungsposten oder keiner Sachkonten zugewiesen werden.
-            List<InvoiceItem> invoiceItemsWithAccount = invoiceItems.Where(CurrentInvoiceItem => CurrentInvoiceItem.PriceLineAmounts.Sum(currentPriceLineAmount => currentPriceLineAmount.GrossAmount) != 0).ToList();
+            List<InvoiceItem> invoiceItemsWithAccount = invoiceItems.Where(CurrentInvoiceItem => CurrentInvoiceItem.AccountingInfos != null && CurrentInvoiceItem.AccountingInfos.Count > 0).ToList();
             if (invoiceItemsWithAccount != null && invoiceItemsWithAccount.Count > 0 & invoiceItemsWithAccount.Count < invoiceItems.Count)
             {
                 throw new DatevXMLValidationFailedException(Properties.Resources.InvoiceItemsAccountMessage);
@@ -878,6 +878,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
                     if (accountingInfoFound)
                     {
                         //Das Dictionary enthält Schlüssel und somit auch Rechnungsposten.
+                        accountingInfoFound = false;
                         foreach (List<AccountingInfo> accountingInfoList in accountingInfoListsWithEqualCount)
                         {
                             List<AccountingInfo> accountingInfoResult = invoiceItem.AccountingInfos.Where(CurrentAccountingInfo => AccountingInfoListContainsAccountingInfo(CurrentAccountingInfo, accountingInfoList)).ToList();
@@ -1247,7 +1248,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
         }
         decimal CheckSum(List<DatevCore.DatevInvoice.invoice_item_list> invoiceItems, List<DatevCore.DatevInvoice.total_amount> totalAmounts)
         {
-            decimal sumInvoiceItemGrossPriceLineAmounts = invoiceItems.Sum(currentInvoiceItem => Convert.ToDecimal(currentInvoiceItem.price_line_amount.gross_price_line_amount.Replace(".", ",")));
+            decimal sumInvoiceItemGrossPriceLineAmounts = invoiceItems.Sum(currentInvoiceItem => Convert.ToDecimal((currentInvoiceItem.price_line_amount.gross_price_line_amount ?? "0").Replace(".", ",")));
             decimal sumInvoiceTotalGrossAmounts = totalAmounts.Sum(currentTotalAmount => Convert.ToDecimal(currentTotalAmount.total_gross_amount_excluding_thirdparty_collection.Replace(".", ",")));
             if (Math.Abs(sumInvoiceTotalGrossAmounts - sumInvoiceItemGrossPriceLineAmounts) > 0.02m)
             {
@@ -1349,7 +1350,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
                 get { return _costAmount; }
                 set
                 {
-                    string value2 = value.ToString("#.00#").Replace(",", ".");
+                    string value2 = value.ToString("0.0000").Replace(",", ".");
                     Regex reg = new Regex(@"[\+\-]?([1-9]\d{0,11}|0)(\.\d{4})");// Zwölf Vorkommastellen, vier Nachkommastellen
                     if (!reg.IsMatch(value2))
                     {
@@ -1385,7 +1386,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
                 get { return _exchangeRate; }
                 set
                 {
-                    string value2 = value.ToString("#.000000#").Replace(",", ".");
+                    string value2 = value.ToString("0.000000#").Replace(",", ".");
                     Regex reg = new Regex(@"^[\+\-]?([1-9]\d{0,3}|0)(\.\d{6})$");// Vier Vorkommastellen, sechs Nachkommastellen
                     if (!reg.IsMatch(value2))
                     {
@@ -2309,7 +2310,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
                 get { return _netProductPrice; }
                 set
                 {
-                    string value2 = value.ToString("#.000#").Replace(",", ".");
+                    string value2 = value.ToString("0.000#").Replace(",", ".");
                     Regex reg = new Regex(@"^[\+\-]?([1-9]\d{0,9}|0)(\.\d{3})$"); //Zehn Vorkommastellen, drei Nachkommastellen
                     if (!reg.IsMatch(value2))
                     {
