@@ -19,6 +19,7 @@ namespace EM3.CS.Tests
     {
         static readonly XNamespace DocNs = "http://xml.datev.de/bedi/tps/document/v05.0";
         static readonly XNamespace InvNs = "http://xml.datev.de/bedi/tps/invoice/v050";
+        static readonly XNamespace LedgerNs = "http://xml.datev.de/bedi/tps/ledger/v050";
         static readonly XName XsiType = XNamespace.Get("http://www.w3.org/2001/XMLSchema-instance") + "type";
 
         static FactoryInvoice NewInvoice(string no, FactoryInvoice.HeaderInfo.InvoiceType type, decimal itemGross, decimal totalGross, string voucher)
@@ -160,6 +161,21 @@ namespace EM3.CS.Tests
                     Assert.Equal("0.85", (string)item.Element(InvNs + "accounting_info").Attribute("exchange_rate"));
                     Assert.Equal("12.5", (string)item.Element(InvNs + "accounting_info").Attribute("cost_amount"));
                 }
+            });
+        }
+
+        [Fact]
+        public void CashLedgerTakesDiscountAndCostAmountsUnderGermanCulture()
+        {
+            InPackageFolders((vouchers, work, target) =>
+            {
+                var item = new FactoryLedger.FactoryCashLedgerItem(new DateTime(2026, 6, 1), 50m, "Kasse") { DiscountAmount = 2.5m, CostAmount = 12.5m };
+                var ledger = new FactoryLedger(new List<FactoryLedger.FactoryCashLedgerItem> { item }, 1000, "Kasse");
+
+                new DatevXMLFactory(NewDocument(), new List<FactoryLedger> { ledger }, work, target, "Kasse5.zip").CreateDatevDocumentPackage();
+
+                using (var zip = ZipFile.OpenRead(Path.Combine(target, "Kasse5.zip")))
+                    Assert.Equal("12.5", (string)XDocument.Load(zip.GetEntry("Kassenbuch_0.xml").Open()).Descendants(LedgerNs + "costAmount").Single());
             });
         }
 

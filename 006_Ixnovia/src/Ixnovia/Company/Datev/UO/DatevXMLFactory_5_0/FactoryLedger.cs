@@ -357,7 +357,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
 				set
 				{
 					Regex regex = new Regex("[\\+\\-]?([1-9]\\d{0,7}|0)(\\.\\d{2})");
-					if (!regex.IsMatch(value.ToString()))
+					if (!regex.IsMatch(value.ToString("0.00").Replace(",", ".")))
 					{
 						throw new DatevXMLValidationFailedException(Resources.DiscountAmountSizeWrongMessage);
 					}
@@ -407,7 +407,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
 				}
 				set
 				{
-					string text = value.ToString("#.00#").Replace(",", ".");
+					string text = value.ToString("0.0000").Replace(",", ".");
 					Regex regex = new Regex("[\\+\\-]?([1-9]\\d{0,11}|0)(\\.\\d{4})");
 					if (!regex.IsMatch(text))
 					{
@@ -588,7 +588,7 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
 				}
 				set
 				{
-					string text = value.ToString("#.000000#").Replace(",", ".");
+					string text = value.ToString("0.000000#").Replace(",", ".");
 					Regex regex = new Regex("^[\\+\\-]?([1-9]\\d{0,3}|0)(\\.\\d{6})$");
 					if (!regex.IsMatch(text))
 					{
