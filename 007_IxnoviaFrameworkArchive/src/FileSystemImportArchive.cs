@@ -240,7 +240,7 @@ namespace Ixnovia.Framework.Archive
             elementToClose.VoucherDateFrom = voucherDateFrom;
             elementToClose.VoucherDateTo = voucherDateTo;
             elementToClose.State = hasErrors ? ImportArchiveElementState.ClosedWithErrors : ImportArchiveElementState.Closed;
-            elementToClose.Comment = comment;
+            elementToClose.Comment = comment ?? "";
 
             SaveMetadataFile();
         }
@@ -540,7 +540,7 @@ namespace Ixnovia.Framework.Archive
                 metadata.VoucherCount,
                 metadata.VoucherDateFrom.ToString(DATE_TIME_FORMAT),
                 metadata.VoucherDateTo.ToString(DATE_TIME_FORMAT),
-                metadata.Comment.Replace(Environment.NewLine, " ").Replace("\n"," ").Replace("\r", " "));
+                metadata.Comment.Replace(Environment.NewLine, " ").Replace("\n"," ").Replace("\r", " ").Replace("\"", "\"\""));
         }
 
         private ImportArchiveElementMetadata ArchiveMetadataFromCsv(string[] csvFields)
@@ -696,7 +696,7 @@ namespace Ixnovia.Framework.Archive
         #region Helper: Common
         private string ArrayToCsv(string[] data)
         {
-            return string.Join(";", data.Select(e => "\"" + e + "\"").ToArray());
+            return string.Join(";", data.Select(e => "\"" + (e ?? "").Replace("\"", "\"\"") + "\"").ToArray());
         }
 
         private string GetArchiveMetadataFilename(string formatVersion)

@@ -35,6 +35,26 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
+        public void QuotesAndNullCommentSurviveReopeningTheArchive()
+        {
+            string root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "em3-archive-" + Guid.NewGuid().ToString("N"))).FullName;
+            string source = Path.Combine(root, "invoice.pdf");
+            File.WriteAllText(source, "voucher content");
+            string path = Directory.CreateDirectory(Path.Combine(root, "archive")).FullName;
+            var archive = new FileSystemImportArchive<VoucherMeta>(path, "1000");
+            string quoted = archive.ArchiveFile(source);
+            string uncommented = archive.ArchiveFile(source);
+            archive.AddVoucherMetadata(quoted, new VoucherMeta { Id = "V1", InvoiceNo = "R \"42\"" });
+            archive.CloseElement(quoted, 1, DateTime.Today, DateTime.Today, false, "Lieferant \"Zur Post\"");
+            archive.CloseElement(uncommented, 0, DateTime.Today, DateTime.Today, false, null);
+
+            var reopened = new FileSystemImportArchive<VoucherMeta>(path, "1000");
+            Assert.Equal("Lieferant \"Zur Post\"", reopened.GetElements(e => e.ElementId == quoted).Single().Comment);
+            Assert.Equal("", reopened.GetElements(e => e.ElementId == uncommented).Single().Comment);
+            Assert.Equal("R \"42\"", reopened.GetVoucherMetadata(quoted, "V1").InvoiceNo);
+        }
+
+        [Fact]
         public void UnknownElementAndMissingFileAreRefusedWithTheirMessages()
         {
             string root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "em3-archive-" + Guid.NewGuid().ToString("N"))).FullName;
