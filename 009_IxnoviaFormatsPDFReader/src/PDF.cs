@@ -53,22 +53,22 @@ namespace Ixnovia.Formats.PDF.Reader
             public int Compare(string[] l, string[] r)
             {
                 var result = 0;
-                if (Convert.ToDecimal(l[0]) > Convert.ToDecimal(r[0]))
+                if (Convert.ToDecimal(l[0], CultureInfo.InvariantCulture) > Convert.ToDecimal(r[0], CultureInfo.InvariantCulture))
                 {
                     result = 1;
                 }
 
-                if (Convert.ToDecimal(l[0]) < Convert.ToDecimal(r[0]))
+                if (Convert.ToDecimal(l[0], CultureInfo.InvariantCulture) < Convert.ToDecimal(r[0], CultureInfo.InvariantCulture))
                 {
                     result = -1;
                 }
 
-                if (Convert.ToDecimal(l[0]) == Convert.ToDecimal(r[0]) && Convert.ToDecimal(l[1]) < Convert.ToDecimal(r[1]))
+                if (Convert.ToDecimal(l[0], CultureInfo.InvariantCulture) == Convert.ToDecimal(r[0], CultureInfo.InvariantCulture) && Convert.ToDecimal(l[1], CultureInfo.InvariantCulture) < Convert.ToDecimal(r[1], CultureInfo.InvariantCulture))
                 {
                     result = 1;
                 }
 
-                if (Convert.ToDecimal(l[0]) == Convert.ToDecimal(r[0]) && Convert.ToDecimal(l[1]) > Convert.ToDecimal(r[1]))
+                if (Convert.ToDecimal(l[0], CultureInfo.InvariantCulture) == Convert.ToDecimal(r[0], CultureInfo.InvariantCulture) && Convert.ToDecimal(l[1], CultureInfo.InvariantCulture) > Convert.ToDecimal(r[1], CultureInfo.InvariantCulture))
                 {
                     result = -1;
                 }
@@ -169,7 +169,15 @@ namespace Ixnovia.Formats.PDF.Reader
                 throw new UntestedPageRotationException(Resources.InDocumentMessage + " " + _CurrentPDFFileName + Resources.RotationMessage + " " + orientation.ToString() + Resources.DiscoveredMessage + "\r\n " + Resources.CallIxnoviaMessage);
             }
 
-            lines.Sort(new CoordinateComparer0());
+            lines.RemoveAll(l => l == null || l.Length != 13);
+            if (orientation == 90)
+            {
+                lines.Sort(new CoordinateComparer90());
+            }
+            else
+            {
+                lines.Sort(new CoordinateComparer0());
+            }
 
             var pDFPage = new PDFPage(page, this);
             pDFPage.Rotation = orientation;

@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using Ixnovia.Formats.PDF.Reader;
 using Ixnovia.Formats.PDF.Reader.PDFTable;
 using Xunit;
@@ -55,6 +57,26 @@ namespace EM3.CS.Tests
             Assert.Equal(new[] { "Hello World", "Second" }, page.Lines.Select(l => string.Join(" ", l.Items.Select(i => i.Text))).ToArray());
             var hello = page.Lines[0].Items[0];
             Assert.True(hello.Top < 100m && hello.Top + hello.Height > 100m && hello.Width > 20m && hello.Width < 30m);
+        }
+
+        [Fact]
+        public void AddPDF_PageRotatedBy90_GroupsLinesFromTheTopDownUnderGermanCulture()
+        {
+            // tops 92.82, 96.82 and 101 as the converter writes them: the amount 4 points below "Summe", "Porto" 4.18 below the amount
+            var pdf = PdfTestFiles.WriteRotatedPage(Path.Combine(_folder, "rotated-sum.pdf"), (100.0, 100.0, "Summe"), (104.0, 400.0, "12,50"), (108.18, 100.0, "Porto"));
+            var culture = Thread.CurrentThread.CurrentCulture;
+            try
+            {
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+
+                var page = Read(pdf).Pages.Single();
+
+                Assert.Equal(new[] { "Summe 12,50", "Porto" }, page.Lines.Select(l => string.Join(" ", l.Items.Select(i => i.Text))).ToArray());
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
         }
 
         [Fact]
