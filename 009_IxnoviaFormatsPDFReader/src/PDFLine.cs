@@ -131,7 +131,7 @@ namespace Ixnovia.Formats.PDF.Reader
         /// <summary>
         /// String der Zeile
         /// </summary>
-        public string ToString()
+        public override string ToString()
         {
             var result = "";
             if (Items?.Count > 0)
