@@ -353,11 +353,12 @@ namespace Ixnovia.Formats.PDF.Reader.AddOns
                     {
                         imageId = pageImageId;
                         gdPictureStatus = gdPictureImaging.TiffSaveAsMultiPageFile(imageId, tifFilePath, TiffCompression.TiffCompressionLZW);
-                        gdPictureImaging.ReleaseGdPictureImage(pageImageId);
 
                         if (gdPictureStatus != GdPictureStatus.OK)
                         {
                             goodStatus = false;
+                            gdPictureImaging.ReleaseGdPictureImage(pageImageId);
+                            imageId = 0;
                         }
                     }
                     else
