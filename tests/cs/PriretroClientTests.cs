@@ -1,7 +1,13 @@
 using System;
+using System.IO;
 using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading.Tasks;
 using EM3.Stubs.PriretroPortal;
 using Ixnovia.Company.Priretro.PortalClient;
+using PRIRETRO.PortalSampleApplication.NET.BOM;
 using Xunit;
 
 namespace EM3.CS.Tests
@@ -56,6 +62,52 @@ namespace EM3.CS.Tests
 			var suppliers = new PriretroClient(PriretroPortalFixture.User, "falsch").DownloadSuppliers();
 
 			Assert.Null(suppliers);
+		}
+
+		[Fact]
+		public void DownloadWithDeleteKeepsTheDownloadWhenTheDeleteIsRefusedAndLogsOff()
+		{
+			// the portal refuses to delete the supplier feed (404)
+			MemoryStream output = new MemoryStream();
+
+			bool downloaded = new PortalHelper(PriretroPortalFixture.User, PriretroPortalFixture.Password)
+				.DownloadFile(new Uri(_server.RootUrl, PriretroPortalServer.SupplierFeedPath), output, true);
+
+			Assert.True(downloaded);
+			Assert.Contains("<rss", Encoding.UTF8.GetString(output.ToArray()));
+			Assert.Equal(0, _server.OpenSessions);
+		}
+
+		[Fact]
+		public void FolderContentSendsDepthOne()
+		{
+			// the stand-in knows no PROPFIND: a WebDAV folder of its own answers, the logon stays with the stand-in
+			TcpListener probe = new TcpListener(IPAddress.Loopback, 0);
+			probe.Start();
+			Uri folderUrl = new Uri("http://127.0.0.1:" + ((IPEndPoint)probe.LocalEndpoint).Port + "/Auftragsdaten/");
+			probe.Stop();
+			HttpListener folder = new HttpListener();
+			folder.Prefixes.Add(folderUrl.AbsoluteUri);
+			folder.Start();
+			string depth = null;
+			Task answer = Task.Run(() =>
+			{
+				HttpListenerContext context = folder.GetContext();
+				depth = context.Request.Headers["Depth"];
+				byte[] multistatus = Encoding.UTF8.GetBytes("<D:multistatus xmlns:D=\"DAV:\"><D:response><D:href>/Auftragsdaten/4711.xml</D:href>"
+					+ "<D:propstat><D:prop><D:getcontentlength>3</D:getcontentlength></D:prop></D:propstat></D:response></D:multistatus>");
+				context.Response.StatusCode = 207;
+				context.Response.OutputStream.Write(multistatus, 0, multistatus.Length);
+				context.Response.Close();
+			});
+
+			var files = new PortalHelper(PriretroPortalFixture.User, PriretroPortalFixture.Password).GetFolderContent(folderUrl);
+			answer.Wait(5000);
+			folder.Close();
+
+			Assert.Equal("1", depth);
+			Assert.Equal(new[] { "4711.xml" }, files.ToArray());
+			Assert.Equal(0, _server.OpenSessions);
 		}
 	}
 }

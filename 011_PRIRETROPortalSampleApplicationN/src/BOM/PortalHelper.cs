@@ -312,8 +312,23 @@ namespace PRIRETRO.PortalSampleApplication.NET.BOM
 			
 			// erstelle PROPFIND-Request und füge an diesen noch den "Depth"-Header an, um zu sagen, wie tief der Content durchsucht werden
 			// soll (Anzahl der Verzeichnisse tief unter dem angegebenen Request-URI)
-			HttpWebRequest propFindRequest = this.createRequest("PROPFIND", portalFolderURL, propFindMsgBody, session);
-			propFindRequest.Headers.Add("Depth", "1");
+			HttpWebRequest propFindRequest = this.createRequest("PROPFIND", portalFolderURL, null, session);
+			if (propFindRequest != null)
+			{
+				try
+				{
+					propFindRequest.Headers.Add("Depth", "1");
+					propFindRequest.ContentType = propFindMsgBody.GetContentType();
+					Stream postStream = propFindRequest.GetRequestStream();
+					byte[] output = propFindMsgBody.GetMessageBody();
+					postStream.Write(output, 0, output.Length);
+					postStream.Close();
+				}
+				catch (Exception)
+				{
+					propFindRequest = null;
+				}
+			}
 
 			// sende Request an Server
 			HttpWebResponse response = this.sendRequest(propFindRequest);
@@ -363,8 +378,10 @@ namespace PRIRETRO.PortalSampleApplication.NET.BOM
 			if (session != null)
 			{
 				HttpWebResponse response = this.sendRequest("DELETE", deleteURI, null, session);
-				this.isResponseOK(response);
-				response.Close();
+				if (response != null)
+				{
+					response.Close();
+				}
 			}
 		}
 		
@@ -433,7 +450,10 @@ namespace PRIRETRO.PortalSampleApplication.NET.BOM
 			logoffMsgBody.AddParameter("logout_submit", "true");
 			
 			HttpWebResponse response = this.sendRequest("POST", this._settings.Portal_Logoff_URL, logoffMsgBody, session);
-			response.Close();
+			if (response == null)
+			{
+				return false;
+			}
 
 			if (this.isResponseOK(response))
 			{
