@@ -56,7 +56,7 @@ namespace PRIRETRO.PortalSampleApplication.NET.MessageBody
 			
 			// erstelle einen Http Multipart-Post mit File-Upload
 			string message = "--" + this._boundaryID +
-							 "\r\nContent-Disposition: form-data; name=\"" + parameterName + "\"; filename=\"" + fi.Name + ".test\"";
+							 "\r\nContent-Disposition: form-data; name=\"" + parameterName + "\"; filename=\"" + fi.Name + "\"";
 			
 			string contentType = this.getContentTypeForFile(fi);
 			message += "\r\nContent-Type: " + contentType + "\r\n\r\n";
