@@ -172,7 +172,7 @@ namespace PRIRETRO.PortalSampleApplication.NET.RssFeeds
 		{
 			get
 			{
-				return this.pubDate.ToString("r");
+				return this.pubDate.ToUniversalTime().ToString("r");
 			}
 		}
 		
