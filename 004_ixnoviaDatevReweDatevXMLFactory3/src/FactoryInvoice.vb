@@ -1112,6 +1112,7 @@ Public Class FactoryInvoice
 
                 'Key durchlaufen
                 If _OK Then
+                    _OK = False
                     For Each _CurrentInfo As List(Of AccountingInfo) In _AccountingInfosToCheck
 
                         ' Collects the item's own bookings that match the candidate key. The
