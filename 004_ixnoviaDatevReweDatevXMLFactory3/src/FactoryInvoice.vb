@@ -1734,7 +1734,7 @@ Public Class FactoryInvoice
                 ' The same kind of check, with exactly three decimals and up to ten integer
                 ' digits. Example: 2.5 gives "2.500" and passes; 2.1234 keeps its fourth
                 ' decimal and fails.
-                Dim _AmountString As String = Format(value, "#.000#").Replace(",", ".")
+                Dim _AmountString As String = Format(value, "0.000#").Replace(",", ".")
                 Dim _AmountValidator As New Regex("^[\+\-]?([1-9]\d{0,9}|0)(\.\d{3})$")
                 'darf max. 10 Vorkommastellen haben, + oder - sein und 3 Nachkommastellen haben
                 If Not _AmountValidator.IsMatch(_AmountString) Then
@@ -2653,7 +2653,7 @@ Public Class FactoryInvoice
                 ' The same kind of check, with exactly six decimals and up to four integer
                 ' digits. Example: 1.0825 gives "1.082500" and passes; 12345.5 has five
                 ' integer digits and fails.
-                Dim _CurrencyString As String = Format(value, "#.000000#").Replace(",", ".")
+                Dim _CurrencyString As String = Format(value, "0.000000#").Replace(",", ".")
                 Dim _CurrencyValidator As New Regex("^[\+\-]?([1-9]\d{0,3}|0)(\.\d{6})$")
                 'muss max. 10 (4 + 6) Zeichen lang sein und 6 Nachkommastellen haben
                 If Not _CurrencyValidator.IsMatch(_CurrencyString) Then

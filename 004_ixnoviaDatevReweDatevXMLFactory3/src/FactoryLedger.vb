@@ -282,7 +282,7 @@ Public Class FactoryLedger
             End Get
             Set(value As Decimal)
                 Dim Validator As New Text.RegularExpressions.Regex("[\+\-]?([1-9]\d{0,7}|0)(\.\d{2})")
-                If Not Validator.IsMatch(value.ToString) Then Throw New DatevXMLFactory.DatevXMLValidationFailedException("Der Betrag darf höchstens insgesamt 10 Stellen und davon 2 Stellen hinterm Komma haben.")
+                If Not Validator.IsMatch(Format(value, "0.00").Replace(",", ".")) Then Throw New DatevXMLFactory.DatevXMLValidationFailedException("Der Betrag darf höchstens insgesamt 10 Stellen und davon 2 Stellen hinterm Komma haben.")
                 ' Rejecting 0 lets the default 0 stand for no discount when exporting.
                 If value = 0D Then Throw New DatevXMLFactory.DatevXMLValidationFailedException("Der Betrag darf nicht 0.00 sein.")
 
@@ -479,7 +479,7 @@ Public Class FactoryLedger
                 ' six decimals and at most four integer digits. 1.08 gives "1.080000" and
                 ' passes. 1.2345678 keeps seven decimals and fails. 12345.5 has five integer
                 ' digits and fails.
-                Dim doubleFormatted As String = Format(value, "#.000000#").Replace(",", ".")
+                Dim doubleFormatted As String = Format(value, "0.000000#").Replace(",", ".")
 
                 Dim Validator As New Text.RegularExpressions.Regex("^[\+\-]?([1-9]\d{0,3}|0)(\.\d{6})$")
                 If Not Validator.IsMatch(doubleFormatted) Then Throw New DatevXMLFactory.DatevXMLValidationFailedException("Der Wechselkurs darf höchstens insgesamt 10 Stellen und davon 6 Stellen hinterm Komma haben.")

@@ -86,6 +86,38 @@ Public Class DatevXmlFactory3Tests
             End Sub)
     End Sub
 
+    Private Shared Function NewItem(gross As Decimal, ParamArray accounts As Integer()) As Factory3.FactoryInvoice.InvoiceItem
+        Dim line As New Factory3.FactoryInvoice.PriceLineAmount(19D) With {.GrossAmount = gross}
+        Return New Factory3.FactoryInvoice.InvoiceItem("Ware", 1D, New List(Of Factory3.FactoryInvoice.PriceLineAmount) From {line}) With {
+            .AccountingInfos = accounts.Select(Function(a) New Factory3.FactoryInvoice.AccountingInfo("Wareneingang") With {.Account = a, .BUCode = 9, .ExchangeRate = 0.85D}).ToList()}
+    End Function
+
+    <Xunit.Fact>
+    Public Sub ItemPartlyMatchingACompressedGroupIsExportedAndRatesAndPricesBelowOneAreTaken()
+        InPackageFolders(
+            Sub(vouchers, work, target)
+                Dim voucher = IO.Path.Combine(vouchers, "R3.pdf") : IO.File.WriteAllText(voucher, "%PDF")
+                Dim items As New List(Of Factory3.FactoryInvoice.InvoiceItem) From {NewItem(100D, 3400, 4400), NewItem(19D, 3400, 4900)}
+                items(1).NetProductPrice = 0.5D
+                Dim taxLine As New Factory3.FactoryInvoice.TaxLine(19D) With {.GrossAmount = 119D}
+                Dim total As New Factory3.FactoryInvoice.TotalAmount(New List(Of Factory3.FactoryInvoice.TaxLine) From {taxLine}, 119D, "EUR")
+                Dim invoice As New Factory3.FactoryInvoice(Factory3.FactoryInvoice.InvoiceType.Beleginfo,
+                                                           New Factory3.FactoryInvoice.HeaderInfo("R3", New Date(2026, 6, 1), Factory3.FactoryInvoice.HeaderInfo.InvoiceType.Bestellung, New Date(2026, 5, 31)),
+                                                           New Factory3.FactoryInvoice.FooterInfo(New List(Of Factory3.FactoryInvoice.TotalAmount) From {total}),
+                                                           New Factory3.FactoryInvoice.InvoiceParty("Filiale 1", "20095", "Hamburg"),
+                                                           New Factory3.FactoryInvoice.SupplierParty("Lieferant GmbH", "10115", "Berlin") With {.AccountNo = 70001, .VatID = "DE123456789"},
+                                                           items, True) With {.Files = New List(Of Factory3.FactoryFile) From {New Factory3.FactoryFile(voucher)}}
+
+                Call New Factory3.DatevXMLFactory(NewDocument(), New List(Of Factory3.FactoryInvoice) From {invoice}, work, target, "Paket.zip").CreateDatevDocumentPackage()
+
+                Using zip = IO.Compression.ZipFile.OpenRead(IO.Path.Combine(target, "Paket.zip"))
+                    Dim itemList = XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Elements(InvNs + "invoice_item_list").ToList()
+                    Xunit.Assert.Equal({"100.00", "19.00"}, itemList.Select(Function(i) i.Element(InvNs + "price_line_amount").@gross_price_line_amount).ToArray())
+                    Xunit.Assert.Equal("0.850000", itemList(0).Element(InvNs + "accounting_info").@exchange_rate)
+                End Using
+            End Sub)
+    End Sub
+
     <Xunit.Fact>
     Public Sub ValidationRefusesEmptyNumberUnknownTypeAndItemsNotMatchingTheTotal()
         InPackageFolders(
