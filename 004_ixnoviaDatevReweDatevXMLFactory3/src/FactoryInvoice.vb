@@ -2610,7 +2610,7 @@ Public Class FactoryInvoice
                 Return _CostAmount
             End Get
             Set(value As Decimal)
-                Dim _CostAmountString As String = Format(value, "#.00#").Replace(",", ".")
+                Dim _CostAmountString As String = Format(value, "0.00#").Replace(",", ".")
                 Dim _CostAmountValidator As New Regex("[\+\-]?([1-9]\d{0,8}|0)(\.\d{2})")
                 'muss max. 10 + 2 Zeichen lang sein und 2 Nachkommastellen haben
                 If Not _CostAmountValidator.IsMatch(_CostAmountString) Then

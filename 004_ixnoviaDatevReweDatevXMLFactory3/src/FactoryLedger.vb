@@ -318,7 +318,7 @@ Public Class FactoryLedger
             Set(value As Decimal)
                 ' Under German settings 12.5 formats as "12,50" and becomes "12.50" after the
                 ' swap, before the pattern check.
-                Dim doubleFormatted As String = Format(value, "#.00#").Replace(",", ".")
+                Dim doubleFormatted As String = Format(value, "0.00#").Replace(",", ".")
 
                 Dim Validator As New Text.RegularExpressions.Regex("[\+\-]?([1-9]\d{0,8}|0)(\.\d{2})")
                 If Not Validator.IsMatch(doubleFormatted) Then Throw New DatevXMLFactory.DatevXMLValidationFailedException("Die Kostmenge darf höchstens insgesamt 10 Stellen und davon 2 Stellen hinterm Komma haben.")
