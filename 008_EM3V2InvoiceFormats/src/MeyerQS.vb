@@ -874,16 +874,16 @@ Public Class MeyerQS
         ' The last three rows are the totals, so only the rows above them are category sums.
         For Index As Integer = 0 To _sumTable.Rows.Count - 3
 
-            Dim sumBrutto As Decimal = CDec(_sumTable.Rows(Index).TableCells.Item("Summenbetrag").CellValue)
+            Dim sumNet As Decimal = CDec(_sumTable.Rows(Index).TableCells.Item("Summenbetrag").CellValue)
 
             ' Every category row uses the highest distinct tax rate over all booking lines,
             ' rounded to two places. Last throws on an empty sequence, so any category row needs
             ' at least one booking line.
             Dim taxRate As Decimal = Math.Round(Me.AccountAssignments.OrderBy(Function(CurrentAccountAssignment) CurrentAccountAssignment.TaxRate).Select(Function(CurrentAccountAssignment) CurrentAccountAssignment.TaxRate).Distinct.ToList.Last, 2, MidpointRounding.AwayFromZero)
-            ' Example: sumBrutto 100.00 at rate 19 gives sumMWST 119.00 and sumNetto 19.00. Both
+            ' Example: sumNet 100.00 at rate 19 gives sumGross 119.00 and sumVat 19.00. Both
             ' feed the fallback booking line and the sum amount.
-            Dim sumMWST As Decimal = Math.Round(sumBrutto * (1 + (taxRate / 100)), 2, MidpointRounding.AwayFromZero)
-            Dim sumNetto As Decimal = Math.Round((sumMWST - sumBrutto), 2, MidpointRounding.AwayFromZero)
+            Dim sumGross As Decimal = Math.Round(sumNet * (1 + (taxRate / 100)), 2, MidpointRounding.AwayFromZero)
+            Dim sumVat As Decimal = Math.Round((sumGross - sumNet), 2, MidpointRounding.AwayFromZero)
 
             ' The label is matched lowercased with all spaces removed, so "Summe Versand kosten"
             ' matches summeversandkosten.
@@ -896,73 +896,73 @@ Public Class MeyerQS
                     ' A category is reported when it has matching lines or a nonzero amount. If no
                     ' lines match, a single booking line built from the row's amounts takes their
                     ' place.
-                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumBrutto <> 0 Then
+                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumNet <> 0 Then
                         If sumItems Is Nothing OrElse sumItems.Count = 0 Then
                             sumItems = New List(Of ISumItem)
-                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumBrutto, sumNetto, sumMWST, 0, True))
+                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumNet, sumVat, sumGross, 0, True))
                         End If
 
-                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, CDec(sumBrutto), CDec(sumNetto), CDec(sumMWST), sumItems)
+                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, sumNet, sumVat, sumGross, sumItems)
                         sumAmount.Name = _sumTable.Rows(Index).TableCells.Item("Summenart").CellValue
                         result.Add(sumAmount)
                     End If
                 Case "summedistributionskosten"
                     sumItems = Me.AccountAssignments.Where(Function(CurrentItem) CurrentItem.GrossAmount <> 0 AndAlso CurrentItem.GoodsDescription.ToLower.Replace(" ", "") = "distributionskosten").Select(Function(CurrentItem) CType(CurrentItem, ISumItem)).ToList
-                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumBrutto <> 0 Then
+                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumNet <> 0 Then
                         If sumItems Is Nothing OrElse sumItems.Count = 0 Then
                             sumItems = New List(Of ISumItem)
-                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumBrutto, sumNetto, sumMWST, 0, True))
+                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumNet, sumVat, sumGross, 0, True))
                         End If
 
-                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, CDec(sumBrutto), CDec(sumNetto), CDec(sumMWST), sumItems)
+                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, sumNet, sumVat, sumGross, sumItems)
                         sumAmount.Name = _sumTable.Rows(Index).TableCells.Item("Summenart").CellValue
                         result.Add(sumAmount)
                     End If
                 Case "summesonstigezuschläge"
                     sumItems = Me.AccountAssignments.Where(Function(CurrentItem) CurrentItem.GrossAmount <> 0 AndAlso CurrentItem.GoodsDescription.ToLower.Replace(" ", "") = "sonstigezuschläge").Select(Function(CurrentItem) CType(CurrentItem, ISumItem)).ToList
-                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumBrutto <> 0 Then
+                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumNet <> 0 Then
                         If sumItems Is Nothing OrElse sumItems.Count = 0 Then
                             sumItems = New List(Of ISumItem)
-                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumBrutto, sumNetto, sumMWST, 0, True))
+                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumNet, sumVat, sumGross, 0, True))
                         End If
 
-                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, CDec(sumBrutto), CDec(sumNetto), CDec(sumMWST), sumItems)
+                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, sumNet, sumVat, sumGross, sumItems)
                         sumAmount.Name = _sumTable.Rows(Index).TableCells.Item("Summenart").CellValue
                         result.Add(sumAmount)
                     End If
                 Case "summeupskosten"
                     sumItems = Me.AccountAssignments.Where(Function(CurrentItem) CurrentItem.GrossAmount <> 0 AndAlso CurrentItem.GoodsDescription.ToLower.Replace(" ", "") = "upskosten").Select(Function(CurrentItem) CType(CurrentItem, ISumItem)).ToList
-                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumBrutto <> 0 Then
+                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumNet <> 0 Then
                         If sumItems Is Nothing OrElse sumItems.Count = 0 Then
                             sumItems = New List(Of ISumItem)
-                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumBrutto, sumNetto, sumMWST, 0, True))
+                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumNet, sumVat, sumGross, 0, True))
                         End If
 
-                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, CDec(sumBrutto), CDec(sumNetto), CDec(sumMWST), sumItems)
+                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, sumNet, sumVat, sumGross, sumItems)
                         sumAmount.Name = _sumTable.Rows(Index).TableCells.Item("Summenart").CellValue
                         result.Add(sumAmount)
                     End If
                 Case "summeversandkosten"
                     sumItems = Me.AccountAssignments.Where(Function(CurrentItem) CurrentItem.GrossAmount <> 0 AndAlso CurrentItem.GoodsDescription.ToLower.Replace(" ", "") = "versandkosten").Select(Function(CurrentItem) CType(CurrentItem, ISumItem)).ToList
-                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumBrutto <> 0 Then
+                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumNet <> 0 Then
                         If sumItems Is Nothing OrElse sumItems.Count = 0 Then
                             sumItems = New List(Of ISumItem)
-                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumBrutto, sumNetto, sumMWST, 0, True))
+                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumNet, sumVat, sumGross, 0, True))
                         End If
 
-                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, CDec(sumBrutto), CDec(sumNetto), CDec(sumMWST), sumItems)
+                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, sumNet, sumVat, sumGross, sumItems)
                         sumAmount.Name = _sumTable.Rows(Index).TableCells.Item("Summenart").CellValue
                         result.Add(sumAmount)
                     End If
                 Case "summepfand"
                     sumItems = Me.AccountAssignments.Where(Function(CurrentItem) CurrentItem.GrossAmount <> 0 AndAlso CurrentItem.GoodsDescription.ToLower.Replace(" ", "") = "pfand").Select(Function(CurrentItem) CType(CurrentItem, ISumItem)).ToList
-                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumBrutto <> 0 Then
+                    If (Not sumItems Is Nothing AndAlso sumItems.Count > 0) OrElse sumNet <> 0 Then
                         If sumItems Is Nothing OrElse sumItems.Count = 0 Then
                             sumItems = New List(Of ISumItem)
-                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumBrutto, sumNetto, sumMWST, 0, True))
+                            sumItems.Add(New AccountAssignment(1, 0, 0, taxRate, sumNet, sumVat, sumGross, 0, True))
                         End If
 
-                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, CDec(sumBrutto), CDec(sumNetto), CDec(sumMWST), sumItems)
+                        sumAmount = New ParserSumAmount(EM3Invoice.SumAmountLevels.Item, sumNet, sumVat, sumGross, sumItems)
                         sumAmount.Name = _sumTable.Rows(Index).TableCells.Item("Summenart").CellValue
                         result.Add(sumAmount)
                     End If
