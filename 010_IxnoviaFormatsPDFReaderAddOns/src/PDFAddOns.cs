@@ -1,7 +1,6 @@
 using GdPicture14;
 using System;
 using System.Drawing;
-using Ospace = System.Windows.Forms;
 using System.Drawing.Imaging;
 using System.Windows.Forms;
 using System.Collections.Generic;
