@@ -268,8 +268,7 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
                             throw new ApplicationException(string.Format(Resources.errModelProperytNotMapped, cSVFieldInfo.CSVFieldName));
                         }
 
-                        object propertyValue = null;
-                        propertyValue = propertyValue = GetPropertyValue(itemToWrite, cSVFieldInfo.ModelPropertyName);
+                        object propertyValue = GetPropertyValue(itemToWrite, cSVFieldInfo.ModelPropertyName);
 
                         if (cSVFieldInfo.IsNotSupported)
                         {
