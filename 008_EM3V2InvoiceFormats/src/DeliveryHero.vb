@@ -754,7 +754,7 @@ Public Class DeliveryHero
 
 
         If Not cellsCheck Then
-            Throw New ReadInvoiceFailedException(CType(String.Format(My.Resources.General_LineTypeUnknownMessage, tableRow.ToString), String))
+            Throw New ReadInvoiceFailedException(String.Format(My.Resources.General_LineTypeUnknownMessage, tableRow.ToString))
         End If
 
         Return rowLineTyp
@@ -1088,7 +1088,7 @@ Public Class DeliveryHero
                 ' which ends in the exception.
                 If GetInvoiceDate() = Nothing Then
                     isValid = False
-                    Throw New ConvertInvoiceFailedException(CType(String.Format(My.Resources.General_InvoiceNoStringNotFoundMessage & vbNewLine & typeLine.Items(typeLine.Items.Count - 1).Text), String))
+                    Throw New ConvertInvoiceFailedException(String.Format(My.Resources.General_InvoiceNoStringNotFoundMessage & vbNewLine & typeLine.Items(typeLine.Items.Count - 1).Text))
                 Else
                     _invoiceDate = GetInvoiceDate()
                     typeLineNo = typeLine.Index
