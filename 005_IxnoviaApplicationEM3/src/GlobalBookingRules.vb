@@ -105,7 +105,7 @@ Friend Class GlobalBookingRules
             Dim monthLoop As Integer = 0
             Do
                 Dim myRow As DataRow = table.NewRow
-                myRow("Month") = CType(monthLoop, Integer)
+                myRow("Month") = monthLoop
                 table.Rows.Add(myRow)
                 monthLoop += 1
             Loop Until monthLoop > 12
