@@ -31,7 +31,7 @@ Public Class PriretroXml
 
   Protected Overrides ReadOnly Property Mappings As List(Of EM3.V2.Base.EM3MappingType)
     Get
-      Return New List(Of EM3MappingType) From {CType(100, EM3MappingType), CType(109, EM3MappingType), CType(103, EM3MappingType), CType(102, EM3MappingType), CType(104, EM3MappingType), CType(106, EM3MappingType), CType(107, EM3MappingType), CType(305, EM3MappingType), CType(708, EM3MappingType), CType(701, EM3MappingType), CType(705, EM3MappingType), CType(710, EM3MappingType), CType(713, EM3MappingType), CType(716, EM3MappingType), CType(715, EM3MappingType), CType(714, EM3MappingType), CType(707, EM3MappingType), CType(502, EM3MappingType), CType(602, EM3MappingType), CType(600, EM3MappingType), CType(601, EM3MappingType), CType(709, EM3MappingType)}
+      Return New List(Of EM3MappingType) From {EM3MappingType.ZUSA_CurrencyId, EM3MappingType.ZUSA_VoucherTypeId, EM3MappingType.ZUSA_InvoiceNo, EM3MappingType.ZUSA_InvoiceDate, EM3MappingType.ZUSA_PerformancePeriod, EM3MappingType.ZUSA_SumAmountName, EM3MappingType.ZUSA_TaxRate, EM3MappingType.SenderAddress_Name, EM3MappingType.InvoiceItem_PositionNo, EM3MappingType.InvoiceItem_ArticleDescription, EM3MappingType.InvoiceItem_EAN, EM3MappingType.InvoiceItem_Quantity, EM3MappingType.InvoiceItem_TaxRate, EM3MappingType.InvoiceItem_UnitPriceNet, EM3MappingType.InvoiceItem_TotalPriceNet, EM3MappingType.InvoiceItem_TotalPriceGross, EM3MappingType.InvoiceItem_OrderNo, EM3MappingType.ArticleNumberType_SenderArticleNumber, EM3MappingType.InvoiceChangingItem_TaxRate, EM3MappingType.InvoiceChangingItem_Gross, EM3MappingType.InvoiceChangingItem_Name, EM3MappingType.InvoiceItem_PriceUnit}
     End Get
   End Property
 
