@@ -12,7 +12,7 @@ Public Class Burgerware
     ''' -1 marks the type as not yet determined. GetHeadInformation sets it, and GetTotalGrossAmount
     ''' only applies its sign check once it equals Invoice.
     ''' </summary>
-    Dim _voucherTypeID As Base.VoucherTypeEnum = CType(-1, Base.VoucherTypeEnum)
+    Dim _voucherTypeID As Base.VoucherTypeEnum = Base.VoucherTypeEnum.None
     Dim _invoiceDate As Date = Nothing
 
     Dim _currentFileName As String = ""

@@ -13,7 +13,7 @@ Public Class Carbo2
     ''' <summary>
     ''' -1 marks "not determined". GetVoucherType throws rather than return it.
     ''' </summary>
-    Private _voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _splitAdressValue As Decimal = 0
     Private _adressLineStartIndex As Integer = 0
     Private _adressLineStopIndex As Integer = 0
@@ -156,7 +156,7 @@ Public Class Carbo2
 
     Private Function GetVoucherType() As VoucherTypeEnum
         Dim invoiceTypeFound As Boolean = False
-        Dim myVoucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+        Dim myVoucherType As VoucherTypeEnum = VoucherTypeEnum.None
         ' "RECHNUNG" is checked first, so a page carrying it counts as Standard even if a
         ' credit-note title is also present. Both spellings of the credit-note title are accepted.
         ' If none matches, the read fails.
@@ -192,7 +192,7 @@ Public Class Carbo2
         'currently delivery date could be on page 2
         'curency only on the last page
 
-        Dim currency As CurrencyEnum = CType(-1, CurrencyEnum)
+        Dim currency As CurrencyEnum = CurrencyEnum.None
 
         Dim tmpList As List(Of PDFLineItem) = Nothing
         ' Each fallback label is tried only when the previous lookup throws. An empty list from

@@ -156,7 +156,7 @@ Public Class Deutz
 
     Private Function GetVoucherType() As VoucherTypeEnum
         Dim foundVoucherType = False
-        Dim retval = CType(-1, VoucherTypeEnum)
+        Dim retval = VoucherTypeEnum.None
         ' "Rechnung" is checked first, so a first page containing both words is treated as an
         ' invoice. If neither word is present, the method throws.
         If _firstPage.SearchFirstWordItem("Rechnung", False, Forward) IsNot Nothing Then
@@ -179,7 +179,7 @@ Public Class Deutz
         Dim retval As HeadInformation = Nothing
         Dim invoiceNo = ""
         Dim invoiceDate As New Date
-        Dim currency = CType(-1, CurrencyEnum)
+        Dim currency = CurrencyEnum.None
 
         Dim searchDateLine = FirstPage.SearchFirstWordItem("DATUM", True, Forward)
         If searchDateLine Is Nothing Then Throw New ReadInvoiceFailedException(String.Format(My.Resources.General_NoAddressItemsMessage, vbNewLine))

@@ -12,7 +12,7 @@ Public Class FrankeFoodservice
 #Region "Properties"
 
     Private _currentFileName As String = ""
-    Private _voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private ReadOnly _invoiceNo As String = ""
     Private _firstPage As PDFPage = Nothing
     Private _lastPage As PDFPage = Nothing
@@ -160,7 +160,7 @@ Public Class FrankeFoodservice
         ' Credit notes are tested first so that one that also contains a "Rechnung" word is not
         ' taken as an invoice. Fewer than three "Rechnungskorrektur" hits fall through to the
         ' invoice check.
-        Dim VType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+        Dim VType As VoucherTypeEnum = VoucherTypeEnum.None
         Dim Found As Boolean = False
 
         ' Gutschrift/Korrektur?
@@ -188,7 +188,7 @@ Public Class FrankeFoodservice
     Protected Overrides Function GetHeadInformation() As HeadInformation
         Dim InvoiceNo As String = ""
         Dim VoucherReference As String = ""
-        Dim CurrencyEnum As CurrencyEnum = CType(-1, CurrencyEnum)
+        Dim CurrencyEnum As CurrencyEnum = CurrencyEnum.None
         Dim InvoiceDate As Date = New Date
         Dim PaymentCondition As String = ""
 

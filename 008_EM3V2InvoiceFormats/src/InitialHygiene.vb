@@ -11,10 +11,10 @@ Partial Public Class InitialHygiene
     ''' <summary>
     ''' -1 serves as the not-set value until a getter assigns a real type.
     ''' </summary>
-    Private _voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _performanceDate As DateTime = Nothing
     Private _voucherAmount As Decimal = Nothing
-    Private _voucherCurrency As CurrencyEnum = CType(-1, CurrencyEnum)
+    Private _voucherCurrency As CurrencyEnum = CurrencyEnum.None
 
     Private _senderVAT As String = ""
 
@@ -810,7 +810,7 @@ Partial Public Class InitialHygiene
     ''' </summary>
     Private Function GetVoucherType() As VoucherTypeEnum
 
-        Dim voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+        Dim voucherType As VoucherTypeEnum = VoucherTypeEnum.None
 
         Dim searchedVoucherTypeItem As List(Of PDFLineItem) = FirstPage.SearchContainingItems(_voucherNo, False, Forward)
         If (searchedVoucherTypeItem Is Nothing) OrElse searchedVoucherTypeItem.Count < 2 Then Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_InvoiceNumberSingleMessage)

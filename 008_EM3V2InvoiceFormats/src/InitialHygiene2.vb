@@ -13,10 +13,10 @@ Public Class InitialHygiene2
     ''' <summary>
     ''' -1 marks "not yet determined", since it is outside the named enum values.
     ''' </summary>
-    Private _voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _performanceDate As DateTime = Nothing
     Private _voucherAmount As Decimal = Nothing
-    Private _voucherCurrency As CurrencyEnum = CType(-1, CurrencyEnum)
+    Private _voucherCurrency As CurrencyEnum = CurrencyEnum.None
     Private _senderVAT As String = ""
     Private _taxRate As Decimal = Nothing
     ''' <summary>
@@ -761,7 +761,7 @@ Public Class InitialHygiene2
     End Function
 
     Private Function GetVoucherType() As VoucherTypeEnum
-        Dim Result As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+        Dim Result As VoucherTypeEnum = VoucherTypeEnum.None
         ' The voucher number must occur at least twice on the first page. The first item on
         ' the line of the second occurrence names the voucher type.
         Dim typeCheck = FirstPage.SearchContainingItems(_voucherNo, False, Forward)

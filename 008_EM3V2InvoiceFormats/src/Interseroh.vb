@@ -18,7 +18,7 @@ Public Class Interseroh
 
 
     'Common Invoice Attributes
-    Private _voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _invoiceNo As String = ""
     Private _invoiceDate As Date = Date.MinValue
     Private _invoicePeriod As Period = Nothing
@@ -281,7 +281,7 @@ Public Class Interseroh
             Throw New Base.ConvertInvoiceFailedException(My.Resources.Interseroh_NoSumTotalMessage)
         End If
 
-        Dim currency As CurrencyEnum = CType(-1, CurrencyEnum)
+        Dim currency As CurrencyEnum = CurrencyEnum.None
         If currencyList.Item(0).Text.Trim = "EUR" Then
             currency = CurrencyEnum.EUR
         End If
@@ -1050,7 +1050,7 @@ Public Class Interseroh
     Private Function GetVoucherType() As Base.VoucherTypeEnum
 
         Dim voucherTypeStr As String = ""
-        Dim parsedVoucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+        Dim parsedVoucherType As VoucherTypeEnum = VoucherTypeEnum.None
         For x As Integer = 0 To FirstPage.Lines.Count - 1
             Dim line As String = FirstPage.Lines(x).ToString
             If line.Trim.Contains("K O R R E K T U R") Then

@@ -708,7 +708,7 @@ Partial Public MustInherit Class InvoiceParser
         If foundCurrency IsNot Nothing Then
             Return foundCurrency.ID
         End If
-        Return CType(-1, CurrencyEnum)
+        Return CurrencyEnum.None
     End Function
 
 #End Region

@@ -20,7 +20,7 @@ Public Class SoBo
     Private ReadOnly _currentPDF As Formats.PDF.Reader.PDF = Nothing
     Private _firstPage As Ixnovia.Formats.PDF.Reader.PDFPage = Nothing
     Private _storeNo As String = ""
-    Private _voucherType As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _splitAdressValue As Decimal = 0
 
     Private ReadOnly _splitAddresses As Decimal = 0 'Hilfsstop für die Trennung der Lieferadresse von der Rechnungsadresse
@@ -173,7 +173,7 @@ Public Class SoBo
     ''' the -1 default is never returned.
     ''' </summary>
     Private Function GetVoucherType() As VoucherTypeEnum
-        Dim retval As VoucherTypeEnum = CType(-1, VoucherTypeEnum)
+        Dim retval As VoucherTypeEnum = VoucherTypeEnum.None
         Dim voucherTypeFound As Boolean = False
 
         If _firstPage.SearchFirstWordItem("RECHNUNG", False, Forward) IsNot Nothing Then
@@ -191,7 +191,7 @@ Public Class SoBo
 
         Dim billingAdresses As String = ""
         Dim invoiceDate As Date = Nothing
-        Dim currency As CurrencyEnum = CType(-1, CurrencyEnum)
+        Dim currency As CurrencyEnum = CurrencyEnum.None
 
         ' The billing text is taken from the line just below the "RECHNUNG" heading. Only
         ' items lying horizontally between the left edge of "RECHNUNG" and the left edge of
@@ -227,7 +227,7 @@ Public Class SoBo
             End If
         Next
 
-        If currency = CType(-1, CurrencyEnum) Then Throw New ReadInvoiceFailedException(My.Resources.General_CurrencyUnexpectedMessage)
+        If currency = CurrencyEnum.None Then Throw New ReadInvoiceFailedException(My.Resources.General_CurrencyUnexpectedMessage)
 
         retval = New HeadInformation(billingAdresses, invoiceDate, currency, _voucherType)
         Dim paymentCondition = ""
