@@ -539,8 +539,8 @@ Public Class FrankeFoodservice
                 StartLine2.Add("Beschreibung")
                 StartLine2.Add("Menge")
 
-                Dim StartSequenceLine1 As New TableSequenceLine(Startline1, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
-                Dim StartSequenceLine2 As New TableSequenceLine(StartLine2, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+                Dim StartSequenceLine1 As New TableSequenceLine(Startline1, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
+                Dim StartSequenceLine2 As New TableSequenceLine(StartLine2, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
                 Dim StartSequence As New TableTerminationSequence(New List(Of TableSequenceLine) From {StartSequenceLine1, StartSequenceLine2}, False)
                 TerminationSequences.Add(StartSequence)
@@ -554,7 +554,7 @@ Public Class FrankeFoodservice
                 StartLine3.Add("Beschreibung")
                 StartLine3.Add("Menge")
 
-                Dim StartSequenceLine3 As New TableSequenceLine(StartLine3, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+                Dim StartSequenceLine3 As New TableSequenceLine(StartLine3, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
                 Dim StartSequence2 As New TableTerminationSequence(New List(Of TableSequenceLine) From {StartSequenceLine1, StartSequenceLine3}, False)
                 TerminationSequences.Add(StartSequence2)
@@ -568,7 +568,7 @@ Public Class FrankeFoodservice
                 StartLine4.Add("Menge")
                 StartLine4.Add("MEH")
 
-                Dim StartSequencLine4 As New TableSequenceLine(StartLine4, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+                Dim StartSequencLine4 As New TableSequenceLine(StartLine4, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
                 Dim StartSeqence4 As New TableTerminationSequence(New List(Of TableSequenceLine) From {StartSequenceLine1, StartSequencLine4}, False)
                 TerminationSequences.Add(StartSeqence4)
@@ -587,8 +587,8 @@ Public Class FrankeFoodservice
                 StartLine2.Add("EUR")
                 StartLine2.Add("EUR")
 
-                Dim StartSequenceLine1 As New TableSequenceLine(StartLine1, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
-                Dim StartSequenceLine2 As New TableSequenceLine(StartLine2, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+                Dim StartSequenceLine1 As New TableSequenceLine(StartLine1, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
+                Dim StartSequenceLine2 As New TableSequenceLine(StartLine2, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
                 ' Credit notes have a single header layout, followed by a line of two currency
                 ' labels.
@@ -805,7 +805,7 @@ Public Class FrankeFoodservice
         EndLines1.Add("General")
         EndLines1.Add("Manager:")
         EndLines1.Add("Konto:")
-        Dim EndLine1 As New TableSequenceLine(EndLines1, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+        Dim EndLine1 As New TableSequenceLine(EndLines1, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
         Dim TerminationSequence1 As New TableTerminationSequence(New List(Of TableSequenceLine) From {EndLine1}, False)
 
@@ -813,19 +813,19 @@ Public Class FrankeFoodservice
         Dim EndLines3 As New List(Of String)
         EndLines3.Add("Wert")
         EndLines3.Add("Total:")
-        Dim EndLine3 As New TableSequenceLine(EndLines3, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+        Dim EndLine3 As New TableSequenceLine(EndLines3, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
         ' MwSt:
         Dim EndLinesSumVat As New List(Of String)
         EndLinesSumVat.Add("Mwst.:")
-        Dim EndLineSumVat As New TableSequenceLine(EndLinesSumVat, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+        Dim EndLineSumVat As New TableSequenceLine(EndLinesSumVat, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
         ' Gesamtsumme
         Dim EndLines4 As New List(Of String)
         EndLines4.Add("Gesamt")
         EndLines4.Add("inkl.")
         EndLines4.Add("Mwst.:")
-        Dim EndLine4 As New TableSequenceLine(EndLines4, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+        Dim EndLine4 As New TableSequenceLine(EndLines4, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
         Dim TerminationSequence3 As New TableTerminationSequence(New List(Of TableSequenceLine) From {EndLine4, EndLineSumVat, EndLine3}, False)
 
@@ -833,7 +833,7 @@ Public Class FrankeFoodservice
         EndLines5.Add("Allgemeine")
         EndLines5.Add("Lieferungsbedingungen")
         EndLines5.Add("Franke")
-        Dim EndLine5 As New TableSequenceLine(EndLines5, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+        Dim EndLine5 As New TableSequenceLine(EndLines5, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
         Dim TerminationSequence4 As New TableTerminationSequence(New List(Of TableSequenceLine) From {EndLine5}, False)
 
         Dim EndLines6 As New List(Of String)
@@ -841,7 +841,7 @@ Public Class FrankeFoodservice
         EndLines6.Add("Einbau")
         EndLines6.Add("von")
         EndLines6.Add("Ersatzteilen")
-        Dim EndLine6 As New TableSequenceLine(EndLines6, CType(1, TableSequenceLine.TableTerminationSequenceSearchMode))
+        Dim EndLine6 As New TableSequenceLine(EndLines6, TableSequenceLine.TableTerminationSequenceSearchMode.Part)
 
         Dim TerminationSequence6 As New TableTerminationSequence(New List(Of TableSequenceLine) From {EndLine6}, False)
 
