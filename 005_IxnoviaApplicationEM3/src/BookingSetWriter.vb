@@ -289,8 +289,8 @@ Friend Class BookingSetWriter
             End If
         End If
         ' The cost center is capped at 36 characters after the placeholders are replaced.
-        If tmp.Length > 36 Then
-            tmp = tmp.Substring(0, 36)
+        If tmp.Length > Converter.COSTCENTERMAXLENGTH Then
+            tmp = tmp.Substring(0, Converter.COSTCENTERMAXLENGTH)
         End If
         Return tmp
 

@@ -40,7 +40,7 @@ Friend Class GlobalBookingRules
         With _costCenterValidator
             .GeneralMessage = Converter.MessageNumber.msg111
             .ZeroAllowed = True
-            .MaxLength = 36
+            .MaxLength = Converter.COSTCENTERMAXLENGTH
         End With
 
         _costUnitValidator = New StringValidator("KTR")

@@ -64,7 +64,7 @@ Friend Class MandateBookingRules
         With Me._costCenterValidator
             .GeneralMessage = 111
             .ZeroAllowed = True
-            .MaxLength = 36
+            .MaxLength = Converter.COSTCENTERMAXLENGTH
         End With
 
         ' Create CostUnit validator

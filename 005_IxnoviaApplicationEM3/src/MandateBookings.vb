@@ -60,7 +60,7 @@ Friend Class MandateBookings
         _exchangeRateValidator = New Validators.DecimalValidator("Wechselkurs") With {.BasicType = GetType(Decimal), .EmptyAllowed = False, .MaxDecimalPlaces = 6, .GeneralMessage = 213}
         ' Booking keys from 0 to 9999, zero included.
         _bookingKeyValidator = New Validators.IntegerValidator("Buchungsschlüssel") With {.GeneralMessage = 214, .BasicType = GetType(Integer), .EmptyAllowed = False, .ZeroAllowed = True, .LowerBound = 0, .UpperBound = 9999}
-        _costCenterValidator = New Validators.StringValidator("KST") With {.GeneralMessage = 215, .ZeroAllowed = True, .MaxLength = 36}
+        _costCenterValidator = New Validators.StringValidator("KST") With {.GeneralMessage = 215, .ZeroAllowed = True, .MaxLength = Converter.COSTCENTERMAXLENGTH}
         _costUnitValidator = New Validators.StringValidator("KTR") With {.GeneralMessage = 216, .ZeroAllowed = True, .MaxLength = 8}
         _eUInfoValidator = New Validators.UstIDValidator("EU-Info") With {.GeneralMessage = 217, .EmptyAllowed = True}
         ' Tax rate from 0 to 99 with at most two decimal places, 0 allowed.
