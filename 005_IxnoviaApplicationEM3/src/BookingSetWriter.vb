@@ -314,8 +314,8 @@ Friend Class BookingSetWriter
         If textLength = 0 Then
             ' if the text is empty default takes the creditor address
             bkText = _session.DataSet.tabCreditors.FindByCreditorID(invoice.CreditorId).CreditorName
-            If bkText.Length > 60 Then
-                bkText = bkText.Substring(0, 60)
+            If bkText.Length > Converter.BOOKINGTEXTMAXLENGTH Then
+                bkText = bkText.Substring(0, Converter.BOOKINGTEXTMAXLENGTH)
             End If
         ElseIf textLength > 0 Then
 
@@ -378,7 +378,7 @@ Friend Class BookingSetWriter
 
             tmp = tmp.Replace("<LieferadresseOrt>", deliveryAddressCityString)
 
-            If tmp.Length > 60 Then
+            If tmp.Length > Converter.BOOKINGTEXTMAXLENGTH Then
                 ' cut the text
                 Dim i As Integer = 0
                 ' Over-length text is shortened one field per pass, in this order: item
@@ -391,7 +391,7 @@ Friend Class BookingSetWriter
                     ' The overflow is measured again on every pass. For example, a
                     ' 70-character text has an overflow of 10, so a 25-character description
                     ' is cut to 15.
-                    Dim length As Integer = tmp.Length - 60
+                    Dim length As Integer = tmp.Length - Converter.BOOKINGTEXTMAXLENGTH
                     If length > 0 Then
 
                         Select Case i
@@ -424,7 +424,7 @@ Friend Class BookingSetWriter
                                 End If
 
                             Case Else
-                                tmp = tmp.Substring(0, 60)
+                                tmp = tmp.Substring(0, Converter.BOOKINGTEXTMAXLENGTH)
                                 Exit Do
                         End Select
                         tmp = bookingText

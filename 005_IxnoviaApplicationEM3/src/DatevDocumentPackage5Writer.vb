@@ -786,8 +786,8 @@ Friend Class DatevDocumentPackage5Writer
         ' An empty booking text is replaced by the creditor name, cut to 60 characters.
         If description = "" Then
             description = creditorName
-            If description.Length > 60 Then
-                description = description.Substring(0, 60)
+            If description.Length > Converter.BOOKINGTEXTMAXLENGTH Then
+                description = description.Substring(0, Converter.BOOKINGTEXTMAXLENGTH)
             End If
         End If
         ' The item carries the contra account; the booking account goes to the supplier party.

@@ -781,7 +781,7 @@ Friend Class DatevDocumentPackageWriter
             accountText = creditorName
             ' Only the creditor-name fallback is capped at 60 characters. Booking text passes
             ' through unchanged.
-            If accountText.Length > 60 Then accountText = accountText.Substring(0, 60)
+            If accountText.Length > Converter.BOOKINGTEXTMAXLENGTH Then accountText = accountText.Substring(0, Converter.BOOKINGTEXTMAXLENGTH)
         End If
 
         Dim accountingInfo As New Datev.Rewe.DatevXMLFactory3_0.FactoryInvoice.AccountingInfo(accountText) With

@@ -53,7 +53,7 @@ Friend Class GlobalBookingRules
         _bookingTextValidator = New StringValidator("Buchungstext")
         With _bookingTextValidator
             .GeneralMessage = Converter.MessageNumber.msg112
-            .MaxLength = 60
+            .MaxLength = Converter.BOOKINGTEXTMAXLENGTH
         End With
     End Sub
 

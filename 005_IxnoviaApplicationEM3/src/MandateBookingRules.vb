@@ -978,7 +978,7 @@ Friend Class MandateBookingRules
                     If wrongPlaceholders IsNot Nothing AndAlso wrongPlaceholders.Count > 0 Then
                         validateResult.IsValid = False
                         validateResult.MessageID = 112
-                        validateResult.MsgParams = {(60).ToString, "<Kreditorname>" & vbCrLf & "<Positionsbezeichnung>" & vbCrLf & "<Menge>" & vbCrLf & "<Preiseinheit>" & vbCrLf & "<Leistungsdatum>" & vbCrLf & "<Leistungszeitraum>" & vbCrLf & "<LeistungszeitraumKurz>" & vbCrLf & "<Gruppenname>" & vbCrLf & "<LieferadresseOrt>"}
+                        validateResult.MsgParams = {Converter.BOOKINGTEXTMAXLENGTH.ToString, "<Kreditorname>" & vbCrLf & "<Positionsbezeichnung>" & vbCrLf & "<Menge>" & vbCrLf & "<Preiseinheit>" & vbCrLf & "<Leistungsdatum>" & vbCrLf & "<Leistungszeitraum>" & vbCrLf & "<LeistungszeitraumKurz>" & vbCrLf & "<Gruppenname>" & vbCrLf & "<LieferadresseOrt>"}
                     End If
 
                 End If
@@ -999,11 +999,11 @@ Friend Class MandateBookingRules
                     End If
 
                     ' validate
-                    If Not Universal.ValidateString(valueWithoutPlaceholders, 60, False) Then
+                    If Not Universal.ValidateString(valueWithoutPlaceholders, Converter.BOOKINGTEXTMAXLENGTH, False) Then
 
                         validateResult.IsValid = False
                         validateResult.MessageID = 112
-                        validateResult.MsgParams = {(60).ToString, "<Kreditorname>" & vbCrLf & "<Positionsbezeichnung>" & vbCrLf & "<Menge>" & vbCrLf & "<Preiseinheit>" & vbCrLf & "<Leistungsdatum>" & vbCrLf & "<Leistungszeitraum>" & vbCrLf & "<Gruppenname>"}
+                        validateResult.MsgParams = {Converter.BOOKINGTEXTMAXLENGTH.ToString, "<Kreditorname>" & vbCrLf & "<Positionsbezeichnung>" & vbCrLf & "<Menge>" & vbCrLf & "<Preiseinheit>" & vbCrLf & "<Leistungsdatum>" & vbCrLf & "<Leistungszeitraum>" & vbCrLf & "<Gruppenname>"}
 
                     End If
 

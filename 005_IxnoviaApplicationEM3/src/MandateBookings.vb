@@ -51,7 +51,7 @@ Friend Class MandateBookings
 
         _accountValidator = New Validators.IntegerValidator("Konten") With {.BasicType = GetType(Integer), .EmptyAllowed = False, .LowerBound = 1, .ZeroAllowed = False}
 
-        _bookingTextValidator = New Validators.StringValidator("BU-Text") With {.GeneralMessage = 210, .MaxLength = 60}
+        _bookingTextValidator = New Validators.StringValidator("BU-Text") With {.GeneralMessage = 210, .MaxLength = Converter.BOOKINGTEXTMAXLENGTH}
 
         ' The maximum voucher length is read once, here. A change of the active export only takes
         ' effect for a new instance.
