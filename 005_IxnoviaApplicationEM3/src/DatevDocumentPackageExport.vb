@@ -17,8 +17,8 @@ Public Class DatevDocumentPackageExport
         _session = session
 
         ' An empty export path is rejected. Failures report message 157.
-        _exportPathValidator = New PathValidator("Exportpfad") With {.GeneralMessage = 157, .EmptyAllowed = False}
-        _billingAddressValidator = New StringValidator("Rechnungsadresse") With {.GeneralMessage = 158}
+        _exportPathValidator = New PathValidator("Exportpfad") With {.GeneralMessage = MsgID.exportpathIsInvalid, .EmptyAllowed = False}
+        _billingAddressValidator = New StringValidator("Rechnungsadresse") With {.GeneralMessage = MsgID.invalidBillingaddress}
     End Sub
 
     Private _ExportType As MandateExportTypes = MandateExportTypes.Datev_Unternehmen_Online

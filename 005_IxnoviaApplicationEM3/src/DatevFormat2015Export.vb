@@ -13,7 +13,7 @@ Public Class DatevFormat2015Export
     Friend Sub New(ByVal session As Session)
         _session = session
         ' An empty export path fails validation.
-        _exportPathValidator = New Validators.PathValidator("Exportpfad") With {.GeneralMessage = 157, .EmptyAllowed = False}
+        _exportPathValidator = New Validators.PathValidator("Exportpfad") With {.GeneralMessage = MsgID.exportpathIsInvalid, .EmptyAllowed = False}
     End Sub
 
     Public ReadOnly Property ExportType As MandateExportTypes Implements IMandateExport.ExportType

@@ -25,7 +25,7 @@ Public Class DatevFormat2018Export
 
         ' An empty export path fails validation. GeneralMessage is what ValidateValue reports
         ' as the MessageID.
-        Me._exportPathValidator = New PathValidator("Exportpfad") With {.GeneralMessage = 157, .EmptyAllowed = False}
+        Me._exportPathValidator = New PathValidator("Exportpfad") With {.GeneralMessage = MsgID.exportpathIsInvalid, .EmptyAllowed = False}
 
     End Sub
 

@@ -15,7 +15,7 @@ Public Class EloExport
         _session = session
         ' Verzeichnispfad-Validator
         _pathValidator = New Validators.PathValidator("Exportpfad")
-        _pathValidator.GeneralMessage = 157
+        _pathValidator.GeneralMessage = MsgID.exportpathIsInvalid
         ' An empty export path fails validation.
         _pathValidator.EmptyAllowed = False
     End Sub
