@@ -12,7 +12,7 @@ Public Class BaseDatasetConverter
 
     ' Rows with Position below 1 are ignored; the order matters because each condition's leading
     ' operator joins it to the one before.
-    Dim brsc = (From sr In ds.tabBookingSubRules Where sr.IsValidRow AndAlso sr.WholeRuleID = ruleId AndAlso sr.Position >= 1).OrderBy(Function(sr) sr.Position).Select(Function(sr) sr).ToList
+    Dim brsc = (From sr In ds.tabBookingSubRules Where sr.IsValidRow AndAlso sr.WholeRuleID = ruleId AndAlso sr.Position >= 1).OrderBy(Function(sr) sr.Position).ToList
     Dim userText As String = ""
     Dim parserText As String = ""
 
