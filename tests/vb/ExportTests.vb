@@ -4,7 +4,7 @@ Imports System.Text
 Imports Xunit
 
 ''' <summary>
-''' 005 exports (issue 15): the writers of every export kind called as ExportBookings calls them (MandateExports.*Export.Export),
+''' 005 exports: the writers of every export kind called as ExportBookings calls them (MandateExports.*Export.Export),
 ''' that is before the billing check, on a mandate with two booked made-up invoices; the full ExportBookings, where ELO runs
 ''' through (it has no billing) and a DATEV export meets the refused licence, which removes its files.
 ''' </summary>
@@ -142,7 +142,7 @@ Public Class ExportTests
 
     <Fact>
     Public Sub DocumentPackages_OfAPdfLayoutInvoiceHoldItsTaxLine()
-        ' Issue 30: a PDF layout's (008 InvoiceParser) total row without a tax rate was taken as a tax line (message 259).
+        ' A PDF layout's (008 InvoiceParser) total row without a tax rate must not be taken as a tax line (message 259).
         Dim run = Export("PdfLayoutPackages")
         Try
             Assert.Equal("status=2", run.Outcome)
