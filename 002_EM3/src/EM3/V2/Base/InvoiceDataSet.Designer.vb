@@ -3,7 +3,7 @@ Option Explicit On
 
 '
 ' The rest of the typed DataSet EM3.V2.Base.InvoiceDataSet: the DataSet itself, its tables, rows,
-' relations and events. ELMERO/V2/Base/InvoiceDataSet.Designer.vb holds the other part of
+' relations and events. InvoiceDataSet.ItemTables.Designer.vb holds the other part of
 ' tabInvoiceItemsDataTable and tabArticleNumbersDataTable. The data is kept as XML
 ' (<mandate>-InvoiceDataSet.XML). Deleting a tabZUSA row deletes the rows of its invoice in every
 ' other table (cascading foreign keys on InvoiceID; tabArticleNumbers on InvoiceItemID).
