@@ -7,7 +7,7 @@ Public Class AirLiquide
     Inherits PdfParser
 
     Private _currentFileName As String = ""
-    Private _voucherType As VoucherTypeEnum = -1
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _invoiceNo As String = ""
     Private _firstPage As PDFPage = Nothing
     Private _splitBound As Decimal = Nothing
@@ -205,7 +205,7 @@ Public Class AirLiquide
     ''' Returns -1 unless the first item of page one is "Rechnung" in any case.
     ''' </summary>
     Public Function GetVoucherType() As VoucherTypeEnum
-        Dim retVal As VoucherTypeEnum = -1
+        Dim retVal As VoucherTypeEnum = VoucherTypeEnum.None
         Dim WordItem As PDFLineItem = FirstPage.Lines(0).Items(0)
 
         'Standard Verfahren

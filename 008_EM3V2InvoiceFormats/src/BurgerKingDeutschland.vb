@@ -13,7 +13,7 @@ Public Class BurgerKingDeutschland
     ''' <summary>
     ''' -1 marks "not yet determined" until GetVoucherType runs.
     ''' </summary>
-    Private _voucherType As EM3.V2.Base.VoucherTypeEnum = -1
+    Private _voucherType As EM3.V2.Base.VoucherTypeEnum = EM3.V2.Base.VoucherTypeEnum.None
     Private _invoiceNo As String = ""
     Private _headerLineIndex As Integer = 0
     Private _recipientAdress As ParserAddress = Nothing
@@ -151,7 +151,7 @@ Public Class BurgerKingDeutschland
 
         Dim CurrencyID_string As String = GetCurrencyID()
 
-        Dim CurrencyType As EM3.V2.Base.CurrencyEnum = -1
+        Dim CurrencyType As EM3.V2.Base.CurrencyEnum = EM3.V2.Base.CurrencyEnum.None
         ' Only EUR is mapped. Any other code leaves the currency at -1.
         If CurrencyID_string = "EUR" Then
             CurrencyType = EM3.V2.Base.CurrencyEnum.EUR
@@ -814,7 +814,7 @@ Public Class BurgerKingDeutschland
 
     Private Function GetVoucherType() As EM3.V2.Base.VoucherTypeEnum
 
-        Dim currentVoucherType As EM3.V2.Base.VoucherTypeEnum = -1
+        Dim currentVoucherType As EM3.V2.Base.VoucherTypeEnum = EM3.V2.Base.VoucherTypeEnum.None
 
         ' The document type word sits at the start of the line just above the header line.
         ' Only "Rechnung" is accepted, so any other document type is rejected here.

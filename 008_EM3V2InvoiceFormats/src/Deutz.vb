@@ -13,7 +13,7 @@ Public Class Deutz
     ' ReSharper disable once InconsistentNaming
     Private _firstPage As PDFPage = Nothing
     ' ReSharper disable once InconsistentNaming
-    Private _voucherType As VoucherTypeEnum = -1
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     ' ReSharper disable once InconsistentNaming
     Private _splitAdressValue As Decimal = 0
     ' ReSharper disable once InconsistentNaming

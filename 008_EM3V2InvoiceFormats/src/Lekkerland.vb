@@ -19,7 +19,7 @@ Public Class Lekkerland
 	''' <summary>
 	''' -1 marks "no type yet" until GetVoucherType sets the type.
 	''' </summary>
-	Private _voucherType As VoucherTypeEnum = -1
+	Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
 	Private _splitAdressValue As Decimal = 0
 	Private _splitAddresses As Decimal = 0
 	Private _adressLineStartIndex As Integer = 0
@@ -187,7 +187,7 @@ Public Class Lekkerland
 
 	Private Function GetVoucherType() As VoucherTypeEnum
 		Dim typeFound As Boolean = False
-		Dim returnType As VoucherTypeEnum = -1
+		Dim returnType As VoucherTypeEnum = VoucherTypeEnum.None
 
 		' The credit note check runs first, so a credit note that also contains "Rechnung"
 		' stays a credit note.
@@ -223,8 +223,8 @@ Public Class Lekkerland
 		Dim invoiceNumberText As String = ""
 		' Rechnungsdatum als Punktdatum
 		Dim lInvoiceDate As Date = Nothing
-		Dim currency As CurrencyEnum = -1
-		Dim voucherType As VoucherTypeEnum = -1
+		Dim currency As CurrencyEnum = CurrencyEnum.None
+		Dim voucherType As VoucherTypeEnum = VoucherTypeEnum.None
 
 		Dim searchResult As List(Of Ixnovia.Formats.PDF.Reader.PDFLineItem) = Nothing
 

@@ -952,7 +952,7 @@ Partial Public Class Rentokil
     ''' three voucher words leaves -1.
     ''' </summary>
     Private Function GetVoucherTypeID() As Base.VoucherTypeEnum
-        Dim res As VoucherTypeEnum = -1
+        Dim res As VoucherTypeEnum = VoucherTypeEnum.None
 
         For Each item In Me.FirstPage.AllItems()
             Dim addItem = False

@@ -912,7 +912,7 @@ Public Class Telekom2
     End Function
 
     Private Function GetCurrencyID() As CurrencyEnum
-        Dim currencyId As CurrencyEnum = -1
+        Dim currencyId As CurrencyEnum = CurrencyEnum.None
         Try
             Dim pdfItems As List(Of PDFLineItem) = FirstPage.GetNextPDFLineItemsRight("Summe")
             If pdfItems Is Nothing OrElse pdfItems.Count = 0 Then
@@ -929,7 +929,7 @@ Public Class Telekom2
     End Function
 
     Private Function GetVoucherTypeID() As VoucherTypeEnum
-        Dim vtid As VoucherTypeEnum = -1
+        Dim vtid As VoucherTypeEnum = VoucherTypeEnum.None
         Dim pdfItems As List(Of PDFLineItem) = FirstPage.SearchContainingItems("Rechnung", False, Forward)
         If pdfItems Is Nothing Then
             Throw New ReadInvoiceFailedException(My.Resources.General_SearchStringInvoiceNotFoundMessage)

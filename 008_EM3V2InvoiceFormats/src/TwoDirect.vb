@@ -9,7 +9,7 @@ Public Class TwoDirect
     ''' <summary>
     ''' -1 means no voucher type was recognized.
     ''' </summary>
-    Private _voucherType As VoucherTypeEnum = -1
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _sumTable As Table = Nothing
     Private _itemsTable As Table = Nothing
 
@@ -147,7 +147,7 @@ Public Class TwoDirect
 
 
     Private Function GetVoucherType() As VoucherTypeEnum
-        Dim voucherType As VoucherTypeEnum = -1
+        Dim voucherType As VoucherTypeEnum = VoucherTypeEnum.None
         Dim voucherTypeInvoiceLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("Rechnung", True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
         Dim voucherTypeCreditNoteLineItem = CurrentInvoicePDF.Pages(0).SearchFirstWordItem("Gutschrift", True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Right)
 

@@ -7,7 +7,7 @@ Public Class VRPayment
 
 
     Private _currentFileName As String = ""
-    Private _voucherType As VoucherTypeEnum = -1
+    Private _voucherType As VoucherTypeEnum = VoucherTypeEnum.None
     Private _invoiceNo As String = ""
     Private _itemsTable As Table = Nothing
     Private _sumsTable As Table = Nothing
@@ -199,7 +199,7 @@ Public Class VRPayment
 
         Dim CurrencyId As String = GetCurrencyID()
 
-        Dim CurrencyIDParsed As CurrencyEnum = -1
+        Dim CurrencyIDParsed As CurrencyEnum = CurrencyEnum.None
 
         ' Only EUR is mapped; any other currency leaves the ID at -1.
         If CurrencyId = "EUR" Then
@@ -922,7 +922,7 @@ Public Class VRPayment
 
     Private Function GetVoucherType() As VoucherTypeEnum
 
-        Dim result As VoucherTypeEnum = -1
+        Dim result As VoucherTypeEnum = VoucherTypeEnum.None
 
         Dim voucherString As String = "XX"
         Try
