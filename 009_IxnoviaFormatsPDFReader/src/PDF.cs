@@ -183,11 +183,6 @@ namespace Ixnovia.Formats.PDF.Reader
             pDFPage.Rotation = orientation;
             foreach (var line in lines)
             {
-                if (line == null || line.Length != 13)
-                {
-                    continue;
-                }
-
                 var text = line[8].Trim();
                 if (text.Length > 0 && textItemsToExclude != null && textItemsToExclude.Count > 0)
                 {
