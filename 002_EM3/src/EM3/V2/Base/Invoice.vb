@@ -178,7 +178,7 @@ Namespace EM3.V2.Base
             ' Only document-level totals with no item type and a tax rate of zero or more become
             ' Belegsumme blocks. Every other entry in SumAmounts is left out of this section, and
             ' group totals are written further down.
-            Dim sas = SumAmounts.Where(Function(e) e.Level = SumAmountLevels.Belegsumme And e.ItemType = SumAmountChangingItemTypes.None And e.TaxRate >= 0).ToList
+            Dim sas = If(SumAmounts, New List(Of SumAmount)).Where(Function(e) e.Level = SumAmountLevels.Belegsumme And e.ItemType = SumAmountChangingItemTypes.None And e.TaxRate >= 0).ToList
             For Each sa In sas
                 buf.AppendLine($"    -- Belegsumme -----------------------------------------")
                 ' Decimals here are formatted with the current thread culture, so the decimal
