@@ -113,8 +113,8 @@ Public Class EM3Mapping
     End Property
 
     ''' <summary>
-    ''' Turns a captured value into a literal for the column's DataType. Only String, Decimal, Int32
-    ''' and DateTime are handled; any other DataType throws, even for valid input.
+    ''' Turns a captured value into a literal for the column's DataType. Only String, Decimal, Int32,
+    ''' Int64 and DateTime are handled; any other DataType throws, even for valid input.
     ''' </summary>
     Public Function FormatValue(value As String) As String
         If Me.DataType = "System.String" Then
@@ -136,6 +136,12 @@ Public Class EM3Mapping
             ' rather than the message below.
             If IsNumeric(value) Then
                 Return CInt(value).ToString(New CultureInfo("de-DE"))
+            Else
+                Throw New ApplicationException(String.Format("Wert {0} kann nicht in ganze Zahl umgewandelt werden", value))
+            End If
+        ElseIf (Me.DataType = "System.Int64") Then
+            If IsNumeric(value) Then
+                Return CLng(value).ToString(CultureInfo.InvariantCulture)
             Else
                 Throw New ApplicationException(String.Format("Wert {0} kann nicht in ganze Zahl umgewandelt werden", value))
             End If
