@@ -48,8 +48,9 @@ Public Class FactoryFile
                         Try
                             ' The cast only fails for values that cannot be converted to the
                             ' enum's integer type. An integer outside the defined members, such as
-                            ' 7, passes unchanged.
+                            ' 7, is rejected by the following check.
                             e = CType(info.Value, eInvoiceValue)
+                            If Not [Enum].IsDefined(GetType(eInvoiceValue), e) Then Throw New InvalidCastException()
                         Catch ex As Exception
                             Throw New DatevXMLFactory.DatevXMLValidationFailedException("Für die Signatur-Info eInvoice muss ein Enum aus eInvoiceValue angegeben werden.")
                         End Try
@@ -61,7 +62,7 @@ Public Class FactoryFile
                             Throw New DatevXMLFactory.DatevXMLValidationFailedException("Für die Signatur-Info signatureFile darf keine Zahl und kein Enum angegeben werden." & vbCrLf &
                                                                         "Es muss ein Dateiname angegeben werden.")
                         End If
-                        If info.Value.ToString = "" OrElse
+                        If info.Value Is Nothing OrElse info.Value.ToString = "" OrElse
                             info.Value.ToString.Length > 255 Then
                             Throw New DatevXMLFactory.DatevXMLValidationFailedException("Der Dateiname darf nicht leer und max. 255 Zeichen lang sein.")
                         End If
@@ -70,6 +71,7 @@ Public Class FactoryFile
                         Dim sT As signatureTypeValue
                         Try
                             sT = CType(info.Value, signatureTypeValue)
+                            If Not [Enum].IsDefined(GetType(signatureTypeValue), sT) Then Throw New InvalidCastException()
                         Catch ex As Exception
                             Throw New DatevXMLFactory.DatevXMLValidationFailedException("Für die Signatur-Info signatureType muss ein Enum aus signatureTypeValue angegeben werden.")
                         End Try
