@@ -313,7 +313,7 @@ Friend Class BookingSetWriter
 
         If textLength = 0 Then
             ' if the text is empty default takes the creditor address
-            bkText = _session.DataSet.tabCreditors.FindByCreditorID(invoice.CreditorId).CreditorName
+            bkText = If(_session.DataSet.tabCreditors.FindByCreditorID(invoice.CreditorId)?.CreditorName, "")
             If bkText.Length > Converter.BOOKINGTEXTMAXLENGTH Then
                 bkText = bkText.Substring(0, Converter.BOOKINGTEXTMAXLENGTH)
             End If
@@ -344,7 +344,7 @@ Friend Class BookingSetWriter
                     Next
                 End If
                 If placeHolderList.Contains("<Kreditorname>") Then
-                    creditorName = _session.DataSet.tabCreditors.FindByCreditorID(invoice.CreditorId).CreditorName
+                    creditorName = If(_session.DataSet.tabCreditors.FindByCreditorID(invoice.CreditorId)?.CreditorName, "")
                 End If
                 If placeHolderList.Contains("<Menge>") Then quantityString = quantity.ToString
                 If placeHolderList.Contains("<Preiseinheit>") Then priceUnitString = priceUnit
