@@ -29,7 +29,7 @@ Public Class CheckDuplicate
                         Dim oldStatusInfo As String = duplicateRow.StatusInfo
                         ' This text must match the one removed in DeleteErrorAndStatusInfo
                         ' exactly, or markers pile up on each run.
-                        duplicateRow.RowError = "Der Beleg befindet sich mehrfach in der EM3." & vbCrLf & "Löschen Sie bitte die doppelten Belege."
+                        duplicateRow.RowError = duplicateRow.RowError & "Der Beleg befindet sich mehrfach in der EM3." & vbCrLf & "Löschen Sie bitte die doppelten Belege."
                         duplicateRow.StatusInfo = "DUPLIKAT: Der Beleg befindet sich mehrfach in der EM3." & vbCrLf & oldStatusInfo
                         ' AcceptChanges sets the row Unchanged and also commits any other pending
                         ' edits on it.
