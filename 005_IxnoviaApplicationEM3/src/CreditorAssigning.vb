@@ -42,14 +42,14 @@ Public Class CreditorAssigning
 
             'at first: search by salesTaxID
             If Not String.IsNullOrWhiteSpace(senderAddressRow?.VATID) Then
-                ' Spaces are removed only from the invoice VAT ID, so "DE 12 34" matches a
-                ' stored "DE1234". Entries with CreditorID -1 are never candidates.
+                ' Spaces are removed from both VAT IDs, so "DE 12 34" on the invoice matches a
+                ' stored "DE1234" or "DE 1234". Entries with CreditorID -1 are never candidates.
                 creditorsRowList = (From creditorRow As DataSession.tabCreditorsRow In sessionData.tabCreditors
                                     Where creditorRow.IsValidRow() AndAlso
                                     creditorRow.CreditorID <> -1 AndAlso
                                     Not creditorRow.IsVatIDNull() AndAlso
                                    Not String.IsNullOrWhiteSpace(creditorRow.VatID) AndAlso
-                                    creditorRow.VatID = senderAddressRow.VATID.Replace(" ", "")
+                                    creditorRow.VatID.Replace(" ", "") = senderAddressRow.VATID.Replace(" ", "")
                                     ).ToList
 
                 If creditorsRowList IsNot Nothing Then
