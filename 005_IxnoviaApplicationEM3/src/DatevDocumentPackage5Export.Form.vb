@@ -111,10 +111,10 @@ Partial Public Class frmDatevDocumentPackage5
 
         If Me.Visible Then
 
-            ' The adjust option always starts hidden. It reappears only when UseDeliveryDate is
-            ' changed after the form is shown.
-            Me.LabelAdjustDeliveryDate.Visible = False
-            Me.CheckBoxAdjustDeliveryDate.Visible = False
+            ' The adjust option starts visible only when UseDeliveryDate is set. Afterwards it
+            ' follows changes of UseDeliveryDate.
+            Me.LabelAdjustDeliveryDate.Visible = Me.CheckBoxUseDeliveryDate.Checked
+            Me.CheckBoxAdjustDeliveryDate.Visible = Me.CheckBoxUseDeliveryDate.Checked
 
             Call Me.ValidateForm()
 
@@ -163,8 +163,8 @@ Partial Public Class frmDatevDocumentPackage5
         FormsStandards.SelectPath(Me.TextBoxExportPath, 153)
 
         ' Because the button skips validation, the chosen path is checked here directly. The
-        ' result of the check is not used.
-        Me._logicObject.ValidateValue(Me.TextBoxExportPath.Text, "ExportPath", -1)
+        ' result of the check is shown by the error provider.
+        Call FormsStandards.TextBoxValidating(Me.TextBoxExportPath, AddressOf Me._logicObject.ValidateValue, Me._errorProvider, 153, Nothing, -1)
 
     End Sub
 
