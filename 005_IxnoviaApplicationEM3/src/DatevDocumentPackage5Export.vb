@@ -169,6 +169,10 @@ Public Class DatevDocumentPackage5Export
                 Format(sumAmount, "#,##0.00"), Format(exportResult.ExportedBookingSetSum, "#,##0.00")))
         End If
 
+        If exportResult.Cancel Then
+            Return exportResult
+        End If
+
         Threading.Thread.Sleep(5)
         _session.OnProgressNext("Kreditorenstammdaten exportieren...Datev-Dateien erstellen")
 
