@@ -31,6 +31,7 @@ Friend Class DatevDocumentPackage5Writer
         Dim exportedBookingFiles As New List(Of String)
         Dim totalBookingSetsCount As Integer = 0
         Dim totalMergedBookingSetsCount As Integer = 0
+        Dim voucherFileCount As Integer = 0
         Dim cancel As Boolean = False
 
         Dim zusaList As List(Of InvoiceDataSet.tabZUSARow) = invoices
@@ -63,6 +64,7 @@ Friend Class DatevDocumentPackage5Writer
             totalMergedBookingSetsCount = getInvoicesResult.MergedBookingSetsCount
             payableBookingSetsCount = getInvoicesResult.PayableBookingSetsCount
             invoicesCount = getInvoicesResult.PayableInvoiceCount
+            voucherFileCount = getInvoicesResult.VoucherFileCount
 
             Dim periodFrom As DateTime = (From currentInvoice In listOfInvoices Select currentInvoice.HeaderInfoProperty.InvoiceDate).Min
             Dim periodTo As DateTime = (From currentInvoice In listOfInvoices Select currentInvoice.HeaderInfoProperty.InvoiceDate).Max
@@ -170,9 +172,8 @@ Friend Class DatevDocumentPackage5Writer
             exportResult.ExportedInvoiceCount = exportedInvoiceIDs.Count
             exportResult.PayableInvoiceCount = invoicesCount
             exportResult.ExportedInvoiceIDs = exportedInvoiceIDs
-            ' One voucher file is counted per exported invoice, matching GetFiles, which
-            ' attaches at most one file per invoice.
-            exportResult.ExportedVoucherFileCount = exportedInvoiceIDs.Count
+            ' Only voucher files actually attached by GetFiles are counted.
+            exportResult.ExportedVoucherFileCount = voucherFileCount
             exportResult.PayableBookingSetCount = payableBookingSetsCount
             exportResult.FirstBookingPeriod = firstBookingPeriod
             exportResult.LastBookingPeriod = lastBookingPeriod
@@ -310,6 +311,7 @@ Friend Class DatevDocumentPackage5Writer
         ' Files are attached only when GetFiles found an acceptable one.
         If result2.TakeFiles IsNot Nothing AndAlso result2.TakeFiles.Count > 0 Then
             invoice.Files = result2.TakeFiles
+            result.VoucherFileCount += result2.TakeFiles.Count
         End If
 
         Return invoice
@@ -386,7 +388,7 @@ Friend Class DatevDocumentPackage5Writer
         If voucherFilesList IsNot Nothing AndAlso voucherFilesList.Count > 0 Then
             origBeleg = "Orig.Beleg:"
             origBeleg = origBeleg & voucherFilesList(0).VoucherFileName
-            If beleginfo.Length > 210 Then
+            If origBeleg.Length > 210 Then
                 origBeleg = voucherFilesList(0).VoucherFileName
             End If
         End If
@@ -871,6 +873,7 @@ Friend Class DatevDocumentPackage5Writer
         Friend MergedBookingSetsCount As Integer
         Friend PayableBookingSetsCount As Integer
         Friend PayableInvoiceCount As Integer
+        Friend VoucherFileCount As Integer
     End Structure
 
     Friend Structure GetFilesResult
