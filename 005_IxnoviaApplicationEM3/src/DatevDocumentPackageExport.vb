@@ -194,6 +194,10 @@ Public Class DatevDocumentPackageExport
                       weicht von der Summe der Beträge der Buchungssätze ab (" & Format(exportResult.ExportedBookingSetSum, "#,##0.00") & ").")
         End If
 
+        If exportResult.Cancel Then
+            Return exportResult
+        End If
+
         System.Threading.Thread.Sleep(5)
         _session.OnProgressNext("Kreditorenstammdaten exportieren...Datev-Dateien erstellen")
         ' Rows whose BookingPeriod is still DateTime.MinValue are ignored. If no row has a
