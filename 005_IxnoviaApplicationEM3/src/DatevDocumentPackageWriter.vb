@@ -387,7 +387,7 @@ Friend Class DatevDocumentPackageWriter
         If Not originalFile Is Nothing AndAlso originalFile.Count > 0 Then
             originalFileInfo = "Orig.Beleg:"
             originalFileInfo &= originalFile.Item(0).VoucherFileName
-            If fileInfos.Length > 210 Then originalFileInfo = originalFile.Item(0).VoucherFileName
+            If (originalFileInfo & "," & returnFileInfo).Length > 210 Then originalFileInfo = originalFile.Item(0).VoucherFileName
         End If
 
         ' The comma is always appended, so fileInfos is never empty and an AdditionalInfo is
