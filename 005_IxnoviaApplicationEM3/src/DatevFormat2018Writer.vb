@@ -328,7 +328,7 @@ Friend Class DatevFormat2018Writer
                             }
                             If bookingSetAmountForeignCurrency > 0 Then
                                 currentAccountingRecord.ExchangeRate = Convert.ToDecimal(exchangeRateString)
-                                currentAccountingRecord.BaseAmount = Convert.ToDecimal(amountString)
+                                currentAccountingRecord.BaseAmount = Convert.ToDecimal(bookingSetAmountEUR.ToString.Replace(".", ""))
                                 currentAccountingRecord.BaseCurrencyCode = "EUR"
                             End If
                             currentAccountingRecord.AccountNo = currentBookingSetGroup.Key.Account
@@ -394,9 +394,8 @@ Friend Class DatevFormat2018Writer
                                     currentAccountingRecord.AdditionalInfos.Add(accountingInfo)
                                     accountingInfo1Content = ""
                                     accountingAddInfosCount += 1
-                                Else
-                                    accountingInfo1Content = accountingInfo1Content & Format(currentPendingBookingSet.BookingSetAmountEUR, "#,##0.00") & " / "
                                 End If
+                                accountingInfo1Content = accountingInfo1Content & Format(currentPendingBookingSet.BookingSetAmountEUR, "#,##0.00") & " / "
                             Next
                             ' Writes the last, unfilled chunk. Nothing is added when there
                             ' were no amounts.
@@ -460,7 +459,7 @@ Friend Class DatevFormat2018Writer
                             }
                             If currentBookingSet.ForeignCurrencyAmount > 0 Then
                                 currentAccountingRecord.ExchangeRate = Convert.ToDecimal(exchangeRateString)
-                                currentAccountingRecord.BaseAmount = Convert.ToDecimal(amountString)
+                                currentAccountingRecord.BaseAmount = Convert.ToDecimal(currentBookingSet.BookingSetAmountEUR.ToString.Replace(".", ""))
                                 currentAccountingRecord.BaseCurrencyCode = "EUR"
                             End If
                             currentAccountingRecord.AccountNo = currentBookingSet.Account
