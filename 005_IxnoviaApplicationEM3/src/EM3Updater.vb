@@ -88,8 +88,7 @@ Public Class EM3Updater
                         End If
                     Case MsgBoxResult.Retry
                         ' Erneut versuchen
-                        Call Update(dataSetFileName, currentDataBaseVersion, requiredDataBaseVersion)
-                        GoOn = False
+                        Return Update(dataSetFileName, currentDataBaseVersion, requiredDataBaseVersion)
                 End Select
             Loop
         End If
