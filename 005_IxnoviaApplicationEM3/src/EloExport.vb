@@ -153,8 +153,8 @@ Public Class EloExport
     Private Function ArchivePDFs(zusaRows As List(Of InvoiceDataSet.tabZUSARow), exportDetails As DataSession.tabEloExportRow) As ArchiveResult
         ' Dates equal to DateTime.MinValue or DateTime.MaxValue are left out of the first and last
         ' booking period.
-        Dim firstBookingsPeriod As DateTime = (From inv In zusaRows Where inv.BookingPeriod > DateTime.MinValue Select inv.BookingPeriod).Min
-        Dim lastBookingsPeriod As DateTime = (From inv In zusaRows Where inv.BookingPeriod < DateTime.MaxValue Select inv.BookingPeriod).Max
+        Dim firstBookingsPeriod As DateTime = If(zusaRows Is Nothing, DateTime.MinValue, (From inv In zusaRows Where inv.BookingPeriod > DateTime.MinValue Select inv.BookingPeriod).DefaultIfEmpty.Min)
+        Dim lastBookingsPeriod As DateTime = If(zusaRows Is Nothing, DateTime.MinValue, (From inv In zusaRows Where inv.BookingPeriod < DateTime.MaxValue Select inv.BookingPeriod).DefaultIfEmpty.Max)
 
         Dim success As Boolean = True
         Dim counterArchived As Integer = 0
@@ -223,7 +223,7 @@ Public Class EloExport
         Dim indexXml As String = $"<?xml version=""1.0""  encoding=""ISO-8859-1"" ?>
 <eloobjlist ver=""1.0"">
     <obj>
-        <desc value=""Rechnung {zusaRow.CreditorName} - {zusaRow.InvoiceNo}""/>
+        <desc value=""Rechnung {System.Security.SecurityElement.Escape(zusaRow.CreditorName)} - {System.Security.SecurityElement.Escape(zusaRow.InvoiceNo)}""/>
         <idate value=""{zusaRow.InvoiceDate:yyyyMMdd}""/>
         <xdate value=""{zusaRow.InvoiceDate:yyyyMMdd}""/>
         <type value=""Receipt Document""/>
@@ -231,7 +231,7 @@ Public Class EloExport
         <indexlist>
             <index name=""COMPANY_CODE"" value=""{mandateNo}"" mode=""new""/>
             <index name=""DATEV_GUID"" value=""{zusaRow.InvoiceGUID}"" mode=""new""/>
-            <index name=""ACCOUNTING_NUMBER"" value=""{zusaRow.InvoiceNo}"" mode=""new""/>
+            <index name=""ACCOUNTING_NUMBER"" value=""{System.Security.SecurityElement.Escape(zusaRow.InvoiceNo)}"" mode=""new""/>
             <index name=""ACCOUNTING_DATE"" value=""{zusaRow.InvoiceDate:yyyyMMdd}"" mode=""new""/>
             <index name=""ACCOUNTING_TOTAL_AMOUNT"" value=""{zusaRow.TotalInvoiceAmount}"" mode=""new""/>
             <index name=""VENDOR_NO"" value=""{vendorNo}"" mode=""new""/>
