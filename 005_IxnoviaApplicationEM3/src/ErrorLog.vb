@@ -78,8 +78,10 @@ Friend Class ErrorLog
 	''' <param name="errorMessage">Fehlermeldung, die im ErrorLog vermerkt wird</param>
 	Friend Sub AddLogEntryZUSAErrors(invoiceID As Integer, zusaColumnName As String, errorMessage As String)
 		' zusa is Nothing when the data set has no ZUSA row for the invoice. The new error row
-		' takes its invoice reference from this parent row, not from invoiceID.
+		' takes its invoice reference from this parent row, so without one no row is written
+		' (the foreign key to tabZUSA allows no other invoice reference).
 		Dim zusa As Global.EM3.V2.Base.InvoiceDataSet.tabZUSARow = _session.InvoiceDataSet.tabZUSA.FindByInvoiceID(invoiceID)
+		If zusa Is Nothing Then Exit Sub
 
 		'-- Alle Fehler einer Zeile sammeln --
 		Dim logicalErrorsRows As List(Of Global.EM3.V2.Base.InvoiceDataSet.tabLogicalZUSAErrorsRow) = _session.InvoiceDataSet.tabLogicalZUSAErrors.Where(Function(currentRow As Global.EM3.V2.Base.InvoiceDataSet.tabLogicalZUSAErrorsRow) currentRow.IsValidRow AndAlso currentRow.InvoiceID = invoiceID AndAlso
