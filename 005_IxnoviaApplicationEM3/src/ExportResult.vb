@@ -77,9 +77,9 @@ Public Class ExportResult
     ''' </summary>
     Public Sub Merge(another As ExportResult)
 
-        ' A default first period counts as unset and is replaced. Otherwise the other's period
+        ' A default first period counts as unset and is replaced by a set one. Otherwise the other's period
         ' is taken only when it is earlier.
-        If FirstBookingPeriod = Nothing Or FirstBookingPeriod > another.FirstBookingPeriod Then
+        If another.FirstBookingPeriod <> Nothing AndAlso (FirstBookingPeriod = Nothing OrElse FirstBookingPeriod > another.FirstBookingPeriod) Then
             FirstBookingPeriod = another.FirstBookingPeriod
         End If
 
