@@ -193,8 +193,10 @@ Public Class FieldNameTreeView
         Dim Result As TreeNode = Nothing
 
         For Each Node As TreeNode In Nodes
+            If Node.IsSelected Then Return Node
             If Not IsNothing(Node.Nodes) Then
                 Result = InnerGetNode(Node.Nodes)
+                If Result IsNot Nothing Then Return Result
             End If
 
         Next
