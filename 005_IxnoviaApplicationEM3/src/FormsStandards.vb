@@ -72,6 +72,8 @@ Public Class FormsStandards
         Dim headerBounds = New Rectangle(e.RowBounds.Left, e.RowBounds.Top, grid.RowHeadersWidth, e.RowBounds.Height)
 
         e.Graphics.DrawString(rowIndex, headerFont, SystemBrushes.ControlText, headerBounds, centerFormat)
+        headerFont.Dispose()
+        centerFormat.Dispose()
     End Sub
 
     Public Shared Sub ControlGotFocus(sender As Object, e As EventArgs)
@@ -137,8 +139,8 @@ Public Class FormsStandards
                 End If
             Next
         Catch ex As Exception
-            ' On an exception the general message is shown and the result found up to then is
-            ' returned.
+            ' On an exception the general message is shown and False is returned.
+            valid = False
             Messenger.Message(generalErrorMessage).Show($"{ex.Message}{vbCrLf}{ex.StackTrace}")
         End Try
         Return valid
@@ -181,14 +183,15 @@ Public Class FormsStandards
             If (path.Length > 0 AndAlso Not IO.Directory.Exists(path)) Then
                 path = ""
             End If
-            Dim fbd = New FolderBrowserDialog()
-            fbd.SelectedPath = path
-            fbd.ShowNewFolderButton = True
-            ' The chosen folder is taken only if it exists.
-            If fbd.ShowDialog() = DialogResult.OK AndAlso IO.Directory.Exists(fbd.SelectedPath) Then
-                textbox.Text = fbd.SelectedPath
-                textbox.Focus()
-            End If
+            Using fbd = New FolderBrowserDialog()
+                fbd.SelectedPath = path
+                fbd.ShowNewFolderButton = True
+                ' The chosen folder is taken only if it exists.
+                If fbd.ShowDialog() = DialogResult.OK AndAlso IO.Directory.Exists(fbd.SelectedPath) Then
+                    textbox.Text = fbd.SelectedPath
+                    textbox.Focus()
+                End If
+            End Using
         Catch ex As Exception
             Messenger.Message(messageId).Show($"{ex.Message}{vbCrLf}{ex.StackTrace}")
         End Try
