@@ -541,6 +541,13 @@ Partial Friend Class FrmMandateZUSA
                 Catch ex As Exception
                     _mandateZUSA.Parent.OnProgressEnd()
                     Messenger.Message(284).Show(ex.Message & vbCrLf & ex.StackTrace)
+                    Try
+                        UpdateGrid(_timePeriod, _currentViewFilter, -1)
+                    Catch updateEx As Exception
+                        Messenger.Message(284).Show(updateEx.Message & vbCrLf & updateEx.StackTrace)
+                    End Try
+                    _doCellFormatting = True
+                    _doGridEvents = True
                 End Try
 
             End If
