@@ -290,6 +290,9 @@ Partial Friend Class FrmMandateZUSA
 
             Catch ex As System.Exception
                 Converter.Messenger.Message(MsgID.AssignCreditorsFailed).Show(ex.Message & vbNewLine & ex.StackTrace)
+                UpdateGrid(_timePeriod, _currentViewFilter, -1)
+                _doCellFormatting = True
+                _doGridEvents = True
             End Try
         End If
 
@@ -361,8 +364,7 @@ Partial Friend Class FrmMandateZUSA
                         _mandateZUSA.DeleteInvoice(InvoiceID, False)
                     Next
                     ' Changes are committed only after every invoice has been deleted. If an
-                    ' exception stops the loop part way, this step and the rebinding below never
-                    ' run.
+                    ' exception stops the loop part way, this step never runs.
                     _mandateZUSA.Parent.DataSet.tabDatevBookingSets.AcceptChanges()
                     _mandateZUSA.Parent.InvoiceDataSet.AcceptChanges()
                     _mandateZUSA.Parent.OnProgressEnd()
@@ -373,7 +375,11 @@ Partial Friend Class FrmMandateZUSA
                     Converter.Messenger.Message(MsgID.InvoiceDeleted).Show()
 
                 Catch ex As System.Exception
+                    _mandateZUSA.Parent.OnProgressEnd()
                     Converter.Messenger.Message(MsgID.DeleteInvoicesFailed).Show(ex.Message & vbNewLine & ex.StackTrace)
+                    UpdateGrid(_timePeriod, _currentViewFilter, mySelectionIndexAfterDelete)
+                    _doGridEvents = True
+                    _doCellFormatting = True
 
                 End Try
             End If
@@ -505,6 +511,7 @@ Partial Friend Class FrmMandateZUSA
             If myValueCheck = True Then
                 _doCellFormatting = False
                 _doGridEvents = False
+                Try
 
                 ' The uncommitted text of the editor is checked against the bound column name.
                 ' Events are switched off first so that nothing this call changes can fire this
@@ -516,8 +523,10 @@ Partial Friend Class FrmMandateZUSA
                     e.Cancel = True
                     Converter.Messenger.Message(myValidateResult.MessageID).Show()
                 End If
+                Finally
                 _doGridEvents = True
                 _doCellFormatting = True
+                End Try
             End If
         Catch ex As System.Exception
             Converter.Messenger.Message(MsgID.GridEventValidatingCellFailed).Show(ex.Message & vbNewLine & ex.StackTrace)
@@ -551,6 +560,7 @@ Partial Friend Class FrmMandateZUSA
                 _doGridEvents = False
                 _doCellFormatting = False
                 _rowWasDirty = True
+                Try
 
                 Dim myValidateResult As ValidateResult = _mandateZUSA.ValidateGridRow(DataGridViewZUSA.CurrentRow)
 
@@ -570,8 +580,10 @@ Partial Friend Class FrmMandateZUSA
                     Converter.Messenger.Message(myValidateResult.MessageID).Show()
                     e.Cancel = True
                 End If
+                Finally
                 _doGridEvents = True
                 _doCellFormatting = True
+                End Try
             End If
 
 
@@ -595,11 +607,14 @@ Partial Friend Class FrmMandateZUSA
             ' source, including when no validation ran.
             Dim myDataSource As Object = DataGridviewBookingSets.DataSource
             DataGridviewBookingSets.DataSource = Nothing
+            Try
             If myValueCheck = True Then
                 Me.ValidateBookings()
             End If
 
+            Finally
             DataGridviewBookingSets.DataSource = myDataSource
+            End Try
 
 
         Catch ex As System.Exception
@@ -653,6 +668,7 @@ Partial Friend Class FrmMandateZUSA
             If myValueCheck = True Then
                 _doGridEvents = False
                 _doCellFormatting = False
+                Try
 
                 ' The DataBoundItem is a DataRowView whose Row is the typed tabZUSARow that
                 ' ValidateRow receives.
@@ -661,8 +677,10 @@ Partial Friend Class FrmMandateZUSA
 
                 _rowWasDirty = False
 
+                Finally
                 _doCellFormatting = True
                 _doGridEvents = True
+                End Try
             End If
 
         Catch ex As System.Exception
