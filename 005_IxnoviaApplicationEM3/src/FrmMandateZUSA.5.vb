@@ -597,6 +597,8 @@ Partial Class FrmMandateZUSA
             End If
 
         Catch ex As Exception
+            _doGridEvents = True
+            _doCellFormatting = True
             Converter.Messenger.Message(177).Show(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
@@ -688,6 +690,7 @@ Partial Class FrmMandateZUSA
             End Try
 
         Catch ex As Exception
+            ok = False
             Converter.Messenger.Message(241).Show(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
