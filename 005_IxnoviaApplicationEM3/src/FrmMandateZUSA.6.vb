@@ -437,7 +437,7 @@ Partial Class FrmMandateZUSA
         Dim dowork As Boolean = True
 
         Try
-            If DataGridViewZUSA.RowCount < 0 Then
+            If DataGridViewZUSA.RowCount = 0 Then
                 dowork = False
 
                 Label1.Visible = False
