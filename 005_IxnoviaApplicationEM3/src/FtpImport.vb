@@ -13,8 +13,11 @@ Friend Class FtpImport
         Try
             Dim client As New Ixnovia.Web.Ftp.FtpClient(hostName, ftpFolder, userName, password, port, usePassive, proxyIP, proxyPort, proxyUserName, proxyPassword, timeOutInMs, Nothing, Nothing, processProgressDelegate, Nothing, processFailedDelegate) With {.ProcessProgressMessage = "FTP-Abruf von " & hostName}
 
-            filesDownloaded = DownLoadFiles(excludeFiles, client, localFolder, removeFilesFromServer)
-            client.Dispose()
+            Try
+                filesDownloaded = DownLoadFiles(excludeFiles, client, localFolder, removeFilesFromServer)
+            Finally
+                client.Dispose()
+            End Try
         Catch ex As Exception
             If TypeOf (ex) Is FtpCallFailedException Then
                 Throw
