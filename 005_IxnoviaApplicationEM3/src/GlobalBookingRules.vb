@@ -632,7 +632,11 @@ Friend Class GlobalBookingRules
                             myRowValidation.Add(myWholeRuleValidation)
                         End If
                         If Not myRowValidation Is Nothing AndAlso myRowValidation.Count > 0 Then
-                            myValidateResults.Add(currentRow.WholeRuleName, myRowValidation)
+                            If myValidateResults.ContainsKey(currentRow.WholeRuleName) Then
+                                myValidateResults(currentRow.WholeRuleName).AddRange(myRowValidation)
+                            Else
+                                myValidateResults.Add(currentRow.WholeRuleName, myRowValidation)
+                            End If
                         End If
                     Next
                 End If
@@ -678,7 +682,9 @@ Friend Class GlobalBookingRules
         Dim myError As Boolean = True
         Dim myParsers As IInvoiceParser
 
-        Dim subRules As List(Of DataBase.tabBookingSubRulesRow) = Nothing
+        Dim subRules As List(Of DataBase.tabBookingSubRulesRow) = (From currentSubRow As DataBase.tabBookingSubRulesRow In BaseDataSet.tabBookingSubRules
+                                                                   Where currentSubRow.IsValidRow AndAlso
+                                                                   currentSubRow.WholeRuleID = ruleID).ToList
 
         Dim myCurrentRule As DataBase.tabGlobalBookingRulesRow = BaseDataSet.tabGlobalBookingRules.FindByWholeRuleID(ruleID)
 
@@ -703,6 +709,7 @@ Friend Class GlobalBookingRules
         ' Only other rules of the same invoice format count, and the rule itself is excluded
         ' by ID.
         If Not (sameNameRows Is Nothing OrElse sameNameRows.Count = 0) Then
+            myError = False
             myResult.IsValid = False
             myResult.MessageID = Converter.MessageNumber.msg129
             myResult.MsgParams = {"Buchungsregel", "Buchungsregeln"}
