@@ -44,7 +44,7 @@ Public Class ImportArchive
 
         ' Passes the number of requested ids, not of rows found, plus the earliest and latest
         ' invoice date.
-        importArchive.CloseElement(archiveFolder, invoiceIds.Count, invoiceDates.Min(), invoiceDates.Max(), False, "")
+        importArchive.CloseElement(archiveFolder, invoiceIds.Count, If(invoiceDates.Count > 0, invoiceDates.Min(), Date.MinValue), If(invoiceDates.Count > 0, invoiceDates.Max(), Date.MinValue), False, "")
 
         ' Produce the archive path information
         Dim archivePath As String = yearMonth & ":" & archiveFolder
@@ -78,7 +78,7 @@ Public Class ImportArchive
 
         allInvoiceDates.Sort()
         ' After sorting, Last is the latest date. It alone decides the year/month folder.
-        Dim lastDate As Date = allInvoiceDates.Last
+        Dim lastDate As Date = If(allInvoiceDates.Count > 0, allInvoiceDates.Last, valueChanged)
 
         ' get path of the year/month
         Dim loweredArchivePath As String = ""
