@@ -52,7 +52,7 @@ Public Class MainTreeView
             e.Graphics.FillRectangle(System.Drawing.Brushes.White, e.Bounds)
         End If
         ' The background fills e.Bounds, while the text is placed in the node's own bounds.
-        TextRenderer.DrawText(e.Graphics, e.Node.Text, e.Node.NodeFont, e.Node.Bounds, fontColor)
+        TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, Me.Font), e.Node.Bounds, fontColor)
     End Sub
 
     ''' <summary>
@@ -142,6 +142,9 @@ Public Class MainTreeView
             '-----------------------------------------------
             Dim headline As String = "   " + logic.MandateSettings.MandateSettingsRow.MandateName.Replace("&", "&&") +
                                      " (" + logic.MandateSettings.MandateSettingsRow.MandateNo.ToString + ")   "
+            If _NodeRoot IsNot Nothing AndAlso _NodeRoot.NodeFont IsNot Nothing Then
+                _NodeRoot.NodeFont.Dispose()
+            End If
             _NodeRoot = New System.Windows.Forms.TreeNode(headline)
             With _NodeRoot
                 .Name = "Überschrift"
