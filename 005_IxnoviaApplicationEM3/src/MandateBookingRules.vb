@@ -693,11 +693,11 @@ Friend Class MandateBookingRules
                 For Each currentRuleRow As DataSession.tabMandateBookingRulesRow In Me.SessionDataSet.tabMandateBookingRules.Rows
 
                     ' Rows with WholeRuleID -1 are skipped. Results are keyed by
-                    ' WholeRuleName, so Dictionary.Add needs failing rules to have distinct
-                    ' names.
+                    ' WholeRuleName, and failing rules with the same name share one
+                    ' entry.
                     If Extensions.IsValidRow(currentRuleRow) AndAlso currentRuleRow.WholeRuleID <> -1 Then
                         Dim result As List(Of ValidateResult) = ValidateRow(currentRuleRow)
-                        If result IsNot Nothing AndAlso result.Any Then validateResultDict.Add(currentRuleRow.WholeRuleName, result)
+                        If result IsNot Nothing AndAlso result.Any Then Me.AddValidateResults(validateResultDict, currentRuleRow.WholeRuleName, result)
                     End If
                 Next
 
@@ -719,7 +719,7 @@ Friend Class MandateBookingRules
                         ' parser text) on top of the field checks done for Edit.
                         Dim resultWholeRule As ValidateResult = ValidateWholeRule(currentRuleRow.WholeRuleID)
                         If Not resultWholeRule.IsValid Then result.Add(resultWholeRule)
-                        If result IsNot Nothing AndAlso result.Any Then validateResultDict.Add(currentRuleRow.WholeRuleName, result)
+                        If result IsNot Nothing AndAlso result.Any Then Me.AddValidateResults(validateResultDict, currentRuleRow.WholeRuleName, result)
 
 
                     Next
@@ -731,6 +731,16 @@ Friend Class MandateBookingRules
         Return validateResultDict
 
     End Function
+
+    Private Sub AddValidateResults(dict As Dictionary(Of String, List(Of ValidateResult)), key As String, results As List(Of ValidateResult))
+
+        If dict.ContainsKey(key) Then
+            dict(key).AddRange(results)
+        Else
+            dict.Add(key, results)
+        End If
+
+    End Sub
 
     Friend Function ValidateRow(ByVal ruleRow As DataSession.tabMandateBookingRulesRow) As List(Of ValidateResult)
 
@@ -808,7 +818,7 @@ Friend Class MandateBookingRules
 
         End If
 
-        Dim subRules As List(Of DataSession.tabMandateBookingSubRulesRow) = Nothing
+        Dim subRules As List(Of DataSession.tabMandateBookingSubRulesRow) = Me.SessionDataSet.tabMandateBookingSubRules.Where(Function(currentRow As DataSession.tabMandateBookingSubRulesRow) (Extensions.IsValidRow(currentRow) AndAlso currentRow.WholeRuleID = ruleID)).ToList
         If validParam Then
 
             ' Check whether all sub rules are validate
