@@ -183,9 +183,8 @@ Friend Class MandateExports
 
         GetDeliveryDateUseable = False
 
-        ' Only the first valid, active row with ExportID other than -1 decides the result, in
-        ' table row order. ELO_Archiv has no branch below, so an ELO row in first place yields
-        ' False.
+        ' Every valid, active row with ExportID other than -1 is checked, and one export with the
+        ' option enabled is enough. ELO_Archiv has no branch below, so ELO rows never enable it.
         Dim currentExportIDRes As List(Of DataSession.tabMandateExportsRow) = SessionDataSet.tabMandateExports.Where(Function(currentRow As DataSession.tabMandateExportsRow) currentRow.IsValidRow AndAlso currentRow.ExportID <> -1 AndAlso currentRow.IsActive).ToList()
         If currentExportIDRes Is Nothing OrElse currentExportIDRes.Count < 1 Then
 
@@ -195,35 +194,37 @@ Friend Class MandateExports
         End If
 
         'Finden des richtigen Dependent-Row
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Format_2015 Then
+        For Each exportRow As DataSession.tabMandateExportsRow In currentExportIDRes
+            If exportRow.ExportType = MandateExportTypes.Datev_Format_2015 Then
 
-            'DATEV 2015
-            Dim dependentRows As List(Of DataSession.tabDatevFormat2015ExportRow) = SessionDataSet.tabDatevFormat2015Export.Where(Function(currentRow As DataSession.tabDatevFormat2015ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            ' The export row exists but its settings row does not, which is treated as an error.
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2015 Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
-        End If
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Format_2018 Then
+                'DATEV 2015
+                Dim dependentRows As List(Of DataSession.tabDatevFormat2015ExportRow) = SessionDataSet.tabDatevFormat2015Export.Where(Function(currentRow As DataSession.tabDatevFormat2015ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                ' The export row exists but its settings row does not, which is treated as an error.
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2015 Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
+            End If
+            If exportRow.ExportType = MandateExportTypes.Datev_Format_2018 Then
 
-            'DATEV 2018
-            Dim dependentRows As List(Of DataSession.tabDatevFormat2018ExportRow) = SessionDataSet.tabDatevFormat2018Export.Where(Function(currentRow As DataSession.tabDatevFormat2018ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2018 Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
-        End If
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Unternehmen_Online Then
+                'DATEV 2018
+                Dim dependentRows As List(Of DataSession.tabDatevFormat2018ExportRow) = SessionDataSet.tabDatevFormat2018Export.Where(Function(currentRow As DataSession.tabDatevFormat2018ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2018 Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
+            End If
+            If exportRow.ExportType = MandateExportTypes.Datev_Unternehmen_Online Then
 
-            'DATEV Document Package
-            Dim dependentRows As List(Of DataSession.tabDatevDocumentPackageExportRow) = SessionDataSet.tabDatevDocumentPackageExport.Where(Function(currentRow As DataSession.tabDatevDocumentPackageExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
-        End If
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Unternehmen_Online_5 Then
+                'DATEV Document Package
+                Dim dependentRows As List(Of DataSession.tabDatevDocumentPackageExportRow) = SessionDataSet.tabDatevDocumentPackageExport.Where(Function(currentRow As DataSession.tabDatevDocumentPackageExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
+            End If
+            If exportRow.ExportType = MandateExportTypes.Datev_Unternehmen_Online_5 Then
 
-            'DATEV Document Package 5
-            Dim dependentRows As List(Of DataSession.tabDatevDocumentPackage5ExportRow) = SessionDataSet.tabDatevDocumentPackage5Export.Where(Function(currentRow As DataSession.tabDatevDocumentPackage5ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package-5 Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
-        End If
+                'DATEV Document Package 5
+                Dim dependentRows As List(Of DataSession.tabDatevDocumentPackage5ExportRow) = SessionDataSet.tabDatevDocumentPackage5Export.Where(Function(currentRow As DataSession.tabDatevDocumentPackage5ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package-5 Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then GetDeliveryDateUseable = True
+            End If
+        Next
 
     End Function
 
@@ -236,8 +237,8 @@ Friend Class MandateExports
         GetUseAndAdjustDeliveryDate.UseDeliveryDate = False
         GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = False
 
-        ' Same rule as GetDeliveryDateUseable: only the first valid, active row with ExportID
-        ' other than -1 counts. An ELO row in first place leaves both flags False.
+        ' Only the first valid, active row with ExportID other than -1 counts. An ELO row in
+        ' first place leaves both flags False.
         Dim currentExportIDRes As List(Of DataSession.tabMandateExportsRow) = SessionDataSet.tabMandateExports.Where(Function(currentRow As DataSession.tabMandateExportsRow) currentRow.IsValidRow AndAlso currentRow.ExportID <> -1 AndAlso currentRow.IsActive).ToList()
         If currentExportIDRes Is Nothing OrElse currentExportIDRes.Count < 1 Then
 
@@ -436,9 +437,13 @@ Friend Class MandateExports
                         lvrsP.AddRange(Me.GetExportByType(dataRow.ExportType).Validate(dataRow.ExportID))
 
                         If lvrsP IsNot Nothing AndAlso lvrsP.Count > 0 Then
-                            ' The failing row's Description is the key, so a second failing row
-                            ' with the same Description makes Dictionary.Add throw.
-                            lvrs.Add(dataRow.Description, lvrsP)
+                            ' The failing row's Description is the key; results of failing rows
+                            ' with the same Description are gathered under that one key.
+                            If lvrs.ContainsKey(dataRow.Description) Then
+                                lvrs(dataRow.Description).AddRange(lvrsP)
+                            Else
+                                lvrs.Add(dataRow.Description, lvrsP)
+                            End If
                         End If
                     End If
                 Next
