@@ -258,9 +258,13 @@ Friend Class MandateImports
 								Throw New ApplicationException("Unbekannte Import-Art: " & currentRow.ImportType.ToString)
 						End Select
 						If resultList IsNot Nothing AndAlso resultList.Count > 0 Then
-							' The key is the Description. Two failing entries with the same
-							' Description make Add throw an ArgumentException.
-							validateResult.Add(currentRow.Description, resultList)
+							' The key is the Description. Failing entries with the same
+							' Description share one list of results.
+							If validateResult.ContainsKey(currentRow.Description) Then
+								validateResult(currentRow.Description).AddRange(resultList)
+							Else
+								validateResult.Add(currentRow.Description, resultList)
+							End If
 							currentRow.RowError = "Der Import hat fehlerhafte Werte."
 						End If
 					End If
