@@ -92,7 +92,9 @@ Friend Class MandatePriretroCreditorImport
         'Durch alle Felder der Zeile gehen und einzeln validieren
         For columnIndex As Integer = 0 To _sessionDataSet.tabPriretroCreditorImportSettings.Columns.Count - 1
             Dim col As DataColumn = _sessionDataSet.tabPriretroCreditorImportSettings.Columns.Item(columnIndex)
-            Dim oneResult As ValidateResult = ValidateValue(CStr(priretroCreditorImportsRow.Item(col)), col.ColumnName)
+            Dim cellValue As String = CStr(priretroCreditorImportsRow.Item(col))
+            If col.ColumnName = "PriretroPassword" Then cellValue = Universal.Decrypt(cellValue)
+            Dim oneResult As ValidateResult = ValidateValue(cellValue, col.ColumnName)
             If oneResult.IsValid = False Then ' Nicht gültig -> Konkretes Feld auf Fehler setzen
                 priretroCreditorImportsRow.SetColumnError(col.ColumnName, Messenger.Message(oneResult.MessageID).Text)
                 result.Add(oneResult)
