@@ -629,7 +629,6 @@ Friend Class MandateSettings
                                     If Convert.ToInt32(value) >= MandateSettingsRow.CreditorAccountAutomaticallyTo Then
                                         result.IsValid = False
                                         result.MessageID = 82
-                                        result.MessageID = _creditorAccountAutomaticallyFrom.GeneralMessage
                                     End If
                                 End If
                                 _doRevalidate = True
