@@ -204,7 +204,7 @@ Friend Class MappingTables
             writer.WriteLine("""Wert"";""Umgesetzter Wert""")
 
             For Each row In data
-                writer.WriteLine(String.Format("""{0}"";""{1}""", row.Key, row.Value))
+                writer.WriteLine(String.Format("""{0}"";""{1}""", row.Key.Replace("""", """"""), If(row.Value, "").Replace("""", """""")))
             Next
 
         End Using
