@@ -141,9 +141,10 @@ Public Class Progress
             If value >= 0 Then
                 Try
                     'Wieso sollte der Slider nicht aktualsiert werden, wenn der Slider größer wird.
+                    Dim oldValue As Integer = Me.IxnoviaProgressBar1.Value
                     Me.IxnoviaProgressBar1.Value = value
                     If Me.IxnoviaProgressBar1.InvokeRequired = False Then
-                        If value > Me.IxnoviaProgressBar1.Value Then
+                        If value > oldValue Then
                             Me.IxnoviaProgressBar1.Refresh()
                             Me.LabelMessage.Refresh()
                         End If
