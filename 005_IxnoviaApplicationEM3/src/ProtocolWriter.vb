@@ -244,7 +244,7 @@ Friend Class ProtocolWriter
                 commentSplitted(0) = ""
             End If
 
-            stb.AppendLine(String.Format(" {0,12}   {1,-20}   {2,-14}   {3,-15}   {4,10:dd.MM.yyyy}   {5,12:###,###,##0.00}   {6,10}  {7,-10}   {8,-20}",
+            stb.AppendLine(String.Format(" {0,12}   {1,-20}   {2,-14}   {3,-15}   {4,10:dd.MM.yyyy}   {5,12:###,###,##0.00}   {6,10}   {7,-10}   {8,-20}",
                                              creditorNr,
                                              creditorNameSplitted.First.Trim,
                                              vatID,
@@ -271,7 +271,7 @@ Friend Class ProtocolWriter
             For idx As Integer = 1 To rowCount - 1
                 If creditorNameSplitted(idx) Is Nothing Then creditorNameSplitted(idx) = ""
                 If commentSplitted(idx) Is Nothing Then commentSplitted(idx) = ""
-                stb.AppendLine(String.Format(" {0,12}   {1,-20}   {2,-14}   {3,-15}   {4,10:dd.MM.yyyy}   {5,12:###,###,##0.00}  {6,10}   {7,-10}   {8,-20}",
+                stb.AppendLine(String.Format(" {0,12}   {1,-20}   {2,-14}   {3,-15}   {4,10:dd.MM.yyyy}   {5,12:###,###,##0.00}   {6,10}   {7,-10}   {8,-20}",
                                                          "",
                                                          creditorNameSplitted(idx).Trim,
                                                          "",
