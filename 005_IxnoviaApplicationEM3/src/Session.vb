@@ -171,6 +171,7 @@ Friend Class Session
 
             ' Message and stack trace go into the user message because the original exception
             ' is not passed on as an inner exception.
+            Dispose(True)
             Throw New SessionInitFailedException(Converter.Messenger.Message(8).Text(mandateName, mandateNo.ToString, ex.Message & vbNewLine & ex.StackTrace))
         End Try
     End Sub
@@ -453,8 +454,8 @@ Friend Class Session
     End Property
 
     ''' <summary>
-    ''' The setter reaches only the main manager. The invoice manager keeps the value it got in
-    ''' the constructor.
+    ''' The setter reaches only the main manager. The invoice manager gets the value when it is
+    ''' saved.
     ''' </summary>
     Friend Property EnableProgressForms As Boolean
         Get
@@ -630,6 +631,7 @@ Friend Class Session
         If save AndAlso _invoiceXMLDBManager.IsDeleted Then save = False
 
         If save Then
+            _invoiceXMLDBManager.EnableProgressForms = _enableProgressForms
             _invoiceXMLDBManager.Save(emergency)
         End If
     End Sub
