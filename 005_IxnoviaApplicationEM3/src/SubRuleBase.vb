@@ -546,7 +546,8 @@ Public MustInherit Class SubRuleBase
             ' Prüfen ob das Feld eingetragen wurden
             ' Teilregeln bis zu dieser
             Dim relevants As List(Of DataRow) = (From currentRow As DataRow In SubRuleDataTable
-                                                 Where currentRow.IsValidRow AndAlso Not CInt(currentRow("Position")) > positionOfCurrentRow).
+                                                 Where currentRow.IsValidRow AndAlso CInt(currentRow("WholeRuleID")) = CInt(subRule("WholeRuleID")) AndAlso
+                                                 Not CInt(currentRow("Position")) > positionOfCurrentRow).
                                                        ToList
 
             ' Prüfen ob es schon was mit gültigen Daten gibt. der Eintrag darf jedoch nicht dieser sein
