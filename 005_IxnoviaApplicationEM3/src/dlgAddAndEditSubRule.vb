@@ -575,7 +575,7 @@ Public Class dlgAddAndEditSubRule
 
         If valila Then
             ' Compared in lower case, so the group names match regardless of case.
-            If CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "belegebene" OrElse CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "gruppenebene" OrElse CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "positionsebene" Then
+            If CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "belegebene" OrElse CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "gruppenebene" OrElse CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "positionsebene" OrElse CType(_fieldNameTreeView.SelectedNode.Tag, FieldNameTreeView.FieldNameNodeTagInfo).NameShown.ToLower = "kontierposten" Then
                 valila = False
                 valResult.IsValid = False
                 valResult.MessageID = 122
