@@ -113,6 +113,7 @@ Public Class dlgChooseCreditor
     Friend Property CreditorID() As Integer
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If DataGridViewCreditors.CurrentRow Is Nothing Then Exit Sub
         CreditorID = DataGridViewCreditors.CurrentRow.Cells("CreditorID").Value
         DialogResult = System.Windows.Forms.DialogResult.OK
         Close()
@@ -168,7 +169,7 @@ Public Class dlgChooseCreditor
             Try
                 ' Quotes are doubled to escape them inside the filter literal, so O'Neil becomes
                 ' O''Neil.
-                Dim strSearchText As String = CType(ToolStripTextBoxFilter, ToolStripTextBox).Text.Replace("'", "''")
+                Dim strSearchText As String = System.Text.RegularExpressions.Regex.Replace(CType(ToolStripTextBoxFilter, ToolStripTextBox).Text, "[\[\]*%]", "[$0]").Replace("'", "''")
                 'Formulieren des Filterausdruckes
                 Dim strFilterExpression As String = String.Format("CreditorName LIKE '%{0}%' Or Convert(CreditorNo, 'System.String') LIKE '%{1}%' Or
                                                     Convert(VatID, 'System.String') LIKE '%{2}%' Or Convert(DebitorNo, 'System.String') LIKE '%{3}%' Or StoreNo LIKE '%{4}%'",
