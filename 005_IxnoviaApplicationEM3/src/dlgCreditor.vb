@@ -31,6 +31,7 @@ Public Class dlgCreditor
         _creditorID = creditorID
 
         _errorProvider = New ErrorProvider()
+        AddHandler Me.Disposed, Sub(s, ev) _errorProvider.Dispose()
         _errorProvider.BlinkStyle = ErrorBlinkStyle.NeverBlink
         Select Case creditorID
             Case -1
@@ -255,7 +256,8 @@ Public Class dlgCreditor
                 End If
             Next
         Catch ex As Exception
-            ' An exception ends the loop, so the result covers only the fields checked before it.
+            ' An exception ends the loop, so the form is reported as not valid.
+            allValid = False
             Message(167).Show(ex.Message & vbNewLine & ex.StackTrace)
         End Try
 
