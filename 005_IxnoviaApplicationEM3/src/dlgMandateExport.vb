@@ -10,6 +10,8 @@ Public Class dlgMandateExport
     Private _exportID As Integer = -1
     Private _currentExportRow As DataSession.tabMandateExportsRow = Nothing
     Private _currentExportSettingsRow As DataRow = Nothing
+    Private _originalExportSettingsRow As DataRow = Nothing
+    Private _originalExportSettings As Object() = Nothing
     Private _errorProvider As ErrorProvider = Nothing
     Private _exportPath As String = Nothing
 
@@ -179,6 +181,17 @@ Public Class dlgMandateExport
                             If _currentExportSettingsRow IsNot Nothing Then
                                 _currentExportSettingsRow.RejectChanges()
                             End If
+                            ' A change of the kind took the export's settings row out of its table: the row of the new kind
+                            ' goes, and the settings as stored come back.
+                            If _originalExportSettingsRow IsNot Nothing AndAlso _originalExportSettingsRow.RowState = DataRowState.Detached Then
+                                If _currentExportSettingsRow IsNot Nothing AndAlso _currentExportSettingsRow.RowState <> DataRowState.Detached Then
+                                    _currentExportSettingsRow.Table.Rows.Remove(_currentExportSettingsRow)
+                                End If
+                                Dim restoredRow As DataRow = _originalExportSettingsRow.Table.NewRow()
+                                restoredRow.ItemArray = _originalExportSettings
+                                _originalExportSettingsRow.Table.Rows.Add(restoredRow)
+                                restoredRow.AcceptChanges()
+                            End If
                     End Select
 
                     RemoveHandler ComboBoxExportType.SelectionChangeCommitted, AddressOf _ComboBoxExportType_SelectionChangeCommitted
@@ -263,6 +276,12 @@ Public Class dlgMandateExport
 
             'Ziel der ExportPath ermitteln: Kommt aus dem oberen Forms
             UnloadPanel()
+
+            ' The export's own settings row and its values as stored, so Cancel can bring them back.
+            If _originalExportSettingsRow Is Nothing AndAlso _currentExportSettingsRow IsNot Nothing Then
+                _originalExportSettingsRow = _currentExportSettingsRow
+                _originalExportSettings = _currentExportSettingsRow.Table.Columns.Cast(Of DataColumn).Select(Function(column) _currentExportSettingsRow(column, If(_currentExportSettingsRow.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current))).ToArray
+            End If
 
             ' The bound row can still hold the previous type here, because a SelectedValue binding
             ' writes back to the row on validation by default. The path is therefore read from the
@@ -412,6 +431,9 @@ Public Class dlgMandateExport
                     _currentExportSettingsRow = frm.EloExportRow
             End Select
 
+            ' The chosen type goes into the row now, so the next change reads it as the old type.
+            ComboBoxExportType.DataBindings("SelectedValue").WriteValue()
+
         Catch ex As Exception
             Converter.Messenger.Message(153).Show(ex.Message & vbNewLine & ex.StackTrace)
         End Try
@@ -432,6 +454,7 @@ Public Class dlgMandateExport
                 Dim myForm As System.Windows.Forms.Form = DirectCast(item, System.Windows.Forms.Form)
                 myForm.Hide()
                 SplitContainer1.Panel2.Controls.Remove(myForm)
+                myForm.Dispose()
             End If
         Next
 
