@@ -1,5 +1,5 @@
 ''' <summary>
-''' Only OK_Button_Click copies the chosen values to FieldName and TableName.
+''' OK_Button_Click and the Enter key in dlpMappingTable_KeyDown copy the chosen values to FieldName and TableName.
 ''' </summary>
 Public Class dlgMappingTable
     Private _logicObject As MappingTables = Nothing
@@ -109,6 +109,8 @@ Public Class dlgMappingTable
                 ' Validate commits the text box binding to _dataSource before closing.
                 Me.Validate()
                 _formClosing = True
+                Me.FieldName = ComboBoxFieldName.SelectedValue.ToString
+                Me.TableName = TextBoxTableName.Text
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()
             End If
