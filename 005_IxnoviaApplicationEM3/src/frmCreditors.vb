@@ -338,7 +338,7 @@ Public Class frmCreditors
                                                         Convert(VatID, 'System.String') LIKE '%{2}%' Or Convert(DebitorNo, 'System.String') LIKE '%{3}%' OR StoreNo LIKE '%{4}%'",
                                                         filterText, filterText, filterText, filterText, filterText)
 
-                If _originalCreditorViewRowFilter.Trim <> "" Then currentRowFilter = _originalCreditorViewRowFilter & " And " & currentRowFilter
+                If _originalCreditorViewRowFilter.Trim <> "" Then currentRowFilter = "(" & _originalCreditorViewRowFilter & ") And (" & currentRowFilter & ")"
 
                 _currentCreditorsView.RowFilter = currentRowFilter
             Catch ex As Exception
