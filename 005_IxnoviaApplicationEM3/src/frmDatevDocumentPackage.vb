@@ -137,7 +137,7 @@ Public Class frmDatevDocumentPackage
 
     Private Sub ButtonSelectExportPath_Click(sender As System.Object, e As EventArgs) Handles ButtonSelectExportPath.Click
         FormsStandards.SelectPath(Me.TextBoxExportPath, 153)
-        _logicObject.ValidateValue(Me.TextBoxExportPath.Text, "ExportPath", -1)
+        FormsStandards.TextBoxValidating(Me.TextBoxExportPath, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)
     End Sub
 
     Private Sub CheckBoxUseDeliveryDate_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxUseDeliveryDate.CheckedChanged
