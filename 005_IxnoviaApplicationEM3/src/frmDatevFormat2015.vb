@@ -127,15 +127,15 @@ Public Class frmDatevFormat2015
 
     ''' <summary>
     ''' Validation starts only after the first full validation has run, so the initial binding
-    ''' values raise no events. The adjust-date controls start hidden whatever the bound value is,
-    ''' and only a later change of the use-date checkbox shows them.
+    ''' values raise no events. The adjust-date controls start visible only when the bound use-date
+    ''' value is set, and a later change of the use-date checkbox shows or hides them.
     ''' </summary>
     Private Sub DlgDatevFormat2015_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
         If Me.Visible Then
             'When DatevFormat2015 form is completely loaded and shown, do form validation
-            Me.LabelAdjustDeliveryDate.Visible = False
-            Me.CheckBoxAdjustDeliveryDate.Visible = False
+            Me.LabelAdjustDeliveryDate.Visible = Me.CheckBoxUseDeliveryDate.Checked
+            Me.CheckBoxAdjustDeliveryDate.Visible = Me.CheckBoxUseDeliveryDate.Checked
             ValidateForm()
             ' On Mono, Shown comes inside Show, which then focuses this form's first box; the dialog takes the focus back.
             ' Checks start only after that, as on .NET, where Shown comes later and Show focuses nothing.
