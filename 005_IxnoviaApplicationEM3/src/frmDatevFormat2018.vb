@@ -106,12 +106,11 @@ Public Class frmDatevFormat2018
     End Property
 
     Private Sub DlgDatevFormat2018_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        ' The adjust-delivery-date controls always start hidden here, whatever value the row
-        ' holds. They become visible only when UseDeliveryDate is toggled after this handler has
-        ' run.
+        ' The adjust-delivery-date controls start visible only when the row's UseDeliveryDate
+        ' is set. After this handler has run they follow toggles of UseDeliveryDate.
         If Visible Then
-            LabelAdjustDeliveryDate.Visible = False
-            CheckBoxAdjustDeliveryDate.Visible = False
+            LabelAdjustDeliveryDate.Visible = CheckBoxUseDeliveryDate.Checked
+            CheckBoxAdjustDeliveryDate.Visible = CheckBoxUseDeliveryDate.Checked
 
             ValidateForm()
 
