@@ -115,10 +115,13 @@ Friend Class frmGeneralSettings
         ' This handles both Shown and VisibleChanged, so a hide event after the first show stops
         ' here.
         If _hasShown AndAlso Not Me.Visible Then
+            _hasBeenInvisible = True
             Exit Sub
         End If
 
-        If _hasBeenInvisible Then
+        If _hasBeenInvisible AndAlso Me.Visible Then
+            _hasShown = True
+            _hasBeenInvisible = False
             Try
                 ' Validating before focusing marks invalid stored values with error icons as soon
                 ' as the window appears.
@@ -133,6 +136,18 @@ Friend Class frmGeneralSettings
 
         If Not Me.Visible AndAlso _hasShown Then
             _hasBeenInvisible = True
+        End If
+    End Sub
+
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        ' WM_CLOSE: the close validation runs inside this message, so the flag is set around it.
+        Dim isCloseMessage As Boolean = (m.Msg = &H10)
+        If isCloseMessage Then
+            _formIsClosing = True
+        End If
+        MyBase.WndProc(m)
+        If isCloseMessage Then
+            _formIsClosing = False
         End If
     End Sub
 
