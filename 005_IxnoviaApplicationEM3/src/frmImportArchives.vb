@@ -482,7 +482,7 @@ Public Class frmImportArchives
         ' Kept in a field because the filter text box sets RowFilter on this view directly.
         _currentVouchersView = _importArchivesLogic.ArchiveElementView(archiveFolder, elementId)
         DataGridViewVouchers.DataSource = _currentVouchersView
-
+        ToolStripTextBoxFilter_TextChanged(ToolStripTextBoxFilter, EventArgs.Empty)
 
         DataGridViewVouchers.Visible = True
         DataGridViewVouchers.Focus()
@@ -493,6 +493,7 @@ Public Class frmImportArchives
 
         ' Grid selection handlers are paused while the row filter is changed and re-enabled at the
         ' end.
+        If _currentVouchersView Is Nothing Then Return
         _doGridEvents = False
         Dim filterText As String = Me.ToolStripTextBoxFilter.Text
 
@@ -567,7 +568,7 @@ Public Class frmImportArchives
                 ' element is a file or a folder.
                 Dim isFolder As Boolean = CBool(DataGridViewElements.CurrentRow.Cells("IsFolder").Value)
 
-                Dim fbd As New FolderBrowserDialog()
+                Using fbd As New FolderBrowserDialog()
 
                 ' Show the FolderBrowserDialog.
                 Dim result As DialogResult = fbd.ShowDialog
@@ -585,6 +586,7 @@ Public Class frmImportArchives
 
 
                 End If
+                End Using
 
             End If
 
