@@ -3,7 +3,7 @@ Friend Class frmInternalTables
     Private _dataSet As DataSet = Nothing
     ''' <summary>
     ''' Binding the combo box in New can already raise SelectedIndexChanged; this flag makes that
-    ''' early event a no-op, so a table is shown only when the user picks one.
+    ''' early event a no-op, and the preselected table is shown once the form is shown.
     ''' </summary>
     Private _shown As Boolean = False
 
@@ -34,6 +34,9 @@ Friend Class frmInternalTables
 
     Private Sub FrmInternalTables_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         _shown = True
+        If ToolStripComboBoxTables.ComboBox.SelectedItem IsNot Nothing Then
+            ToolStripComboBoxTables_SelectedIndexChanged(ToolStripComboBoxTables, EventArgs.Empty)
+        End If
     End Sub
 
     Private Sub ToolStripComboBoxTables_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ToolStripComboBoxTables.SelectedIndexChanged
