@@ -627,18 +627,20 @@ Friend Class frmMandateBookingRules
 
             _doGridEvents = False
 
-            DataGridViewInvoiceFormats.AcceptChanges()
-            ' The invoice-format grid is bound to a DataView, so each row's DataBoundItem is a
-            ' DataRowView.
-            Dim drTemp As DataRow = CType(Me.DataGridViewInvoiceFormats.CurrentCell.OwningRow.DataBoundItem, System.Data.DataRowView).Row
-            If drTemp Is Nothing Then Exit Sub
-            ' UpdateIsActive is keyed by the row's "ID" field, not by InvoiceFormatIxnoviaID.
-            _bookingRules.UpdateIsActive(CInt(drTemp("ID")), CBool(drTemp("IsActive")))
-
-            _doGridEvents = True
+            Try
+                DataGridViewInvoiceFormats.AcceptChanges()
+                ' The invoice-format grid is bound to a DataView, so each row's DataBoundItem is a
+                ' DataRowView.
+                Dim drTemp As DataRow = CType(Me.DataGridViewInvoiceFormats.CurrentCell.OwningRow.DataBoundItem, System.Data.DataRowView).Row
+                If drTemp Is Nothing Then Exit Sub
+                ' UpdateIsActive is keyed by the row's "ID" field, not by InvoiceFormatIxnoviaID.
+                _bookingRules.UpdateIsActive(CInt(drTemp("ID")), CBool(drTemp("IsActive")))
+            Finally
+                _doGridEvents = True
+            End Try
 
         Catch ex As Exception
-
+            Converter.Messenger.Message(70).Show(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
     End Sub
@@ -855,6 +857,7 @@ Friend Class frmMandateBookingRules
                 ' grid and revalidates.
                 If amw.ShowDialog = DialogResult.OK Then
 
+                    SetDataSource(invoiceFormatIxnoviaID)
                     ' Finds the grid row whose WholeRuleID equals the ID the dialog reports for
                     ' the new rule.
                     Dim indexList As List(Of Integer) =
@@ -868,7 +871,6 @@ Friend Class frmMandateBookingRules
                         Me.DataGridviewBookingRules.Focus()
                         Me.DataGridviewBookingRules.CurrentCell = Me.DataGridviewBookingRules.Rows(indexList(0)).Cells(0)
                     End If
-                    SetDataSource(invoiceFormatIxnoviaID)
                     ShowControls()
                     ValidateForm()
 
@@ -1060,29 +1062,31 @@ Friend Class frmMandateBookingRules
                     ' to each insert. SetDataSource binds it again afterwards.
                     Me.DataGridviewBookingRules.DataSource = Nothing
 
-                    Dim rules As List(Of RuleData) = RuleExportImport.LoadRules(dlOpen.FileName)
+                    Try
+                        Dim rules As List(Of RuleData) = RuleExportImport.LoadRules(dlOpen.FileName)
 
-                    For Each rd As RuleData In rules
-                        If rd.InvoiceFormatIxnoviaID = invoiceFormatIxnoviaID Then
-                            Dim newRuleID As Integer = RuleExportImport.MandateBookingRuleFromRuleData(Me._bookingRules.SessionDataSet, rd)
-                            ' The rule text is built for the new rule and stored on its row, so
-                            ' the grid's WholeRuleText column has a value.
-                            Dim wholeRuleText As String = Me._bookingRules.WholeRuleText(newRuleID, True).UserText
-                            With Me._bookingRules.SessionDataSet.tabMandateBookingRules.FindByWholeRuleID(newRuleID)
-                                .WholeRuleText = wholeRuleText
-                                ' Marks the row's current values, including WholeRuleText, as
-                                ' original (RowState Unchanged).
-                                .AcceptChanges()
-                            End With
+                        For Each rd As RuleData In rules
+                            If rd.InvoiceFormatIxnoviaID = invoiceFormatIxnoviaID Then
+                                Dim newRuleID As Integer = RuleExportImport.MandateBookingRuleFromRuleData(Me._bookingRules.SessionDataSet, rd)
+                                ' The rule text is built for the new rule and stored on its row, so
+                                ' the grid's WholeRuleText column has a value.
+                                Dim wholeRuleText As String = Me._bookingRules.WholeRuleText(newRuleID, True).UserText
+                                With Me._bookingRules.SessionDataSet.tabMandateBookingRules.FindByWholeRuleID(newRuleID)
+                                    .WholeRuleText = wholeRuleText
+                                    ' Marks the row's current values, including WholeRuleText, as
+                                    ' original (RowState Unchanged).
+                                    .AcceptChanges()
+                                End With
 
-                            counter += 1
-                        End If
-                    Next
+                                counter += 1
+                            End If
+                        Next
+                    Finally
+                        SetDataSource(invoiceFormatIxnoviaID)
 
-                    SetDataSource(invoiceFormatIxnoviaID)
-
-                    ShowControls()
-                    ValidateForm()
+                        ShowControls()
+                        ValidateForm()
+                    End Try
 
                     Converter.Messenger.Message(309).Show(counter.ToString(), invoiceFormatText)
                 End If
