@@ -270,6 +270,8 @@ Public Class frmMandateExports
 
             Catch ex As Exception
                 Converter.Messenger.Message(153).Show(ex.Message & vbCrLf & ex.StackTrace)
+            Finally
+                Me._doGridEvents = True
             End Try
         End If
 
