@@ -287,6 +287,7 @@ Public Class frmMandateImports
                 Me._doGridEvents = True
                 ShowControls()
             Catch ex As Exception
+                Me._doGridEvents = True
                 Converter.Messenger.Message(Texts.Texts_QS.TEXT10144).Show(ex.Message & vbNewLine & ex.StackTrace)
             End Try
 
