@@ -162,14 +162,14 @@ Friend Class frmMandateSettings
         End With
 
         ' Month must be bound to year in order to adjust dates 
+        Me.ComboBoxFiscalyearMonth.DataSource = _mandateSettings.MonthView
+        Me.ComboBoxFiscalyearMonth.DisplayMember = "Month"
+        Me.ComboBoxFiscalyearMonth.ValueMember = "Month"
+
         With Me.ComboBoxFiscalyearMonth.DataBindings
             .Clear()
             .Add("SelectedValue", _mandateSettings.MandateSettingsRow, "FiscalYearMonth")
         End With
-
-        Me.ComboBoxFiscalyearMonth.DataSource = _mandateSettings.MonthView
-        Me.ComboBoxFiscalyearMonth.DisplayMember = "Month"
-        Me.ComboBoxFiscalyearMonth.ValueMember = "Month"
 
     End Sub
 #End Region
@@ -180,9 +180,9 @@ Friend Class frmMandateSettings
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub FrmMandateSettings_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown, Me.VisibleChanged
-        ' Runs on the first Shown and again whenever the form becomes visible, so the bindings are
+        ' Runs once each time the form becomes visible, so the bindings are
         ' rebuilt and the whole form revalidated each time it is shown.
-        If _hasShown = False OrElse Me.Visible = True Then
+        If Me.Visible = True AndAlso Me._doValidateEvents = False Then
             Try
                 SetDataBindings()
                 ' Visibility comes from the row value, not from the checkbox event, because
