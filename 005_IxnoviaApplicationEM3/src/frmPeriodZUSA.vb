@@ -387,6 +387,7 @@ Public Class frmPeriodZUSA
                     _logic.Parent.OnShowZusa(currentMonth)
 
                 Catch ex As Exception
+                    Converter.Messenger.Message(167).Show(ex.Message & vbCrLf & ex.StackTrace)
 
 
                 End Try
