@@ -159,7 +159,7 @@ Friend Class frmVoucher
 		ToolStripLabel3.Enabled = False
 		ToolStripLabel4.Enabled = False
 
-		If _pdfViewer.Enabled Then
+		If _pdfViewer.Visible Then
 			ToolStripButtonNextPage.Enabled = True
 			ToolStripButtonPreviousPage.Enabled = True
 			ToolStripTextBoxCurrentPageNo.Enabled = True
