@@ -337,10 +337,13 @@ Public Class AirLiquide
     ''' </summary>
     Private Function FindPaymentCondition() As String
         Dim retVal As String = ""
-        Dim XBound1 As Decimal = CurrentInvoicePDF.SearchFirstWordItem("Zahlungsbedingungen", True, Backward).UpperBound
-        Dim XBound2 As Decimal = CurrentInvoicePDF.SearchFirstWordItem("Regulierer", True, Backward).UpperBound
-        Dim Page As Integer = CurrentInvoicePDF.SearchFirstWordItem("Zahlungsbedingungen", True, Backward).PDFLine.PDFPage.PageNo
-        Dim PageBound As Integer = CurrentInvoicePDF.SearchFirstWordItem("Regulierer", True, Backward).PDFLine.PDFPage.PageNo
+        Dim conditionItem As PDFLineItem = CurrentInvoicePDF.SearchFirstWordItem("Zahlungsbedingungen", True, Backward)
+        Dim payerItem As PDFLineItem = CurrentInvoicePDF.SearchFirstWordItem("Regulierer", True, Backward)
+        If conditionItem Is Nothing OrElse payerItem Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_HeadChangedMessage)
+        Dim XBound1 As Decimal = conditionItem.UpperBound
+        Dim XBound2 As Decimal = payerItem.UpperBound
+        Dim Page As Integer = conditionItem.PDFLine.PDFPage.PageNo
+        Dim PageBound As Integer = payerItem.PDFLine.PDFPage.PageNo
         If Page <> PageBound Then Throw New ReadInvoiceFailedException(My.Resources.AirLiquide_PaymentConditionsNotOnOnePageMessage)
         Dim result As Boolean = True
         ' PageNo is 1-based, Pages is 0-based.
@@ -579,6 +582,7 @@ Public Class AirLiquide
 
         Dim StartDate As Date = Nothing
         Dim StopDate As Date = Nothing
+        Dim totalFound As Boolean = False
         Try
             For Each Row In SumTable.Rows
 
@@ -586,6 +590,7 @@ Public Class AirLiquide
                 If Row.TableCells.Item("Beschreibung").CellValue.ToString().Contains("Total") Then
                     StartDate = CDate(Row.TableCells.Item("Beginn").CellValue)
                     StopDate = CDate(Row.TableCells.Item("Ende").CellValue)
+                    totalFound = True
                 End If
             Next Row
         Catch ex As Exception
@@ -593,6 +598,7 @@ Public Class AirLiquide
 
         End Try
 
+        If Not totalFound Then Return Nothing
         Return New PerformancePeriod(StartDate, StopDate)
     End Function
 
@@ -1039,6 +1045,7 @@ Public Class AirLiquide
 
                 Case PositionLineType.PositionStart
                     If NewItem IsNot Nothing Then retVal.Add(NewItem)
+                    NewItem = Nothing
                     positionNo = positionNo + 1
                     articleItemDescription = Row.TableCells.Item("Bezeichnung").ToString
 
@@ -1049,6 +1056,7 @@ Public Class AirLiquide
 
 
                 Case PositionLineType.PositionDiscountFollower
+                    If NewItem IsNot Nothing Then retVal.Add(NewItem)
                     NewItem = CreateInvoiceItem(articleItemDescription, positionNo, Row, LineType)
                     NewItem.GoodsGroup = GroupDescription.Replace(";", " ")
                     NewItem.GroupDescription = NewItem.GoodsGroup
