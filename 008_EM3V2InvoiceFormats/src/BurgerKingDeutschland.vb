@@ -283,7 +283,7 @@ Public Class BurgerKingDeutschland
 
             If IsRowValid Then
                 Dim NetAmountMonetaryAmoutString As String = row.TableCells.Item("Betrag").ToString
-                NetAmountMonetaryAmoutString.Replace(".", "")
+                NetAmountMonetaryAmoutString = NetAmountMonetaryAmoutString.Replace(".", "")
 
                 Dim NetAmount As Decimal = CDec(NetAmountMonetaryAmoutString)
                 Dim GrossAmount As Decimal = NetAmount * (1 + _taxRate / 100)
@@ -573,7 +573,7 @@ Public Class BurgerKingDeutschland
         Dim list As List(Of PDFLineItem) = CurrentInvoicePDF.GetNextPDFLineItemsRight("Fälligkeitsdatum", 3, 3, False, Forward)
 
 
-        If list Is Nothing OrElse list.Count = 0 Then
+        If list Is Nothing OrElse list.Count < 3 Then
             Throw New Base.ReadInvoiceFailedException(My.Resources.Resources.BurgerKingDeutschland_VatAmountNotFoundMessage)
         End If
 
@@ -658,9 +658,9 @@ Public Class BurgerKingDeutschland
             ' The rate is read from the first tax table row only. A missing table or cell, or
             ' unparsable text, is reported as a missing VAT value.
             Dim taxRateString As String = _taxTable.Rows(0).TableCells.Item("Percent").CellValue.Trim
-            taxRateString.Replace(".", ",")
+            taxRateString = taxRateString.Replace(".", ",")
 
-            pdfTaxRate = CDec(taxRateString) / 100
+            pdfTaxRate = CDec(taxRateString)
 
         Catch ex As Exception
             Throw New Base.ReadInvoiceFailedException(My.Resources.Resources.General_VatIdNotFoundMessage)
