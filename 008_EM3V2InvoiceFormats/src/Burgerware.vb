@@ -310,10 +310,10 @@ Public Class Burgerware
         Dim astring = currentInvoicePDF.Pages(0).Lines.Item(0).ToString
 
         'city
-        city = Mid(astring, InStrRev(astring, "-") + 1, astring.Length)
+        city = Mid(astring, InStrRev(astring, "-") + 1, astring.Length).Trim
 
         'postCode
-        postCode = Left(city, InStrRev(city, " ") - 1)
+        postCode = Left(city, InStr(city, " ") - 1)
 
         city = Replace(city, postCode, "").Trim
 
@@ -428,7 +428,7 @@ Public Class Burgerware
                 articleUnitPriceGross = articleUnitPrice + (articleUnitPrice * (_vATPercent / 100))
 
                 If Not currentRow.TableCells.Item("Menge") Is Nothing Then
-                    quantity = CDec(currentRow.TableCells.Item("Menge").ToString.Replace(",", "."))
+                    quantity = Decimal.Parse(currentRow.TableCells.Item("Menge").ToString.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
                 End If
 
             End If
@@ -533,6 +533,7 @@ Public Class Burgerware
         totalNetAmount = Val(Replace(GrossAmountString, ",", "."))
 
         grossAmountList = Me.CurrentInvoicePDF.Pages(_invoicePDF_PagesCount - 1).GetNextPDFLineItemsRight(Of String)("USt.")
+        If grossAmountList Is Nothing OrElse grossAmountList.Count = 0 Then Throw New Base.ReadInvoiceFailedException(My.Resources.General_CurrencyNotFoundMessage)
         GrossAmountString = grossAmountList(0).ToString.Replace(".", "")
         vatAmount = Val(Replace(GrossAmountString, ",", "."))
 
