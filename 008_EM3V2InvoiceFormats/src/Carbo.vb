@@ -248,13 +248,12 @@ Public Class Carbo
                 End Try
             End Try
 
-            ' This check runs only when the first lookup threw; a result from the first lookup is
-            ' used as returned.
-            If invoiceCandidateItems Is Nothing OrElse invoiceCandidateItems.Count = 0 Then
-                Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceNoNotFoundMessage)
-            End If
-
         End Try
+
+        ' This check runs whichever lookup gave the result.
+        If invoiceCandidateItems Is Nothing OrElse invoiceCandidateItems.Count = 0 Then
+            Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceNoNotFoundMessage)
+        End If
 
         ' Items are joined until one containing "Best.Nr". Colons and dots are removed from each
         ' item, and every item gets a trailing space, so the result ends in a space. Example:
@@ -367,7 +366,8 @@ Public Class Carbo
         Dim additionalSenderAdressName As String = ""
 
         'Select first adress
-        Dim addressLine As PDFLine = FirstPage.SearchFirstWordItem("CARBO", False, Forward).PDFLine
+        Dim addressItem As PDFLineItem = FirstPage.SearchFirstWordItem("CARBO", False, Forward)
+        Dim addressLine As PDFLine = If(addressItem Is Nothing, Nothing, addressItem.PDFLine)
         If addressLine Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.Carbo_NoCARBOMessage)
 
         ' The whole text of the first "CARBO" line becomes the name passed to ParserAddress.
@@ -418,7 +418,7 @@ Public Class Carbo
         taxNumber = taxNumber.Replace(":", "")
 
         Dim result As New ParserAddress(AddressTypeEnum.absender, additionalSenderAdressName, senderPostalCode, senderCity, taxNumber, taxRegisterEntry)
-        senderAdressWords(0).Remove(0, 8).Trim.Replace(" ", "")
+        If senderAdressWords(0).Length >= 8 Then senderAdressWords(0).Remove(0, 8).Trim.Replace(" ", "")
 
         Dim contact As String = senderAdressWords(senderAdressWords.Count - 2)
 
@@ -1100,7 +1100,9 @@ Public Class Carbo
         'line containing "Summe"
 
         'Start from behind to find the first "Summe"
-        Dim sumLine As PDFLine = CurrentInvoicePDF.SearchFirstWordItem("Summe", False, Backward).PDFLine
+        Dim sumItem As PDFLineItem = CurrentInvoicePDF.SearchFirstWordItem("Summe", False, Backward)
+        If sumItem Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_NoSumsMessage)
+        Dim sumLine As PDFLine = sumItem.PDFLine
         Dim sumLineIndex As Integer = sumLine.Index
         Dim sumLinePageIndex As Integer = sumLine.PDFPage.PageNo - 1
         Dim sumValueLine As PDFLine = CurrentInvoicePDF.Pages(sumLinePageIndex).Lines(sumLineIndex + 1)
@@ -1111,19 +1113,19 @@ Public Class Carbo
 
         ' The headings are also searched backwards across the whole document, and a heading that
         ' is missing altogether aborts parsing.
-        If vatHead Is Nothing OrElse (Not vatHead.PDFLine.PDFPage Is sumLine.PDFPage AndAlso vatHead.Index <> sumLineIndex) Then
+        If vatHead Is Nothing OrElse (Not vatHead.PDFLine.PDFPage Is sumLine.PDFPage OrElse vatHead.PDFLine.Index <> sumLineIndex) Then
             Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceItemsTableStructureWrongMessage)
         End If
 
 
         Dim netHead As PDFLineItem = CurrentInvoicePDF.SearchFirstWordItem("Netto", False, Backward)
-        If netHead Is Nothing OrElse (Not netHead.PDFLine.PDFPage Is sumLine.PDFPage AndAlso netHead.Index <> sumLineIndex) Then
+        If netHead Is Nothing OrElse (Not netHead.PDFLine.PDFPage Is sumLine.PDFPage OrElse netHead.PDFLine.Index <> sumLineIndex) Then
             Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceItemsTableStructureWrongMessage)
         End If
 
         Dim grossHead As PDFLineItem = CurrentInvoicePDF.SearchFirstWordItem("Sonstige", False, Backward)
 
-        If grossHead Is Nothing OrElse (Not grossHead.PDFLine.PDFPage Is sumLine.PDFPage AndAlso grossHead.Index <> sumLineIndex) Then
+        If grossHead Is Nothing OrElse (Not grossHead.PDFLine.PDFPage Is sumLine.PDFPage OrElse grossHead.PDFLine.Index <> sumLineIndex) Then
             Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceItemsTableStructureWrongMessage)
         End If
 
