@@ -207,7 +207,9 @@ Public Class Carbo2
                     tmpList = FirstPage.GetNextPDFLineItemsRight("RE-Nr.:ARA")
                     ' With the "RE-Nr.:ARA" label the prefix is put back into the number: "12/34"
                     ' becomes "12ARA / 34".
-                    tmpList(0).Text = tmpList(0).Text.Replace("/", "ARA / ")
+                    If tmpList IsNot Nothing AndAlso tmpList.Count > 0 Then
+                        tmpList(0).Text = tmpList(0).Text.Replace("/", "ARA / ")
+                    End If
                 End If
             End Try
             If tmpList Is Nothing OrElse tmpList.Count = 0 Then
@@ -368,7 +370,7 @@ Public Class Carbo2
         Next
         ' This keeps the first 11 characters, the length of a German VAT ID (DE plus nine digits).
         ' Anything read after it on the line is dropped.
-        ustIdNr = ustIdNr.Remove(11)
+        If ustIdNr.Length <> 11 Then ustIdNr = ustIdNr.Remove(11)
 
         Dim tmpTaxNoList As List(Of PDFLineItem)
 
