@@ -444,6 +444,8 @@ Public Class DeliveryHero
                                 Throw New ConvertInvoiceFailedException(My.Resources.DeliveryHero_TooManyDateSpecificationsMessage)
                         End Select
 
+                    Catch ex As ConvertInvoiceFailedException
+                        Throw
                     Catch ex As Exception
 
                     End Try
