@@ -218,6 +218,7 @@ Public Class Deutz
         ' Payment conditions are the whole line after the first ZAHLUNGSBEDINGUNG, with items
         ' joined by single spaces and a trailing space left in place.
         Dim footerSearchZahlungsbedingungLine = CurrentInvoicePDF.SearchFirstWordItem("ZAHLUNGSBEDINGUNG", False, Forward)
+        If footerSearchZahlungsbedingungLine Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_NoSumsMessage)
 
         Dim footerZahlungsbedingungLineIndex = footerSearchZahlungsbedingungLine.PDFLine.Index + 1
         Dim footerZahlungsbedingungLine = footerSearchZahlungsbedingungLine.PDFLine.PDFPage.Lines(footerZahlungsbedingungLineIndex)
@@ -726,7 +727,9 @@ Public Class Deutz
         ' The last ENDBETRAG in the document anchors the totals block. Net and VAT amounts are
         ' read from the second line below it, and the gross amount from the third, all on that
         ' line's page.
-        Dim totalAmountLine = CurrentInvoicePDF.SearchFirstWordItem("ENDBETRAG", False, Backward).PDFLine
+        Dim totalAmountSearchItem = CurrentInvoicePDF.SearchFirstWordItem("ENDBETRAG", False, Backward)
+        If totalAmountSearchItem Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceItemsTableStructureWrongMessage)
+        Dim totalAmountLine = totalAmountSearchItem.PDFLine
         Dim totalAmountLineIndex = totalAmountLine.Index
         ' PageNo counts from 1 while Pages is indexed from 0.
         Dim page = totalAmountLine.PDFPage.PageNo - 1
