@@ -401,6 +401,7 @@ Public Class FirstData
 
                 item.Quantity = 1
                 item.UnitPriceNet = item.TotalPriceNet
+                isLineCutOff = False
             Else
                 Throw New ReadInvoiceFailedException(My.Resources.General_LineTypeUnknownMessage & vbCrLf & " " & row.ToString)
 
