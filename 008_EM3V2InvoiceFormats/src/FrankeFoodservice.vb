@@ -342,9 +342,8 @@ Public Class FrankeFoodservice
                 Try
                     ResultDate = CDate(FoundLine.Items(FoundLine.Items.Count - 1).Text)
                 Catch
-                    ' An unreadable date becomes Nothing, which for Date is the default value
-                    ' 01/01/0001, and no error is raised.
-                    ResultDate = Nothing
+                    ' An unreadable date raises the same error as a missing one.
+                    Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceDateNotFoundMessage)
                 End Try
         End Select
         Return ResultDate
@@ -397,9 +396,11 @@ Public Class FrankeFoodservice
             ' Searches backwards for "IBAN", falling back to "IBAN:". A failure of both aborts the
             ' parse.
             FoundLineitemsIBAN = FirstPage.GetNextPDFLineItemsRight("IBAN", Backward)
+            If FoundLineitemsIBAN Is Nothing OrElse FoundLineitemsIBAN.Count < 2 Then Throw New ReadInvoiceFailedException(My.Resources.General_NoIBANMessage)
         Catch
             Try
                 FoundLineitemsIBAN = FirstPage.GetNextPDFLineItemsRight("IBAN:", Backward)
+                If FoundLineitemsIBAN Is Nothing OrElse FoundLineitemsIBAN.Count < 2 Then Throw New ReadInvoiceFailedException(My.Resources.General_NoIBANMessage)
             Catch
                 Throw New ReadInvoiceFailedException(My.Resources.General_NoIBANMessage)
             End Try
@@ -763,6 +764,7 @@ Public Class FrankeFoodservice
         ' Matched case-insensitively anywhere in the Position text. Such rows are skipped whatever
         ' else they contain.
         If Not Found AndAlso
+           positionRow.TableCells.Item("Position") IsNot Nothing AndAlso
            positionRow.TableCells.Item("Position").CellValue.ToLower.Contains("esgelten") Then
             FoundDescription = PositionLineType.SkipLine
             Found = True
