@@ -341,13 +341,15 @@ Partial Public Class InitialHygiene
     Private Function GetSumamountNet() As Decimal
         Dim netSumRight As Decimal = Nothing
 
-        ' The Catch turns every failure inside, including a missing label, into the
-        ' unexpected-amount message. CDec uses the current culture, so German-formatted amounts
-        ' need a matching one.
+        ' A missing label gives the not-found message; the Catch turns every other failure
+        ' inside into the unexpected-amount message. CDec uses the current culture, so
+        ' German-formatted amounts need a matching one.
         Try
             Dim searchedSumLine As List(Of PDFLineItem) = LastPage.GetNextPDFLineItemsRight("Netto-Summe:")
-            If (searchedSumLine Is Nothing) AndAlso searchedSumLine.Count = 0 Then Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_NetSumNotFoundMessage)
+            If (searchedSumLine Is Nothing) OrElse searchedSumLine.Count = 0 Then Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_NetSumNotFoundMessage)
             netSumRight = CDec(searchedSumLine.Item(0).Text.Trim)
+        Catch ex As ConvertInvoiceFailedException
+            Throw
         Catch
             Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_NetSumAmountUnexpectedMessage)
         End Try
@@ -361,8 +363,10 @@ Partial Public Class InitialHygiene
         Try
 
             Dim searchedSumLine As List(Of PDFLineItem) = LastPage.GetNextPDFLineItemsRight("MwSt:")
-            If (searchedSumLine Is Nothing) AndAlso searchedSumLine.Count = 0 Then Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_VatSumNotFoundMessage)
+            If (searchedSumLine Is Nothing) OrElse searchedSumLine.Count = 0 Then Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_VatSumNotFoundMessage)
             vatSumRight = CDec(searchedSumLine.Item(0).Text.Trim)
+        Catch ex As ConvertInvoiceFailedException
+            Throw
         Catch
             Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_VatSumAmountUnexpectedMessage)
         End Try
@@ -503,7 +507,7 @@ Partial Public Class InitialHygiene
 
                 Case CostCenterPositionLineType.PositionFollower
                     singlePositionDesciption = singlePositionDesciption & line.ToString.Trim & " "
-                    currentPositionItem.AdditionalArticleDescription &= singlePositionDesciption
+                    currentPositionItem.AdditionalArticleDescription &= line.ToString.Trim & " "
                 Case CostCenterPositionLineType.StoreNo
 
                     ' A store number found is appended to the cost center name. It is also stamped
