@@ -342,11 +342,13 @@ Public Class InitialHygiene2
 
         Try
             Dim sumNetAmountItems = LastPage.GetNextPDFLineItemsRight("Netto-Summe:")
-            If sumNetAmountItems Is Nothing AndAlso sumNetAmountItems.Count = 0 Then
+            If sumNetAmountItems Is Nothing OrElse sumNetAmountItems.Count = 0 Then
                 Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_NetSumNotFoundMessage)
             Else
                 Result = CType(sumNetAmountItems(0).Text.Trim, Decimal)
             End If
+        Catch ex As ConvertInvoiceFailedException
+            Throw
         Catch ex As Exception
             Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_NetSumAmountUnexpectedMessage)
         End Try
@@ -358,11 +360,13 @@ Public Class InitialHygiene2
 
         Try
             Dim sumVatItems = LastPage.GetNextPDFLineItemsRight("MwSt:")
-            If sumVatItems Is Nothing AndAlso sumVatItems.Count = 0 Then
+            If sumVatItems Is Nothing OrElse sumVatItems.Count = 0 Then
                 Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_VatSumNotFoundMessage)
             Else
                 Result = CType(sumVatItems(0).Text.Trim, Decimal)
             End If
+        Catch ex As ConvertInvoiceFailedException
+            Throw
         Catch ex As Exception
             Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_VatSumAmountUnexpectedMessage)
         End Try
@@ -374,7 +378,11 @@ Public Class InitialHygiene2
 
         ' The search runs backward on the last page. An item such as "19 %" gives 0.19. If
         ' several items contain "%", the last one wins.
-        Dim vatLines = LastPage.SearchFirstWordItem("MwSt:", False, Backward).PDFLine
+        Dim vatWord = LastPage.SearchFirstWordItem("MwSt:", False, Backward)
+        If vatWord Is Nothing Then
+            Throw New ConvertInvoiceFailedException(My.Resources.General_VatIdNotFoundMessage & "MwSt:")
+        End If
+        Dim vatLines = vatWord.PDFLine
         For Each vatItem In vatLines.Items
             If vatItem.Text.Contains("%") Then
                 Dim vatId = vatItem.Text.Replace("%", "").Trim
@@ -446,8 +454,8 @@ Public Class InitialHygiene2
             Dim lineType = GetlineType(CurrentLine, previousLineType)
             Select Case lineType
                 Case CostCenterPositionLineType.CostCenterAmount
-                    ' An item is added to InvoiceItems only when a later cost center sum,
-                    ' subtotal or position start line follows it.
+                    ' An item is added to InvoiceItems when a later cost center sum, subtotal
+                    ' or position start line follows it, or when the lines end.
                     If MyParserItem IsNot Nothing Then
                         'Make sure, we do never loose current item, if something goes wrong with the end of a section
                         InvoiceItems.Add(MyParserItem)
@@ -482,7 +490,7 @@ Public Class InitialHygiene2
                 ' PositionFollower, so MyParserItem has been set by then.
                 Case CostCenterPositionLineType.PositionFollower
                     currentDescription &= CurrentLine.ToString.Trim & " "
-                    MyParserItem.AdditionalArticleDescription &= currentDescription
+                    MyParserItem.AdditionalArticleDescription &= CurrentLine.ToString.Trim & " "
                 ' currentStoreNo is kept for every later position until the next store line
                 ' replaces it.
                 Case CostCenterPositionLineType.StoreNo
@@ -490,7 +498,7 @@ Public Class InitialHygiene2
                     If currentStoreNo <> "" Then
                         ' For example, cost group "Kostenstelle 100" with store "4711" becomes
                         ' "Kostenstelle 100 / Store-Nr: 4711".
-                        currentCostGroup &= " / Store-Nr: " & currentStoreNo
+                        currentCostGroup = currentCostGroup.Split(New String() {" / Store-Nr: "}, StringSplitOptions.None)(0) & " / Store-Nr: " & currentStoreNo
                     End If
                 Case CostCenterPositionLineType.tableHeader
                     ' The description column runs from 5 units left of "Artikel" to the right
@@ -514,6 +522,10 @@ Public Class InitialHygiene2
             End Select
             previousLineType = lineType
         Next
+        If MyParserItem IsNot Nothing Then
+            InvoiceItems.Add(MyParserItem)
+            MyParserItem = Nothing
+        End If
         Result.InvoiceItems = InvoiceItems
         Result.DeliveryAdresses = dlvAdresses
         Return Result
@@ -739,7 +751,7 @@ Public Class InitialHygiene2
                 AmountString = AmountItems(0).Text.Trim
                 ' The currency is set only when the item after the amount is "€". Otherwise it
                 ' keeps its initial value of -1.
-                If AmountItems(1).Text.Trim = "€" Then _voucherCurrency = CurrencyEnum.EUR
+                If AmountItems.Count > 1 AndAlso AmountItems(1).Text.Trim = "€" Then _voucherCurrency = CurrencyEnum.EUR
                 Try
                     Result = CDec(AmountString)
                 Catch e As Exception
@@ -748,8 +760,8 @@ Public Class InitialHygiene2
                 End Try
             End If
         Catch ex As Exception
-            ' IsNumeric separates a parse failure from a search failure. A failure on
-            ' AmountItems(1) is reported as "not found".
+            ' IsNumeric separates a parse failure from a search failure. A search that throws is
+            ' reported as "not found"; an empty result leaves the amount at 0.
             If IsNumeric = False Then
                 Throw New ConvertInvoiceFailedException(My.Resources.InitialHygiene_AmountNoIntegerMessage & AmountString)
             ElseIf IsNumeric = True Then
