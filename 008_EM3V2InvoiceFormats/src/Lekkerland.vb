@@ -301,7 +301,7 @@ Public Class Lekkerland
 		Dim lineStartIndex As Integer
 
 		Dim lHit = FirstPage.SearchFirstWordItem("Auslieferndes", False, Forward)
-		lSenderAddressLines = lHit.PDFLine
+		lSenderAddressLines = lHit?.PDFLine
 		If lSenderAddressLines Is Nothing Then
 			Throw New ReadInvoiceFailedException(My.Resources.Lekkerland_NoSenderAddressLine)
 		End If
@@ -473,7 +473,7 @@ NextIteration:
 		' With a country prefix, the first 7 characters are the postcode: "D-12345 Town" gives
 		' "D-12345" and "Town". Without one, "12345 Town" gives "12345" and "Town". Shorter
 		' texts throw.
-		If addressItems(addressItems.Count - 1).Contains("-") Then
+		If addressItems(addressItems.Count - 1).Split(" "c)(0).Contains("-") Then
 			zip = addressItems(addressItems.Count - 1).Substring(0, 7).Trim
 			city = addressItems(addressItems.Count - 1).Substring(8).Trim
 		Else
@@ -606,6 +606,9 @@ NextIteration:
 
 		Dim adrSplitItems2 As Ixnovia.Formats.PDF.Reader.PDFLineItem
 		adrSplitItems2 = FirstPage.SearchFirstWordItem("Zahlungsbedingung", True, Forward)
+		If adrSplitItems2 Is Nothing Then
+			Throw New ReadInvoiceFailedException(String.Format(My.Resources.General_NoAddressItemsMessage, vbNewLine))
+		End If
 		_splitAddresses = adrSplitItems2.Left - 50
 	End Sub
 	''' <summary>
@@ -679,10 +682,12 @@ NextIteration:
 
 		For Each tableRow In positionsTable.Rows
 			Dim rowType As RowLineType = GetLineType(tableRow)
-			' The flag is cleared only when a follower row consumes it. Start rows in between
-			' leave it set.
+			' The flag is cleared when a follower row consumes it, or when a start row comes
+			' first.
 			If rowType = RowLineType.PositionFollower AndAlso _stopFollower Then
 				rowType = RowLineType.NotNeeded
+				_stopFollower = False
+			ElseIf rowType = RowLineType.PositionStart Then
 				_stopFollower = False
 			End If
 
@@ -710,7 +715,7 @@ NextIteration:
 					' For rows whose description contains "Prov", the unit price comes from
 					' Gesamtpreis instead of Einzelpreis.
 					If articleDescription.Contains("Prov") Then
-						unitPriceNet = grossAmount * _amountFactor
+						unitPriceNet = grossAmount
 					Else
 						unitPriceNet = CDec(tableRow.TableCells.Item("Einzelpreis").CellValue) * _amountFactor
 					End If
@@ -877,7 +882,10 @@ NextIteration:
 	End Function
 
 	Private Sub FindSumAmounts()
-		Dim pdfLine As Ixnovia.Formats.PDF.Reader.PDFLine = CurrentInvoicePDF.SearchFirstWordItem("EUR", False, Backward).PDFLine
+		Dim pdfLine As Ixnovia.Formats.PDF.Reader.PDFLine = CurrentInvoicePDF.SearchFirstWordItem("EUR", False, Backward)?.PDFLine
+		If pdfLine Is Nothing Then
+			Throw New ReadInvoiceFailedException(My.Resources.General_NoSumsMessage)
+		End If
 
 		' The sum line is the last line containing "EUR". It must have 4 to 6 items, with
 		' every item but the last numeric and the last exactly "EUR". The gross total is the
