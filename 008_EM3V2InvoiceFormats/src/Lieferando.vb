@@ -268,7 +268,7 @@ Public Class Lieferando
         If mySignatureParts Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.Resources.Lieferando_SenderAddressFormatNotExpectedMessage)
 
         'split sender address into several parts and set address parts 
-        If mySignatureParts.Count > 1 Then  'all signature parts in one line
+        If mySignatureParts.Count > 2 Then  'all signature parts in one line
             ' In a comma-separated signature, part 1 is the company and part 2 is "postcode city",
             ' split at its first space. At least three parts are therefore expected. Example:
             ' "12345 Sampletown" gives "12345" and "Sampletown".
