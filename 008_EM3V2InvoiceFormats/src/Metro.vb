@@ -369,7 +369,7 @@ Public Class Metro
                     If currentLineDeliveryDate > Nothing Then currentItemLine.DeliveryDate = currentLineDeliveryDate
 
                     Continue For
-                ElseIf (row.TableCells.Count >= 4 Or row.TableCells.Count <= 6) AndAlso Not row.TableCells.Item("Artikel") Is Nothing AndAlso Not row.TableCells.Item("Summe") Is Nothing AndAlso Not row.TableCells.Item("SteuerKz") Is Nothing AndAlso Not row.TableCells.Item("Rabatt") Is Nothing Then
+                ElseIf (row.TableCells.Count >= 4 AndAlso row.TableCells.Count <= 6) AndAlso Not row.TableCells.Item("Artikel") Is Nothing AndAlso Not row.TableCells.Item("Summe") Is Nothing AndAlso Not row.TableCells.Item("SteuerKz") Is Nothing AndAlso Not row.TableCells.Item("Rabatt") Is Nothing Then
                     If currentItemLine.PositionNo > 0 Then invoice.Items.Add(currentItemLine)
                     currentItemLine = New Base.InvoiceItem
 
