@@ -639,7 +639,7 @@ Public Class MeyerQS
             ' Postfach, because that line belongs to the postal address.
             dataComponentLineItems = CurrentInvoicePDF.Pages(0).GetNextPDFLineItemsBelow(nameStartLineItem.Text, Ixnovia.Formats.PDF.Reader.PDFReader.GetNextPDFLineItemsBelowSearchOption.UseAll, True, lineIndex + 3, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
             'No error need to be handled; this line is optional
-            If Not dataComponentLineItems Is Nothing AndAlso dataComponentLineItems(0).Text.ToLower <> "postfach" Then
+            If Not dataComponentLineItems Is Nothing AndAlso dataComponentLineItems.Count > 0 AndAlso dataComponentLineItems(0).Text.ToLower <> "postfach" Then
                 additional_dataComponentLineItems = CurrentInvoicePDF.Pages(0).Lines(dataComponentLineItems.Last.PDFLine.Index).GetNextPDFLineItemsRight(dataComponentLineItems.Last.Text, 0.01, 0.01, True, Ixnovia.Formats.PDF.Reader.PDFReader.SearchDirection.Down)
                 If Not additional_dataComponentLineItems Is Nothing AndAlso additional_dataComponentLineItems.Count > 0 Then
                     dataComponentLineItems.AddRange(additional_dataComponentLineItems)
