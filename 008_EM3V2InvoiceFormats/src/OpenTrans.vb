@@ -42,6 +42,7 @@ Public Class OpenTrans
         ' or entities while it is deserialized.
         readerSettings.DtdProcessing = DtdProcessing.Ignore
         readerSettings.XmlResolver = Nothing
+        readerSettings.CloseInput = True
         Using invoiceReader As XmlReader = XmlReader.Create(eReader, readerSettings)
             _xmlObject = DirectCast(_serializer.Deserialize(invoiceReader), OpenTransXml.INVOICE)
         End Using
