@@ -70,8 +70,9 @@ Public MustInherit Class PdfParser2
 
     Private Function ConvertInvoice(fullFileName As String, parsedPDF As PDF.Reader.PDF) As ConversionResult Implements IPdfParser.ConvertInvoice
 
-        ' InvoiceData must be set here, because the configuration is read from it before the
-        ' Nothing check below. ToDictionary throws if two configuration rows share a key.
+        ' Without InvoiceData there is no configuration to read, so the result is empty.
+        ' ToDictionary throws if two configuration rows share a key.
+        If Me.InvoiceData Is Nothing Then Return ConversionResult.Empty
         Dim config = (From x In Me.InvoiceData.tabConfiguration Select Key = x.Key, Value = x.Value).ToDictionary(Function(x) x.Key, Function(y) y.Value)
 
         Dim invoice As Invoice = ConvertParsedPdf(parsedPDF, config)
