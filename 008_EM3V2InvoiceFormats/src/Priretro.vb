@@ -151,6 +151,8 @@ Public Class Priretro
         ' IsInvoice yet are never converted here.
         Dim fullPDFFiles As List(Of String) = Directory.GetFiles(_zipFileDirectory, "REC*.pdf").ToList
 
+        Try
+
         If fullPDFFiles IsNot Nothing AndAlso fullPDFFiles.Count > 0 Then
 
             For Each currentPDF As String In fullPDFFiles
@@ -167,9 +169,13 @@ Public Class Priretro
 
         End If
 
-        ' Removes the extracted files after all invoices are converted. Every later Get call needs
+        Finally
+
+        ' Removes the extracted files once conversion ends, also when it fails. Every later Get call needs
         ' them, so nothing may read them past this point.
         Directory.Delete(currentZipDirectory, True)
+
+        End Try
 
         Return versionResult
 
@@ -835,11 +841,11 @@ Public Class Priretro
 
     Private Function AdjustDecimal(ByVal noToAdjust As String, ByVal decimalPlaces As Integer) As Decimal
 
-        ' Inserts a comma before the last decimalPlaces digits and parses with CDec, which uses
-        ' the current culture, so this only yields the intended value where the comma is the
-        ' decimal separator. For example, "12345" with 2 places becomes "123,45", which is 123.45.
+        ' Inserts a period before the last decimalPlaces digits and parses with the invariant
+        ' culture, so the result does not depend on the current culture. For example, "12345"
+        ' with 2 places becomes "123.45", which is 123.45.
         ' An input shorter than decimalPlaces throws.
-        Return CDec(noToAdjust.Substring(0, noToAdjust.Length - decimalPlaces) & "," & noToAdjust.Substring(noToAdjust.Length - decimalPlaces))
+        Return Decimal.Parse(noToAdjust.Substring(0, noToAdjust.Length - decimalPlaces) & "." & noToAdjust.Substring(noToAdjust.Length - decimalPlaces), Globalization.CultureInfo.InvariantCulture)
 
     End Function
 #End Region
