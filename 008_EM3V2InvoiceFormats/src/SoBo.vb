@@ -232,6 +232,7 @@ Public Class SoBo
         retval = New HeadInformation(billingAdresses, invoiceDate, currency, _voucherType)
         Dim paymentCondition = ""
         Dim paymentConditionItem = CurrentInvoicePDF.SearchFirstWordItem("Zahlungsbedingungen", False, Forward)
+        If paymentConditionItem Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceItemsTableStructureWrongMessage)
         Dim paymentConditionLine = paymentConditionItem.PDFLine.PDFPage.Lines(paymentConditionItem.PDFLine.Index)
         ' Everything to the right of the label on the same line becomes the payment condition.
         ' Each item gets a trailing space, so the result ends with one.
@@ -352,10 +353,9 @@ Public Class SoBo
         For Each line As ixnovia.Formats.PDF.Reader.PDFLine In adressLines
             Dim currentAdressField As String = ""
             For Each item As ixnovia.Formats.PDF.Reader.PDFLineItem In line.Items
-                ' Only items ending at or left of the split x are kept. Contains is
-                ' case-sensitive, so any item containing uppercase "AN" anywhere is dropped,
-                ' not just the word itself.
-                If item.RightBound <= _splitAdressValue AndAlso Not item.Text.Contains("LIEF.") AndAlso Not item.Text.Contains("AN") AndAlso Not item.Text.Contains(":") Then
+                ' Only items ending at or left of the split x are kept. An item that is
+                ' exactly the word "AN" is dropped.
+                If item.RightBound <= _splitAdressValue AndAlso Not item.Text.Contains("LIEF.") AndAlso item.Text.Trim() <> "AN" AndAlso Not item.Text.Contains(":") Then
                     currentAdressField &= item.Text & " "
                 End If
             Next
@@ -407,6 +407,7 @@ Public Class SoBo
                     Dim nextPositionItem As ixnovia.Formats.PDF.Reader.PDFLineItem = FirstPage.SearchFirstWordItem("Lief.", False, Forward)
                     If nextPositionItem Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.General_AdressIncompleteMessage)
 
+                    adressOrt = ""
                     For Each lineItem As ixnovia.Formats.PDF.Reader.PDFLineItem In nextPositionLineItems
                         If lineItem.RightBound < nextPositionItem.LeftBound Then
                             adressOrt += lineItem.Text
@@ -599,9 +600,9 @@ Public Class SoBo
                     recentParserInvoiceItem = New ParserInvoiceItem(ndx, _taxRatePercent, amount, netValueTotal, vatLiableTotal)
                     Dim articleNumber As New ArticleNumber(ArticleNumberTypeEnum.Lieferanten_Nr)
 
-                    ' The article number is set only for rows with more than 4 cells.
+                    ' The article number is set only for rows with an Art.-Nr. cell.
                     ' Otherwise the ArticleNumber is still added, without a number.
-                    If tableRow.TableCells.Count > 4 Then articleNumber.ArticleNo = tableRow.TableCells.Item("Art.-Nr.").CellValue
+                    If tableRow.TableCells.Item("Art.-Nr.") IsNot Nothing Then articleNumber.ArticleNo = tableRow.TableCells.Item("Art.-Nr.").CellValue
 
                     recentParserInvoiceItem.Quantity = CDec(tableRow.TableCells.Item("Menge").CellValue)
                     recentParserInvoiceItem.UnitPriceNet = Decimal.Zero
