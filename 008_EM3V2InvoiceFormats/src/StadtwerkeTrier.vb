@@ -111,7 +111,7 @@ Public Class StadtwerkeTrier
 
         Try
             pdfLineItems = parsedPDF.Pages(0).GetNextPDFLineItemsRight("Datum:")
-            invoice.Date = DateTime.Parse(pdfLineItems.First.Text)
+            invoice.Date = DateTime.Parse(pdfLineItems.First.Text, _numberCulture)
         Catch ex As Exception
             Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceDateNotFoundMessage)
         End Try
@@ -139,8 +139,8 @@ Public Class StadtwerkeTrier
         Try
             ' For "Abrechnung für den Zeitraum <von> bis <bis>", items 0 to 3 are the fixed
             ' words and item 5 sits between the two dates.
-            invoice.PerformancePeriodFrom = DateTime.Parse(word.Items(4).Text)
-            invoice.PerformancePeriodTo = DateTime.Parse(word.Items(6).Text)
+            invoice.PerformancePeriodFrom = DateTime.Parse(word.Items(4).Text, _numberCulture)
+            invoice.PerformancePeriodTo = DateTime.Parse(word.Items(6).Text, _numberCulture)
             ' "d" formats with the current culture's short date pattern.
             invoice.PerformancePeriod = invoice.PerformancePeriodFrom.ToString("d") & " - " & invoice.PerformancePeriodTo.ToString("d")
         Catch ex As Exception
@@ -157,7 +157,7 @@ Public Class StadtwerkeTrier
             End If
             ' The amount is the line's next-to-last item.
             Dim item As PDFLineItem = word.Items(word.Items.Count - 2)
-            invoice.TotalAmount = CDec(item.Text)
+            invoice.TotalAmount = Convert.ToDecimal(item.Text, _numberCulture)
         Catch ex As Exception
             Throw New ReadInvoiceFailedException(My.Resources.General_GrossAmountNotFoundMessage)
         End Try
@@ -296,6 +296,8 @@ Public Class StadtwerkeTrier
                 ' position off the invoice.
                 If item.TotalPriceNet = 0 Then
                     item.PositionNo = 0
+                Else
+                    item.PositionNo = index
                 End If
             Else
                 Throw New ReadInvoiceFailedException(My.Resources.General_LineTypeUnknownMessage & vbNewLine & " " & row.ToString)
