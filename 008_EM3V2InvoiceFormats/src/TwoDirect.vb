@@ -542,6 +542,9 @@ Public Class TwoDirect
         ' The address block is located relative to the voucher title item, so this needs
         ' _voucherItem, which GetVoucherType sets. Init therefore calls GetVoucherType before this
         ' method.
+        If _voucherItem Is Nothing Then
+            Throw New ReadInvoiceFailedException(My.Resources.TwoDirect_VoucherTypeWrongMessage)
+        End If
         Dim voucherTypeLine = _voucherItem.PDFLine.Index - 1
         ' Items further right than the title's right edge plus three title widths are treated as
         ' not part of the recipient block.
