@@ -259,6 +259,8 @@ Public Class VRPayment
             Case 9
                 senderCompanyID = senderAddressLines(6).Text
                 senderStoreNo = senderAddressLines(7).Text.Replace("#", "").Replace(":", "").Replace("end_infoz", "")
+            Case Else
+                Throw New ReadInvoiceFailedException(My.Resources.VRPayment_SenderAddressFormatChangedMessage & senderAddressLines.Count)
         End Select
 
         Try
@@ -503,10 +505,10 @@ Public Class VRPayment
             End If
 
 
-            ' A starter row changes NewStore, so this branch only switches groups and that row
+            ' A starter row always enters this branch, so it only switches groups and that row
             ' never becomes an item. Items of the previous group are kept only when a group
             ' was open; every group starts with a fresh TerminalItems list.
-            If CurrentStore <> NewStore Then
+            If CurrentStore <> NewStore OrElse (tableRow.TableCells.Count = 3 AndAlso tableRow.TableCells(0).CellValue = "TerminalID") Then
 
                 If CurrentStore <> "" Then
                     'So this is a new Group with a new Store starting. So, first, I store the items of the last group to the InvoiceItems collection
@@ -783,7 +785,8 @@ Public Class VRPayment
             End If
         Next
 
-        ' Three to five lines are accepted, counted before a leading "Firma" line is removed.
+        ' Three to five lines are accepted, counted before a leading "Firma" line is removed;
+        ' at least three must remain after it.
         If addressAsLists.Count < 3 Or addressAsLists.Count > 5 Then
             Throw New ReadInvoiceFailedException(My.Resources.VRPayment_InvoiceAddressNotEnoughItemsMessage)
         End If
@@ -791,6 +794,9 @@ Public Class VRPayment
         ' A first line holding only "Firma" is dropped, so name1 comes from the next line.
         If addressAsLists(0)(0) = "Firma" And addressAsLists(0).Count = 1 Then
             addressAsLists.RemoveAt(0)
+            If addressAsLists.Count < 3 Then
+                Throw New ReadInvoiceFailedException(My.Resources.VRPayment_InvoiceAddressNotEnoughItemsMessage)
+            End If
         End If
 
         Dim name1 As String = ""
