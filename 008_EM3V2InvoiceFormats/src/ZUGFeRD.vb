@@ -273,8 +273,8 @@ Public Class ZUGFeRD
 
         'Leistungszeitraum setzen
         'd.h. das max- und Min-Datum aller Lieferscheindaten oder falls nicht vorhaden den Rechnungsdatum eintragen
-        Dim MinVoucherDate As Date = "31.12.2500"
-        Dim MaxVoucherDate As Date = "1.1.1990"
+        Dim MinVoucherDate As Date = New Date(2500, 12, 31)
+        Dim MaxVoucherDate As Date = New Date(1990, 1, 1)
 
         'iterate through all records in the list
         If _zugferdObject.SpecifiedSupplyChainTradeTransaction.ApplicableSupplyChainTradeDelivery.ActualDeliverySupplyChainEvent IsNot Nothing AndAlso
@@ -300,7 +300,7 @@ Public Class ZUGFeRD
                 End Try
             Next
 
-            If MinVoucherDate <> "31.12.2500" AndAlso MaxVoucherDate <> "1.1.1990" Then
+            If MinVoucherDate <> New Date(2500, 12, 31) AndAlso MaxVoucherDate <> New Date(1990, 1, 1) Then
                 Dim CurrentDeliveryNotePerformancePeriod As New PerformancePeriod(MinVoucherDate, MaxVoucherDate)
                 Result.Add(CurrentDeliveryNotePerformancePeriod)
             End If
@@ -520,7 +520,10 @@ Public Class ZUGFeRD
                         TelephoneNo = DefinedTradeContact(0).TelephoneUniversalCommunication(0).CompleteNumber.Value
                     End If
                     'URIID.Value = E-Mail
-                    Email = DefinedTradeContact(0).EmailURIUniversalCommunication.URIID.Value
+                    If Not DefinedTradeContact(0).EmailURIUniversalCommunication Is Nothing AndAlso
+                        Not DefinedTradeContact(0).EmailURIUniversalCommunication.URIID Is Nothing Then
+                        Email = DefinedTradeContact(0).EmailURIUniversalCommunication.URIID.Value
+                    End If
                 End If
 
                 Dim SupplierTaxNumber As String = ""
@@ -654,7 +657,7 @@ Public Class ZUGFeRD
             For Each CurrentLogisticsServiceCharge As LogisticsServiceChargeType In _zugferdObject.SpecifiedSupplyChainTradeTransaction.ApplicableSupplyChainTradeSettlement.SpecifiedLogisticsServiceCharge
 
                 'check for freight cost only if tax rate fits
-                If CurrentLogisticsServiceCharge.AppliedTradeTax(0).ApplicablePercent Is Nothing Then
+                If CurrentLogisticsServiceCharge.AppliedTradeTax Is Nothing OrElse CurrentLogisticsServiceCharge.AppliedTradeTax.Count = 0 OrElse CurrentLogisticsServiceCharge.AppliedTradeTax(0).ApplicablePercent Is Nothing Then
                     Dim Name As String = ""
                     Dim TaxRate As Decimal
                     Dim ChangeAmount As Decimal
@@ -697,13 +700,12 @@ Public Class ZUGFeRD
 
         'same for AllowanceCharge
         If _zugferdObject.SpecifiedSupplyChainTradeTransaction.ApplicableSupplyChainTradeSettlement.SpecifiedTradeAllowanceCharge IsNot Nothing AndAlso
-            _zugferdObject.SpecifiedSupplyChainTradeTransaction.ApplicableSupplyChainTradeSettlement.SpecifiedTradeAllowanceCharge.Count > 0 AndAlso
-            Result Is Nothing Then
+            _zugferdObject.SpecifiedSupplyChainTradeTransaction.ApplicableSupplyChainTradeSettlement.SpecifiedTradeAllowanceCharge.Count > 0 Then
 
-            ' This block runs only while Result is still Nothing. Any logistics service charge
-            ' list in the header keeps allowance charges out entirely, even when all its entries
-            ' carry a percent and add nothing above.
-            Result = New List(Of ParserAmountChangingItem)
+            ' Allowance charges are appended to any freight entries collected above.
+            If Result Is Nothing Then
+                Result = New List(Of ParserAmountChangingItem)
+            End If
 
             For Each ItemType As TradeAllowanceChargeType In _zugferdObject.SpecifiedSupplyChainTradeTransaction.ApplicableSupplyChainTradeSettlement.SpecifiedTradeAllowanceCharge
                 Dim AmountChangingType As EM3Invoice.InvoiceAmountChangingItemTypes = 0
@@ -983,7 +985,8 @@ Public Class ZUGFeRD
                         _iSumItems.Add(CurrentParserInvoiceItem)
                     End If
 
-                Catch
+                Catch ex As Exception
+                    Throw
                 End Try
 
             Next
@@ -1031,7 +1034,7 @@ Public Class ZUGFeRD
                 Dim CurrentParserInvoiceItem As ParserInvoiceItem
 
                 'check for freight cost only if tax rate fits
-                If CurrentLogisticsServiceCharge.AppliedTradeTax(0).ApplicablePercent IsNot Nothing Then
+                If CurrentLogisticsServiceCharge.AppliedTradeTax IsNot Nothing AndAlso CurrentLogisticsServiceCharge.AppliedTradeTax.Count > 0 AndAlso CurrentLogisticsServiceCharge.AppliedTradeTax(0).ApplicablePercent IsNot Nothing Then
 
                     If CurrentLogisticsServiceCharge.Description IsNot Nothing AndAlso CurrentLogisticsServiceCharge.Description.Count > 0 Then
                         'each item in Freight cost contains a discount name
@@ -1131,7 +1134,10 @@ Public Class ZUGFeRD
                             TelephoneNo = DefinedTradeContact(0).TelephoneUniversalCommunication(0).CompleteNumber.Value
                         End If
                         'URIID.Value = E-Mail
-                        Email = DefinedTradeContact(0).EmailURIUniversalCommunication.URIID.Value
+                        If Not DefinedTradeContact(0).EmailURIUniversalCommunication Is Nothing AndAlso
+                            Not DefinedTradeContact(0).EmailURIUniversalCommunication.URIID Is Nothing Then
+                            Email = DefinedTradeContact(0).EmailURIUniversalCommunication.URIID.Value
+                        End If
                     End If
 
                     Dim SupplierTaxNumber As String = ""
