@@ -126,8 +126,8 @@ Public Class ZUGFeRD2
                                                        _nsRam + "BuyerTradeParty", _nsRam + "ID")
             End If
             If Not String.IsNullOrEmpty(storeNo) AndAlso IsNumeric(storeNo) Then
-                ' Numeric values are normalised through Integer, so "0042" becomes "42".
-                storeNo = CType(storeNo, Integer).ToString
+                ' Numeric values are normalised through Long, so "0042" becomes "42".
+                storeNo = CType(storeNo, Long).ToString
             End If
 
             invoice.StoreNo = storeNo
@@ -278,8 +278,8 @@ Public Class ZUGFeRD2
 
 
     Private Sub ConvertPerformancePeriod(invoice As Invoice, doc As XElement)
-        Dim minDeliveryDate = invoice.Items.Select(Function(i) i.DeliveryDate).Min()
-        Dim maxDeliveryDate = invoice.Items.Select(Function(i) i.DeliveryDate).Max()
+        Dim minDeliveryDate = invoice.Items.Select(Function(i) i.DeliveryDate).DefaultIfEmpty().Min()
+        Dim maxDeliveryDate = invoice.Items.Select(Function(i) i.DeliveryDate).DefaultIfEmpty().Max()
 
         ' If even one item lacks a delivery date, the minimum is Date.MinValue, and the header
         ' period or the invoice date is used instead of the item dates.
