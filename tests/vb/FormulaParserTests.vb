@@ -38,6 +38,20 @@ Public Class FormulaParserTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub MandateRule_OverThePositionsEan_MatchesOnlyThatPosition()
+        Dim ds As New Ixnovia.Application.EM3.DataSession()
+        Dim row = ds.tabMandateBookingRules.AddtabMandateBookingRulesRow("Leergut", 3400, 9, "", "Metro", "", False, 7, 1, 2024,
+                                                                         0, Date.Today, "", 1, "", False, False, 0, True, "", "3400")
+        ds.tabMandateBookingSubRules.AddtabMandateBookingSubRulesRow(row, "EAN", 1, "Kein", "Keine", "=", "4001234567890", "Keine", "positionsebene.ean")
+
+        Dim rule = DirectCast(Ixnovia.Application.EM3.SessionDatasetConverter.ReadBookingRule(ds, row.WholeRuleID).Single(), Ixnovia.Application.EM3.PositionRule)
+
+        Dim invoice = MakeInvoice("METRO Cash & Carry", 119D)
+        Xunit.Assert.True(rule.Test(invoice, New Global.EM3.V2.Base.InvoiceItem With {.EAN = 4001234567890L}))
+        Xunit.Assert.False(rule.Test(invoice, New Global.EM3.V2.Base.InvoiceItem With {.EAN = 4001234567891L}))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub Arithmetic_PrecedenceBracketsAndDecimalComma()
         Dim context As New Ixnovia.Application.EM3.EvaluationContext With {.Kontierposten_Netto = 100D, .Kontierposten_Steuerbetrag = 19D}
 
