@@ -381,7 +381,9 @@ Partial Public Class InitialHygiene
     Private Function GetTaxRate() As Decimal
 
         Dim taxRate As Decimal = Nothing
-        Dim VatSumLine As PDFLine = LastPage.SearchFirstWordItem("MwSt:", False, Backward).PDFLine
+        Dim vatWord As PDFLineItem = LastPage.SearchFirstWordItem("MwSt:", False, Backward)
+        If vatWord Is Nothing Then Throw New ConvertInvoiceFailedException(My.Resources.General_VatIdNotFoundMessage & "MwSt:")
+        Dim VatSumLine As PDFLine = vatWord.PDFLine
         For Each LineItem As PDFLineItem In VatSumLine.Items
             If LineItem.Text.Contains("%") Then
                 Dim taxString As String = LineItem.Text.Replace("%", "").Trim
@@ -514,7 +516,7 @@ Partial Public Class InitialHygiene
                     ' onto every following position until another store line appears.
                     storeNoString = GetStoreNo(line)
                     If Not storeNoString = "" Then
-                        costCenter &= " / Store-Nr: " & storeNoString
+                        costCenter = costCenter.Split(New String() {" / Store-Nr: "}, StringSplitOptions.None)(0) & " / Store-Nr: " & storeNoString
                     End If
                 Case CostCenterPositionLineType.tableHeader
 
@@ -538,6 +540,10 @@ Partial Public Class InitialHygiene
             End Select
             previousLineType = actualLineType
         Next
+        If Not currentPositionItem Is Nothing Then
+            allItems.Add(currentPositionItem)
+            currentPositionItem = Nothing
+        End If
 
         resultObject.InvoiceItems = allItems
         ' DeliveryAdresses is always an empty list here.
@@ -784,7 +790,7 @@ Partial Public Class InitialHygiene
             If (searchedgrossAmount Is Nothing) OrElse searchedgrossAmount.Count = 0 Then searchValid = False
             If searchValid Then
                 voucherAmountString = searchedgrossAmount(0).Text.Trim
-                If searchedgrossAmount(1).Text.Trim = "€" Then
+                If searchedgrossAmount.Count > 1 AndAlso searchedgrossAmount(1).Text.Trim = "€" Then
                     _voucherCurrency = CurrencyEnum.EuroCent
                 End If
                 Try
