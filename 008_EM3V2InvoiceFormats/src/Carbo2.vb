@@ -195,8 +195,8 @@ Public Class Carbo2
         Dim currency As CurrencyEnum = CurrencyEnum.None
 
         Dim tmpList As List(Of PDFLineItem) = Nothing
-        ' Each fallback label is tried only when the previous lookup throws. An empty list from
-        ' "RE-Nr." is used as it is and yields an empty invoice number.
+        ' Each fallback label is tried only when the previous lookup throws. A missing or empty
+        ' result of any lookup fails the read.
         Try
             tmpList = FirstPage.GetNextPDFLineItemsRight("RE-Nr.")
         Catch
@@ -212,10 +212,10 @@ Public Class Carbo2
                     End If
                 End If
             End Try
-            If tmpList Is Nothing OrElse tmpList.Count = 0 Then
-                Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceNoNotFoundMessage)
-            End If
         End Try
+        If tmpList Is Nothing OrElse tmpList.Count = 0 Then
+            Throw New ReadInvoiceFailedException(My.Resources.General_InvoiceNoNotFoundMessage)
+        End If
 
         ' Items after the label, up to one containing "Best.Nr.", form the number. Colons are
         ' dropped and each part is followed by a space, so the result keeps a trailing space.
