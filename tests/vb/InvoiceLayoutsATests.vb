@@ -394,6 +394,68 @@ Public Class InvoiceLayoutsATests
     End Sub
 
     <Xunit.Fact>
+    Public Sub AirLiquide_DiscountRow_KeepsThePositionBeforeIt()
+        Dim pdf = WriteGermanPdf("airliquide-discount.pdf", {
+            Line(30, 30, "Rechnung"), Line(80, 30, ":"), Line(90, 30, "4712"), Line(150, 30, "Datum"), Line(190, 30, ":"), Line(200, 30, "15.03.2024"),
+            Line(30, 44, "Währung"), Line(80, 44, ":"), Line(90, 44, "EUR"),
+            Line(30, 58, "Auftraggeber"), Line(330, 58, "AIR LIQUIDE Deutschland GmbH"),
+            Line(30, 72, "AIR LIQUIDE Deutschland GmbH Postfach 1 40001 Duesseldorf"), Line(330, 72, "Hans-Guenther-Sohl-Str. 5"),
+            Line(30, 86, "Muster Restaurant GmbH"), Line(330, 86, "40235 Duesseldorf"),
+            Line(30, 100, "Hauptstrasse 7"), Line(330, 100, "betreut durch Frau Muster"),
+            Line(30, 114, "30159 Hannover"),
+            Line(30, 128, "_____________________"),
+            Line(30, 150, "AIR LIQUIDE Deutschland GmbH"), Line(330, 150, "USt-ID-Nr"), Line(390, 150, "DE123456789"),
+            Line(30, 170, "Warenempfänger Nr. 4711 Muster Restaurant Store Nr.: 1234"),
+            Line(30, 184, "Hauptstrasse 7 - 30159 Hannover"),
+            Line(20, 210, "Bezeichnung Verrechnungsart Menge Preis Netto Preis Netto MwSt Indizes"),
+            Line(20, 224, "Material wert Preis*"),
+            Line(20, 240, "Sauerstoff 10 l"),
+            Line(20, 254, "100200"), Line(130, 254, "Miete"), Line(220, 254, "2"), Line(275, 254, "ST"), Line(315, 254, "5,00"), Line(485, 254, "10,00"), Line(530, 254, "1"),
+            Line(20, 268, "100200"), Line(130, 268, "Rabatt"), Line(220, 268, "2"), Line(275, 268, "ST"), Line(315, 268, "5,00"), Line(360, 268, "1,00"), Line(410, 268, "4,00"), Line(530, 268, "1"),
+            Line(195, 290, "MwSt % Nettobetrag MwSt Betrag Gesamtsumme"),
+            Line(195, 304, "1"), Line(235, 304, "19,00"), Line(300, 304, "10,00"), Line(390, 304, "1,90"), Line(480, 304, "11,90"),
+            Line(235, 318, "Summe"), Line(300, 318, "10,00"), Line(390, 318, "1,90"), Line(480, 318, "11,90"),
+            Line(30, 340, "Zahlungsbedingungen : 30 Tage netto"),
+            Line(30, 354, "Regulierer"), Line(100, 354, "Muster Restaurant GmbH"),
+            Line(30, 390, "Zeitraum"),
+            Line(30, 404, "vom 01.03.2024 bis 14.03.2024"),
+            Line(30, 780, "AIR LIQUIDE Deutschland GmbH www.airliquide.de Bankverbindung Musterbank IBAN DE02100100100006820101"),
+            Line(30, 794, "Firmensitz: Duesseldorf"),
+            Line(30, 808, "USt-ID-Nr. DE 123 456 789")})
+
+        Dim data = Import(pdf, "AirLiquide")
+
+        Xunit.Assert.Equal({10D, 0D}, data.tabInvoiceItems.Select(Function(i) i.TotalPriceNet).ToArray())
+        Xunit.Assert.Equal(11.9D, data.tabZUSA.Single().TotalInvoiceAmount)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Burgerware_CityOfTwoWordsAndFractionalQuantity_AreReadWhole()
+        Dim pdf = PdfTestHelper.WritePdf("burgerware-bad.pdf", {
+            Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - 61348 Bad Homburg"),
+            Line(30, 60, "Muster Restaurant GmbH"),
+            Line(30, 74, "Hauptstrasse 7"),
+            Line(30, 88, "30159 Hannover"),
+            Line(30, 102, "Store #1234"),
+            Line(30, 130, "Rechnung"), Line(300, 130, "RG-Nr."), Line(360, 130, "RE-4712"),
+            Line(360, 144, "15.03.2024"),
+            Line(80, 170, "#"), Line(110, 170, "Position"), Line(370, 170, "Menge"), Line(410, 170, "Einheit"), Line(488, 170, "Preis"),
+            Line(80, 184, "1"), Line(110, 184, "Servietten"), Line(370, 184, "1,5"), Line(410, 184, "Karton"), Line(486, 184, "100,00"),
+            Line(370, 220, "Summe"), Line(486, 220, "100,00"),
+            Line(370, 234, "zzgl. 19% USt."), Line(486, 234, "19,00"),
+            Line(370, 248, "Gesamtbetrag"), Line(486, 248, "119,00"), Line(530, 248, "EUR"),
+            Line(370, 262, "Endbetrag:"), Line(486, 262, "119,00"),
+            Line(30, 290, "USt.-IdNr.:"), Line(100, 290, "DE123456789")})
+
+        Dim data = Import(pdf, "Burgerware")
+
+        Xunit.Assert.Equal(1.5D, data.tabInvoiceItems.Single().Quantity)
+        Dim sender = data.tabAddresses.First(Function(a) a.AddressName = "BURGERWARE GmbH")
+        Xunit.Assert.Equal("61348", sender.PostalCode)
+        Xunit.Assert.Equal("Bad Homburg", sender.City)
+    End Sub
+
+    <Xunit.Fact>
     Public Sub Burgerware_InvoiceIsImported()
         Dim pdf = PdfTestHelper.WritePdf("burgerware.pdf", {
             Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - 12345 Musterstadt"),
