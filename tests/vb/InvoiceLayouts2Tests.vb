@@ -172,6 +172,36 @@ Public Class InvoiceLayouts2Tests
     End Sub
 
     <Xunit.Fact>
+    Public Sub FirstData_FeePositionsInTwoRowsEach_AreAllKept()
+        Dim data = Import("FirstData", "", "firstdata-fees.pdf",
+            {L(60, 40, "Rechnung"),
+             L(60, 55, "First Data GmbH"),
+             L(60, 67, "Marienbader Platz 1"),
+             L(60, 79, "61348 Bad Homburg v. d. Höhe"),
+             L(350, 100, "RECHNUNG-Nr.: FD-4712"),
+             L(350, 112, "Rechnungsdatum 15.03.2024"),
+             L(350, 124, "Kontotext: Filiale 0815"),
+             L(60, 175, "Burger Store GmbH"),
+             L(60, 187, "Hauptstr. 5"),
+             L(60, 199, "54321 Beispielstadt"),
+             L(63, 300, "Artikel-Nr. Artikelbezeichnung Abw.Abr. Anzahl Einzelpreis Summe"),
+             L(65, 315, "100123"), L(140, 315, "Terminalmiete"), L(330, 315, "2"), L(390, 315, "25,00"), L(480, 315, "50,00"),
+             L(63, 340, "girocard-Entgelte* Anzahl Händlerumsatz"),
+             L(63, 355, "girocard Entgelt"),
+             L(280, 367, "10"), L(390, 367, "0,50"), L(480, 367, "5,00"),
+             L(63, 379, "girocard Servicegebühr"),
+             L(280, 391, "10"), L(390, 391, "0,30"), L(480, 391, "3,00"),
+             L(63, 420, "Nettobetrag MwSt.-pflichtig 58,00"),
+             L(63, 432, "MwSt. 19 % 11,02"),
+             L(63, 444, "Gesamtbetrag 69,02"),
+             L(63, 780, "Umsatzsteuer-ID: DE123456789"),
+             L(63, 792, "IBAN: DE12 3456 7890 1234 5678 90")})
+
+        Xunit.Assert.Equal({"Terminalmiete", "girocard Entgelt", "girocard Servicegebühr"}, data.tabInvoiceItems.Select(Function(i) i.ArticleDescription).ToArray())
+        Xunit.Assert.Equal({50D, 5D, 3D}, data.tabInvoiceItems.Select(Function(i) i.TotalPriceNet).ToArray())
+    End Sub
+
+    <Xunit.Fact>
     Public Sub Fressnapf_InvoiceIsImported()
         Dim data = Import("Fressnapf", "", "fressnapf.pdf",
             {L(42, 40, "Rechnung"),
