@@ -370,10 +370,10 @@ Public Class SoBo
         If type = AddressTypeEnum.Rechnungsadresse Then
             If addressFields.Count < 3 Then Throw New ReadInvoiceFailedException(My.Resources.General_AdressIncompleteMessage)
 
-            ' With a hyphen, characters 0 to 6 are the postal code, character 7 is skipped and
-            ' the rest is the city. Without one, the first 5 characters are the postal code.
-            ' Substring throws if the field is shorter than 8 or 5 characters.
-            If addressFields(addressFields.Count - 1).Contains("-") Then
+            ' With a hyphen in the first word, characters 0 to 6 are the postal code, character
+            ' 7 is skipped and the rest is the city. Without one, the first 5 characters are the
+            ' postal code. Substring throws if the field is shorter than 8 or 5 characters.
+            If addressFields(addressFields.Count - 1).Split(" "c)(0).Contains("-") Then
                 adressPlz = addressFields(addressFields.Count - 1).Substring(0, 7).Trim()
                 adressOrt = addressFields(addressFields.Count - 1).Substring(8).Trim()
             Else
