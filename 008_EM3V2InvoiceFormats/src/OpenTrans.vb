@@ -133,23 +133,24 @@ Public Class OpenTrans
 
         _zipFileDirectory = zipDirectory
 
-        Dim xmlInvoiceList As List(Of String) = System.IO.Directory.GetFiles(_zipFileDirectory, "Inv*.xml").ToList()
-        If Not xmlInvoiceList Is Nothing AndAlso xmlInvoiceList.Count > 0 Then
-            For Each xmlInvoiceItem As String In xmlInvoiceList
+        Try
+            Dim xmlInvoiceList As List(Of String) = System.IO.Directory.GetFiles(_zipFileDirectory, "Inv*.xml").ToList()
+            If Not xmlInvoiceList Is Nothing AndAlso xmlInvoiceList.Count > 0 Then
+                For Each xmlInvoiceItem As String In xmlInvoiceList
 
-                _xMLFileName = xmlInvoiceItem
-                ' Init replaces _xmlObject, so every Get method after this reads the current
-                ' file only. Each Inv*.xml file gives one result, in the order GetFiles
-                ' returns them.
-                Init(_xMLFileName)
-                res.Add(ConvertCurrentInvoice())
+                    _xMLFileName = xmlInvoiceItem
+                    ' Init replaces _xmlObject, so every Get method after this reads the current
+                    ' file only. Each Inv*.xml file gives one result, in the order GetFiles
+                    ' returns them.
+                    Init(_xMLFileName)
+                    res.Add(ConvertCurrentInvoice())
 
-            Next
-        End If
-
-        ' This is reached only when no invoice threw. Otherwise the folder stays until the
-        ' next run over the same archive deletes it above.
-        System.IO.Directory.Delete(zipDirectory, True)
+                Next
+            End If
+        Finally
+            ' The extracted folder is removed also when an invoice threw.
+            System.IO.Directory.Delete(zipDirectory, True)
+        End Try
         Return res
     End Function
 
