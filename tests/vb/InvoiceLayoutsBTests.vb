@@ -137,26 +137,35 @@ Public Class InvoiceLayoutsBTests
 
     ''' <summary>A Lekkerland voucher under the given title. The VAT column lies right of x 607, so the page is wider than A4.</summary>
     Private Shared Function ImportLekkerland(title As String) As EM3.V2.Base.InvoiceDataSet
-        Return Import("Lekkerland", WritePdf("lekkerland.pdf", 700, 9, False,
+        Return ImportLekkerland(title, "65432 Musterdorf", {"50,00", "9,50", "59,50"},
+            L(15, 215, "1"), L(65, 215, "10"), L(92, 215, "KRT"), L(238, 215, "12345"), L(280, 215, "Cola Zero"),
+            L(505, 215, "5,000"), L(552, 215, "50,00"), L(610, 215, "19"))
+    End Function
+
+    ''' <summary>A Lekkerland voucher with the given delivery postcode and town, sums (net, VAT, gross) and position rows
+    ''' (between y 215 and 250).</summary>
+    Private Shared Function ImportLekkerland(title As String, deliveryTown As String, sums As String(), ParamArray positions As PdfTestHelper.TextLine()) As EM3.V2.Base.InvoiceDataSet
+        Dim lines As New List(Of PdfTestHelper.TextLine) From {
             L(40, 60, title), L(300, 60, "Beleg-Nr. 9876543"),
             L(300, 75, "Belegdatum 15.03.2024"),
             L(300, 90, "Leistungsdatum 14.03.2024"),
             L(40, 100, "Rechnungsanschrift"), L(250, 100, "Lieferanschrift"),
             L(40, 115, "Burger Store GmbH"), L(250, 115, "Burger Store Filiale 7"), L(450, 115, "Zahlungsbedingung"),
             L(40, 130, "Hauptstr. 5"), L(250, 130, "Bahnhofstr. 9"),
-            L(40, 145, "54321 Beispielstadt"), L(250, 145, "65432 Musterdorf"),
+            L(40, 145, "54321 Beispielstadt"), L(250, 145, deliveryTown),
             L(40, 160, "Fax: 0123 456"),
-            L(15, 200, "Pos gel MEH Art.-Nr. Artikelbezeichnung mindestens UST %"),
-            L(15, 215, "1"), L(65, 215, "10"), L(92, 215, "KRT"), L(238, 215, "12345"), L(280, 215, "Cola Zero"),
-            L(505, 215, "5,000"), L(552, 215, "50,00"), L(610, 215, "19"),
-            L(15, 240, "Summe EKW"),
-            L(320, 260, "50,00"), L(400, 260, "9,50"), L(480, 260, "59,50"), L(540, 260, "EUR"),
+            L(15, 200, "Pos gel MEH Art.-Nr. Artikelbezeichnung mindestens UST %")}
+        lines.AddRange(positions)
+        lines.AddRange({
+            L(15, 265, "Summe EKW"),
+            L(320, 280, sums(0)), L(400, 280, sums(1)), L(480, 280, sums(2)), L(540, 280, "EUR"),
             L(40, 700, "Auslieferndes Logistikcenter"),
             L(40, 715, "Lekkerland SE * Logistikcenter Nord * Europaallee 1"),
             L(40, 730, "50226 Frechen TEL: 02234 1820"),
             L(40, 745, "USt.-IdNr. / VAT ID No.: DE123456789"),
             L(40, 760, "IBAN: DE12 3456 7890 1234 5678 90"),
-            L(40, 775, "Tax No. 123/4567/890")))
+            L(40, 775, "Tax No. 123/4567/890")})
+        Return Import("Lekkerland", WritePdf("lekkerland.pdf", 700, 9, False, lines.ToArray()))
     End Function
 
     <Xunit.Fact>
@@ -179,6 +188,28 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(CInt(EM3.V2.Base.VoucherTypeEnum.CreditNote), head.VoucherTypeID)
         Xunit.Assert.Equal(-59.5D, head.TotalInvoiceAmount)
         Xunit.Assert.Equal(-50D, data.tabInvoiceItems(0).TotalPriceNet)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Lekkerland_CorrectionVoucherWithCommissionAfterADroppedZeroPriceRow()
+        ' A zero-price row is dropped with the description row that follows it, but the next position keeps its own. A
+        ' commission ("Prov") row takes its unit price from its total, negative on a correction voucher like every
+        ' amount. The delivery town carries a hyphen.
+        Dim data = ImportLekkerland("Korrekturbeleg", "65432 Halle-Neustadt", {"10,00", "1,90", "11,90"},
+            L(15, 215, "1"), L(65, 215, "1"), L(92, 215, "ST"), L(238, 215, "11111"), L(280, 215, "Leergut"),
+            L(505, 215, "0,000"), L(552, 215, "0,00"), L(610, 215, "19"),
+            L(15, 230, "2"), L(65, 230, "1"), L(92, 230, "ST"), L(238, 230, "22222"), L(280, 230, "Provision"),
+            L(505, 230, "1,000"), L(552, 230, "10,00"), L(610, 230, "19"),
+            L(280, 245, "Aktion Maerz"))
+
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Provision", item.ArticleDescription)
+        Xunit.Assert.Equal("Aktion Maerz", item.AdditionalArticleDescription.Trim())
+        Xunit.Assert.Equal(-10D, item.UnitPriceNet)
+        Xunit.Assert.Equal(-10D, item.TotalPriceNet)
+        Dim delivery = data.tabAddresses.Single(Function(a) a.AddressTypeID = EM3.V2.Base.AddressTypeEnum.DeliveryAddress)
+        Xunit.Assert.Equal("65432", delivery.PostalCode)
+        Xunit.Assert.Equal("Halle-Neustadt", delivery.City)
     End Sub
 
     <Xunit.Fact>
