@@ -211,6 +211,27 @@ Public Class InvoiceFormatsTests
         Xunit.Assert.Equal(15.11D, total.InvoiceAmountChangingItemAmountGross)
     End Sub
 
+    <Xunit.Fact>
+    Public Sub ZUGFeRD1AllowanceBesideAFreightChargeIsKept()
+        ' Freight of 13.00 net without a tax rate and an allowance of 10.00 net at 19 %.
+        Dim charges = "<ram:SpecifiedTradeAllowanceCharge><ram:ChargeIndicator><udt:Indicator>false</udt:Indicator></ram:ChargeIndicator><ram:ActualAmount currencyID=""EUR"">10.00</ram:ActualAmount><ram:Reason>Treuerabatt</ram:Reason>" &
+                      "<ram:CategoryTradeTax><ram:TypeCode>VAT</ram:TypeCode><ram:CategoryCode>S</ram:CategoryCode><ram:ApplicablePercent>19.00</ram:ApplicablePercent></ram:CategoryTradeTax></ram:SpecifiedTradeAllowanceCharge>" &
+                      "<ram:SpecifiedLogisticsServiceCharge><ram:Description>Fracht</ram:Description><ram:AppliedAmount currencyID=""EUR"">13.00</ram:AppliedAmount>" &
+                      "<ram:AppliedTradeTax><ram:TypeCode>VAT</ram:TypeCode><ram:CategoryCode>S</ram:CategoryCode></ram:AppliedTradeTax></ram:SpecifiedLogisticsServiceCharge>"
+        Dim pdf = WritePdf("zf1-rabatt.pdf", "RECHNUNG ZF-1001", "ZUGFeRD-invoice.xml", ZUGFeRD1Xml(charges, "133.00", "21.31", "154.31"),
+                           Xmp("zf", "urn:ferd:pdfa:CrossIndustryDocument:invoice:1p0#", "ZUGFeRD-invoice.xml"))
+
+        Dim ds As New Global.EM3.V2.Base.InvoiceDataSet
+        Dim result As Global.EM3.V2.InvoiceFormats.ConversionResult = Nothing
+        Import(LoadManager(), pdf, ds, result)
+
+        Dim id = result.Ids.Single()
+        Dim totals = ds.tabInvoiceAmountChangingItems.Where(Function(c) c.InvoiceID = id AndAlso c.InvoiceAmountChangingItemTaxRate = -1).
+            ToDictionary(Function(c) c.InvoiceAmountChangingItemName.Trim(), Function(c) c.InvoiceAmountChangingItemAmountGross)
+        Xunit.Assert.Equal(15.11D, totals("Fracht"))
+        Xunit.Assert.Equal(11.9D, totals("Treuerabatt"))
+    End Sub
+
     Private Shared Function LineItem1(no As String, name As String, unit As String, quantity As String, price As String, net As String, rate As String) As String
         Return "<ram:IncludedSupplyChainTradeLineItem><ram:AssociatedDocumentLineDocument><ram:LineID>" & no & "</ram:LineID></ram:AssociatedDocumentLineDocument>" &
             "<ram:SpecifiedSupplyChainTradeAgreement><ram:GrossPriceProductTradePrice><ram:ChargeAmount currencyID=""EUR"">" & price & "</ram:ChargeAmount></ram:GrossPriceProductTradePrice>" &
@@ -221,9 +242,9 @@ Public Class InvoiceFormatsTests
             "<ram:SpecifiedTradeProduct><ram:SellerAssignedID>A-" & no & "</ram:SellerAssignedID><ram:Name>" & name & "</ram:Name></ram:SpecifiedTradeProduct></ram:IncludedSupplyChainTradeLineItem>"
     End Function
 
-    <Xunit.Fact>
-    Public Sub ZUGFeRD2InvoiceIsImported()
-        Dim xml = "<?xml version=""1.0"" encoding=""UTF-8""?>" &
+    ''' <summary>A ZUGFeRD 2 (Factur-X) invoice over 50.00 at 7 % and 20.00 at 19 %; delivery goes into the header delivery.</summary>
+    Private Shared Function ZUGFeRD2Xml(delivery As String) As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?>" &
             "<rsm:CrossIndustryInvoice xmlns:rsm=""urn:un:unece:uncefact:data:standard:CrossIndustryInvoice:100"" xmlns:ram=""urn:un:unece:uncefact:data:standard:ReusableAggregateBusinessInformationEntity:100"" xmlns:udt=""urn:un:unece:uncefact:data:standard:UnqualifiedDataType:100"">" &
             "<rsm:ExchangedDocumentContext><ram:GuidelineSpecifiedDocumentContextParameter><ram:ID>urn:cen.eu:en16931:2017</ram:ID></ram:GuidelineSpecifiedDocumentContextParameter></rsm:ExchangedDocumentContext>" &
             "<rsm:ExchangedDocument><ram:ID>Z2-815</ram:ID><ram:TypeCode>380</ram:TypeCode><ram:IssueDateTime><udt:DateTimeString format=""102"">20240220</udt:DateTimeString></ram:IssueDateTime></rsm:ExchangedDocument>" &
@@ -234,13 +255,18 @@ Public Class InvoiceFormatsTests
             "<ram:SellerTradeParty><ram:Name>Mühle Süd AG</ram:Name><ram:PostalTradeAddress><ram:PostcodeCode>80331</ram:PostcodeCode><ram:LineOne>Kornweg 5</ram:LineOne><ram:CityName>München</ram:CityName><ram:CountryID>DE</ram:CountryID></ram:PostalTradeAddress>" &
             "<ram:SpecifiedTaxRegistration><ram:ID schemeID=""VA"">DE222222222</ram:ID></ram:SpecifiedTaxRegistration></ram:SellerTradeParty>" &
             "<ram:BuyerTradeParty><ram:ID>0815</ram:ID><ram:Name>Backstube 815</ram:Name><ram:PostalTradeAddress><ram:PostcodeCode>80333</ram:PostcodeCode><ram:LineOne>Ofengasse 2</ram:LineOne><ram:CityName>München</ram:CityName><ram:CountryID>DE</ram:CountryID></ram:PostalTradeAddress></ram:BuyerTradeParty>" &
-            "</ram:ApplicableHeaderTradeAgreement><ram:ApplicableHeaderTradeDelivery/>" &
+            "</ram:ApplicableHeaderTradeAgreement><ram:ApplicableHeaderTradeDelivery>" & delivery & "</ram:ApplicableHeaderTradeDelivery>" &
             "<ram:ApplicableHeaderTradeSettlement><ram:InvoiceCurrencyCode>EUR</ram:InvoiceCurrencyCode>" &
             "<ram:ApplicableTradeTax><ram:CalculatedAmount>3.50</ram:CalculatedAmount><ram:TypeCode>VAT</ram:TypeCode><ram:BasisAmount>50.00</ram:BasisAmount><ram:CategoryCode>S</ram:CategoryCode><ram:RateApplicablePercent>7</ram:RateApplicablePercent></ram:ApplicableTradeTax>" &
             "<ram:ApplicableTradeTax><ram:CalculatedAmount>3.80</ram:CalculatedAmount><ram:TypeCode>VAT</ram:TypeCode><ram:BasisAmount>20.00</ram:BasisAmount><ram:CategoryCode>S</ram:CategoryCode><ram:RateApplicablePercent>19</ram:RateApplicablePercent></ram:ApplicableTradeTax>" &
             "<ram:BillingSpecifiedPeriod><ram:StartDateTime><udt:DateTimeString format=""102"">20240201</udt:DateTimeString></ram:StartDateTime><ram:EndDateTime><udt:DateTimeString format=""102"">20240219</udt:DateTimeString></ram:EndDateTime></ram:BillingSpecifiedPeriod>" &
             "<ram:SpecifiedTradeSettlementHeaderMonetarySummation><ram:LineTotalAmount>70.00</ram:LineTotalAmount><ram:TaxBasisTotalAmount>70.00</ram:TaxBasisTotalAmount><ram:TaxTotalAmount currencyID=""EUR"">7.30</ram:TaxTotalAmount><ram:GrandTotalAmount>77.30</ram:GrandTotalAmount><ram:DuePayableAmount>77.30</ram:DuePayableAmount></ram:SpecifiedTradeSettlementHeaderMonetarySummation>" &
             "</ram:ApplicableHeaderTradeSettlement></rsm:SupplyChainTradeTransaction></rsm:CrossIndustryInvoice>"
+    End Function
+
+    <Xunit.Fact>
+    Public Sub ZUGFeRD2InvoiceIsImported()
+        Dim xml = ZUGFeRD2Xml("")
         Dim pdf = WritePdf("zf2.pdf", "RECHNUNG Z2-815", "factur-x.xml", xml,
                            Xmp("fx", "urn:factur-x:pdfa:CrossIndustryDocument:invoice:1p0#", "factur-x.xml"))
 
@@ -265,6 +291,19 @@ Public Class InvoiceFormatsTests
             s.SumAmountChangingItemType = Global.EM3.V2.Base.EM3Invoice.SumAmountChangingItemTypes.DocumentAmountChangingItems AndAlso
             s.SumAmountVATType = Global.EM3.V2.Base.EM3Invoice.SumAmountVATTypes.AmountInternal).SumAmountGross)
         Xunit.Assert.Equal("zf2.pdf", ds.tabVoucherFiles.Single(Function(v) v.InvoiceID = id AndAlso v.VoucherFileType = Global.EM3.V2.Base.EM3Invoice.VoucherFileTypes.VoucherImage).VoucherFileName)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ZUGFeRD2ShipToGlnIsTheStoreNumber()
+        Dim xml = ZUGFeRD2Xml("<ram:ShipToTradeParty><ram:GlobalID schemeID=""0088"">4012345000009</ram:GlobalID><ram:Name>Backstube 815</ram:Name></ram:ShipToTradeParty>")
+        Dim pdf = WritePdf("zf2-gln.pdf", "RECHNUNG Z2-815", "factur-x.xml", xml,
+                           Xmp("fx", "urn:factur-x:pdfa:CrossIndustryDocument:invoice:1p0#", "factur-x.xml"))
+
+        Dim ds As New Global.EM3.V2.Base.InvoiceDataSet
+        Dim result As Global.EM3.V2.InvoiceFormats.ConversionResult = Nothing
+        Import(LoadManager(), pdf, ds, result)
+
+        Xunit.Assert.Equal("4012345000009", ds.tabZUSA.FindByInvoiceID(result.Ids.Single()).StoreNo)
     End Sub
 
     Private Shared Function LineItem2(no As String, name As String, unit As String, quantity As String, price As String, net As String, rate As String) As String
