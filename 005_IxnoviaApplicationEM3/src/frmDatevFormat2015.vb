@@ -174,8 +174,7 @@ Public Class frmDatevFormat2015
 
         'Select path and validate value
         SelectPath(Me.TextBoxExportPath, 153)
-        Me._logicObject.ValidateValue(Me.TextBoxExportPath.Text, NameOf(Me._datevFormat2015Row.ExportPath),
-            -1)
+        TextBoxValidating(Me.TextBoxExportPath, AddressOf Me._logicObject.ValidateValue, Me._errorProvider, 153, Nothing, -1)
 
     End Sub
 

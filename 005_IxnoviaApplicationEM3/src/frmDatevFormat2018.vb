@@ -140,9 +140,9 @@ Public Class frmDatevFormat2018
 
     Private Sub ButtonSelectExportPath_Click(sender As Object, e As EventArgs) Handles ButtonSelectExportPath.Click
         FormsStandards.SelectPath(TextBoxExportPath, 153)
-        ' Validates the chosen path explicitly, because this button does not raise the text box's
-        ' Validating.
-        _logicObject.ValidateValue(TextBoxExportPath.Text, "ExportPath", -1)
+        ' Validates the chosen path explicitly and shows the result, because this button does not
+        ' raise the text box's Validating.
+        FormsStandards.TextBoxValidating(TextBoxExportPath, AddressOf _logicObject.ValidateValue, _errorProvider, 153, Nothing, -1)
     End Sub
 
     Private Sub CheckBoxUseDeliveryDate_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxUseDeliveryDate.CheckedChanged
