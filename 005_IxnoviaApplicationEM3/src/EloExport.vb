@@ -238,9 +238,9 @@ Public Class EloExport
         </indexlist>
         {mapString}
         <destlist>
-            <destination type=""Ordner"" value=""[{indexPath}]""/>
+            <destination type=""Ordner"" value=""[{System.Security.SecurityElement.Escape(indexPath)}]""/>
         </destlist>
-        <docfile name=""{newFileName}""/>
+        <docfile name=""{System.Security.SecurityElement.Escape(newFileName)}""/>
     </obj>
 </eloobjlist>
 "
@@ -276,7 +276,7 @@ Public Class EloExport
 
             sqlBuilder.AppendLine("<map>")
             For Each row In result
-                sqlBuilder.AppendLine($"<data key=""INVI_COST_CENTER_NO{counter}"" value=""{row.cc}""/>")
+                sqlBuilder.AppendLine($"<data key=""INVI_COST_CENTER_NO{counter}"" value=""{System.Security.SecurityElement.Escape(row.cc)}""/>")
                 sqlBuilder.AppendLine($"<data key=""INVI_GROSS_AMOUNT{counter}"" value=""{row.GrossSum}""/>")
                 counter += 1
             Next
