@@ -45,6 +45,7 @@ Friend Class DatevDocumentPackageWriter
 
         Dim BookingSetsCount As Integer = 0
         Dim MergedBookingSetsCount As Integer = 0
+        Dim VoucherFileCount As Integer = 0
 
         Dim ExportBookingCancelled As Boolean = False
 
@@ -78,6 +79,7 @@ Friend Class DatevDocumentPackageWriter
 
             PayableBookingSetCount = vGetInvoicesResult.PayableBookingSetsCount
             InvoiceCount = vGetInvoicesResult.PayableInvoiceCount
+            VoucherFileCount = vGetInvoicesResult.VoucherFileCount
 
             ' The file name spans invoice dates, while the result's period fields
             ' (FirstBookingPeriod, LastBookingPeriod) span booking periods. The two ranges can
@@ -184,8 +186,8 @@ Friend Class DatevDocumentPackageWriter
             exportResult.ExportedInvoiceCount = allInvoiceIDs.Count
             exportResult.PayableInvoiceCount = InvoiceCount
             exportResult.ExportedInvoiceIDs = allInvoiceIDs
-            ' One voucher file per invoice is counted.
-            exportResult.ExportedVoucherFileCount = allInvoiceIDs.Count
+            ' Only voucher files actually attached by GetFiles are counted.
+            exportResult.ExportedVoucherFileCount = VoucherFileCount
             exportResult.PayableBookingSetCount = PayableBookingSetCount
             exportResult.FirstBookingPeriod = exportDatevFileStartDate
             exportResult.LastBookingPeriod = exportDatevFileEndDate
@@ -269,7 +271,10 @@ Friend Class DatevDocumentPackageWriter
                 ' another invoice, which fails the whole export.
                 Dim takeFilesResult As GetFilesResult = GetFiles(invoiceListRow.InvoiceID)
                 ' Non-PDF/TIFF archive files yield an empty list, and Files is then left unset.
-                If Not takeFilesResult.TakeFiles Is Nothing AndAlso takeFilesResult.TakeFiles.Count > 0 Then datevDocumentInvoice.Files = takeFilesResult.TakeFiles
+                If Not takeFilesResult.TakeFiles Is Nothing AndAlso takeFilesResult.TakeFiles.Count > 0 Then
+                    datevDocumentInvoice.Files = takeFilesResult.TakeFiles
+                    result.VoucherFileCount += takeFilesResult.TakeFiles.Count
+                End If
 
 
                 invoices.Add(datevDocumentInvoice)
@@ -864,6 +869,7 @@ Friend Class DatevDocumentPackageWriter
         Friend MergedBookingSetsCount As Integer
         Friend PayableBookingSetsCount As Integer
         Friend PayableInvoiceCount As Integer
+        Friend VoucherFileCount As Integer
     End Structure
 
 End Class
