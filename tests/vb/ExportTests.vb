@@ -180,6 +180,36 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Datev2018_ForeignCurrencyBookingKeepsItsEuroAmountAsBaseAmount()
+        Dim run = Export("Datev2018ForeignCurrency")
+        Try
+            Assert.Equal("status=2,2", run.Outcome)
+            Dim bookings = File.ReadAllLines(Only(Path.Combine(run.Root, "Export"), "EXTF_4711_*.csv"), Ansi)
+            Assert.StartsWith("130,00;""H"";""USD"";1,092437;119,00;""EUR"";70001;3400;", bookings(2))
+        Finally
+            Directory.Delete(run.Root, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Elo_IndexXmlHoldsNamesWithAmpersandAndBrackets()
+        Dim run = Export("EloSpecialCharacters")
+        Try
+            Assert.Equal("exported=2", run.Outcome)
+            Dim folder = Path.Combine(run.Root, "ELO")
+            Dim pdf = Only(folder, "RE-4711 & Co_*.pdf")
+            Dim index = XDocument.Parse(File.ReadAllText(Path.ChangeExtension(pdf, ".xml"), Encoding.GetEncoding("iso-8859-1"))).Root.Element("obj")
+            Assert.Equal("Rechnung Müller & Söhne - RE<4711>", index.Element("desc").Attribute("value").Value)
+            Assert.Equal("RE<4711>", index.Element("indexlist").Elements("index").Single(Function(e) e.Attribute("name").Value = "ACCOUNTING_NUMBER").Attribute("value").Value)
+            Assert.Equal("K&M", index.Element("map").Elements("data").First().Attribute("value").Value)
+            Assert.Equal("[¶Rechnungen & Gutschriften¶2024¶03¶05]", index.Element("destlist").Element("destination").Attribute("value").Value)
+            Assert.Equal(Path.GetFileName(pdf), index.Element("docfile").Attribute("name").Value)
+        Finally
+            Directory.Delete(run.Root, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportBookings_LicenceRefusedByBillingRemovesTheBookingFilesAndTheirZip()
         Dim run = Export("RefusedLicence")
         Try
@@ -256,6 +286,26 @@ Public Class ExportTests
                             session.DataSet.tabEloExport.AddtabEloExportRow(export, Path.Combine(root, "ELO"), "¶Eingangsrechnungen¶")
                             Dim result = session.MandateZusa.ExportBookings(invoices.Select(Function(i) i.InvoiceID).ToList())
                             Return {root, "exported=" & result.ExportedInvoiceCount & ";billing=" & session.DataSet.tabExportLog.Count}
+                        Case "Datev2018ForeignCurrency"
+                            ' RE-4711's booking edited to 130,00 USD at 1,092437, its euro amount kept at 119,00.
+                            With session.DataSet.tabDatevBookingSets.Single(Function(b) b.InvoiceID = invoices(0).InvoiceID)
+                                .Currency = "USD"
+                                .ForeignCurrencyAmount = 130D
+                                .CurrencyExchangeRate = 1.092437D
+                            End With
+                            exports.DatevFormat2018Export.Export(AddDatev2018(session, 2, exportFolder), invoices, sum)
+                        Case "EloSpecialCharacters"
+                            Dim export = session.DataSet.tabMandateExports.AddtabMandateExportsRow("ELO", 5, "", True)
+                            session.DataSet.tabEloExport.AddtabEloExportRow(export, Path.Combine(root, "ELO"), "¶Rechnungen & Gutschriften¶")
+                            invoices(0).CreditorName = "Müller & Söhne"
+                            invoices(0).InvoiceNo = "RE<4711>"
+                            session.DataSet.tabDatevBookingSets.Single(Function(b) b.InvoiceID = invoices(0).InvoiceID).CostCenter = "K&M"
+                            Dim vouchers = Path.Combine(session.MandateSettings.ArchivePath, "Vouchers", "2024-03")
+                            File.Move(Path.Combine(vouchers, "RE-4711.pdf"), Path.Combine(vouchers, "RE-4711 & Co.pdf"))
+                            For Each voucher In session.InvoiceDataSet.tabVoucherFiles.Where(Function(v) v.InvoiceID = invoices(0).InvoiceID)
+                                voucher.VoucherFileName = "RE-4711 & Co.pdf"
+                            Next
+                            Return {root, "exported=" & exports.EloExport.Export(export.ExportID, invoices).ExportedInvoiceCount}
                         Case "RefusedLicence"
                             AddDatev2018(session, 2, exportFolder)
                             Try
