@@ -30,6 +30,11 @@ Public Class InvoiceListTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub ACreditorWhoseVatIdHasSpacesIsFoundByIt()
+        Xunit.Assert.Equal("created=Lieferant R-1;same id=Lieferant R-1;typed with spaces=Backhaus Süd", RunScenario(NameOf(InvoiceListScenarioRunner.AssignByVatIdWithSpaces)))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub UnknownInvoiceIsCompletedInItsDialogAndInTheImportArchive()
         Xunit.Assert.Equal("no=U-77;amount=99,90;creditor=Frischdienst GmbH;archive=U-77", RunScenario(NameOf(InvoiceListScenarioRunner.CompleteUnknownInvoice)))
     End Sub
@@ -317,6 +322,21 @@ Public Class InvoiceListScenarioRunner
         parts.Add("hand=" & Row(hand).CreditorName)
         parts.Add("completed kept=" & Row(completed).CreditorID)
         Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>A creditor made by the assignment from an invoice whose VAT id is printed with spaces, and one whose VAT id
+    ''' was typed with spaces, are found by the VAT id of a later invoice that names the supplier otherwise.</summary>
+    Public Function AssignByVatIdWithSpaces() As String
+        With _session.MandateSettings.MandateSettingsRow
+            .SetCreditorAccountAutomatically = True
+            .CreditorAccountAutomaticallyFrom = 79000
+            .CreditorAccountAutomaticallyTo = 79999
+        End With
+        _session.DataSet.tabCreditors.AddtabCreditorsRow("Backhaus Süd", 70003, "DE 333 333 333", 0, "")
+        Dim created = AddInvoice("R-1", New Date(2024, 3, 5), 100D, vatId:="DE 444 444 444")
+        Dim sameId = AddInvoice("R-2", New Date(2024, 3, 6), 50D, vatId:="DE444444444")
+        Dim typed = AddInvoice("R-3", New Date(2024, 3, 7), 70D, vatId:="DE333333333")
+        Return "created=" & Row(created).CreditorName & ";same id=" & Row(sameId).CreditorName & ";typed with spaces=" & Row(typed).CreditorName
     End Function
 
     Public Function CompleteUnknownInvoice() As String
