@@ -82,6 +82,9 @@ Public Class MainTreeView
             '-----------------------------------------------
             '--- ab hier wird der Standard Setzlisten Baum gebildet
             '-----------------------------------------------
+            If _NodeRoot IsNot Nothing AndAlso _NodeRoot.NodeFont IsNot Nothing Then
+                _NodeRoot.NodeFont.Dispose()
+            End If
             _NodeRoot = New System.Windows.Forms.TreeNode("Einstellungen")
             With _NodeRoot
                 .Name = "Überschrift"
