@@ -165,7 +165,7 @@ Public Class FieldNameTreeView
         End If
         ' The text goes into the node's own bounds, while the fill above covers the event
         ' bounds.
-        TextRenderer.DrawText(e.Graphics, e.Node.Text, e.Node.NodeFont, e.Node.Bounds, dec)
+        TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, Me.Font), e.Node.Bounds, dec)
     End Sub
 
     ''' <summary>
