@@ -206,6 +206,14 @@ Public Class ProgramCoreTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub OlderDataBaseOpenElsewhereIsUpdatedAfterRetry()
+        Using scenarios As New ProgramScenarios()
+            Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.UpdateAfterRetry))
+            Xunit.Assert.Equal("base=26.6.1;mandate=26.6.1;mandates=1;asked=(3190)", result)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
     Public Sub UnhandledExceptionIsWrittenToTheCrashLog()
         Using scenarios As New ProgramScenarios()
             Dim result As String = scenarios.Run(NameOf(ProgramScenarioRunner.CrashLog))
@@ -279,6 +287,7 @@ Public Class ProgramScenarioRunner
                 Case NameOf(NewMandateAndDelete) : Return NewMandateAndDelete(dataFolder)
                 Case NameOf(LicenceRefused) : Return LicenceRefused(dataFolder)
                 Case NameOf(UpdateOlderDataBase) : Return UpdateOlderDataBase(dataFolder)
+                Case NameOf(UpdateAfterRetry) : Return UpdateAfterRetry(dataFolder)
                 Case NameOf(CrashLog) : Return CrashLog(dataFolder)
                 Case NameOf(LicenceQuestionAnsweredNo) : Return LicenceQuestionAnsweredNo(dataFolder)
                 Case NameOf(StartAndQuit) : Return StartAndQuit(dataFolder)
@@ -430,8 +439,20 @@ Public Class ProgramScenarioRunner
         End Try
     End Function
 
+    ''' <summary>As UpdateOlderDataBase, while another user still has the mandate open: the update asks (3190), the other
+    ''' user quits and Retry is answered; the update runs and the start goes on.</summary>
+    Public Function UpdateAfterRetry(dataFolder As String) As String
+        Dim lockFile As String = IO.Path.Combine(dataFolder, "EM3-DataLock.XML")
+        RetryTo = "(3190)"
+        RetryAfter = Sub() IO.File.WriteAllLines(lockFile, IO.File.ReadAllLines(lockFile).Where(Function(l) Not l.Contains("OTHER-PC")))
+        Dim result As String = UpdateOlderDataBase(dataFolder, Sub(mandateFile) IO.File.WriteAllText(lockFile, mandateFile & ";OTHER-PC;anderer" & vbCrLf))
+        SyncLock ClosedMessages
+            Return result & ";asked=" & If(ClosedMessages.Any(Function(caption) caption.EndsWith(RetryTo)), RetryTo, "nothing")
+        End SyncLock
+    End Function
+
     ''' <summary>A data base of version 26.3.2 (with one mandate) is updated to 26.6.1 when the program starts.</summary>
-    Public Function UpdateOlderDataBase(dataFolder As String) As String
+    Public Function UpdateOlderDataBase(dataFolder As String, Optional beforeStart As Action(Of String) = Nothing) As String
         IO.Directory.CreateDirectory(dataFolder)
         Using converter As New EM3App.Converter()
             converter.Init()
@@ -442,6 +463,7 @@ Public Class ProgramScenarioRunner
         Dim mandateFile As String = IO.Directory.GetFiles(dataFolder, "*.XML").Single(Function(f) IO.Path.GetFileName(f) Like "#*.XML" AndAlso Not f.Contains("_SIC") AndAlso Not f.Contains("Invoice"))
         SetVersion(IO.Path.Combine(dataFolder, "EM3-DataBase.xml"), "26.3.2")
         SetVersion(mandateFile, "26.3.2")
+        If beforeStart IsNot Nothing Then beforeStart(mandateFile)
 
         Dim mandateCount As Integer
         Using converter As New EM3App.Converter()
@@ -470,9 +492,12 @@ Public Class ProgramScenarioRunner
     Friend Shared ReadOnly ClosedMessages As New List(Of String)
     ''' <summary>The message answered with yes, e.g. "(104)"; every other one is closed.</summary>
     Private Shared YesTo As String = "-"
+    ''' <summary>The message answered with Retry, e.g. "(3190)", after RetryAfter ran (what the user waited for).</summary>
+    Private Shared RetryTo As String = "-"
+    Private Shared RetryAfter As Action = Nothing
 
     ''' <summary>Answers the message boxes a scenario shows (the update's closing message) as a user would, with OK (or yes,
-    ''' see YesTo); a file dialog is cancelled.</summary>
+    ''' see YesTo, or Retry, see RetryTo); a file dialog is cancelled.</summary>
     Friend Shared Sub CloseMessageBoxes()
         Do
             Threading.Thread.Sleep(300)
@@ -485,6 +510,9 @@ Public Class ProgramScenarioRunner
                 End SyncLock
                 If box.Text.EndsWith(YesTo) Then
                     box.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() InvoiceListScenarioRunner.ClickButton(box, "Yes", "Ja")))
+                ElseIf box.Text.EndsWith(RetryTo) Then
+                    RetryAfter?.Invoke()
+                    box.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() InvoiceListScenarioRunner.ClickButton(box, "Retry", "Wiederholen")))
                 Else
                     box.BeginInvoke(New Windows.Forms.MethodInvoker(AddressOf box.Close))
                 End If
