@@ -72,6 +72,16 @@ Public Class InvoiceListTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub InvoiceOverviewTextPutsStatusAndCommentUnderTheirHeadings()
+        Xunit.Assert.Equal("status=under heading;comment=under heading;next line=under heading", RunScenario(NameOf(InvoiceListScenarioRunner.OverviewColumns)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub WithNothingToShowTheSumsAndTheVoucherToolbarAreOff()
+        Xunit.Assert.Equal("rows=1,sums shown;rows=0,sums hidden;voucher:toolbar on;none:toolbar off", RunScenario(NameOf(InvoiceListScenarioRunner.NothingToShow)))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub RetentionCleanUpDeletesOnlyOldCompletedInvoices()
         Xunit.Assert.Equal("old completed:gone;old open:kept;recent completed:kept;voucher folder:gone", RunScenario(NameOf(InvoiceListScenarioRunner.CleanUp)))
     End Sub
@@ -544,6 +554,47 @@ Public Class InvoiceListScenarioRunner
         parts.Add("excel:" & If(csv.TrimStart(ChrW(&HFEFF)).StartsWith("Status;Status-Info"), "header", "no header " & csv.Split(ChrW(10))(0)) &
                   If(csv.Split(ChrW(10)).Any(Function(l) l.Contains(";R-1;") AndAlso l.Contains("1.234,50")), ",R-1", ",no row") &
                   ",status " & System.Text.RegularExpressions.Regex.Match(csv, "(?m)^([^;\r\n]*);""Die Rechnung").Groups(1).Value)
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>The text overview: the status and comment of a row, and the comment's next line, start where their
+    ''' headings start.</summary>
+    Public Function OverviewColumns() As String
+        Row(AddInvoice("R-1", New Date(2024, 3, 5), 1234.5D)).Comment = "Lieferung ohne Lieferschein"
+        Dim lines = IO.File.ReadAllLines(_session.MandateZusa.ProtocolWriter.WriteInvoiceProtocollAsTextFile(New Date(2024, 3, 1)))
+        Dim header = lines.First(Function(l) l.Contains("Kreditor-Nr."))
+        Dim invoiceLine = lines.First(Function(l) l.Contains("R-1"))
+        Dim nextLine = lines.First(Function(l) l.Trim() = "Lieferschein")
+        Dim status = header.IndexOf("Status")
+        Dim comment = header.IndexOf("Bemerkung")
+        Return "status=" & If(invoiceLine(status - 1) = " "c AndAlso invoiceLine(status) <> " "c, "under heading", invoiceLine) &
+               ";comment=" & If(invoiceLine.IndexOf("Lieferung") = comment, "under heading", invoiceLine) &
+               ";next line=" & If(nextLine.IndexOf("Lieferschein") = comment, "under heading", nextLine)
+    End Function
+
+    ''' <summary>A filter that leaves no row hides the counts and sums below the list; the voucher window without a voucher
+    ''' has its page and zoom buttons off.</summary>
+    Public Function NothingToShow() As String
+        Dim parts As New List(Of String)
+        Dim id = AddInvoice("R-1", New Date(2024, 3, 5), 100D)
+        ShowList(New Date(2024, 3, 1))
+        Dim sums = Function() String.Join(",", {_form.LabelAllInvoices, _form.LabelShownInvoices, _form.LabelControlSumAll, _form.LabelControlSumOK, _form.ButtonStatus}.
+                                               Select(Function(c) If(c.Visible, "shown", "hidden")).Distinct())
+        parts.Add("rows=" & _form.DataGridViewZUSA.RowCount & ",sums " & sums())
+        _form.ToolStripTextBoxFilter.Text = "keine solche Rechnung"
+        Windows.Forms.Application.DoEvents()
+        parts.Add("rows=" & _form.DataGridViewZUSA.RowCount & ",sums " & sums())
+
+        Dim voucher As New EM3App.frmVoucher(False)
+        voucher.Show()
+        Dim toolbar = Function() String.Join(",", {voucher.ToolStripButtonNextPage, voucher.ToolStripButtonPreviousPage, voucher.ToolStripButtonZoomIn,
+                                                   voucher.ToolStripButtonZoomOut, voucher.ToolStripButtonPrintPDF, voucher.ToolStripTextBoxCurrentPageNo}.
+                                                 Select(Function(item) If(item.Enabled, "on", "off")).Distinct())
+        voucher.ShowVoucher(EM3App.VoucherImageViewer.GetVoucherPath(_session.MandateSettings.ArchivePath, id, _session.InvoiceDataSet))
+        parts.Add("voucher:toolbar " & toolbar())
+        voucher.ShowVoucher("")
+        parts.Add("none:toolbar " & toolbar())
+        voucher.Close()
         Return String.Join(";", parts)
     End Function
 
