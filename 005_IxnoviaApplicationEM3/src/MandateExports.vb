@@ -237,8 +237,8 @@ Friend Class MandateExports
         GetUseAndAdjustDeliveryDate.UseDeliveryDate = False
         GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = False
 
-        ' Only the first valid, active row with ExportID other than -1 counts. An ELO row in
-        ' first place leaves both flags False.
+        ' Same rule as GetDeliveryDateUseable: every valid, active row with ExportID other than -1
+        ' is checked, and one export with an option enabled is enough for it. ELO rows enable none.
         Dim currentExportIDRes As List(Of DataSession.tabMandateExportsRow) = SessionDataSet.tabMandateExports.Where(Function(currentRow As DataSession.tabMandateExportsRow) currentRow.IsValidRow AndAlso currentRow.ExportID <> -1 AndAlso currentRow.IsActive).ToList()
         If currentExportIDRes Is Nothing OrElse currentExportIDRes.Count < 1 Then
 
@@ -247,58 +247,60 @@ Friend Class MandateExports
         End If
 
         'Finden des richtigen Dependent-Row
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Format_2015 Then
+        For Each exportRow As DataSession.tabMandateExportsRow In currentExportIDRes
+            If exportRow.ExportType = MandateExportTypes.Datev_Format_2015 Then
 
-            'DATEV 2015
-            Dim dependentRows As List(Of DataSession.tabDatevFormat2015ExportRow) = SessionDataSet.tabDatevFormat2015Export.Where(Function(currentRow As DataSession.tabDatevFormat2015ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2015 Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then
-                GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
-                If dependentRows(index:=0).AdjustDeliveryDate = True Then
-                    GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
-                End If
-            End If
-        End If
-
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Format_2018 Then
-
-            'DATEV 2018
-            Dim dependentRows As List(Of DataSession.tabDatevFormat2018ExportRow) = SessionDataSet.tabDatevFormat2018Export.Where(Function(currentRow As DataSession.tabDatevFormat2018ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2018 Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then
-                GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
-                If dependentRows(index:=0).AdjustDeliveryDate = True Then
-                    GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
-                End If
-            End If
-        End If
-
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Unternehmen_Online Then
-
-            'DATEV Document Package
-            Dim dependentRows As List(Of DataSession.tabDatevDocumentPackageExportRow) = SessionDataSet.tabDatevDocumentPackageExport.Where(Function(currentRow As DataSession.tabDatevDocumentPackageExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then
-                GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
-                If dependentRows(index:=0).AdjustDeliveryDate = True Then
-                    GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
+                'DATEV 2015
+                Dim dependentRows As List(Of DataSession.tabDatevFormat2015ExportRow) = SessionDataSet.tabDatevFormat2015Export.Where(Function(currentRow As DataSession.tabDatevFormat2015ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2015 Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then
+                    GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
+                    If dependentRows(index:=0).AdjustDeliveryDate = True Then
+                        GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
+                    End If
                 End If
             End If
 
-        End If
-        If currentExportIDRes(index:=0).ExportType = MandateExportTypes.Datev_Unternehmen_Online_5 Then
+            If exportRow.ExportType = MandateExportTypes.Datev_Format_2018 Then
 
-            'DATEV Document Package 5
-            Dim dependentRows As List(Of DataSession.tabDatevDocumentPackage5ExportRow) = SessionDataSet.tabDatevDocumentPackage5Export.Where(Function(currentRow As DataSession.tabDatevDocumentPackage5ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = currentExportIDRes(index:=0).ExportID).ToList()
-            If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package-5 Export wurde nicht gefunden.")
-            If dependentRows(index:=0).UseDeliveryDate = True Then
-                GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
-                If dependentRows(index:=0).AdjustDeliveryDate = True Then
-                    GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
+                'DATEV 2018
+                Dim dependentRows As List(Of DataSession.tabDatevFormat2018ExportRow) = SessionDataSet.tabDatevFormat2018Export.Where(Function(currentRow As DataSession.tabDatevFormat2018ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Format-2018 Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then
+                    GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
+                    If dependentRows(index:=0).AdjustDeliveryDate = True Then
+                        GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
+                    End If
                 End If
             End If
 
-        End If
+            If exportRow.ExportType = MandateExportTypes.Datev_Unternehmen_Online Then
+
+                'DATEV Document Package
+                Dim dependentRows As List(Of DataSession.tabDatevDocumentPackageExportRow) = SessionDataSet.tabDatevDocumentPackageExport.Where(Function(currentRow As DataSession.tabDatevDocumentPackageExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then
+                    GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
+                    If dependentRows(index:=0).AdjustDeliveryDate = True Then
+                        GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
+                    End If
+                End If
+
+            End If
+            If exportRow.ExportType = MandateExportTypes.Datev_Unternehmen_Online_5 Then
+
+                'DATEV Document Package 5
+                Dim dependentRows As List(Of DataSession.tabDatevDocumentPackage5ExportRow) = SessionDataSet.tabDatevDocumentPackage5Export.Where(Function(currentRow As DataSession.tabDatevDocumentPackage5ExportRow) currentRow.IsValidRow AndAlso currentRow.ExportID = exportRow.ExportID).ToList()
+                If dependentRows Is Nothing OrElse dependentRows.Count = 0 Then Throw New ApplicationException("Die Zeile mit den Einstellungen zum Datev-Document-Package-5 Export wurde nicht gefunden.")
+                If dependentRows(index:=0).UseDeliveryDate = True Then
+                    GetUseAndAdjustDeliveryDate.UseDeliveryDate = True
+                    If dependentRows(index:=0).AdjustDeliveryDate = True Then
+                        GetUseAndAdjustDeliveryDate.AdjustDeliveryDate = True
+                    End If
+                End If
+
+            End If
+        Next
     End Function
 
     Friend Function GetExportInfo(ByVal exportID As Integer, ByVal exportType As MandateExportTypes) As String
