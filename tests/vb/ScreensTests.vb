@@ -97,6 +97,21 @@ Public Class ScreensTests
         Xunit.Assert.Equal("zugferd2:positionsebene.positions-steuersatz;59:ok;59:ok;219:ok;222:ok",
                            Run(NameOf(ScreensScenarioRunner.Zugferd2FieldsAndMessages)))
     End Sub
+    <Xunit.Fact>
+    Public Sub RulesOfOneNameAreReportedTogetherAndBracketsCountTheirOwnRuleOnly()
+        Xunit.Assert.Equal("global:Ware=129+129;mandate:Ware=131+131;closing:Keine,)",
+                           Run(NameOf(ScreensScenarioRunner.RulesOfOneNameAndBrackets)))
+    End Sub
+    <Xunit.Fact>
+    Public Sub ExportKindChangedAndCancelledKeepsItsSettingsAndDeliveryDateComesFromAnyExport()
+        Xunit.Assert.Equal("cancelled:Datev_Format_2015,1 with path,1/0/0/0/0,none;changed:ELO_Archiv,0/0/0/0/1;deliverydate:True,True,True",
+                           Run(NameOf(ScreensScenarioRunner.ExportKindChanges)))
+    End Sub
+    <Xunit.Fact>
+    Public Sub MappingValueWithQuotesComesBackFromItsCsvExport()
+        Xunit.Assert.Equal("Filiale ""Nord""; Tor 2",
+                           Run(NameOf(ScreensScenarioRunner.MappingTableQuotes)))
+    End Sub
 End Class
 
 ''' <summary>
@@ -1110,5 +1125,110 @@ Public Class ScreensScenarioRunner
             converter.Dispose()
         End Using
         Return String.Join(";", parts)
+    End Function
+
+    Private Shared Function Results(found As Dictionary(Of String, List(Of EM3App.ValidateResult))) As String
+        Return String.Join(",", found.Select(Function(entry) entry.Key & "=" & String.Join("+", entry.Value.Select(Function(r) r.MessageID))))
+    End Function
+
+    ''' <summary>
+    ''' A rule and its copy under the same name: the booking check reports both under that name (global rules with the
+    ''' name's message, mandate rules with the later one). A sub-rule is offered the closing brackets of its own rule only,
+    ''' not those of another rule of the format.
+    ''' </summary>
+    Public Function RulesOfOneNameAndBrackets() As String
+        Dim parts As New List(Of String)
+        Dim formatID As Integer = 1
+        Using converter = Start(True)
+            Dim globalRules = converter.GlobalBookingRules
+            Dim ruleID As Integer = ImportGlobalRule(globalRules, NewRule("Ware", formatID, 10))
+            globalRules.BaseDataSet.tabGlobalBookingRules.FindByWholeRuleID(globalRules.CopyWholeRule(ruleID)).WholeRuleName = "Ware"
+            parts.Add("global:" & Results(globalRules.Validate(EM3App.ValidationLevel.Booking, New List(Of Integer) From {formatID})))
+            Dim mandateRules = converter.Session.MandateBookingRules
+            ruleID = ImportMandateRule(mandateRules, NewRule("Ware", formatID, 5))
+            mandateRules.SessionDataSet.tabMandateBookingRules.FindByWholeRuleID(mandateRules.CopyWholeRule(ruleID)).WholeRuleName = "Ware"
+            parts.Add("mandate:" & Results(mandateRules.ValidateAll(EM3App.ValidationLevel.Booking, New List(Of Integer) From {formatID})))
+            Dim bracketed = NewRule("Klammern", formatID, 10)
+            bracketed.SubRules(0).OpenBrackets = "((" : bracketed.SubRules(1).ClosingBrackets = "))"
+            ImportGlobalRule(globalRules, bracketed)
+            Dim other = NewRule("Eine", formatID, 10)
+            other.SubRules(0).OpenBrackets = "(" : other.SubRules(1).ClosingBrackets = ")"
+            Dim otherID As Integer = ImportGlobalRule(globalRules, other)
+            Dim first = globalRules.BaseDataSet.tabBookingSubRules.Single(Function(r) r.WholeRuleID = otherID AndAlso r.Position = 1)
+            parts.Add("closing:" & String.Join(",", DirectCast(globalRules, EM3App.ISubRules).ClosingBracketsView(first).Cast(Of DataRowView).Select(Function(r) r("Brackets").ToString)))
+            converter.Dispose()
+        End Using
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' A DATEV export's kind changed twice in its dialog and cancelled: it keeps its kind, its settings and folder, and no
+    ''' other settings are left. Changed twice and OK: only the settings of the last kind are left. With a second active
+    ''' export that uses the delivery date, the delivery date counts although the first does not use it.
+    ''' </summary>
+    Public Function ExportKindChanges() As String
+        Dim parts As New List(Of String)
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Using converter = Start(True)
+            Dim exports = converter.Session.MandateExports
+            Dim data = converter.Session.DataSet
+            Dim settings = Function() String.Join("/", New Integer() {data.tabDatevFormat2015Export.Count, data.tabDatevFormat2018Export.Count, data.tabDatevDocumentPackageExport.Count,
+                                                                      data.tabDatevDocumentPackage5Export.Count, data.tabEloExport.Count})
+            Dim export = exports(-1)
+            export.Description = "DATEV" : export.ExportType = EM3App.MandateExportTypes.Datev_Format_2015 : export.AcceptChanges()
+            Dim path As String = NewFolder("em3-export-")
+            With exports.DatevFormat2015Export(export.ExportID)
+                .ExportPath = path : .AcceptChanges()
+            End With
+            Dim changeKind = Sub(dialog As Windows.Forms.Form)
+                                 Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxExportType")
+                                 Choose(kind, CInt(EM3App.MandateExportTypes.Datev_Format_2018))
+                                 Choose(kind, CInt(EM3App.MandateExportTypes.ELO_Archiv))
+                             End Sub
+            TakeMessages(seen)
+            Using dialog As New EM3App.dlgMandateExport(exports, export.ExportID)
+                ShowModal(dialog, Sub() changeKind(dialog))
+            End Using
+            parts.Add("cancelled:" & CType(export.ExportType, EM3App.MandateExportTypes).ToString & "," &
+                      data.tabDatevFormat2015Export.Where(Function(r) r.ExportID = export.ExportID AndAlso r.ExportPath = path).Count() & " with path," & settings() & "," & TakeMessages(seen))
+            Using dialog As New EM3App.dlgMandateExport(exports, export.ExportID)
+                ShowModal(dialog, Sub()
+                                      changeKind(dialog)
+                                      Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                                  End Sub)
+            End Using
+            parts.Add("changed:" & CType(export.ExportType, EM3App.MandateExportTypes).ToString & "," & settings())
+            Dim second = exports(-1)
+            second.Description = "DATEV 2018" : second.ExportType = EM3App.MandateExportTypes.Datev_Format_2018 : second.AcceptChanges()
+            With exports.DatevFormat2018Export.DatevFormat2018ExportRow(second.ExportID)
+                .ExportPath = path : .UseDeliveryDate = True : .AdjustDeliveryDate = True : .AcceptChanges()
+            End With
+            Dim deliveryDate = exports.GetUseAndAdjustDeliveryDate()
+            parts.Add("deliverydate:" & exports.GetDeliveryDateUseable() & "," & deliveryDate.UseDeliveryDate & "," & deliveryDate.AdjustDeliveryDate)
+            converter.Dispose()
+        End Using
+        closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>A mapped value with quotes and a semicolon, exported to CSV and imported from that file again.</summary>
+    Public Function MappingTableQuotes() As String
+        Dim folder As String = NewFolder("em3-mapping-")
+        Dim importFile As String = IO.Path.Combine(folder, "in.csv")
+        IO.File.WriteAllText(importFile, """Wert"";""Umgesetzter Wert""" & vbCrLf & """0815"";""Filiale """"Nord""""; Tor 2""" & vbCrLf)
+        Dim exportFile As String = IO.Path.Combine(folder, "out.csv")
+        Using converter = Start(True)
+            Dim logic = converter.Session.MappingTables
+            Dim fieldName As String = logic.FieldNamesView().Cast(Of DataRowView).Last()("FieldName").ToString
+            logic.AddTable(fieldName, "Filialen")
+            logic.ImportTableFromCsv(importFile, fieldName, "Filialen")
+            logic.ExportTableToCsv(exportFile, fieldName, "Filialen")
+            logic.ImportTableFromCsv(exportFile, fieldName, "Filialen")
+            Dim value As String = logic.GetReplacementValue(fieldName, "Filialen", "0815")
+            converter.Dispose()
+            Return value
+        End Using
     End Function
 End Class
