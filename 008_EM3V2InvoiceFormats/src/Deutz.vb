@@ -380,11 +380,11 @@ Public Class Deutz
         If adressBuilder.Count < 3 Then Throw New ReadInvoiceFailedException(My.Resources.General_AdressIncompleteMessage)
 
         Dim postcode As String = Nothing
-        ' The last line holds postcode and city, and any hyphen in it selects the prefixed form.
-        ' "D-12345 Musterstadt" gives postcode "D-12345" and city "Musterstadt" (text from index
-        ' 8); "12345 Musterstadt" gives "12345" and "Musterstadt". A line shorter than the cut
-        ' makes Substring throw.
-        If adressBuilder(adressBuilder.Count - 1).Contains("-") Then
+        ' The last line holds postcode and city, and a hyphen in its first word selects the prefixed
+        ' form. "D-12345 Musterstadt" gives postcode "D-12345" and city "Musterstadt" (text from
+        ' index 8); "12345 Musterstadt" gives "12345" and "Musterstadt". A line shorter than the
+        ' cut makes Substring throw.
+        If adressBuilder(adressBuilder.Count - 1).Split(" "c)(0).Contains("-") Then
             postcode = adressBuilder(adressBuilder.Count - 1).Substring(0, 7).Trim
             adressBuilder(adressBuilder.Count - 1) = adressBuilder(adressBuilder.Count - 1).Substring(8).Trim
         Else
