@@ -152,20 +152,24 @@ Friend Class Session
 
             ' A locked client is reported separately from other start failures, without name
             ' or number.
+            Dispose(True)
             Throw New MandateLockedException
         Catch ex1 As ixnoviaUniversal.xmlDBManager.DataBaseCanNotLockException
 
+            Dispose(True)
             Throw New SessionInitFailedException(Converter.Messenger.Message(5).Text(mandateName, mandateNo.ToString))
         Catch ex2 As ixnoviaUniversal.xmlDBManager.DataBaseCanNotUnlockException
 
             Throw New SessionInitFailedException(Converter.Messenger.Message(6).Text(mandateName, mandateNo.ToString))
         Catch ex3 As ixnoviaUniversal.xmlDBManager.DataBaseCreateException
 
+            Dispose(True)
             Throw New SessionInitFailedException(Converter.Messenger.Message(7).Text)
         Catch ex3 As ixnoviaUniversal.xmlDBManager.UserAbortedException
 
             ' das soll explizit die Anwendung abschiessen
             ' und nicht als Error abgehandelt werden.
+            Dispose(True)
             Throw
         Catch ex As Exception
 
