@@ -7,6 +7,7 @@ Imports System.Windows.Forms
 Public Class dlgChooseCreditor
     Private _logicObject As Creditors = Nothing
     Private _currentCreditorsView As DataView = Nothing
+    Private _originalCreditorViewRowFilter As String = ""
 
     ''' <summary>
     ''' logicObject supplies CreditorsView and is passed on to dlgCreditor when a new creditor is
@@ -161,9 +162,9 @@ Public Class dlgChooseCreditor
 
     'Filtern der Kreditoren
     Private Sub ToolStripTextBoxFilter_TextChanged(sender As Object, e As EventArgs) Handles ToolStripTextBoxFilter.TextChanged
-        ' Empty text removes the filter and shows all rows again.
+        ' Empty text removes the search, so all rows of the view show again.
         If CType(ToolStripTextBoxFilter, ToolStripTextBox).Text = "" Then
-            _currentCreditorsView.RowFilter = ""
+            _currentCreditorsView.RowFilter = _originalCreditorViewRowFilter
         Else
 
             Try
@@ -178,6 +179,7 @@ Public Class dlgChooseCreditor
                                                     strSearchText,
                                                     strSearchText,
                                                     strSearchText)
+                If _originalCreditorViewRowFilter.Trim <> "" Then strFilterExpression = "(" & _originalCreditorViewRowFilter & ") And (" & strFilterExpression & ")"
 
                 ' LIKE only compares strings, which is why the numeric columns are converted
                 ' above. An invalid expression throws, and the error is shown at the filter box.
@@ -190,6 +192,8 @@ Public Class dlgChooseCreditor
     End Sub
     Private Sub SetDataSource()
         _currentCreditorsView = _logicObject.CreditorsView
+        ' The view's own filter (no "Keiner") stays under every search.
+        _originalCreditorViewRowFilter = _currentCreditorsView.RowFilter
         With DataGridViewCreditors
             ' Setting Nothing first forces a rebind even if CreditorsView returns the same view
             ' object.
