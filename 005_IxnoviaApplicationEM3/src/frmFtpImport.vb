@@ -222,7 +222,7 @@ Public Class frmFtpImport
             Dim useProxyPassword = Universal.Decrypt(_ftpImportRow.ProxyPassword)
             If useProxyPassword = "leer" Then useProxyPassword = ""
 
-            Dim ftpClient = New Ixnovia.Web.Ftp.FtpClient(_ftpImportRow.HostName,
+            Using ftpClient = New Ixnovia.Web.Ftp.FtpClient(_ftpImportRow.HostName,
                                                                   _ftpImportRow.Directory,
                                                                   _ftpImportRow.UserName,
                                                                   usedPassword,
@@ -238,9 +238,10 @@ Public Class frmFtpImport
                                                                   Nothing,
                                                                   Nothing,
                                                                   Nothing)
-            ' Listing the remote folder is the connection test. Any exception from construction or
-            ' listing counts as failure, and its message is shown.
-            ftpClient.GetDirectoryContent()
+                ' Listing the remote folder is the connection test. Any exception from construction or
+                ' listing counts as failure, and its message is shown.
+                ftpClient.GetDirectoryContent()
+            End Using
         Catch ex As Exception
             ok = False
             sb.AppendLine("Fehler: " & ex.Message)
