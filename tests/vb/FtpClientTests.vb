@@ -86,4 +86,31 @@ Public Class FtpClientTests
         End Using
     End Sub
 
+    <Xunit.Fact>
+    Public Sub ImportOfAMissingFolderFailsAndLeavesNoConnectionOpen()
+        Using server As New LocalFtpServer()
+            Dim work = IO.Directory.CreateDirectory(IO.Path.Combine(server.Root, "work")).FullName
+
+            ' The login works; listing the folder fails.
+            Dim ex = Xunit.Assert.Throws(Of ApplicationException)(
+                Sub() EM3App.FtpImport.Import("127.0.0.1", User, Password, "fehlt", work, server.Port, 10000, "", Nothing, Nothing, False, True, "", 0, "", ""))
+
+            Xunit.Assert.Contains("Es konnten keine Dateien auf dem FTP-Server gefunden werden.", ex.Message)
+            Xunit.Assert.Equal(0, OpenConnections(server.Port))
+        End Using
+    End Sub
+
+    ''' <summary>The established TCP connections from or to port on this machine (the kernel's table), after at most half a second for closing ones.</summary>
+    Private Shared Function OpenConnections(port As Integer) As Integer
+        Dim hexPort As String = ":" & port.ToString("X4")
+        Dim count As Integer
+        For i As Integer = 1 To 5
+            count = IO.File.ReadAllLines("/proc/net/tcp").Skip(1).Select(Function(l) l.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)).
+                Count(Function(f) f(3) = "01" AndAlso (f(1).EndsWith(hexPort) OrElse f(2).EndsWith(hexPort)))
+            If count = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return count
+    End Function
+
 End Class
