@@ -112,6 +112,11 @@ Public Class ScreensTests
         Xunit.Assert.Equal("Filiale ""Nord""; Tor 2",
                            Run(NameOf(ScreensScenarioRunner.MappingTableQuotes)))
     End Sub
+    <Xunit.Fact>
+    Public Sub SettingsShowTheStoredMonthAndTheRangeMessageAndCreditorSearchKeepsKeinerHidden()
+        Xunit.Assert.Equal("month:7;auto range:82;search 0:Müller GmbH",
+                           Run(NameOf(ScreensScenarioRunner.SettingsAndCreditorsShown)))
+    End Sub
 End Class
 
 ''' <summary>
@@ -585,6 +590,43 @@ Public Class ScreensScenarioRunner
             For Each screen In screens
                 screen.Dispose()
             Next
+        End Using
+        closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' The mandate settings screen shows the stored start month of the fiscal year; an automatic creditor range whose start
+    ''' is not below its end gets message 82; the creditors screen's search does not bring back the built-in "Keiner" (0).
+    ''' </summary>
+    Public Function SettingsAndCreditorsShown() As String
+        Dim parts As New List(Of String)
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Using converter = Start(True), host As New Windows.Forms.Form With {.Width = 1400, .Height = 900}, main = MainPanel(host)
+            Dim session = converter.Session
+            With session.MandateSettings.MandateSettingsRow
+                .FiscalYearMonth = 7
+                .ImpersonalAccountsLength = 4
+                .SetCreditorAccountAutomatically = True
+                .CreditorAccountAutomaticallyTo = 75000
+            End With
+            Dim settingsForm As New EM3App.frmMandateSettings(session.MandateSettings)
+            LoadPanel(main, settingsForm)
+            parts.Add("month:" & settingsForm.ComboBoxFiscalyearMonth.SelectedValue.ToString)
+            parts.Add("auto range:" & Check(session.MandateSettings.ValidateValue("76000", "CreditorAccountAutomaticallyFrom")))
+            session.DataSet.tabCreditors.AddtabCreditorsRow("Müller GmbH", 70001, "", 0, "")
+            session.DataSet.tabCreditors.AcceptChanges()
+            Dim creditorsForm As New EM3App.frmCreditors(session.Creditors)
+            LoadPanel(main, creditorsForm)
+            creditorsForm.ToolStripTextBoxFilter.Text = "0"
+            Pump()
+            parts.Add("search 0:" & String.Join(",", creditorsForm.DataGridViewCreditors.Rows.Cast(Of Windows.Forms.DataGridViewRow).
+                                                          Select(Function(r) CType(r.DataBoundItem, DataRowView)("CreditorName").ToString)))
+            SaveAndClose(converter)
+            settingsForm.Dispose()
+            creditorsForm.Dispose()
         End Using
         closer.Abort()
         Return String.Join(";", parts)
