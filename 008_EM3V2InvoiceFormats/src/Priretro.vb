@@ -152,29 +152,26 @@ Public Class Priretro
         Dim fullPDFFiles As List(Of String) = Directory.GetFiles(_zipFileDirectory, "REC*.pdf").ToList
 
         Try
+            If fullPDFFiles IsNot Nothing AndAlso fullPDFFiles.Count > 0 Then
 
-        If fullPDFFiles IsNot Nothing AndAlso fullPDFFiles.Count > 0 Then
+                For Each currentPDF As String In fullPDFFiles
 
-            For Each currentPDF As String In fullPDFFiles
+                    ' _fileName must be set before Init, because Init selects the invoice rows by the
+                    ' number in this name.
+                    _fileName = currentPDF
 
-                ' _fileName must be set before Init, because Init selects the invoice rows by the
-                ' number in this name.
-                _fileName = currentPDF
+                    Init(_fileName)
 
-                Init(_fileName)
+                    versionResult.Add(ConvertCurrentInvoice)
 
-                versionResult.Add(ConvertCurrentInvoice)
+                Next currentPDF
 
-            Next currentPDF
-
-        End If
+            End If
 
         Finally
-
-        ' Removes the extracted files once conversion ends, also when it fails. Every later Get call needs
-        ' them, so nothing may read them past this point.
-        Directory.Delete(currentZipDirectory, True)
-
+            ' Removes the extracted files once conversion ends, also when it fails. Every later Get call needs
+            ' them, so nothing may read them past this point.
+            Directory.Delete(currentZipDirectory, True)
         End Try
 
         Return versionResult
