@@ -245,12 +245,8 @@ Friend Class Creditors
                 If rowValidationResult IsNot Nothing AndAlso rowValidationResult.Count > 0 Then
                     ' Only rows with errors are added, keyed by name and number, e.g. "Example
                     ' Ltd, 70001".
-                    Dim resultKey As String = row.CreditorName & ", " & row.CreditorNo.ToString
-                    If result.ContainsKey(resultKey) Then
-                        result(resultKey).AddRange(rowValidationResult)
-                    Else
-                        result.Add(resultKey, rowValidationResult)
-                    End If
+                    result.AddValidateResults(row.CreditorName & ", " & row.CreditorNo.ToString,
+                                              rowValidationResult)
                 End If
 
             End If

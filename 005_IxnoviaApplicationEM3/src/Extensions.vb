@@ -52,4 +52,16 @@ Public Module Extensions
             Return True
         End If
     End Function
+
+    ''' <summary>
+    ''' adds the validate results of a key; results of a key already present are appended to its list
+    ''' </summary>
+    <Extension()>
+    Public Sub AddValidateResults(ByVal validateResults As Dictionary(Of String, List(Of ValidateResult)), ByVal key As String, ByVal keyResults As List(Of ValidateResult))
+        If validateResults.ContainsKey(key) Then
+            validateResults(key).AddRange(keyResults)
+        Else
+            validateResults.Add(key, keyResults)
+        End If
+    End Sub
 End Module

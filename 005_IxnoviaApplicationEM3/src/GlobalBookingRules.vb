@@ -632,11 +632,7 @@ Friend Class GlobalBookingRules
                             myRowValidation.Add(myWholeRuleValidation)
                         End If
                         If Not myRowValidation Is Nothing AndAlso myRowValidation.Count > 0 Then
-                            If myValidateResults.ContainsKey(currentRow.WholeRuleName) Then
-                                myValidateResults(currentRow.WholeRuleName).AddRange(myRowValidation)
-                            Else
-                                myValidateResults.Add(currentRow.WholeRuleName, myRowValidation)
-                            End If
+                            myValidateResults.AddValidateResults(currentRow.WholeRuleName, myRowValidation)
                         End If
                     Next
                 End If

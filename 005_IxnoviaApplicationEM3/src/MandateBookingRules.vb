@@ -697,7 +697,7 @@ Friend Class MandateBookingRules
                     ' entry.
                     If Extensions.IsValidRow(currentRuleRow) AndAlso currentRuleRow.WholeRuleID <> -1 Then
                         Dim result As List(Of ValidateResult) = ValidateRow(currentRuleRow)
-                        If result IsNot Nothing AndAlso result.Any Then Me.AddValidateResults(validateResultDict, currentRuleRow.WholeRuleName, result)
+                        If result IsNot Nothing AndAlso result.Any Then validateResultDict.AddValidateResults(currentRuleRow.WholeRuleName, result)
                     End If
                 Next
 
@@ -719,7 +719,7 @@ Friend Class MandateBookingRules
                         ' parser text) on top of the field checks done for Edit.
                         Dim resultWholeRule As ValidateResult = ValidateWholeRule(currentRuleRow.WholeRuleID)
                         If Not resultWholeRule.IsValid Then result.Add(resultWholeRule)
-                        If result IsNot Nothing AndAlso result.Any Then Me.AddValidateResults(validateResultDict, currentRuleRow.WholeRuleName, result)
+                        If result IsNot Nothing AndAlso result.Any Then validateResultDict.AddValidateResults(currentRuleRow.WholeRuleName, result)
 
 
                     Next
@@ -731,16 +731,6 @@ Friend Class MandateBookingRules
         Return validateResultDict
 
     End Function
-
-    Private Sub AddValidateResults(dict As Dictionary(Of String, List(Of ValidateResult)), key As String, results As List(Of ValidateResult))
-
-        If dict.ContainsKey(key) Then
-            dict(key).AddRange(results)
-        Else
-            dict.Add(key, results)
-        End If
-
-    End Sub
 
     Friend Function ValidateRow(ByVal ruleRow As DataSession.tabMandateBookingRulesRow) As List(Of ValidateResult)
 

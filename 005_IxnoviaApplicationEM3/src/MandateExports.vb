@@ -441,11 +441,7 @@ Friend Class MandateExports
                         If lvrsP IsNot Nothing AndAlso lvrsP.Count > 0 Then
                             ' The failing row's Description is the key; results of failing rows
                             ' with the same Description are gathered under that one key.
-                            If lvrs.ContainsKey(dataRow.Description) Then
-                                lvrs(dataRow.Description).AddRange(lvrsP)
-                            Else
-                                lvrs.Add(dataRow.Description, lvrsP)
-                            End If
+                            lvrs.AddValidateResults(dataRow.Description, lvrsP)
                         End If
                     End If
                 Next

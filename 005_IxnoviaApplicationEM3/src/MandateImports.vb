@@ -260,11 +260,7 @@ Friend Class MandateImports
 						If resultList IsNot Nothing AndAlso resultList.Count > 0 Then
 							' The key is the Description. Failing entries with the same
 							' Description share one list of results.
-							If validateResult.ContainsKey(currentRow.Description) Then
-								validateResult(currentRow.Description).AddRange(resultList)
-							Else
-								validateResult.Add(currentRow.Description, resultList)
-							End If
+							validateResult.AddValidateResults(currentRow.Description, resultList)
 							currentRow.RowError = "Der Import hat fehlerhafte Werte."
 						End If
 					End If
