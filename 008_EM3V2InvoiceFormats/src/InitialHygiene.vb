@@ -509,7 +509,7 @@ Partial Public Class InitialHygiene
 
                 Case CostCenterPositionLineType.PositionFollower
                     singlePositionDesciption = singlePositionDesciption & line.ToString.Trim & " "
-                    currentPositionItem.AdditionalArticleDescription &= line.ToString.Trim & " "
+                    currentPositionItem.AdditionalArticleDescription = singlePositionDesciption
                 Case CostCenterPositionLineType.StoreNo
 
                     ' A store number found is appended to the cost center name. It is also stamped

@@ -490,7 +490,7 @@ Public Class InitialHygiene2
                 ' PositionFollower, so MyParserItem has been set by then.
                 Case CostCenterPositionLineType.PositionFollower
                     currentDescription &= CurrentLine.ToString.Trim & " "
-                    MyParserItem.AdditionalArticleDescription &= CurrentLine.ToString.Trim & " "
+                    MyParserItem.AdditionalArticleDescription = currentDescription
                 ' currentStoreNo is kept for every later position until the next store line
                 ' replaces it.
                 Case CostCenterPositionLineType.StoreNo
