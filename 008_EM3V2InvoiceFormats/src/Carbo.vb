@@ -418,7 +418,6 @@ Public Class Carbo
         taxNumber = taxNumber.Replace(":", "")
 
         Dim result As New ParserAddress(AddressTypeEnum.absender, additionalSenderAdressName, senderPostalCode, senderCity, taxNumber, taxRegisterEntry)
-        If senderAdressWords(0).Length >= 8 Then senderAdressWords(0).Remove(0, 8).Trim.Replace(" ", "")
 
         Dim contact As String = senderAdressWords(senderAdressWords.Count - 2)
 
