@@ -328,7 +328,7 @@ Friend Class DatevFormat2018Writer
                             }
                             If bookingSetAmountForeignCurrency > 0 Then
                                 currentAccountingRecord.ExchangeRate = Convert.ToDecimal(exchangeRateString)
-                                currentAccountingRecord.BaseAmount = Convert.ToDecimal(bookingSetAmountEUR.ToString.Replace(".", ""))
+                                currentAccountingRecord.BaseAmount = bookingSetAmountEUR
                                 currentAccountingRecord.BaseCurrencyCode = "EUR"
                             End If
                             currentAccountingRecord.AccountNo = currentBookingSetGroup.Key.Account
@@ -459,7 +459,7 @@ Friend Class DatevFormat2018Writer
                             }
                             If currentBookingSet.ForeignCurrencyAmount > 0 Then
                                 currentAccountingRecord.ExchangeRate = Convert.ToDecimal(exchangeRateString)
-                                currentAccountingRecord.BaseAmount = Convert.ToDecimal(currentBookingSet.BookingSetAmountEUR.ToString.Replace(".", ""))
+                                currentAccountingRecord.BaseAmount = currentBookingSet.BookingSetAmountEUR
                                 currentAccountingRecord.BaseCurrencyCode = "EUR"
                             End If
                             currentAccountingRecord.AccountNo = currentBookingSet.Account
