@@ -44,7 +44,7 @@ Public Class ImportArchive
 
         ' Passes the number of requested ids, not of rows found, plus the earliest and latest
         ' invoice date.
-        importArchive.CloseElement(archiveFolder, invoiceIds.Count, If(invoiceDates.Count > 0, invoiceDates.Min(), Date.MinValue), If(invoiceDates.Count > 0, invoiceDates.Max(), Date.MinValue), False, "")
+        importArchive.CloseElement(archiveFolder, invoiceIds.Count, invoiceDates.DefaultIfEmpty().Min(), invoiceDates.DefaultIfEmpty().Max(), False, "")
 
         ' Produce the archive path information
         Dim archivePath As String = yearMonth & ":" & archiveFolder
