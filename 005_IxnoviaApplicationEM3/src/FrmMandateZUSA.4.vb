@@ -512,20 +512,19 @@ Partial Friend Class FrmMandateZUSA
                 _doCellFormatting = False
                 _doGridEvents = False
                 Try
-
-                ' The uncommitted text of the editor is checked against the bound column name.
-                ' Events are switched off first so that nothing this call changes can fire this
-                ' handler again.
-                Dim myValidateResult As ValidateResult = _mandateZUSA.ValidateValue(DataGridViewZUSA.CurrentCell.OwningColumn.DataPropertyName, DataGridViewZUSA.CurrentCell.EditedFormattedValue.ToString())
-                ' A MessageID of -1 means the value passed. Any other ID cancels the edit and
-                ' keeps the cell in edit mode.
-                If myValidateResult.MessageID <> -1 Then
-                    e.Cancel = True
-                    Converter.Messenger.Message(myValidateResult.MessageID).Show()
-                End If
+                    ' The uncommitted text of the editor is checked against the bound column name.
+                    ' Events are switched off first so that nothing this call changes can fire this
+                    ' handler again.
+                    Dim myValidateResult As ValidateResult = _mandateZUSA.ValidateValue(DataGridViewZUSA.CurrentCell.OwningColumn.DataPropertyName, DataGridViewZUSA.CurrentCell.EditedFormattedValue.ToString())
+                    ' A MessageID of -1 means the value passed. Any other ID cancels the edit and
+                    ' keeps the cell in edit mode.
+                    If myValidateResult.MessageID <> -1 Then
+                        e.Cancel = True
+                        Converter.Messenger.Message(myValidateResult.MessageID).Show()
+                    End If
                 Finally
-                _doGridEvents = True
-                _doCellFormatting = True
+                    _doGridEvents = True
+                    _doCellFormatting = True
                 End Try
             End If
         Catch ex As System.Exception
@@ -561,28 +560,27 @@ Partial Friend Class FrmMandateZUSA
                 _doCellFormatting = False
                 _rowWasDirty = True
                 Try
+                    Dim myValidateResult As ValidateResult = _mandateZUSA.ValidateGridRow(DataGridViewZUSA.CurrentRow)
 
-                Dim myValidateResult As ValidateResult = _mandateZUSA.ValidateGridRow(DataGridViewZUSA.CurrentRow)
+                    If myValidateResult.MessageID <> -1 Then
 
-                If myValidateResult.MessageID <> -1 Then
+                        ' The error cell becomes the only selected and current cell, so the user lands
+                        ' on the field that failed.
+                        If myValidateResult.InvalidFieldName <> "" Then
+                            'Select the cell with the error
+                            For Each c As DataGridViewCell In DataGridViewZUSA.SelectedCells
+                                c.Selected = False
+                            Next
+                            DataGridViewZUSA.CurrentCell = DataGridViewZUSA.CurrentRow.Cells(myValidateResult.InvalidFieldName)
+                            DataGridViewZUSA.CurrentCell.Selected = True
+                        End If
 
-                    ' The error cell becomes the only selected and current cell, so the user lands
-                    ' on the field that failed.
-                    If myValidateResult.InvalidFieldName <> "" Then
-                        'Select the cell with the error
-                        For Each c As DataGridViewCell In DataGridViewZUSA.SelectedCells
-                            c.Selected = False
-                        Next
-                        DataGridViewZUSA.CurrentCell = DataGridViewZUSA.CurrentRow.Cells(myValidateResult.InvalidFieldName)
-                        DataGridViewZUSA.CurrentCell.Selected = True
+                        Converter.Messenger.Message(myValidateResult.MessageID).Show()
+                        e.Cancel = True
                     End If
-
-                    Converter.Messenger.Message(myValidateResult.MessageID).Show()
-                    e.Cancel = True
-                End If
                 Finally
-                _doGridEvents = True
-                _doCellFormatting = True
+                    _doGridEvents = True
+                    _doCellFormatting = True
                 End Try
             End If
 
@@ -608,12 +606,12 @@ Partial Friend Class FrmMandateZUSA
             Dim myDataSource As Object = DataGridviewBookingSets.DataSource
             DataGridviewBookingSets.DataSource = Nothing
             Try
-            If myValueCheck = True Then
-                Me.ValidateBookings()
-            End If
+                If myValueCheck = True Then
+                    Me.ValidateBookings()
+                End If
 
             Finally
-            DataGridviewBookingSets.DataSource = myDataSource
+                DataGridviewBookingSets.DataSource = myDataSource
             End Try
 
 
@@ -669,17 +667,16 @@ Partial Friend Class FrmMandateZUSA
                 _doGridEvents = False
                 _doCellFormatting = False
                 Try
+                    ' The DataBoundItem is a DataRowView whose Row is the typed tabZUSARow that
+                    ' ValidateRow receives.
+                    Dim myZusaRow As InvoiceDataSet.tabZUSARow = CType(CType(DataGridViewZUSA.CurrentRow.DataBoundItem, DataRowView).Row, InvoiceDataSet.tabZUSARow)
+                    _mandateZUSA.ValidateRow(myZusaRow)
 
-                ' The DataBoundItem is a DataRowView whose Row is the typed tabZUSARow that
-                ' ValidateRow receives.
-                Dim myZusaRow As InvoiceDataSet.tabZUSARow = CType(CType(DataGridViewZUSA.CurrentRow.DataBoundItem, DataRowView).Row, InvoiceDataSet.tabZUSARow)
-                _mandateZUSA.ValidateRow(myZusaRow)
-
-                _rowWasDirty = False
+                    _rowWasDirty = False
 
                 Finally
-                _doCellFormatting = True
-                _doGridEvents = True
+                    _doCellFormatting = True
+                    _doGridEvents = True
                 End Try
             End If
 

@@ -569,23 +569,22 @@ Public Class frmImportArchives
                 Dim isFolder As Boolean = CBool(DataGridViewElements.CurrentRow.Cells("IsFolder").Value)
 
                 Using fbd As New FolderBrowserDialog()
+                    ' Show the FolderBrowserDialog.
+                    Dim result As DialogResult = fbd.ShowDialog
 
-                ' Show the FolderBrowserDialog.
-                Dim result As DialogResult = fbd.ShowDialog
+                    ' Cancelling the dialog leaves everything unchanged.
+                    If result = DialogResult.OK Then
 
-                ' Cancelling the dialog leaves everything unchanged.
-                If result = DialogResult.OK Then
-
-                    Try
-                        ' Errors during extraction are shown as message 303 and do not close the
-                        ' form.
-                        _importArchivesLogic.ExtractElementToFolder(archiveFolder, elementId, isFolder, fbd.SelectedPath)
-                    Catch ex As Exception
-                        Converter.Messenger.Message(303).Show(ex.Message & vbCrLf & ex.StackTrace)
-                    End Try
+                        Try
+                            ' Errors during extraction are shown as message 303 and do not close the
+                            ' form.
+                            _importArchivesLogic.ExtractElementToFolder(archiveFolder, elementId, isFolder, fbd.SelectedPath)
+                        Catch ex As Exception
+                            Converter.Messenger.Message(303).Show(ex.Message & vbCrLf & ex.StackTrace)
+                        End Try
 
 
-                End If
+                    End If
                 End Using
 
             End If
