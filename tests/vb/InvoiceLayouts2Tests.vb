@@ -147,55 +147,46 @@ Public Class InvoiceLayouts2Tests
         Xunit.Assert.Empty(data.tabZUSA)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub FirstData_InvoiceIsImported()
-        Dim data = Import("FirstData", "", "firstdata.pdf",
-            {L(60, 40, "Rechnung"),
+    ''' <summary>A First Data invoice whose terminal rent of 50,00 EUR is followed by the given rows (further positions, the sums).</summary>
+    Private Shared Function ImportFirstData(fileName As String, number As String, ParamArray rows As PdfTestHelper.TextLine()) As EM3.V2.Base.InvoiceDataSet
+        Return Import("FirstData", "", fileName,
+            New PdfTestHelper.TextLine() {L(60, 40, "Rechnung"),
              L(60, 55, "First Data GmbH"),
              L(60, 67, "Marienbader Platz 1"),
              L(60, 79, "61348 Bad Homburg v. d. Höhe"),
-             L(350, 100, "RECHNUNG-Nr.: FD-4711"),
+             L(350, 100, "RECHNUNG-Nr.: " & number),
              L(350, 112, "Rechnungsdatum 15.03.2024"),
              L(350, 124, "Kontotext: Filiale 0815"),
              L(60, 175, "Burger Store GmbH"),
              L(60, 187, "Hauptstr. 5"),
              L(60, 199, "54321 Beispielstadt"),
              L(63, 300, "Artikel-Nr. Artikelbezeichnung Abw.Abr. Anzahl Einzelpreis Summe"),
-             L(65, 315, "100123"), L(140, 315, "Terminalmiete"), L(330, 315, "2"), L(390, 315, "25,00"), L(480, 315, "50,00"),
-             L(63, 360, "Nettobetrag MwSt.-pflichtig 50,00"),
-             L(63, 372, "MwSt. 19 % 9,50"),
-             L(63, 384, "Gesamtbetrag 59,50"),
-             L(63, 780, "Umsatzsteuer-ID: DE123456789"),
-             L(63, 792, "IBAN: DE12 3456 7890 1234 5678 90")})
+             L(65, 315, "100123"), L(140, 315, "Terminalmiete"), L(330, 315, "2"), L(390, 315, "25,00"), L(480, 315, "50,00")}.Concat(rows).Concat(
+            {L(63, 780, "Umsatzsteuer-ID: DE123456789"),
+             L(63, 792, "IBAN: DE12 3456 7890 1234 5678 90")}).ToArray())
+    End Function
+
+    <Xunit.Fact>
+    Public Sub FirstData_InvoiceIsImported()
+        Dim data = ImportFirstData("firstdata.pdf", "FD-4711",
+            L(63, 360, "Nettobetrag MwSt.-pflichtig 50,00"),
+            L(63, 372, "MwSt. 19 % 9,50"),
+            L(63, 384, "Gesamtbetrag 59,50"))
 
         AssertInvoice(data, "FD-4711", New Date(2024, 3, 15), 59.5D, "Terminalmiete", 50D)
     End Sub
 
     <Xunit.Fact>
     Public Sub FirstData_FeePositionsInTwoRowsEach_AreAllKept()
-        Dim data = Import("FirstData", "", "firstdata-fees.pdf",
-            {L(60, 40, "Rechnung"),
-             L(60, 55, "First Data GmbH"),
-             L(60, 67, "Marienbader Platz 1"),
-             L(60, 79, "61348 Bad Homburg v. d. Höhe"),
-             L(350, 100, "RECHNUNG-Nr.: FD-4712"),
-             L(350, 112, "Rechnungsdatum 15.03.2024"),
-             L(350, 124, "Kontotext: Filiale 0815"),
-             L(60, 175, "Burger Store GmbH"),
-             L(60, 187, "Hauptstr. 5"),
-             L(60, 199, "54321 Beispielstadt"),
-             L(63, 300, "Artikel-Nr. Artikelbezeichnung Abw.Abr. Anzahl Einzelpreis Summe"),
-             L(65, 315, "100123"), L(140, 315, "Terminalmiete"), L(330, 315, "2"), L(390, 315, "25,00"), L(480, 315, "50,00"),
-             L(63, 340, "girocard-Entgelte* Anzahl Händlerumsatz"),
-             L(63, 355, "girocard Entgelt"),
-             L(280, 367, "10"), L(390, 367, "0,50"), L(480, 367, "5,00"),
-             L(63, 379, "girocard Servicegebühr"),
-             L(280, 391, "10"), L(390, 391, "0,30"), L(480, 391, "3,00"),
-             L(63, 420, "Nettobetrag MwSt.-pflichtig 58,00"),
-             L(63, 432, "MwSt. 19 % 11,02"),
-             L(63, 444, "Gesamtbetrag 69,02"),
-             L(63, 780, "Umsatzsteuer-ID: DE123456789"),
-             L(63, 792, "IBAN: DE12 3456 7890 1234 5678 90")})
+        Dim data = ImportFirstData("firstdata-fees.pdf", "FD-4712",
+            L(63, 340, "girocard-Entgelte* Anzahl Händlerumsatz"),
+            L(63, 355, "girocard Entgelt"),
+            L(280, 367, "10"), L(390, 367, "0,50"), L(480, 367, "5,00"),
+            L(63, 379, "girocard Servicegebühr"),
+            L(280, 391, "10"), L(390, 391, "0,30"), L(480, 391, "3,00"),
+            L(63, 420, "Nettobetrag MwSt.-pflichtig 58,00"),
+            L(63, 432, "MwSt. 19 % 11,02"),
+            L(63, 444, "Gesamtbetrag 69,02"))
 
         Xunit.Assert.Equal({"Terminalmiete", "girocard Entgelt", "girocard Servicegebühr"}, data.tabInvoiceItems.Select(Function(i) i.ArticleDescription).ToArray())
         Xunit.Assert.Equal({50D, 5D, 3D}, data.tabInvoiceItems.Select(Function(i) i.TotalPriceNet).ToArray())
@@ -279,9 +270,9 @@ Public Class InvoiceLayouts2Tests
         AssertInvoice(data, "15.03.2024/0815", New Date(2024, 3, 15), 119D, "Cola 1L", 100D)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub StadtwerkeTrier_InvoiceIsImported()
-        Dim data = Import("StadtwerkeTrier", "", "swt.pdf",
+    ''' <summary>A Stadtwerke Trier invoice of 100,00 EUR net whose second page holds the given price table.</summary>
+    Private Shared Function ImportStadtwerkeTrier(fileName As String, ParamArray priceTable As PdfTestHelper.TextLine()) As EM3.V2.Base.InvoiceDataSet
+        Return Import("StadtwerkeTrier", "", fileName,
             {L(50, 40, "SWT Stadtwerke Trier Versorgungs-GmbH Postfach 3440 54224 Trier"),
              L(350, 100, "Rechnungsnummer: 4711"),
              L(350, 112, "Vertragskonto 0815"),
@@ -293,17 +284,37 @@ Public Class InvoiceLayouts2Tests
              L(50, 315, "Verbrauchsstelle:"),
              L(50, 327, "Hauptstr. 5, 54290 Trier"),
              L(50, 339, "Burger Store")},
-            {L(50, 100, "Entgeltermittlung Menge Preis Gesamt-"),
-             L(55, 120, "Arbeitspreis Strom"),
-             L(55, 135, "01.01.-31.01."), L(260, 135, "1.000 kWh x 0,10 EUR/kWh"), L(500, 135, "100,00 EUR"),
-             L(55, 160, "Zwischensumme vor Abgaben"), L(500, 160, "100,00 EUR")},
+            priceTable,
             {L(50, 100, "Abrechnung für den Zeitraum 01.01.2024 bis 31.01.2024"),
              L(50, 200, "Nettobetrag 100,00 EUR"),
              L(50, 212, "Umsatzsteuer 19 % (auf 100,00 EUR) 19,00 EUR"),
              L(50, 224, "Bruttobetrag 119,00 EUR"),
              L(50, 800, "Seite 3")})
+    End Function
+
+    <Xunit.Fact>
+    Public Sub StadtwerkeTrier_InvoiceIsImported()
+        Dim data = ImportStadtwerkeTrier("swt.pdf",
+            L(50, 100, "Entgeltermittlung Menge Preis Gesamt-"),
+            L(55, 120, "Arbeitspreis Strom"),
+            L(55, 135, "01.01.-31.01."), L(260, 135, "1.000 kWh x 0,10 EUR/kWh"), L(500, 135, "100,00 EUR"),
+            L(55, 160, "Zwischensumme vor Abgaben"), L(500, 160, "100,00 EUR"))
 
         AssertInvoice(data, "4711", New Date(2024, 3, 15), 119D, "Arbeitspreis Strom", 100D)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub StadtwerkeTrier_PositionWhosePriceRowsStartAtZeroIsKept()
+        Dim data = ImportStadtwerkeTrier("swt2.pdf",
+            L(50, 100, "Entgeltermittlung Menge Preis Gesamt-"),
+            L(55, 120, "Arbeitspreis Strom"),
+            L(55, 135, "01.01.-15.01."), L(260, 135, "0 kWh x 0,10 EUR/kWh"), L(500, 135, "0,00 EUR"),
+            L(55, 150, "16.01.-31.01."), L(260, 150, "1.000 kWh x 0,10 EUR/kWh"), L(500, 150, "100,00 EUR"),
+            L(55, 175, "Zwischensumme vor Abgaben"), L(500, 175, "100,00 EUR"))
+
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Arbeitspreis Strom", item.ArticleDescription)
+        Xunit.Assert.Equal(100D, item.TotalPriceNet)
     End Sub
 
     <Xunit.Fact>

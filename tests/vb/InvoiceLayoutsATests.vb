@@ -429,25 +429,29 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(11.9D, data.tabZUSA.Single().TotalInvoiceAmount)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub Burgerware_CityOfTwoWordsAndFractionalQuantity_AreReadWhole()
-        Dim pdf = PdfTestHelper.WritePdf("burgerware-bad.pdf", {
-            Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - 61348 Bad Homburg"),
+    ''' <summary>A Burgerware invoice from the given town with one position of 100,00 EUR net.</summary>
+    Private Shared Function ImportBurgerware(fileName As String, senderTown As String, number As String, article As String, quantity As String) As EM3.V2.Base.InvoiceDataSet
+        Dim pdf = PdfTestHelper.WritePdf(fileName, {
+            Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - " & senderTown),
             Line(30, 60, "Muster Restaurant GmbH"),
             Line(30, 74, "Hauptstrasse 7"),
             Line(30, 88, "30159 Hannover"),
             Line(30, 102, "Store #1234"),
-            Line(30, 130, "Rechnung"), Line(300, 130, "RG-Nr."), Line(360, 130, "RE-4712"),
+            Line(30, 130, "Rechnung"), Line(300, 130, "RG-Nr."), Line(360, 130, number),
             Line(360, 144, "15.03.2024"),
             Line(80, 170, "#"), Line(110, 170, "Position"), Line(370, 170, "Menge"), Line(410, 170, "Einheit"), Line(488, 170, "Preis"),
-            Line(80, 184, "1"), Line(110, 184, "Servietten"), Line(370, 184, "1,5"), Line(410, 184, "Karton"), Line(486, 184, "100,00"),
+            Line(80, 184, "1"), Line(110, 184, article), Line(370, 184, quantity), Line(410, 184, "Karton"), Line(486, 184, "100,00"),
             Line(370, 220, "Summe"), Line(486, 220, "100,00"),
             Line(370, 234, "zzgl. 19% USt."), Line(486, 234, "19,00"),
             Line(370, 248, "Gesamtbetrag"), Line(486, 248, "119,00"), Line(530, 248, "EUR"),
             Line(370, 262, "Endbetrag:"), Line(486, 262, "119,00"),
             Line(30, 290, "USt.-IdNr.:"), Line(100, 290, "DE123456789")})
+        Return Import(pdf, "Burgerware")
+    End Function
 
-        Dim data = Import(pdf, "Burgerware")
+    <Xunit.Fact>
+    Public Sub Burgerware_CityOfTwoWordsAndFractionalQuantity_AreReadWhole()
+        Dim data = ImportBurgerware("burgerware-bad.pdf", "61348 Bad Homburg", "RE-4712", "Servietten", "1,5")
 
         Xunit.Assert.Equal(1.5D, data.tabInvoiceItems.Single().Quantity)
         Dim sender = data.tabAddresses.First(Function(a) a.AddressName = "BURGERWARE GmbH")
@@ -457,23 +461,7 @@ Public Class InvoiceLayoutsATests
 
     <Xunit.Fact>
     Public Sub Burgerware_InvoiceIsImported()
-        Dim pdf = PdfTestHelper.WritePdf("burgerware.pdf", {
-            Line(30, 30, "BURGERWARE GmbH - Musterweg 1 - 12345 Musterstadt"),
-            Line(30, 60, "Muster Restaurant GmbH"),
-            Line(30, 74, "Hauptstrasse 7"),
-            Line(30, 88, "30159 Hannover"),
-            Line(30, 102, "Store #1234"),
-            Line(30, 130, "Rechnung"), Line(300, 130, "RG-Nr."), Line(360, 130, "RE-4711"),
-            Line(360, 144, "15.03.2024"),
-            Line(80, 170, "#"), Line(110, 170, "Position"), Line(370, 170, "Menge"), Line(410, 170, "Einheit"), Line(488, 170, "Preis"),
-            Line(80, 184, "1"), Line(110, 184, "Burger Boxen"), Line(370, 184, "1"), Line(410, 184, "Karton"), Line(486, 184, "100,00"),
-            Line(370, 220, "Summe"), Line(486, 220, "100,00"),
-            Line(370, 234, "zzgl. 19% USt."), Line(486, 234, "19,00"),
-            Line(370, 248, "Gesamtbetrag"), Line(486, 248, "119,00"), Line(530, 248, "EUR"),
-            Line(370, 262, "Endbetrag:"), Line(486, 262, "119,00"),
-            Line(30, 290, "USt.-IdNr.:"), Line(100, 290, "DE123456789")})
-
-        Dim data = Import(pdf, "Burgerware")
+        Dim data = ImportBurgerware("burgerware.pdf", "12345 Musterstadt", "RE-4711", "Burger Boxen", "1")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("RE-4711", invoice.InvoiceNo)

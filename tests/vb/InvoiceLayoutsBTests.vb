@@ -105,10 +105,10 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal(80D, data.tabInvoiceItems(0).TotalPriceNet)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub VRPayment_InvoiceIsImported()
-        ' The tax code column "St" is 10 points wide, so this layout is printed in 7 points.
-        Dim data = Import("VRPayment", WritePdf("vrpayment.pdf", 595, 7, False,
+    ''' <summary>A VR Payment invoice whose table header is followed by the given lines (terminals, items, sums, footer).
+    ''' The tax code column "St" is 10 points wide, so this layout is printed in 7 points.</summary>
+    Private Shared Function ImportVRPayment(fileName As String, ParamArray tableAndFooter As PdfTestHelper.TextLine()) As EM3.V2.Base.InvoiceDataSet
+        Return Import("VRPayment", WritePdf(fileName, 595, 7, False, New PdfTestHelper.TextLine() {
             L(40, 40, "Abrechnung"),
             L(40, 55, "Kunden-Service"),
             L(40, 70, "VR Payment GmbH, Saonestr. 3a 60528 Frankfurt 123 #:4711end_infozeile"),
@@ -118,13 +118,18 @@ Public Class InvoiceLayoutsBTests
             L(40, 180, "Burger Store GmbH"),
             L(40, 195, "Hauptstr. 5"),
             L(40, 210, "54321 Beispielstadt"),
-            L(32, 280, "Artikel-Nr. St Artikeltext Menge ME Einzelpreis PE Nettowert/EUR"),
+            L(32, 280, "Artikel-Nr. St Artikeltext Menge ME Einzelpreis PE Nettowert/EUR")}.Concat(tableAndFooter).ToArray()))
+    End Function
+
+    <Xunit.Fact>
+    Public Sub VRPayment_InvoiceIsImported()
+        Dim data = ImportVRPayment("vrpayment.pdf",
             L(32, 295, "TerminalID"), L(101, 295, "1"), L(120, 295, "Filiale #4711"),
             L(32, 310, "FRP-100"), L(100, 310, "A7"), L(120, 310, "Terminalmiete"), L(320, 310, "1"), L(366, 310, "St"), L(495, 310, "11,95"),
             L(170, 340, "MWSt. Nettobetrag MwSt.Betrag Bruttobetrag"),
             L(172, 355, "A7"), L(192, 355, "19%"), L(260, 355, "11,95"), L(360, 355, "2,27"), L(480, 355, "14,22"),
             L(40, 380, "sofort zahlbar ohne Abzug"),
-            L(40, 420, "USt.-ID DE 123 456 789")))
+            L(40, 420, "USt.-ID DE 123 456 789"))
 
         Dim head = data.tabZUSA(0)
         Xunit.Assert.Equal("2018-0815", head.InvoiceNo)
@@ -138,17 +143,7 @@ Public Class InvoiceLayoutsBTests
     <Xunit.Fact>
     Public Sub VRPayment_RepeatedTerminalRowAddsNoItem()
         ' The same terminal's starter row printed again before its next item (as on a new page) only opens the group anew.
-        Dim data = Import("VRPayment", WritePdf("vrpayment2.pdf", 595, 7, False,
-            L(40, 40, "Abrechnung"),
-            L(40, 55, "Kunden-Service"),
-            L(40, 70, "VR Payment GmbH, Saonestr. 3a 60528 Frankfurt 123 #:4711end_infozeile"),
-            L(40, 85, "Rechnung 2018-0815"),
-            L(300, 100, "Rechnungsdatum 31.07.2018"),
-            L(300, 115, "Buchungsperiode 07.2018"),
-            L(40, 180, "Burger Store GmbH"),
-            L(40, 195, "Hauptstr. 5"),
-            L(40, 210, "54321 Beispielstadt"),
-            L(32, 280, "Artikel-Nr. St Artikeltext Menge ME Einzelpreis PE Nettowert/EUR"),
+        Dim data = ImportVRPayment("vrpayment2.pdf",
             L(32, 295, "TerminalID"), L(101, 295, "1"), L(120, 295, "Filiale #4711"),
             L(32, 310, "FRP-100"), L(100, 310, "A7"), L(120, 310, "Terminalmiete"), L(320, 310, "1"), L(366, 310, "St"), L(495, 310, "11,95"),
             L(32, 325, "TerminalID"), L(101, 325, "1"), L(120, 325, "Filiale #4711"),
@@ -156,41 +151,11 @@ Public Class InvoiceLayoutsBTests
             L(170, 370, "MWSt. Nettobetrag MwSt.Betrag Bruttobetrag"),
             L(172, 385, "A7"), L(192, 385, "19%"), L(260, 385, "16,95"), L(360, 385, "3,22"), L(480, 385, "20,17"),
             L(40, 410, "sofort zahlbar ohne Abzug"),
-            L(40, 450, "USt.-ID DE 123 456 789")))
+            L(40, 450, "USt.-ID DE 123 456 789"))
 
         Xunit.Assert.Equal(20.17D, data.tabZUSA(0).TotalInvoiceAmount)
         Xunit.Assert.Equal({"Terminalmiete 11,95", "Servicepauschale 5,00"},
                            data.tabInvoiceItems.OrderBy(Function(i) i.PositionNo).Select(Function(i) i.ArticleDescription & " " & i.TotalPriceNet.ToString("0.00", New Globalization.CultureInfo("de-DE"))).ToArray())
-    End Sub
-
-    <Xunit.Fact>
-    Public Sub StadtwerkeTrier_PositionWhosePriceRowsStartAtZeroIsKept()
-        Dim data = Import("StadtwerkeTrier", PdfTestHelper.WritePdf("swt2.pdf", True, 0, 9,
-            {L(50, 40, "SWT Stadtwerke Trier Versorgungs-GmbH Postfach 3440 54224 Trier"),
-             L(350, 100, "Rechnungsnummer: 4711"),
-             L(350, 112, "Vertragskonto 0815"),
-             L(350, 124, "Datum: 15.03.2024"),
-             L(50, 155, "Burger Store GmbH"),
-             L(50, 167, "Hauptstr. 5"),
-             L(50, 179, "54321 Beispielstadt"),
-             L(50, 260, "Rechnung"),
-             L(50, 315, "Verbrauchsstelle:"),
-             L(50, 327, "Hauptstr. 5, 54290 Trier"),
-             L(50, 339, "Burger Store")},
-            {L(50, 100, "Entgeltermittlung Menge Preis Gesamt-"),
-             L(55, 120, "Arbeitspreis Strom"),
-             L(55, 135, "01.01.-15.01."), L(260, 135, "0 kWh x 0,10 EUR/kWh"), L(500, 135, "0,00 EUR"),
-             L(55, 150, "16.01.-31.01."), L(260, 150, "1.000 kWh x 0,10 EUR/kWh"), L(500, 150, "100,00 EUR"),
-             L(55, 175, "Zwischensumme vor Abgaben"), L(500, 175, "100,00 EUR")},
-            {L(50, 100, "Abrechnung für den Zeitraum 01.01.2024 bis 31.01.2024"),
-             L(50, 200, "Nettobetrag 100,00 EUR"),
-             L(50, 212, "Umsatzsteuer 19 % (auf 100,00 EUR) 19,00 EUR"),
-             L(50, 224, "Bruttobetrag 119,00 EUR"),
-             L(50, 800, "Seite 3")}))
-
-        Dim item = data.tabInvoiceItems.Single()
-        Xunit.Assert.Equal("Arbeitspreis Strom", item.ArticleDescription)
-        Xunit.Assert.Equal(100D, item.TotalPriceNet)
     End Sub
 
     ''' <summary>A Lekkerland voucher under the given title. The VAT column lies right of x 607, so the page is wider than A4.</summary>
