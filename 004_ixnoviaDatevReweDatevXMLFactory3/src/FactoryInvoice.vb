@@ -1223,6 +1223,7 @@ Public Class FactoryInvoice
 
         Dim _AccountingListContainsCurrentAccountingInfo As Boolean = True
         For Each _Info As AccountingInfo In AccountingInfoList
+            _AccountingListContainsCurrentAccountingInfo = True
             If Not _Info.Account = CurrentAccountingInfo.Account Then _AccountingListContainsCurrentAccountingInfo = False
             If _AccountingListContainsCurrentAccountingInfo AndAlso Not _Info.BUCode = CurrentAccountingInfo.BUCode Then _AccountingListContainsCurrentAccountingInfo = False
             If _AccountingListContainsCurrentAccountingInfo AndAlso Not _Info.CostCenter = CurrentAccountingInfo.CostCenter Then _AccountingListContainsCurrentAccountingInfo = False

@@ -97,10 +97,10 @@ Public Class DatevXmlFactory3Tests
         InPackageFolders(
             Sub(vouchers, work, target)
                 Dim voucher = IO.Path.Combine(vouchers, "R3.pdf") : IO.File.WriteAllText(voucher, "%PDF")
-                Dim items As New List(Of Factory3.FactoryInvoice.InvoiceItem) From {NewItem(100D, 3400, 4400), NewItem(19D, 3400, 4900)}
+                Dim items As New List(Of Factory3.FactoryInvoice.InvoiceItem) From {NewItem(100D, 3400, 4400), NewItem(19D, 3400, 4900), NewItem(10D, 3400, 4400)}
                 items(1).NetProductPrice = 0.5D
-                Dim taxLine As New Factory3.FactoryInvoice.TaxLine(19D) With {.GrossAmount = 119D}
-                Dim total As New Factory3.FactoryInvoice.TotalAmount(New List(Of Factory3.FactoryInvoice.TaxLine) From {taxLine}, 119D, "EUR")
+                Dim taxLine As New Factory3.FactoryInvoice.TaxLine(19D) With {.GrossAmount = 129D}
+                Dim total As New Factory3.FactoryInvoice.TotalAmount(New List(Of Factory3.FactoryInvoice.TaxLine) From {taxLine}, 129D, "EUR")
                 Dim invoice As New Factory3.FactoryInvoice(Factory3.FactoryInvoice.InvoiceType.Beleginfo,
                                                            New Factory3.FactoryInvoice.HeaderInfo("R3", New Date(2026, 6, 1), Factory3.FactoryInvoice.HeaderInfo.InvoiceType.Bestellung, New Date(2026, 5, 31)),
                                                            New Factory3.FactoryInvoice.FooterInfo(New List(Of Factory3.FactoryInvoice.TotalAmount) From {total}),
@@ -112,7 +112,8 @@ Public Class DatevXmlFactory3Tests
 
                 Using zip = IO.Compression.ZipFile.OpenRead(IO.Path.Combine(target, "Paket.zip"))
                     Dim itemList = XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Elements(InvNs + "invoice_item_list").ToList()
-                    Xunit.Assert.Equal({"100.00", "19.00"}, itemList.Select(Function(i) i.Element(InvNs + "price_line_amount").@gross_price_line_amount).ToArray())
+                    ' The third item has both bookings of the first and joins its group.
+                    Xunit.Assert.Equal({"110.00", "19.00"}, itemList.Select(Function(i) i.Element(InvNs + "price_line_amount").@gross_price_line_amount).ToArray())
                     Xunit.Assert.Equal("0.850000", itemList(0).Element(InvNs + "accounting_info").@exchange_rate)
                 End Using
             End Sub)
