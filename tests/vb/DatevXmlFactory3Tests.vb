@@ -7,13 +7,13 @@ Public Class DatevXmlFactory3Tests
     Private Shared ReadOnly XsiType As XName = XNamespace.Get("http://www.w3.org/2001/XMLSchema-instance") + "type"
 
     Private Shared Function NewInvoice(no As String, type As Factory3.FactoryInvoice.HeaderInfo.InvoiceType,
-                                       itemGross As Decimal, totalGross As Decimal, voucher As String) As Factory3.FactoryInvoice
+                                       itemGross As Decimal, totalGross As Decimal, voucher As String, Optional itemNet As Decimal = 0D) As Factory3.FactoryInvoice
         Dim header As New Factory3.FactoryInvoice.HeaderInfo(no, New Date(2026, 6, 1), type, New Date(2026, 5, 31))
         Dim taxLine As New Factory3.FactoryInvoice.TaxLine(19D) With {.GrossAmount = totalGross}
         Dim total As New Factory3.FactoryInvoice.TotalAmount(New List(Of Factory3.FactoryInvoice.TaxLine) From {taxLine}, totalGross, "EUR")
         Dim footer As New Factory3.FactoryInvoice.FooterInfo(New List(Of Factory3.FactoryInvoice.TotalAmount) From {total})
         Dim supplier As New Factory3.FactoryInvoice.SupplierParty("Lieferant GmbH", "10115", "Berlin") With {.AccountNo = 70001, .VatID = "DE123456789"}
-        Dim line As New Factory3.FactoryInvoice.PriceLineAmount(19D) With {.GrossAmount = itemGross}
+        Dim line As New Factory3.FactoryInvoice.PriceLineAmount(19D) With {.GrossAmount = itemGross, .NetAmount = itemNet}
         Dim item As New Factory3.FactoryInvoice.InvoiceItem("Ware", 1D, New List(Of Factory3.FactoryInvoice.PriceLineAmount) From {line})
         item.AccountingInfos = New List(Of Factory3.FactoryInvoice.AccountingInfo) From {
             New Factory3.FactoryInvoice.AccountingInfo("Wareneingang") With {.Account = 3400, .BUCode = 9}}
@@ -115,6 +115,25 @@ Public Class DatevXmlFactory3Tests
                     ' The third item has both bookings of the first and joins its group.
                     Xunit.Assert.Equal({"110.00", "19.00"}, itemList.Select(Function(i) i.Element(InvNs + "price_line_amount").@gross_price_line_amount).ToArray())
                     Xunit.Assert.Equal("0.850000", itemList(0).Element(InvNs + "accounting_info").@exchange_rate)
+                End Using
+            End Sub)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub InvoiceWhosePriceLinesCarryOnlyNetAmountsIsWritten()
+        InPackageFolders(
+            Sub(vouchers, work, target)
+                Dim voucher = IO.Path.Combine(vouchers, "R4.pdf") : IO.File.WriteAllText(voucher, "%PDF")
+                Dim invoices As New List(Of Factory3.FactoryInvoice) From {
+                    NewInvoice("R4", Factory3.FactoryInvoice.HeaderInfo.InvoiceType.Bestellung, 0D, 0D, voucher, itemNet:=100D)}
+
+                Dim result = New Factory3.DatevXMLFactory(NewDocument(), invoices, work, target, "Paket.zip").CreateDatevDocumentPackage()
+
+                Xunit.Assert.Equal(1, result.XMLInvoices)
+                Using zip = IO.Compression.ZipFile.OpenRead(IO.Path.Combine(target, "Paket.zip"))
+                    Dim line = XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Element(InvNs + "invoice_item_list").Element(InvNs + "price_line_amount")
+                    Xunit.Assert.Equal("100.00", line.@net_price_line_amount)
+                    Xunit.Assert.Null(line.@gross_price_line_amount)
                 End Using
             End Sub)
     End Sub
