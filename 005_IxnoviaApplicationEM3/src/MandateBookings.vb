@@ -1039,13 +1039,13 @@ Friend Class MandateBookings
 
         If currentCurrency = "EUR" Then
             'Soll- und Habenbetrag in EUR
-            _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
+            _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
             ' The net is H minus S. In both branches the sort uses the absolute EUR amount, and
             ' that order decides where the difference is spread.
             _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) System.Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
         Else
             'Soll- und Habenbetrag in der Fremdwährung
-            _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "H").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "S").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount)
+            _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount)
             _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) System.Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
         End If
 
@@ -1128,7 +1128,7 @@ Friend Class MandateBookings
 
                 ' This is recomputed from the EUR amounts after spreading. Any difference still
                 ' left is logged as a sum error.
-                Dim _RestBookingSetsSum As Decimal = _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
+                Dim _RestBookingSetsSum As Decimal = _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
                 Dim _RestDifferenceAfterSplit As Decimal = System.Math.Round(_TotalAmount - _RestBookingSetsSum, 2, MidpointRounding.AwayFromZero)
 
                 If _RestDifferenceAfterSplit <> 0 Then 'System hat beim Splitten Restbeträge nicht aufgeteilt konnte => Fehler ausgeben.

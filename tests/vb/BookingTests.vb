@@ -2,8 +2,8 @@
 ''' 005 booking invoices by rules (MandateZusa.BookInvoices → InvoicesWithoutAccountingBooking → RuleEngine, rule classes,
 ''' BookingSetWriter) on a mandate with a global default rule and two mandate rules over the tax rate of a group sum and the
 ''' supplier name; the booking sets' accounts, amounts, tax keys and texts; a split booking, undo booking and
-''' a booking run cancelled from the progress window. Each scenario runs in the program's AppDomain (ProgramScenarios) on a
-''' new data folder.
+''' a booking run cancelled from the progress window; the sum check over a lowercase debit/credit flag. Each scenario runs
+''' in the program's AppDomain (ProgramScenarios) on a new data folder.
 ''' </summary>
 Public Class BookingTests
 
@@ -44,6 +44,11 @@ Public Class BookingTests
     <Xunit.Fact>
     Public Sub CancelInTheProgressWindowStopsAfterTheCurrentInvoice()
         Xunit.Assert.Equal("booked=1;first=status 1;second=status 0,sets=0;progress ended", RunScenario(NameOf(BookingScenarioRunner.CancelBooking)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ALowercaseDebitCreditFlagCountsInTheBookingSum()
+        Xunit.Assert.Equal("valid=True", RunScenario(NameOf(BookingScenarioRunner.LowercaseDebitCredit)))
     End Sub
 End Class
 
@@ -260,6 +265,16 @@ Public Class BookingScenarioRunner
 
         Return $"booked={result.BookedInvoices.Count};first=status {Status(first)};second=status {Status(second)},sets={Sets(second).Count}" &
                If(ended, ";progress ended", "")
+    End Function
+
+    ''' <summary>The user changes a set's debit/credit flag to "h", which the field check takes: the sum check still counts the
+    ''' set (no difference to spread, reworkBookingSets as after an edit).</summary>
+    Public Function LowercaseDebitCredit() As String
+        Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 7D, 214D, 19D, 238D)
+        _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks})
+        Sets(drinks)(0).DebitCredit = "h"
+
+        Return $"valid={_session.MandateBookings.ValidateInvoice(drinks, False, True)}"
     End Function
 
     ''' <summary>The numbers of the messages closed since the last call, e.g. "222,277".</summary>
