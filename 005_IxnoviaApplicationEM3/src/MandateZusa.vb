@@ -978,8 +978,6 @@ Friend Class MandateZusa
             Dim restspantime As TimeSpan = TimeSpan.FromSeconds(CInt((spantime.TotalSeconds / actualInvoiceNo) * (invoiceCount - actualInvoiceNo)))
             Parent.OnProgressNext("Rechnungen verbuchen...(" & actualInvoiceNo.ToString & " von " & invoiceCount.ToString & ")" & vbNewLine & vbNewLine & "Restdauer: ungefähr " & restspantime.Minutes.ToString & " Min. und " & restspantime.Seconds.ToString & " Sek.")
             With result
-                .InvoicesBooked += 1
-
                 Dim validForBooking As Boolean = True
 
                 Dim InvoiceRow = Parent.InvoiceDataSet.tabZUSA.FindByInvoiceID(InvoiceID)
@@ -1018,6 +1016,8 @@ Friend Class MandateZusa
                 End If
 
                 If validForBooking Then
+                    .InvoicesBooked += 1
+
                     ' Existing booking sets are removed before the invoice is rebooked, so
                     ' repeated booking runs do not pile up sets. ClearBookings also resets
                     ' Comment, MarkInvoice and BookingPeriod.

@@ -2,8 +2,8 @@
 ''' 005 booking invoices by rules (MandateZusa.BookInvoices → InvoicesWithoutAccountingBooking → RuleEngine, rule classes,
 ''' BookingSetWriter) on a mandate with a global default rule and two mandate rules over the tax rate of a group sum and the
 ''' supplier name; the booking sets' accounts, amounts, tax keys and texts; a split booking, undo booking and
-''' a booking run cancelled from the progress window; the sum check over a lowercase debit/credit flag. Each scenario runs
-''' in the program's AppDomain (ProgramScenarios) on a new data folder.
+''' a booking run cancelled from the progress window; the counts of a booking run and the sum check over a lowercase
+''' debit/credit flag. Each scenario runs in the program's AppDomain (ProgramScenarios) on a new data folder.
 ''' </summary>
 Public Class BookingTests
 
@@ -44,6 +44,11 @@ Public Class BookingTests
     <Xunit.Fact>
     Public Sub CancelInTheProgressWindowStopsAfterTheCurrentInvoice()
         Xunit.Assert.Equal("booked=1;first=status 1;second=status 0,sets=0;progress ended", RunScenario(NameOf(BookingScenarioRunner.CancelBooking)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub InvoicesLeftOutOfTheBookingAreCountedOnlyAsNotBooked()
+        Xunit.Assert.Equal("booked=1;not booked=2;with error=0", RunScenario(NameOf(BookingScenarioRunner.CountBookedAndNotBooked)))
     End Sub
 
     <Xunit.Fact>
@@ -265,6 +270,19 @@ Public Class BookingScenarioRunner
 
         Return $"booked={result.BookedInvoices.Count};first=status {Status(first)};second=status {Status(second)},sets={Sets(second).Count}" &
                If(ended, ";progress ended", "")
+    End Function
+
+    ''' <summary>A booking run over a booked invoice, one without creditor and one with a total of 0: the two left out count
+    ''' only as not booked.</summary>
+    Public Function CountBookedAndNotBooked() As String
+        Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 19D, 119D)
+        Dim noCreditor = AddInvoice("G-2", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 19D, 238D)
+        Dim zero = AddInvoice("G-3", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 19D, 0D)
+        _session.InvoiceDataSet.tabZUSA.FindByInvoiceID(noCreditor).CreditorID = -1
+
+        Dim result = _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks, noCreditor, zero})
+
+        Return $"booked={result.InvoicesBooked};not booked={result.InvoicesNotBooked};with error={result.InvoicesBookedWithError}"
     End Function
 
     ''' <summary>The user changes a set's debit/credit flag to "h", which the field check takes: the sum check still counts the
