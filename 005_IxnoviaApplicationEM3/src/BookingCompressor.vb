@@ -77,6 +77,8 @@ Public Class BookingCompressor
                 If additionalInformation.Length > 210 Then
                     additionalInformation = "UV"
                 End If
+                invoiceListItem.accounting_info.accounting_additional_info(0).type = "Verdichtete Posten"
+                invoiceListItem.accounting_info.accounting_additional_info(0).content = additionalInformation
             End If
 
             datevListItemList.Add(invoiceListItem)

@@ -2,8 +2,9 @@
 ''' 005 booking invoices by rules (MandateZusa.BookInvoices → InvoicesWithoutAccountingBooking → RuleEngine, rule classes,
 ''' BookingSetWriter) on a mandate with a global default rule and two mandate rules over the tax rate of a group sum and the
 ''' supplier name; the booking sets' accounts, amounts, tax keys and texts; a split booking, undo booking and
-''' a booking run cancelled from the progress window; the counts of a booking run and the sum check over a lowercase
-''' debit/credit flag. Each scenario runs in the program's AppDomain (ProgramScenarios) on a new data folder.
+''' a booking run cancelled from the progress window; the counts of a booking run, the sum check over a lowercase
+''' debit/credit flag and the booking compressor's additional information. Each scenario runs in the program's AppDomain
+''' (ProgramScenarios) on a new data folder.
 ''' </summary>
 Public Class BookingTests
 
@@ -54,6 +55,12 @@ Public Class BookingTests
     <Xunit.Fact>
     Public Sub ALowercaseDebitCreditFlagCountsInTheBookingSum()
         Xunit.Assert.Equal("valid=True", RunScenario(NameOf(BookingScenarioRunner.LowercaseDebitCredit)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub CompressedBookingsKeepALongAmountListInTheAdditionalInformation()
+        Xunit.Assert.Equal("Verdichtete Positionen|Verdichtete Posten|Enthaltene Beträge:1.234,50;1.234,50;1.234,50;1.234,50;1.234,50",
+                           RunScenario(NameOf(BookingScenarioRunner.CompressManyAmounts)))
     End Sub
 End Class
 
@@ -293,6 +300,20 @@ Public Class BookingScenarioRunner
         Sets(drinks)(0).DebitCredit = "h"
 
         Return $"valid={_session.MandateBookings.ValidateInvoice(drinks, False, True)}"
+    End Function
+
+    ''' <summary>Five compressed bookings of 1.234,50 each: their amount list is too long for the booking text and goes into the
+    ''' additional information.</summary>
+    Public Function CompressManyAmounts() As String
+        Dim compressed As New List(Of EM3App.CompressedBooking)
+        For i = 1 To 5
+            Dim line = _session.DataSet.tabDatevBookingSets.NewtabDatevBookingSetsRow()
+            line.BookingSetAmountEUR = 1234.5D
+            line.BookingText = "Ware"
+            compressed.Add(New EM3App.CompressedBooking With {.Account = 3400, .SumAmount = "1234,50", .BookingSetLines = {line}})
+        Next
+        Dim info = EM3App.BookingCompressor.CompressAllBookings(compressed)(0).accounting_info
+        Return $"{info.booking_text}|{info.accounting_additional_info(0).type}|{info.accounting_additional_info(0).content}"
     End Function
 
     ''' <summary>The numbers of the messages closed since the last call, e.g. "222,277".</summary>
