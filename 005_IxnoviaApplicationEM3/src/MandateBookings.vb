@@ -690,6 +690,9 @@ Friend Class MandateBookings
                 Parent.DataSet.tabDatevBookingSets.RemovetabDatevBookingSetsRow(_Current)
                 Parent.DataSet.tabDatevBookingSets.AcceptChanges()
             Catch ex As Exception
+                _OK = False
+                _Result.Transferred = False
+                _Result.Message = ex.Message
             End Try
         End If
 
