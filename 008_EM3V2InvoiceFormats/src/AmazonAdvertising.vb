@@ -324,7 +324,7 @@ Public Class AmazonAdvertising
             ' the simpler fallback below.
             If currentRow.TableCells(0).Items(0).Top < 44 Then
                 If True AndAlso
-                        rowIndex < rowCount - 3 AndAlso
+                        rowIndex < rowCount - 2 AndAlso
                         currentRow.TableCells.Count = 5 AndAlso
                         invoicePositionTable.Rows(rowIndex + 1).TableCells.Count = 1 AndAlso
                         invoicePositionTable.Rows(rowIndex + 2).TableCells.Count = 1 AndAlso
@@ -348,7 +348,7 @@ Public Class AmazonAdvertising
                     successfulDetected = True
                     rowIndex += 3
                 ElseIf True AndAlso
-                        rowIndex < rowCount - 2 AndAlso
+                        rowIndex < rowCount - 1 AndAlso
                         currentRow.TableCells.Count = 5 AndAlso
                         invoicePositionTable.Rows(rowIndex + 1).TableCells.Count = 1 AndAlso
                         IsLastDescriptionLine(invoicePositionTable.Rows(rowIndex + 1).TableCells.Item("Kampagne").ToString) Then
@@ -369,7 +369,7 @@ Public Class AmazonAdvertising
                     successfulDetected = True
                     rowIndex += 2
                 ElseIf True AndAlso
-                        rowIndex < rowCount - 4 AndAlso
+                        rowIndex < rowCount - 3 AndAlso
                         currentRow.TableCells.Count = 1 AndAlso
                         invoicePositionTable.Rows(rowIndex + 1).TableCells.Count = 4 AndAlso
                         invoicePositionTable.Rows(rowIndex + 2).TableCells.Count = 1 AndAlso

@@ -408,4 +408,51 @@ Public Class InvoiceLayouts2Tests
         Xunit.Assert.Equal("Burger Store GmbH", data.tabAddresses.Single(Function(a) a.AddressTypeID = EM3.V2.Base.AddressTypeEnum.InvoiceAddress).AddressName)
     End Sub
 
+    ''' <summary>An Amazon invoice whose campaign table goes on at the top of page 2 with the given rows and ends
+    ''' there; its adjustment and fee tables follow below.</summary>
+    Private Shared Function ImportAmazonCampaigns(fileName As String, ParamArray campaignRows As PdfTestHelper.TextLine()) As EM3.V2.Base.InvoiceDataSet
+        Return Import("AmazonAdvertising", "", fileName,
+            {L(50, 40, "Rechnung Gesamtbetrag 119.00"),
+             L(50, 55, "Rechnungsnummer: DE-AA-2024-2"),
+             L(50, 67, "Rechnungsdatum: 15-03-2024"),
+             L(50, 79, "Rechnungszeitraum: 01-02-2024 - 29-02-2024"),
+             L(50, 91, "Amazon Online Germany"),
+             L(50, 103, "Rechnungswährung: EUR"),
+             L(50, 130, "Kampagne Kampagnentyp Klicks Durchschnittliche CPC Betrag")},
+            campaignRows.Concat(
+            {L(50, 100, "Kampagnengebühren insgesamt : 100.00 EUR"),
+             L(50, 130, "Datum Comment Betrag"),
+             L(50, 145, "01-03-2024"), L(160, 145, "Keine"), L(475, 145, "0.00"),
+             L(50, 160, "Anpassungen insgesamt : 0.00 EUR"),
+             L(50, 190, "Land Betrag"),
+             L(50, 205, "Deutschland"), L(330, 205, "0.00"),
+             L(50, 220, "Gesetzliche Anzeigengebühren gesamt : 0.00 EUR")}).ToArray())
+    End Function
+
+    <Xunit.Fact>
+    Public Sub AmazonAdvertising_CampaignWrappedOverTheLastRows_IsReadWhole()
+        ' The values row, then the campaign's code on its own row.
+        Dim data = ImportAmazonCampaigns("amazon-2rows.pdf",
+            L(50, 20, "Fruehling"), L(210, 20, "Sponsored"), L(330, 20, "200"), L(370, 20, "0.50"), L(475, 20, "100.00"),
+            L(50, 32, "- ab12cd34"))
+        Xunit.Assert.Equal("Fruehling - ab12cd34", data.tabInvoiceItems.Single().ArticleDescription)
+
+        ' The values row, then two rows of the campaign's name, the last ending in its code.
+        data = ImportAmazonCampaigns("amazon-3rows.pdf",
+            L(50, 20, "Fruehling"), L(210, 20, "Sponsored"), L(330, 20, "200"), L(370, 20, "0.50"), L(475, 20, "100.00"),
+            L(50, 32, "Ostern"),
+            L(50, 44, "- ab12cd34"))
+        Xunit.Assert.Equal("Fruehling Ostern - ab12cd34", data.tabInvoiceItems.Single().ArticleDescription)
+
+        ' A name row, the values row without a name, then two more name rows.
+        data = ImportAmazonCampaigns("amazon-4rows.pdf",
+            L(50, 20, "Fruehling"),
+            L(210, 32, "Sponsored"), L(330, 32, "200"), L(370, 32, "0.50"), L(475, 32, "100.00"),
+            L(50, 44, "Ostern"),
+            L(50, 56, "- ab12cd34"))
+        Dim item = data.tabInvoiceItems.Single()
+        Xunit.Assert.Equal("Fruehling Ostern - ab12cd34", item.ArticleDescription)
+        Xunit.Assert.Equal(100D, item.TotalPriceNet)
+    End Sub
+
 End Class
