@@ -253,7 +253,7 @@ Public Class Deutz
 
     Protected Overrides Function GetPdfSenderAddresses(currentInvoicePDF As PDF) As List(Of ParserAddress)
         Dim firstLineText As String = ""
-        Dim firstLine = _firstPage.SearchFirstWordItem("SAME", False, Forward).PDFLine
+        Dim firstLine = _firstPage.SearchFirstWordItem("SAME", False, Forward)?.PDFLine
         If firstLine Is Nothing Then Throw New ReadInvoiceFailedException(My.Resources.Deutz_NoSenderAddressLine)
         firstLineText = firstLine.ToString
         Dim senderNameLineindex = firstLine.Index + 1

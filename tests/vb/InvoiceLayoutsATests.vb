@@ -79,10 +79,10 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub Deutz_InvoiceIsImported()
-        Dim pdf = WriteGermanPdf("deutz.pdf", {
-            Line(30, 30, "SAME DEUTZ-FAHR Vertrieb GmbH"),
+    ''' <summary>A Deutz invoice whose first line, the sender header, is the given one.</summary>
+    Private Shared Function WriteDeutzPdf(fileName As String, header As String) As String
+        Return WriteGermanPdf(fileName, {
+            Line(30, 30, header),
             Line(30, 44, "Deutz-Fahr-Strasse 1 - 89415 Lauingen Telefon: 09072 9970"),
             Line(30, 70, "LIEFERANSCHRIFT"), Line(300, 70, "DOKUMENTENTYP"),
             Line(300, 84, "Rechnung"),
@@ -108,8 +108,11 @@ Public Class InvoiceLayoutsATests
             Line(30, 402, "EUR"), Line(480, 402, "119,00"),
             Line(30, 430, "ZAHLUNGSBEDINGUNG"),
             Line(30, 444, "30 Tage netto")})
+    End Function
 
-        Dim data = Import(pdf, "Deutz")
+    <Xunit.Fact>
+    Public Sub Deutz_InvoiceIsImported()
+        Dim data = Import(WriteDeutzPdf("deutz.pdf", "SAME DEUTZ-FAHR Vertrieb GmbH"), "Deutz")
 
         Dim invoice = data.tabZUSA.Single()
         Xunit.Assert.Equal("RE-2024-4711", invoice.InvoiceNo)
@@ -119,6 +122,15 @@ Public Class InvoiceLayoutsATests
         Xunit.Assert.Equal("Ersatzteil Filter", item.ArticleDescription)
         Xunit.Assert.Equal(19D, item.InvoiceItemTaxRate)
         Xunit.Assert.Equal(119D, item.TotalPriceGross)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub Deutz_FirstPageWithoutTheSenderHeaderWord_IsRejectedForTheMissingSenderLine()
+        ' The format knows the header in any case, the sender address looks for "SAME" as written.
+        Dim pdf = WriteDeutzPdf("deutz-same.pdf", "Same DEUTZ-FAHR Vertrieb GmbH")
+
+        Dim ex = Xunit.Assert.Throws(Of EM3.V2.Base.ReadInvoiceFailedException)(Function() Import(pdf, "Deutz"))
+        Xunit.Assert.Equal("Die Zeile mit der Absenderadresse wurde nicht gefunden.", ex.Message)
     End Sub
 
     <Xunit.Fact>
