@@ -139,7 +139,7 @@ Public Class PriretroXml
     invoice.No = xRechnung.Attribute("nr").Value
     ' The date must match this pattern exactly, with a literal "T" between date and time.
     ' Anything else throws.
-    invoice.Date = Date.ParseExact(xRechnung.Attribute("datum").Value, "yyyyMMddTHH:mm:ss", Nothing)
+    invoice.Date = Date.ParseExact(xRechnung.Attribute("datum").Value, "yyyyMMddTHH:mm:ss", CultureInfo.InvariantCulture)
     ' The performance period is a single day, the invoice date itself.
     invoice.PerformancePeriodFrom = invoice.Date
     invoice.PerformancePeriodTo = invoice.Date

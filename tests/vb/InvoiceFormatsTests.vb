@@ -392,8 +392,12 @@ Public Class InvoiceFormatsTests
         Xunit.Assert.Equal("Filiale 12", ds.tabAddresses.Single(Function(a) a.InvoiceID = id AndAlso a.AddressTypeID = Global.EM3.V2.Base.AddressTypeEnum.DeliveryAddress).AddressName)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub PriretroXmlZipIsImported()
+    ''' <summary>Also on a machine of another culture: th-TH counts years in the Buddhist calendar.</summary>
+    <Xunit.Theory>
+    <Xunit.InlineData("de-DE")>
+    <Xunit.InlineData("th-TH")>
+    Public Sub PriretroXmlZipIsImported(culture As String)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
         Dim xml = "<?xml version=""1.0"" encoding=""windows-1252""?>" &
             "<rechnungen><rechnung nr=""PX-310"" datum=""20240412T00:00:00""><datei>REC310.pdf</datei><summe>57.45</summe><waehrung>EUR</waehrung><lieferant name=""Fleischerei Huber""/>" &
             "<positionen>" &
