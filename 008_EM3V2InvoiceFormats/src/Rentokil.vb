@@ -619,6 +619,7 @@ Partial Public Class Rentokil
 
 
             Catch ex As Exception
+                Throw
             End Try
 
 

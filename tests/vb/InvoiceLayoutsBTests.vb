@@ -275,6 +275,33 @@ Public Class InvoiceLayoutsBTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub Rentokil_PositionRowOfUnknownShape_RejectsTheInvoice()
+        ' The second position lacks its VAT rate: a row of three cells, which no position or address line has.
+        Dim path = PdfTestHelper.WritePdf("rentokil-3cells.pdf", {
+            L(400, 30, "Rechnung"),
+            L(400, 45, "Seite 1"),
+            L(40, 60, "Rentokil Initial GmbH, Mittelstr. 4, 49808 Lingen"),
+            L(40, 90, "Burger Store GmbH"), L(380, 90, "Rechnungs-Datum 20.03.2024"),
+            L(40, 105, "Hauptstr. 5"), L(380, 105, "Rechnungs Nummer"),
+            L(380, 120, "R-2024-78"),
+            L(40, 135, "54321 Beispielstadt"),
+            L(40, 160, "Leistungszeitraum: 01.03.2024 - 31.03.2024"),
+            L(300, 280, "Mwst. % Mwst. Betrag Nettobetrag"),
+            L(40, 300, "Wartung Objektschutz"), L(385, 300, "19"), L(430, 300, "19,00"), L(510, 300, "100,00"),
+            L(40, 315, "Burger Store"), L(40, 330, "Filiale 4711"), L(40, 345, "Bahnhofstr. 9"), L(40, 360, "65432 Musterdorf"),
+            L(40, 380, "Monitoring"), L(430, 380, "19,00"), L(510, 380, "100,00"),
+            L(40, 392, "Burger Store"), L(40, 404, "Filiale 4711"), L(40, 416, "Bahnhofstr. 9"), L(40, 428, "65432 Musterdorf"),
+            L(40, 450, "Valuta: 30 Tage netto"),
+            L(300, 470, "Nettobetrag EUR 200,00"),
+            L(300, 485, "Mwst. 19% EUR 38,00"),
+            L(300, 500, "Rechnungsbetrag EUR 238,00"),
+            L(40, 780, "UST-IdNR. DE123456789 Steuer-Nr.: 61/200/12345"),
+            L(40, 795, "IBAN: DE12 3456 7890 BIC: ABCDEF")})
+
+        Xunit.Assert.Throws(Of EM3.V2.Base.ReadInvoiceFailedException)(Function() Import("Rentokil", path))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub Interseroh_InvoiceIsImported()
         Dim data = Import("Interseroh", PdfTestHelper.WritePdf("interseroh.pdf", {
             L(60, 40, "INTERSEROH Dienstleistungs GmbH - Stollwerckstr. 9a - 51149 Koeln"),
