@@ -518,7 +518,7 @@ Friend Class dlgMandateBookingRule
                             Me._logicObject.SessionDataSet.tabMandateBookingRules.RejectChanges()
                             ' RejectChanges reverts every pending change in both tables, not only
                             ' this rule's rows. Anything already accepted in this dialog, such as
-                            ' after each new sub-rule, stays in place.
+                            ' each new sub-rule, stays in place.
                             Me._logicObject.SessionDataSet.tabMandateBookingSubRules.RejectChanges()
 
                             'Teilregeln sind in der DB gespeichert worden und müssen an dieser Stelle explizit gelöscht werden
@@ -723,6 +723,8 @@ Friend Class dlgMandateBookingRule
 
         Try
 
+            ' The sub-rule dialog adds its new row at this index of the sub-rule table.
+            Dim newSubRuleIndex As Integer = Me._logicObject.SessionDataSet.tabMandateBookingSubRules.Rows.Count
             Dim MySubRule As New dlgAddAndEditSubRule(Me._logicObject, -1, Me._currentRule.WholeRuleID, Me._invoiceFormatIxnoviaID)
 
             MySubRule.ShowDialog()
@@ -732,8 +734,9 @@ Friend Class dlgMandateBookingRule
             MySubRule.Dispose()
 
             'Neue Teilregel verarbeitet, Acceptchanges der neuen Regel.
-
-            Me._logicObject.SessionDataSet.tabMandateBookingSubRules.AcceptChanges()
+            ' Only the new row is accepted (a cancelled one is then gone for good). Sub-rules deleted
+            ' earlier in this dialog stay pending, so Cancel can still bring them back.
+            If Me._logicObject.SessionDataSet.tabMandateBookingSubRules.Rows.Count > newSubRuleIndex Then Me._logicObject.SessionDataSet.tabMandateBookingSubRules.Rows(newSubRuleIndex).AcceptChanges()
 
             'DataSource setzen und Steuerelemente anzeigen
             SetDataSource()
@@ -746,8 +749,8 @@ Friend Class dlgMandateBookingRule
 
             'Neue ID merken, damit im Fall eines Abbruchs der Edits die neue Regel wieder gelöscht werden kann.
             If MySubRule.NewSubRuleID <> -1 Then
-                ' NewSubRule accepts the sub-rule table as soon as the sub-dialog closes, so
-                ' RejectChanges on Cancel can no longer remove a sub-rule created here. Its ID is
+                ' A sub-rule created here is accepted by the sub-dialog's OK, so RejectChanges on
+                ' Cancel can no longer remove it. Its ID is
                 ' recorded so the Cancel branch in FormClosing can delete it. An ID of -1 means no
                 ' sub-rule was created.
                 Me._newSubRuleIDs.Add(MySubRule.NewSubRuleID)

@@ -88,6 +88,11 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.RuleDialogsCancel)))
     End Sub
     <Xunit.Fact>
+    Public Sub CancelInTheMandateRuleDialogBringsBackASubRuleDeletedBeforeANewSubRuleWasCancelled()
+        Xunit.Assert.Equal("A,B",
+                           Run(NameOf(ScreensScenarioRunner.MandateRuleDialogCancelAfterSubRules)))
+    End Sub
+    <Xunit.Fact>
     Public Sub CancelInTheImportExportCreditorSubRuleAndBookingDialogsLeavesTheRowsAsTheyWere()
         Xunit.Assert.Equal("import:FTP Neu,ftp.example.org;export:DATEV Neu,path;creditor:Müller GmbH;subrule:R-1;booking:Ware",
                            Run(NameOf(ScreensScenarioRunner.EditDialogsCancel)))
@@ -1076,6 +1081,35 @@ Public Class ScreensScenarioRunner
             converter.Dispose()
         End Using
         Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' A mandate rule with the sub-rules A and B in its modal dialog: B deleted, a new sub-rule opened and cancelled, then
+    ''' the rule's dialog cancelled: the rule has A and B again, and no new sub-rule.
+    ''' </summary>
+    Public Function MandateRuleDialogCancelAfterSubRules() As String
+        Using converter = Start(True)
+            Dim rules = converter.Session.MandateBookingRules
+            Dim ruleID As Integer = ImportMandateRule(rules, NewRule("Ware", 1, 5))
+            Using dialog As New EM3App.dlgMandateBookingRule(rules, ruleID, 1)
+                ShowModal(dialog, Sub()
+                    Dim grid = Named(Of Windows.Forms.DataGridView)(dialog, "DataGridViewSubRules")
+                    grid.CurrentCell = grid.Rows.Cast(Of Windows.Forms.DataGridViewRow).First(Function(r) r.Cells("SubRuleName").Value.ToString = "B").Cells("SubRuleName")
+                    dialog.ToolStripButtonDeleteSubRule.PerformClick()
+                    Dim cancelSubRule As Windows.Forms.MethodInvoker = Nothing
+                    cancelSubRule = Sub()
+                                        Dim subRule = Windows.Forms.Application.OpenForms.OfType(Of EM3App.dlgAddAndEditSubRule).FirstOrDefault(Function(f) f.Visible)
+                                        If subRule Is Nothing Then dialog.BeginInvoke(cancelSubRule) Else Named(Of Windows.Forms.Button)(subRule, "Cancel_Button").PerformClick()
+                                    End Sub
+                    dialog.BeginInvoke(cancelSubRule)
+                    dialog.ToolStripButtonCreateSubRule.PerformClick()
+                End Sub)
+            End Using
+            Dim names = String.Join(",", rules.SessionDataSet.tabMandateBookingSubRules.Where(Function(r) r.RowState <> DataRowState.Deleted AndAlso r.WholeRuleID = ruleID).
+                                         OrderBy(Function(r) r.Position).Select(Function(r) r.SubRuleName))
+            converter.Dispose()
+            Return names
+        End Using
     End Function
 
     ''' <summary>
