@@ -91,8 +91,8 @@ Public Class dlgInvoiceInformation
             Throw New ApplicationException(My.Resources.OnlyUnknownInvoicesMessage)
         End If
 
-        ' This is set only on the copy. The copy-back in FormClosing lists its fields one by one,
-        ' and this one is not among them.
+        ' Set on the copy like the edits. The copy-back in FormClosing takes it to the original
+        ' row on OK.
         _invoiceRowCopy.InvoiceTypeIxnoviaID = 1
 
         ' Verfügbare Belegtypen aus Informations-Objekt in die ComboBox ComboBoxVoucherType setzen
@@ -246,10 +246,12 @@ Public Class dlgInvoiceInformation
             Else
                 ' Copy-back is field by field. A field bound in SetDataBinding but missing from
                 ' this list is edited in the dialog and then dropped.
+                _invoiceRow.InvoiceTypeIxnoviaID = _invoiceRowCopy.InvoiceTypeIxnoviaID
                 _invoiceRow.VoucherTypeID = _invoiceRowCopy.VoucherTypeID
                 _invoiceRow.InvoiceNo = _invoiceRowCopy.InvoiceNo
                 _invoiceRow.InvoiceDate = _invoiceRowCopy.InvoiceDate
                 _invoiceRow.CreditorID = _invoiceRowCopy.CreditorID
+                _invoiceRow.CreditorName = _invoiceRowCopy.CreditorName
                 _invoiceRow.TotalInvoiceAmount = _invoiceRowCopy.TotalInvoiceAmount
                 _invoiceRow.CurrencyID = _invoiceRowCopy.CurrencyID
                 _invoiceRow.PaymentMethodID = _invoiceRowCopy.PaymentMethodID
@@ -316,9 +318,9 @@ Public Class dlgInvoiceInformation
 
     Private Sub ComboBoxCreditor_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxCreditor.SelectedIndexChanged
         If Me.ComboBoxCreditor.SelectedItem IsNot Nothing Then
-            ' This writes to the original row, not the copy. SelectedItem is Nothing when nothing
-            ' is selected, for example when the creditor list is empty.
-            _invoiceRow("CreditorName") = CType(Me.ComboBoxCreditor.SelectedItem, System.Data.DataRowView)("CreditorName")
+            ' This writes to the copy, which FormClosing takes back on OK. SelectedItem is Nothing
+            ' when nothing is selected, for example when the creditor list is empty.
+            _invoiceRowCopy("CreditorName") = CType(Me.ComboBoxCreditor.SelectedItem, System.Data.DataRowView)("CreditorName")
         End If
     End Sub
 

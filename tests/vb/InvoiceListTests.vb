@@ -40,6 +40,11 @@ Public Class InvoiceListTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub UnknownInvoiceKeepsItsCreditorNameOnCancelAndBecomesKnownOnOk()
+        Xunit.Assert.Equal("cancel=Lieferant scan-1,-1;ok=Frischdienst GmbH,1", RunScenario(NameOf(InvoiceListScenarioRunner.CancelThenCompleteUnknownInvoice)))
+    End Sub
+
+    <Xunit.Fact>
     Public Sub CtrlEnterRemovesTheLogicalErrorsOfTheSelectedInvoice()
         Xunit.Assert.Equal("before=3;after=1;correct", RunScenario(NameOf(InvoiceListScenarioRunner.RemoveLogicalErrors)))
     End Sub
@@ -369,6 +374,35 @@ Public Class InvoiceListScenarioRunner
         Dim archived As Boolean = IO.Directory.GetFiles(importFolder, "*", IO.SearchOption.AllDirectories).Any(Function(f) IO.File.ReadAllText(f).Contains("U-77"))
         Return "no=" & zusa.InvoiceNo & ";amount=" & zusa.TotalInvoiceAmount.ToString("0.00") & ";creditor=" & zusa.CreditorName &
                ";archive=" & If(archived, "U-77", "old")
+    End Function
+
+    ''' <summary>An unknown invoice: another creditor chosen in its dialog and cancelled, then completed with OK.</summary>
+    Public Function CancelThenCompleteUnknownInvoice() As String
+        Dim id = AddInvoice("scan-1", New Date(2024, 3, 5), 0D, typeId:=0)
+        Row(id).CreditorName = "Lieferant scan-1"
+        Row(id).AcceptChanges()
+        ShowList(New Date(2024, 3, 1))
+        SelectInvoices(id)
+        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) =
+            Sub(f)
+                Dim dialog = DirectCast(f, EM3App.dlgInvoiceInformation)
+                dialog.ComboBoxCreditor.SelectedValue = CreditorID("Frischdienst GmbH")
+                dialog.Cancel_Button.PerformClick()
+            End Sub
+        Click(_form.ToolStripButtonEditUnknownInvoice)
+        Dim cancelled As String = "cancel=" & Row(id).CreditorName & "," & Row(id).CreditorID
+        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) =
+            Sub(f)
+                Dim dialog = DirectCast(f, EM3App.dlgInvoiceInformation)
+                dialog.TextBoxInvoiceNo.Text = "U-78"
+                dialog.TextBoxTotalInvoiceAmount.Text = "99,90"
+                dialog.TextBoxInvoiceDate.Text = "06.03.2024"
+                dialog.ComboBoxCreditor.SelectedValue = CreditorID("Frischdienst GmbH")
+                dialog.ValidateChildren()
+                dialog.OK_Button.PerformClick()
+            End Sub
+        Click(_form.ToolStripButtonEditUnknownInvoice)
+        Return cancelled & ";ok=" & Row(id).CreditorName & "," & Row(id).InvoiceTypeIxnoviaID
     End Function
 
     Public Function RemoveLogicalErrors() As String
