@@ -469,7 +469,7 @@ Friend Class DatevFormat2018Writer
                             currentAccountingRecord.DocumentField1 = currentBookingSet.VoucherNo1
                             currentAccountingRecord.DocumentField2 = currentBookingSet.VoucherNo2
                             currentAccountingRecord.Text = currentBookingSet.BookingText
-                            currentAccountingRecord.DocumentLink = currentBookingSet.DocumentLink
+                            currentAccountingRecord.DocumentLink = verknuepfung
                             currentAccountingRecord.Cost1Field = currentBookingSet.CostCenter
                             currentAccountingRecord.Cost2Field = currentBookingSet.CostUnit
                             currentAccountingRecord.EuVatId = currentBookingSet.EUInfo

@@ -65,6 +65,20 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Datev2015_BookingsOfAFormatThatDoesNotMergeCarryTheChosenDocumentLink()
+        Dim run = Export("Datev2015Unmerged")
+        Try
+            Dim guids = run.Outcome.Split("|"c)
+            Assert.Equal("status=2,2", guids(0))
+            Dim bookings = File.ReadAllLines(Only(Path.Combine(run.Root, "Export"), "EXTF_4711_*.csv"), Ansi)
+            Assert.Contains(";""BEDI """"" & guids(1) & """"""";", bookings(2))
+            Assert.Contains(";""BEDI """"" & guids(2) & """"""";", bookings(3))
+        Finally
+            Directory.Delete(run.Root, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Datev2015_UploadStartsKrStapVFromTheDatevFolderWithEveryFile()
         Dim run = Export("Datev2015Upload")
         Try
@@ -246,6 +260,11 @@ Public Class ExportTests
                     Select Case scenario
                         Case "Datev2015Files"
                             exports.DatevFormat2015Export.Export(AddDatev2015(session, 0, exportFolder), invoices, sum)
+                        Case "Datev2015Unmerged"
+                            ' The invoices' format writes each booking as it is, without merging.
+                            converter.DataSet.tabInvoiceFormats.Single(Function(f) f.InvoiceFormatIxnoviaID = invoices(0).InvoiceTypeIxnoviaID).MergeBookings = False
+                            exports.DatevFormat2015Export.Export(AddDatev2015(session, 0, exportFolder), invoices, sum)
+                            Return {root, Status(invoices) & "|" & invoices(0).InvoiceGUID & "|" & invoices(1).InvoiceGUID}
                         Case "Datev2015Upload"
                             Dim datevFolder = Directory.CreateDirectory(Path.Combine(root, "DATEV")).FullName
                             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KrStapV.exe"), Path.Combine(datevFolder, "KrStapV.exe"))
