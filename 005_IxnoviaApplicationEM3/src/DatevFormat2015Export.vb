@@ -199,13 +199,15 @@ Public Class DatevFormat2015Export
             Case DatevFormatExportModeTypes.Bereitstellung_der_Dateien_für_Versand_als_Zip_Datei
                 ' Zips the whole export folder into a file in that same folder. For example,
                 ' mandate 1234 with periods March to May 2015 gives "1234_032015_052015.zip".
-                ' CreateFromDirectory throws if a zip of that name already exists.
+                ' A zip of that name from an earlier export of the same periods is replaced, so it is
+                ' neither packed into the new one nor in the way of the move.
                 ' The zip is built in the temp folder and moved in: built inside the folder it packs, it
                 ' would be read while it is written. It holds the booking files, so it is one of the
                 ' exported files that the billing check removes.
                 Dim zipTemp As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".zip")
-                Compression.ZipFile.CreateFromDirectory(exportRow.ExportPath, zipTemp)
                 datevMerger.ExportedFiles.Add(Path.Combine(exportRow.ExportPath, _session.MandateSettings.MandateSettingsRow.MandateNo.ToString & "_" & Format(datevMerger.FirstBookingPeriod, "MMyyyy") & "_" & Format(datevMerger.LastBookingPeriod, "MMyyyy") & ".zip"))
+                If File.Exists(datevMerger.ExportedFiles.Last) Then File.Delete(datevMerger.ExportedFiles.Last)
+                Compression.ZipFile.CreateFromDirectory(exportRow.ExportPath, zipTemp)
                 File.Move(zipTemp, datevMerger.ExportedFiles.Last)
                 For Each item In zusaRows
                     With item

@@ -280,7 +280,9 @@ Public Class DatevFormat2018Export
                 ' files written by this run.
                 ' The zip is built in the temp folder and moved in: built inside the folder it packs, it
                 ' would be read while it is written. It holds the booking files, so it is one of the
-                ' exported files that the billing check removes.
+                ' exported files that the billing check removes. A zip of an earlier export of the same
+                ' periods is replaced, so it is neither packed into the new one nor in the way of the move.
+                If System.IO.File.Exists(zipFile) Then System.IO.File.Delete(zipFile)
                 Dim zipTemp As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".zip")
                 System.IO.Compression.ZipFile.CreateFromDirectory(exportRow.ExportPath, zipTemp)
                 System.IO.File.Move(zipTemp, zipFile)

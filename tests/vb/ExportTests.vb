@@ -112,6 +112,22 @@ Public Class ExportTests
         End Try
     End Sub
 
+    <Theory>
+    <InlineData("Datev2015ZipAgain")>
+    <InlineData("Datev2018ZipAgain")>
+    Public Sub Datev_ZipReplacesTheZipOfAnEarlierExportOfTheSamePeriods(scenario As String)
+        Dim run = Export(scenario)
+        Try
+            Assert.Equal("status=2,2", run.Outcome)
+            Dim folder = Path.Combine(run.Root, "Export")
+            Dim bookingFile = Path.GetFileName(Only(folder, "EXTF_4711_01032024_31032024_*.csv"))
+            Dim creditorFile = Path.GetFileName(Only(folder, "EXTF_Kreditorenstammdaten_*.csv"))
+            Assert.Equal({bookingFile, creditorFile}, ZipEntries(Path.Combine(folder, "4711_032024_032024.zip")))
+        Finally
+            Directory.Delete(run.Root, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub DocumentPackage3_ZipHoldsInvoiceXmlsVouchersAndDocument()
         Dim run = Export("DocumentPackage3")
@@ -273,6 +289,15 @@ Public Class ExportTests
                             Return {root, Status(invoices) & ";fibu=" & invoices.Where(Function(i) i.FibuEntryDate > Date.MinValue).Count()}
                         Case "Datev2018Zip"
                             exports.DatevFormat2018Export.Export(AddDatev2018(session, 2, exportFolder), invoices, sum)
+                        Case "Datev2015ZipAgain", "Datev2018ZipAgain"
+                            ' A zip of an earlier export of March 2024 lies in the export folder.
+                            Dim exportID = If(scenario.StartsWith("Datev2015"), AddDatev2015(session, 2, exportFolder), AddDatev2018(session, 2, exportFolder))
+                            File.WriteAllText(Path.Combine(exportFolder, "4711_032024_032024.zip"), "")
+                            If scenario.StartsWith("Datev2015") Then
+                                exports.DatevFormat2015Export.Export(exportID, invoices, sum)
+                            Else
+                                exports.DatevFormat2018Export.Export(exportID, invoices, sum)
+                            End If
                         Case "DocumentPackage3"
                             Dim export = session.DataSet.tabMandateExports.AddtabMandateExportsRow("DATEV Unternehmen online", 1, "", True)
                             session.DataSet.tabDatevDocumentPackageExport.AddtabDatevDocumentPackageExportRow(export, exportFolder, "Filiale Nord", "Hauptstr. 1", "20095", "Hamburg", False, False)
