@@ -79,7 +79,7 @@ Friend Class DatevLoad
 		Dim datevImportProgramm As String = _session.Parent.GeneralSettings.GeneralSettingsRow.DatevAutoImportProgrammPath & "\" & DatevLoad.DATEVKRSTAPVEXEFILENAME
 		' Only the names with extension are passed, without their directories, separated by
 		' semicolons. For example, two files give -d"a.txt";"b.txt".
-		Dim comand As String = datevImportProgramm & " -p""" & exportPath & """ -l" & exportPath & " -d" & FilesParam
+		Dim comand As String = """" & datevImportProgramm & """ -p""" & exportPath & """ -l""" & exportPath & """ -d" & FilesParam
 
 		_session.SessionLog.WriteEntry(ILog.ErrorLogTypes.Information, "Debug-Information. Aufruf Datev " & DatevLoad.DATEVKRSTAPVEXEFILENAME & "erfolgt mit folgenden Parametern:" & vbNewLine & comand)
 

@@ -1,6 +1,6 @@
 // Stands in for DATEV's KrStapV.exe, the program in the DATEV program folder that reads exported
 // DATEV files into DATEV's accounting (005's DatevLoad starts it as
-// KrStapV.exe -p"<export folder>" -l<protocol folder> -d"<file1>";"<file2>"). DATEV cannot be had here.
+// "KrStapV.exe" -p"<export folder>" -l"<protocol folder>" -d"<file1>";"<file2>"). DATEV cannot be had here.
 // The stand-in takes its arguments and writes what it was given to KrStapV.log beside itself; then, as
 // the real program does, it writes the protocol KRSVPROT.HTM into the protocol folder, one entry per
 // named file: "wurde verarbeitet" when the file is in the export folder and starts like a DATEV file

@@ -80,16 +80,18 @@ Public Class ExportTests
 
     <Fact>
     Public Sub Datev2015_UploadStartsKrStapVFromTheDatevFolderWithEveryFile()
+        ' Both folders hold a space, as under a standard program files folder.
         Dim run = Export("Datev2015Upload")
         Try
             Assert.Equal("status=2,2;fibu=2", run.Outcome)
-            Dim folder = Path.Combine(run.Root, "Export")
+            Dim folder = Path.Combine(run.Root, "Export Dateien")
             Dim bookingFile = Path.GetFileName(Only(folder, "EXTF_4711_*.csv"))
             Dim creditorFile = Path.GetFileName(Only(folder, "EXTF_Kreditorenstammdaten_*.csv"))
-            Dim log = File.ReadAllText(Path.Combine(run.Root, "DATEV", "KrStapV.log"))
+            Dim log = File.ReadAllText(Path.Combine(run.Root, "DATEV Programme", "KrStapV.log"))
             Assert.Contains("files (-d): " & creditorFile, log)
             Assert.Contains("files (-d): " & bookingFile, log)
             Assert.Contains("export folder (-p): " & folder, log)
+            Assert.Contains("protocol folder (-l): " & folder & Environment.NewLine, log)
             Dim protocol = File.ReadAllText(Path.Combine(folder, "KRSVPROT.HTM"), Ansi)
             Assert.Contains(bookingFile & "</td></tr>" & Environment.NewLine & "<tr><td>wurde verarbeitet", protocol)
         Finally
@@ -282,10 +284,10 @@ Public Class ExportTests
                             exports.DatevFormat2015Export.Export(AddDatev2015(session, 0, exportFolder), invoices, sum)
                             Return {root, Status(invoices) & "|" & invoices(0).InvoiceGUID & "|" & invoices(1).InvoiceGUID}
                         Case "Datev2015Upload"
-                            Dim datevFolder = Directory.CreateDirectory(Path.Combine(root, "DATEV")).FullName
+                            Dim datevFolder = Directory.CreateDirectory(Path.Combine(root, "DATEV Programme")).FullName
                             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KrStapV.exe"), Path.Combine(datevFolder, "KrStapV.exe"))
                             converter.GeneralSettings.GeneralSettingsRow.DatevAutoImportProgrammPath = datevFolder
-                            exports.DatevFormat2015Export.Export(AddDatev2015(session, 1, exportFolder), invoices, sum)
+                            exports.DatevFormat2015Export.Export(AddDatev2015(session, 1, Path.Combine(root, "Export Dateien")), invoices, sum)
                             Return {root, Status(invoices) & ";fibu=" & invoices.Where(Function(i) i.FibuEntryDate > Date.MinValue).Count()}
                         Case "Datev2018Zip"
                             exports.DatevFormat2018Export.Export(AddDatev2018(session, 2, exportFolder), invoices, sum)
