@@ -13,6 +13,8 @@ Public Class dlgMandateImport
     Private _importID As Integer = -1
     Private _currentImportRow As DataSession.tabMandateImportsRow = Nothing
     Private _currentImportSettingsRow As DataRow = Nothing
+    Private _originalImportSettingsRow As DataRow = Nothing
+    Private _originalImportSettings As Object() = Nothing
     Private _errorProvider As ErrorProvider = Nothing
     ''' <summary>
     ''' Stays False until Shown has finished loading, so Validating events during setup are ignored.
@@ -152,6 +154,17 @@ Public Class dlgMandateImport
                             If Not _currentImportSettingsRow Is Nothing Then
                                 _currentImportSettingsRow.RejectChanges()
                             End If
+                            ' A change of the type took the import's settings row out of its table: the row of the new type
+                            ' goes, and the settings as stored come back.
+                            If _originalImportSettingsRow IsNot Nothing AndAlso _originalImportSettingsRow.RowState = DataRowState.Detached Then
+                                If _currentImportSettingsRow IsNot Nothing AndAlso _currentImportSettingsRow.RowState <> DataRowState.Detached Then
+                                    _currentImportSettingsRow.Table.Rows.Remove(_currentImportSettingsRow)
+                                End If
+                                Dim restoredRow As DataRow = _originalImportSettingsRow.Table.NewRow()
+                                restoredRow.ItemArray = _originalImportSettings
+                                _originalImportSettingsRow.Table.Rows.Add(restoredRow)
+                                restoredRow.AcceptChanges()
+                            End If
                     End Select
                     RemoveHandler ComboBoxImportType.SelectionChangeCommitted, AddressOf _ComboBoxImportType_SelectionChangeCommitted
             End Select
@@ -212,9 +225,9 @@ Public Class dlgMandateImport
             Dim ok As Boolean = True
             Dim importType As MandateImportTypes = MandateImportTypes.VouchersFromFtp
             importType = CType(ComboBoxImportType.SelectedValue, MandateImportTypes)
-            ' The combo binding writes to the row only when the combo is validated, so here the
-            ' row still holds the previous type. The call from Shown passes the stored type, so no
-            ' confirmation is asked then.
+            ' The combo binding writes to the row only when the combo is validated or at the end of
+            ' this handler, so here the row still holds the previous type. The call from Shown passes
+            ' the stored type, so no confirmation is asked then.
             If importType <> _currentImportRow.ImportType Then
                 If Converter.Messenger.Message(147).Show() <> vbYes Then
                     ok = False
@@ -228,6 +241,11 @@ Public Class dlgMandateImport
 
             If ok Then
                 UnloadPanel()
+                ' The import's own settings row and its values as stored, so Cancel can bring them back.
+                If _originalImportSettingsRow Is Nothing AndAlso _currentImportSettingsRow IsNot Nothing Then
+                    _originalImportSettingsRow = _currentImportSettingsRow
+                    _originalImportSettings = _currentImportSettingsRow.Table.Columns.Cast(Of DataColumn).Select(Function(column) _currentImportSettingsRow(column, If(_currentImportSettingsRow.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current))).ToArray
+                End If
                 ' The settings row of the type the row still holds is deleted before the form for
                 ' the new type is built and replaces _currentImportSettingsRow.
                 Select Case CType(_currentImportRow.ImportType, MandateImportTypes)
@@ -284,6 +302,8 @@ Public Class dlgMandateImport
                     Case Else
                         Throw New ApplicationException($"Unbekannte Import-Art: {importType.ToString}")
                 End Select
+                ' The chosen type goes into the row now, so the next change reads it as the old type.
+                ComboBoxImportType.DataBindings("SelectedValue").WriteValue()
             End If
         Catch ex As Exception
             Converter.Messenger.Message(144).Show($"{ex.Message}{vbNewLine}{ex.StackTrace}")

@@ -113,6 +113,11 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.ExportKindChanges)))
     End Sub
     <Xunit.Fact>
+    Public Sub ImportKindChangedTwiceAndCancelledKeepsItsSettingsAndConfirmedKeepsOnlyTheLastKinds()
+        Xunit.Assert.Equal("cancelled:VouchersFromFtp,1 with host,1/0/0/0/0/0;changed:VouchersFromDirectory,0/0/1/0/0/0",
+                           Run(NameOf(ScreensScenarioRunner.ImportKindChanges)))
+    End Sub
+    <Xunit.Fact>
     Public Sub MappingValueWithQuotesComesBackFromItsCsvExport()
         Xunit.Assert.Equal("Filiale ""Nord""; Tor 2",
                            Run(NameOf(ScreensScenarioRunner.MappingTableQuotes)))
@@ -1283,6 +1288,50 @@ Public Class ScreensScenarioRunner
             End With
             Dim deliveryDate = exports.GetUseAndAdjustDeliveryDate()
             parts.Add("deliverydate:" & exports.GetDeliveryDateUseable() & "," & deliveryDate.UseDeliveryDate & "," & deliveryDate.AdjustDeliveryDate)
+            converter.Dispose()
+        End Using
+        closer.Abort()
+        Return String.Join(";", parts)
+    End Function
+
+    ''' <summary>
+    ''' An FTP import whose kind is changed twice (the combo keeping the focus) and cancelled keeps its kind and its FTP
+    ''' settings, with no settings row of another kind left; changed twice and confirmed, only the last kind's settings
+    ''' remain.
+    ''' </summary>
+    Public Function ImportKindChanges() As String
+        Dim parts As New List(Of String)
+        Dim seen As New List(Of String)
+        Dim closer As New Threading.Thread(Sub() CloseMessageBoxes(seen)) With {.IsBackground = True}
+        closer.Start()
+        Using converter = Start(True)
+            Dim logic = converter.Session.MandateImports
+            Dim data = converter.Session.DataSet
+            Dim settings = Function() String.Join("/", New Integer() {data.tabFtpImportSettings.Count, data.tabPriretroCreditorImportSettings.Count, data.tabDirectoryImportSettings.Count,
+                                                                      data.tabExchangeImportSettings.Count, data.tabImapImportSettings.Count, data.tabExchangeOnlineImportSettings.Count})
+            Dim import = logic.ImportRow(-1)
+            import.Description = "FTP" : import.ImportType = EM3App.MandateImportTypes.VouchersFromFtp : import.AcceptChanges()
+            With logic.FtpImport(import.ImportID)
+                .HostName = "ftp.example.org" : .AcceptChanges()
+            End With
+            Dim changeKind = Sub(dialog As Windows.Forms.Form)
+                                 Dim kind = Named(Of Windows.Forms.ComboBox)(dialog, "ComboBoxImportType")
+                                 Choose(kind, CInt(EM3App.MandateImportTypes.VouchersFromImap))
+                                 Choose(kind, CInt(EM3App.MandateImportTypes.VouchersFromDirectory))
+                             End Sub
+            Using dialog As New EM3App.dlgMandateImport(logic, import.ImportID)
+                ShowModal(dialog, Sub() changeKind(dialog))
+            End Using
+            parts.Add("cancelled:" & CType(import.ImportType, EM3App.MandateImportTypes).ToString & "," &
+                      data.tabFtpImportSettings.Where(Function(r) r.ImportID = import.ImportID AndAlso r.HostName = "ftp.example.org").Count() & " with host," & settings())
+            Using dialog As New EM3App.dlgMandateImport(logic, import.ImportID)
+                ShowModal(dialog, Sub()
+                                      changeKind(dialog)
+                                      Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxImportPath"), NewFolder("em3-import-"))
+                                      Named(Of Windows.Forms.Button)(dialog, "OK_Button").PerformClick()
+                                  End Sub)
+            End Using
+            parts.Add("changed:" & CType(import.ImportType, EM3App.MandateImportTypes).ToString & "," & settings())
             converter.Dispose()
         End Using
         closer.Abort()
