@@ -138,10 +138,10 @@ Public Class dlgMandateImport
                 Case DialogResult.Cancel
                     Select Case _importID
                         Case -1
-                            ' A new row is removed outright. AcceptChanges then commits every
-                            ' pending change in the session DataSet, not only this removal.
+                            ' A new row is removed outright. Its settings row, deleted with it, is committed
+                            ' alone, so other pending changes in the session DataSet stay pending.
                             _mandateImports.SessionDataSet.tabMandateImports.Rows.Remove(_currentImportRow)
-                            _mandateImports.SessionDataSet.AcceptChanges()
+                            If Not _currentImportSettingsRow Is Nothing Then _currentImportSettingsRow.AcceptChanges()
                         Case Else
                             ' The bound boxes, also those of the settings form, write nothing more into the rows (Mono validates
                             ' them after this).

@@ -113,8 +113,8 @@ Public Class ScreensTests
                            Run(NameOf(ScreensScenarioRunner.ExportKindChanges)))
     End Sub
     <Xunit.Fact>
-    Public Sub ImportKindChangedTwiceAndCancelledKeepsItsSettingsAndConfirmedKeepsOnlyTheLastKinds()
-        Xunit.Assert.Equal("cancelled:VouchersFromFtp,1 with host,1/0/0/0/0/0;changed:VouchersFromDirectory,0/0/1/0/0/0",
+    Public Sub ImportKindChangedTwiceKeepsOnlyOneSettingsRowAndCancelledNewImportLeavesOtherChangesPending()
+        Xunit.Assert.Equal("cancelled:VouchersFromFtp,1 with host,1/0/0/0/0/0;changed:VouchersFromDirectory,0/0/1/0/0/0;new:Cancel,1 deleted import,0/0/1/0/0/0",
                            Run(NameOf(ScreensScenarioRunner.ImportKindChanges)))
     End Sub
     <Xunit.Fact>
@@ -1297,7 +1297,7 @@ Public Class ScreensScenarioRunner
     ''' <summary>
     ''' An FTP import whose kind is changed twice (the combo keeping the focus) and cancelled keeps its kind and its FTP
     ''' settings, with no settings row of another kind left; changed twice and confirmed, only the last kind's settings
-    ''' remain.
+    ''' remain. A new import cancelled leaves an import deleted as the list does still pending, and no settings row of its own.
     ''' </summary>
     Public Function ImportKindChanges() As String
         Dim parts As New List(Of String)
@@ -1332,6 +1332,11 @@ Public Class ScreensScenarioRunner
                                   End Sub)
             End Using
             parts.Add("changed:" & CType(import.ImportType, EM3App.MandateImportTypes).ToString & "," & settings())
+            import.Delete()
+            Using dialog As New EM3App.dlgMandateImport(logic, -1)
+                Dim result = ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Neu"))
+                parts.Add("new:" & result.ToString & "," & data.tabMandateImports.Where(Function(r) r.RowState = DataRowState.Deleted).Count() & " deleted import," & settings())
+            End Using
             converter.Dispose()
         End Using
         closer.Abort()
