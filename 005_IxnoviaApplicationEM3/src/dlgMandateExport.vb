@@ -166,9 +166,9 @@ Public Class dlgMandateExport
                         Case -1
                             'es wurde die neue Zeile erstellt, wenn abgebrochen wird, wird diese wieder gelöscht
                             _logicObject.SessionDataSet.tabMandateExports.Rows.Remove(_currentExportRow)
-                            ' AcceptChanges on the data set commits every pending change in the
-                            ' session data set, not only the removal.
-                            _logicObject.SessionDataSet.AcceptChanges()
+                            ' Its settings row, deleted with it, is committed alone, so other pending changes in
+                            ' the session data set stay pending.
+                            If Not _currentExportSettingsRow Is Nothing Then _currentExportSettingsRow.AcceptChanges()
                         Case Else
                             ' The bound boxes, also those of the settings form, write nothing more into the rows (Mono validates
                             ' them after this).

@@ -109,7 +109,7 @@ Public Class ScreensTests
     End Sub
     <Xunit.Fact>
     Public Sub ExportKindChangedAndCancelledKeepsItsSettingsAndDeliveryDateComesFromAnyExport()
-        Xunit.Assert.Equal("cancelled:Datev_Format_2015,1 with path,1/0/0/0/0,none;changed:ELO_Archiv,0/0/0/0/1;deliverydate:True,True,True",
+        Xunit.Assert.Equal("cancelled:Datev_Format_2015,1 with path,1/0/0/0/0,none;changed:ELO_Archiv,0/0/0/0/1;deliverydate:True,True,True;new:Cancel,1 deleted export,0/1/0/0/1",
                            Run(NameOf(ScreensScenarioRunner.ExportKindChanges)))
     End Sub
     <Xunit.Fact>
@@ -1246,6 +1246,7 @@ Public Class ScreensScenarioRunner
     ''' A DATEV export's kind changed twice in its dialog and cancelled: it keeps its kind, its settings and folder, and no
     ''' other settings are left. Changed twice and OK: only the settings of the last kind are left. With a second active
     ''' export that uses the delivery date, the delivery date counts although the first does not use it.
+    ''' A new export cancelled leaves an export deleted as the list does still pending.
     ''' </summary>
     Public Function ExportKindChanges() As String
         Dim parts As New List(Of String)
@@ -1288,6 +1289,11 @@ Public Class ScreensScenarioRunner
             End With
             Dim deliveryDate = exports.GetUseAndAdjustDeliveryDate()
             parts.Add("deliverydate:" & exports.GetDeliveryDateUseable() & "," & deliveryDate.UseDeliveryDate & "," & deliveryDate.AdjustDeliveryDate)
+            second.Delete()
+            Using dialog As New EM3App.dlgMandateExport(exports, -1)
+                Dim result = ShowModal(dialog, Sub() Enter(Named(Of Windows.Forms.TextBox)(dialog, "TextBoxDescription"), "Neu"))
+                parts.Add("new:" & result.ToString & "," & data.tabMandateExports.Where(Function(r) r.RowState = DataRowState.Deleted).Count() & " deleted export," & settings())
+            End Using
             converter.Dispose()
         End Using
         closer.Abort()
