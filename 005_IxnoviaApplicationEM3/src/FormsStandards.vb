@@ -209,4 +209,24 @@ Public Class FormsStandards
         Next
     End Sub
 
+    ''' <summary>A settings row's values as stored: its original version where it has one, else its current one.</summary>
+    Public Shared Function StoredValues(row As DataRow) As Object()
+        Return row.Table.Columns.Cast(Of DataColumn).Select(Function(column) row(column, If(row.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current))).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Called where a cancelled dialog undoes a change of kind. If the change took the stored settings row out of its
+    ''' table, the current row (of the new kind) goes, and the stored values come back as an unchanged row.
+    ''' </summary>
+    Public Shared Sub RestoreStoredRow(storedRow As DataRow, storedValues As Object(), currentRow As DataRow)
+        If storedRow Is Nothing OrElse storedRow.RowState <> DataRowState.Detached Then Exit Sub
+        If currentRow IsNot Nothing AndAlso currentRow.RowState <> DataRowState.Detached Then
+            currentRow.Table.Rows.Remove(currentRow)
+        End If
+        Dim restoredRow As DataRow = storedRow.Table.NewRow()
+        restoredRow.ItemArray = storedValues
+        storedRow.Table.Rows.Add(restoredRow)
+        restoredRow.AcceptChanges()
+    End Sub
+
 End Class

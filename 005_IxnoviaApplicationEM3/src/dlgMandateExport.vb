@@ -183,15 +183,7 @@ Public Class dlgMandateExport
                             End If
                             ' A change of the kind took the export's settings row out of its table: the row of the new kind
                             ' goes, and the settings as stored come back.
-                            If _originalExportSettingsRow IsNot Nothing AndAlso _originalExportSettingsRow.RowState = DataRowState.Detached Then
-                                If _currentExportSettingsRow IsNot Nothing AndAlso _currentExportSettingsRow.RowState <> DataRowState.Detached Then
-                                    _currentExportSettingsRow.Table.Rows.Remove(_currentExportSettingsRow)
-                                End If
-                                Dim restoredRow As DataRow = _originalExportSettingsRow.Table.NewRow()
-                                restoredRow.ItemArray = _originalExportSettings
-                                _originalExportSettingsRow.Table.Rows.Add(restoredRow)
-                                restoredRow.AcceptChanges()
-                            End If
+                            FormsStandards.RestoreStoredRow(_originalExportSettingsRow, _originalExportSettings, _currentExportSettingsRow)
                     End Select
 
                     RemoveHandler ComboBoxExportType.SelectionChangeCommitted, AddressOf _ComboBoxExportType_SelectionChangeCommitted
@@ -280,7 +272,7 @@ Public Class dlgMandateExport
             ' The export's own settings row and its values as stored, so Cancel can bring them back.
             If _originalExportSettingsRow Is Nothing AndAlso _currentExportSettingsRow IsNot Nothing Then
                 _originalExportSettingsRow = _currentExportSettingsRow
-                _originalExportSettings = _currentExportSettingsRow.Table.Columns.Cast(Of DataColumn).Select(Function(column) _currentExportSettingsRow(column, If(_currentExportSettingsRow.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current))).ToArray
+                _originalExportSettings = FormsStandards.StoredValues(_currentExportSettingsRow)
             End If
 
             ' The bound row can still hold the previous type here, because a SelectedValue binding

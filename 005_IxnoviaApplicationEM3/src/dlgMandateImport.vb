@@ -156,15 +156,7 @@ Public Class dlgMandateImport
                             End If
                             ' A change of the type took the import's settings row out of its table: the row of the new type
                             ' goes, and the settings as stored come back.
-                            If _originalImportSettingsRow IsNot Nothing AndAlso _originalImportSettingsRow.RowState = DataRowState.Detached Then
-                                If _currentImportSettingsRow IsNot Nothing AndAlso _currentImportSettingsRow.RowState <> DataRowState.Detached Then
-                                    _currentImportSettingsRow.Table.Rows.Remove(_currentImportSettingsRow)
-                                End If
-                                Dim restoredRow As DataRow = _originalImportSettingsRow.Table.NewRow()
-                                restoredRow.ItemArray = _originalImportSettings
-                                _originalImportSettingsRow.Table.Rows.Add(restoredRow)
-                                restoredRow.AcceptChanges()
-                            End If
+                            FormsStandards.RestoreStoredRow(_originalImportSettingsRow, _originalImportSettings, _currentImportSettingsRow)
                     End Select
                     RemoveHandler ComboBoxImportType.SelectionChangeCommitted, AddressOf _ComboBoxImportType_SelectionChangeCommitted
             End Select
@@ -244,7 +236,7 @@ Public Class dlgMandateImport
                 ' The import's own settings row and its values as stored, so Cancel can bring them back.
                 If _originalImportSettingsRow Is Nothing AndAlso _currentImportSettingsRow IsNot Nothing Then
                     _originalImportSettingsRow = _currentImportSettingsRow
-                    _originalImportSettings = _currentImportSettingsRow.Table.Columns.Cast(Of DataColumn).Select(Function(column) _currentImportSettingsRow(column, If(_currentImportSettingsRow.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Current))).ToArray
+                    _originalImportSettings = FormsStandards.StoredValues(_currentImportSettingsRow)
                 End If
                 ' The settings row of the type the row still holds is deleted before the form for
                 ' the new type is built and replaces _currentImportSettingsRow.
