@@ -235,9 +235,9 @@ Public Class InvoiceLayoutsBTests
         Xunit.Assert.Equal("Halle-Neustadt", delivery.City)
     End Sub
 
-    <Xunit.Fact>
-    Public Sub Rentokil_InvoiceIsImported_EveryPositionAtItsTaxRate()
-        Dim data = Import("Rentokil", PdfTestHelper.WritePdf("rentokil.pdf", {
+    ''' <summary>A Rentokil invoice of two positions for one store, 238,00 EUR; the second position's value cells are given.</summary>
+    Private Shared Function WriteRentokilPdf(fileName As String, ParamArray secondPositionValues As PdfTestHelper.TextLine()) As String
+        Return PdfTestHelper.WritePdf(fileName, {
             L(400, 30, "Rechnung"),
             L(400, 45, "Seite 1"),
             L(40, 60, "Rentokil Initial GmbH, Mittelstr. 4, 49808 Lingen"),
@@ -252,14 +252,19 @@ Public Class InvoiceLayoutsBTests
             L(40, 330, "Filiale 4711"),
             L(40, 345, "Bahnhofstr. 9"),
             L(40, 360, "65432 Musterdorf"),
-            L(40, 380, "Monitoring"), L(385, 380, "19"), L(430, 380, "19,00"), L(510, 380, "100,00"),
+            L(40, 380, "Monitoring")}.Concat(secondPositionValues).Concat({
             L(40, 392, "Burger Store"), L(40, 404, "Filiale 4711"), L(40, 416, "Bahnhofstr. 9"), L(40, 428, "65432 Musterdorf"),
             L(40, 450, "Valuta: 30 Tage netto"),
             L(300, 470, "Nettobetrag EUR 200,00"),
             L(300, 485, "Mwst. 19% EUR 38,00"),
             L(300, 500, "Rechnungsbetrag EUR 238,00"),
             L(40, 780, "UST-IdNR. DE123456789 Steuer-Nr.: 61/200/12345"),
-            L(40, 795, "IBAN: DE12 3456 7890 BIC: ABCDEF")}))
+            L(40, 795, "IBAN: DE12 3456 7890 BIC: ABCDEF")}).ToArray())
+    End Function
+
+    <Xunit.Fact>
+    Public Sub Rentokil_InvoiceIsImported_EveryPositionAtItsTaxRate()
+        Dim data = Import("Rentokil", WriteRentokilPdf("rentokil.pdf", L(385, 380, "19"), L(430, 380, "19,00"), L(510, 380, "100,00")))
 
         Dim head = data.tabZUSA(0)
         Xunit.Assert.Equal("R-2024-77", head.InvoiceNo)
@@ -277,26 +282,7 @@ Public Class InvoiceLayoutsBTests
     <Xunit.Fact>
     Public Sub Rentokil_PositionRowOfUnknownShape_RejectsTheInvoice()
         ' The second position lacks its VAT rate: a row of three cells, which no position or address line has.
-        Dim path = PdfTestHelper.WritePdf("rentokil-3cells.pdf", {
-            L(400, 30, "Rechnung"),
-            L(400, 45, "Seite 1"),
-            L(40, 60, "Rentokil Initial GmbH, Mittelstr. 4, 49808 Lingen"),
-            L(40, 90, "Burger Store GmbH"), L(380, 90, "Rechnungs-Datum 20.03.2024"),
-            L(40, 105, "Hauptstr. 5"), L(380, 105, "Rechnungs Nummer"),
-            L(380, 120, "R-2024-78"),
-            L(40, 135, "54321 Beispielstadt"),
-            L(40, 160, "Leistungszeitraum: 01.03.2024 - 31.03.2024"),
-            L(300, 280, "Mwst. % Mwst. Betrag Nettobetrag"),
-            L(40, 300, "Wartung Objektschutz"), L(385, 300, "19"), L(430, 300, "19,00"), L(510, 300, "100,00"),
-            L(40, 315, "Burger Store"), L(40, 330, "Filiale 4711"), L(40, 345, "Bahnhofstr. 9"), L(40, 360, "65432 Musterdorf"),
-            L(40, 380, "Monitoring"), L(430, 380, "19,00"), L(510, 380, "100,00"),
-            L(40, 392, "Burger Store"), L(40, 404, "Filiale 4711"), L(40, 416, "Bahnhofstr. 9"), L(40, 428, "65432 Musterdorf"),
-            L(40, 450, "Valuta: 30 Tage netto"),
-            L(300, 470, "Nettobetrag EUR 200,00"),
-            L(300, 485, "Mwst. 19% EUR 38,00"),
-            L(300, 500, "Rechnungsbetrag EUR 238,00"),
-            L(40, 780, "UST-IdNR. DE123456789 Steuer-Nr.: 61/200/12345"),
-            L(40, 795, "IBAN: DE12 3456 7890 BIC: ABCDEF")})
+        Dim path = WriteRentokilPdf("rentokil-3cells.pdf", L(430, 380, "19,00"), L(510, 380, "100,00"))
 
         Xunit.Assert.Throws(Of EM3.V2.Base.ReadInvoiceFailedException)(Function() Import("Rentokil", path))
     End Sub
