@@ -493,9 +493,9 @@ Public Class FtpClient
                         Me._ProcessProgress(CurrentProgressIndex, _MessageProgress)
                     End If
 
-                    ' Nothing means every listed entry is deleted. Otherwise names must match
-                    ' exactly, using case-sensitive List.Contains.
-                    If ((FilesToRemove Is Nothing) OrElse (FilesToRemove.Contains(_CurrentFile.Name))) Then
+                    ' Folder entries are never deleted. Nothing means every other listed entry is
+                    ' deleted. Otherwise names must match exactly, using case-sensitive List.Contains.
+                    If (_CurrentFile.Type <> FtpFileSystemObjectType.Directory) AndAlso ((FilesToRemove Is Nothing) OrElse (FilesToRemove.Contains(_CurrentFile.Name))) Then
 
                         Try
                             Me._FtpClient.DeleteFile(_CurrentFile.FullName)
@@ -546,7 +546,7 @@ Public Class FtpClient
     End Sub
 
     Public Sub RemoveFiles()
-        ' Passing Nothing deletes every entry in the configured folder.
+        ' Passing Nothing deletes every entry in the configured folder except its subfolders.
         Me.RemoveFiles(Nothing)
     End Sub
 
@@ -604,7 +604,8 @@ Public Class FtpClient
                                        ByVal WantedExtensions As String(),
                                        ByVal ExcludeFiles As Regex()) As Boolean
 
-        Dim Result As Boolean = True
+        ' Folder entries are never downloaded.
+        Dim Result As Boolean = (File.Type <> FtpFileSystemObjectType.Directory)
         Dim _EmptyDate As Date = New Date
 
         ' A default Date (New Date) means "no bound". Only the day part is compared, so both ends

@@ -75,6 +75,25 @@ Public Class FtpClientTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub ImportAndRemovalOfAllFilesSkipASubfolderOfTheImportFolder()
+        Using server As New LocalFtpServer()
+            IO.File.WriteAllText(IO.Path.Combine(server.ImportFolder, "R1.pdf"), "eins")
+            IO.Directory.CreateDirectory(IO.Path.Combine(server.ImportFolder, "archiv"))
+            Dim work = IO.Directory.CreateDirectory(IO.Path.Combine(server.Root, "work")).FullName
+
+            Dim downloaded = EM3App.FtpImport.Import("127.0.0.1", User, Password, "in", work, server.Port, 10000, "", Nothing, Nothing, False, True, "", 0, "", "")
+            Using client = NewClient(server, Password)
+                client.RemoveFiles()
+            End Using
+
+            Xunit.Assert.Equal(New String() {"R1.pdf"}, downloaded.ToArray())
+            Xunit.Assert.Equal("eins", IO.File.ReadAllText(IO.Path.Combine(work, "R1.pdf")))
+            Xunit.Assert.Empty(IO.Directory.GetFiles(server.ImportFolder))
+            Xunit.Assert.True(IO.Directory.Exists(IO.Path.Combine(server.ImportFolder, "archiv")))
+        End Using
+    End Sub
+
+    <Xunit.Fact>
     Public Sub WrongPasswordFailsTheConnectionTest()
         Using server As New LocalFtpServer()
             IO.File.WriteAllText(IO.Path.Combine(server.ImportFolder, "R1.pdf"), "eins")
