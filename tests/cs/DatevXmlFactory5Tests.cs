@@ -142,6 +142,26 @@ namespace EM3.CS.Tests
         }
 
         [Fact]
+        public void ItemWithSeveralPriceLinesIsExportedWithTheirSumUncompressed()
+        {
+            InPackageFolders((vouchers, work, target) =>
+            {
+                var item = NewItem(100m, 3400);
+                item.PriceLineAmounts.Add(new FactoryInvoice.PriceLineAmount(19m) { GrossAmount = 19m });
+                var invoice = NewInvoice(new List<FactoryInvoice.InvoiceItem> { item }, 119m, false);
+                string voucher = Path.Combine(vouchers, "R3.pdf"); File.WriteAllText(voucher, "%PDF");
+                invoice.Files = new List<FactoryFile> { new FactoryFile(voucher) };
+
+                var result = new DatevXMLFactory(NewDocument(), new List<FactoryInvoice> { invoice }, work, target, "Paket5.zip").CreateDatevDocumentPackage();
+
+                Assert.Equal(119m, result.InvoiceBookingSetSumAmount);
+                using (var zip = ZipFile.OpenRead(Path.Combine(target, "Paket5.zip")))
+                    Assert.Equal("119.00", (string)XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Element(InvNs + "invoice_item_list")
+                                 .Element(InvNs + "price_line_amount").Attribute("gross_price_line_amount"));
+            });
+        }
+
+        [Fact]
         public void ExchangeRateAndUnitPriceBelowOneAndCostAmountsAreExported()
         {
             InPackageFolders((vouchers, work, target) =>

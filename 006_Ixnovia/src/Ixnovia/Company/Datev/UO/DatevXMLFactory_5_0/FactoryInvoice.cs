@@ -1115,7 +1115,15 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
             {
                 invoiceItemList.gross_product_price = invoiceItem.GrossProductPrice.ToString("0.00").Replace(",", ".");
             }
-            invoiceItemList.price_line_amount = WritePriceLineAmountToDatevXML(invoiceItem.PriceLineAmounts).FirstOrDefault();
+            List<PriceLineAmount> priceLineAmounts = invoiceItem.PriceLineAmounts;
+            if (priceLineAmounts.Count > 1)
+            {
+                //In 5.0 hat ein Rechnungsposten genau eine Preiszeile: mehrere werden wie beim Verdichten zu einer Bruttozeile summiert.
+                PriceLineAmount densePriceLineAmounts = new PriceLineAmount(priceLineAmounts[0].Tax);
+                densePriceLineAmounts.GrossAmount = priceLineAmounts.Sum(currentPriceLine => currentPriceLine.GrossAmount);
+                priceLineAmounts = new List<PriceLineAmount>() { densePriceLineAmounts };
+            }
+            invoiceItemList.price_line_amount = WritePriceLineAmountToDatevXML(priceLineAmounts).FirstOrDefault();
 
             if (invoiceItem.AccountingInfos != null && invoiceItem.AccountingInfos.Count > 0)
             {
