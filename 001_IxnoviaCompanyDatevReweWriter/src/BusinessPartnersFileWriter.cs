@@ -602,7 +602,8 @@ namespace Ixnovia.Company.Datev.Rewe.Writer
             AddFieldVersionInfo(csvModelMapping253, CSVFormatVersionNumber.v7_00, 253, DatevCSVFieldType.Number);
             CSVModelMappings.Add(csvModelMapping253);
 
-            CSVModelMapping csvModelMapping254 = new CSVModelMapping("Mahnfrist 3", "DunningPeriodDays3");
+            CSVModelMapping csvModelMapping254 = new CSVModelMapping("Letzte Frist", "");
+            csvModelMapping254.IsNotSupported = true; //no model value, the column is written empty
             AddFieldVersionInfo(csvModelMapping254, CSVFormatVersionNumber.v7_00, 254, DatevCSVFieldType.Number);
             CSVModelMappings.Add(csvModelMapping254);
 

@@ -183,7 +183,7 @@ namespace EM3.CS.Tests
             Assert.Equal(254, rows[1].Length);
             Assert.Equal(new[] { "Konto", "Name(Adressatentyp Unternehmen)" }, rows[1].Take(2));
             Assert.Equal("Bankleitzahl 1", rows[1][40]);
-            Assert.Equal("Mahnfrist 3", rows[1][253]);
+            Assert.Equal("Letzte Frist", rows[1][253]);
             Assert.All(rows.Skip(2), r => Assert.Equal(254, r.Length));
             Assert.Equal(new[] { "70001", "Alpha Handel GmbH" }, rows[2].Take(2));
             Assert.Equal(new[] { "Alpha Handel Gm", "DE", "123456789" }, rows[2].Skip(7).Take(3));
