@@ -1531,12 +1531,11 @@ Public Class FactoryInvoice
         'hier wird geprüft, ob die Rechnungsposten zu den Gesamtbeträgen passen. Dazu wird die Summe der Rechnungsposten gebildet
         'und mit den Gesamtbeträgen verglichen. Wenn sie mehr als 2 Cent abweichen, wird eine Exception geworfen.
 
-        Dim _ItemsSum As Decimal = InvoiceItems.Sum(Function(CurrentInvoiceItem) CurrentInvoiceItem.price_line_amount.Sum(Function(CurrentPriceLineAmount) CDec(If(CurrentPriceLineAmount.gross_price_line_amount, "0").Replace(".", ","))))
-        ' The written strings use "." as the decimal mark, and it is turned back into ","
-        ' before CDec. CDec parses with the current culture, so this assumes a culture that
-        ' reads "," as the decimal separator. A line with a gross amount of 0 has no gross
-        ' amount string and counts as 0.
-        Dim _TotalAmountSum As Decimal = TotalAmounts.Sum(Function(CurrentTotalAmount) CDec(CurrentTotalAmount.total_gross_amount_excluding_thirdparty_collection.Replace(".", ",")))
+        Dim _ItemsSum As Decimal = InvoiceItems.Sum(Function(CurrentInvoiceItem) CurrentInvoiceItem.price_line_amount.Sum(Function(CurrentPriceLineAmount) Decimal.Parse(If(CurrentPriceLineAmount.gross_price_line_amount, "0"), Globalization.CultureInfo.InvariantCulture)))
+        ' The written strings use "." as the decimal mark and are parsed with the invariant
+        ' culture, so the sums are the same under any current culture. A line with a gross
+        ' amount of 0 has no gross amount string and counts as 0.
+        Dim _TotalAmountSum As Decimal = TotalAmounts.Sum(Function(CurrentTotalAmount) Decimal.Parse(CurrentTotalAmount.total_gross_amount_excluding_thirdparty_collection, Globalization.CultureInfo.InvariantCulture))
 
         ' Up to 0.02 difference is tolerated. Example: items of 59.50 + 40.52 = 100.02 against
         ' a total of 100.00 differ by 0.02 and pass. A total of 99.99 differs by 0.03 and

@@ -24,8 +24,8 @@ Public Class DatevXmlFactory3Tests
         Return invoice
     End Function
 
-    ''' <summary>Runs a test in its own folders (vouchers, work, target) under the German culture the factory
-    ''' reads its own amount strings back with.</summary>
+    ''' <summary>Runs a test in its own folders (vouchers, work, target) under the German culture the program
+    ''' expects.</summary>
     Private Shared Sub InPackageFolders(test As Action(Of String, String, String))
         Dim root As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "em3-datev3-" & Guid.NewGuid().ToString("N"))).FullName
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
@@ -135,6 +135,19 @@ Public Class DatevXmlFactory3Tests
                     Xunit.Assert.Equal("100.00", line.@net_price_line_amount)
                     Xunit.Assert.Null(line.@gross_price_line_amount)
                 End Using
+            End Sub)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub SumsAreCheckedAlikeUnderACultureWithDotDecimals()
+        InPackageFolders(
+            Sub(vouchers, work, target)
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US") ' InPackageFolders restores it
+                Dim voucher = IO.Path.Combine(vouchers, "R5.pdf") : IO.File.WriteAllText(voucher, "%PDF")
+                Dim invoices As New List(Of Factory3.FactoryInvoice) From {
+                    NewInvoice("R5", Factory3.FactoryInvoice.HeaderInfo.InvoiceType.Bestellung, 119.01D, 119D, voucher)}
+
+                Xunit.Assert.Equal(119.01D, New Factory3.DatevXMLFactory(NewDocument(), invoices, work, target, "Paket.zip").CreateDatevDocumentPackage().InvoiceBookingSetSumAmount)
             End Sub)
     End Sub
 
