@@ -971,7 +971,7 @@ Public Class FactoryInvoice
                     End If
                     ' The quantities of all grouped items are added up. Example: 2.00 and 3.50
                     ' give "5.50".
-                    _ItemListElement.quantity = Format(_KeyPair.Value.Sum(Function(CurrentInvoiceItem) CurrentInvoiceItem.Quantity), "#.00").Replace(",", ".")
+                    _ItemListElement.quantity = Format(_KeyPair.Value.Sum(Function(CurrentInvoiceItem) CurrentInvoiceItem.Quantity), "0.00").Replace(",", ".")
 
                     Dim _PriceLineAmounts As New List(Of PriceLineAmount)
                     ' The merged price line takes its tax rate from the first item's first
@@ -1626,7 +1626,7 @@ Public Class FactoryInvoice
             ' The format keeps a third decimal, so an extra decimal shows and fails the
             ' two-decimal pattern. Example: 1.5 gives "1.50" and passes, 2.125 stays "2.125"
             ' and fails, and 12345678 has eight integer digits and fails.
-            Dim _QuantityString As String = Format(Quantity, "#.00#").Replace(",", ".")
+            Dim _QuantityString As String = Format(Quantity, "0.00#").Replace(",", ".")
             Dim _QuantityValidator As New Regex("^[\+\-]?([1-9]\d{0,6}|0)(\.\d{2})$")
             'darf max. 7 Vorkommastellen haben und muss 2 Nachkommastellen haben
             If Not _QuantityValidator.IsMatch(_QuantityString) Then

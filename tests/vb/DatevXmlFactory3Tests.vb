@@ -7,19 +7,20 @@ Public Class DatevXmlFactory3Tests
     Private Shared ReadOnly XsiType As XName = XNamespace.Get("http://www.w3.org/2001/XMLSchema-instance") + "type"
 
     Private Shared Function NewInvoice(no As String, type As Factory3.FactoryInvoice.HeaderInfo.InvoiceType,
-                                       itemGross As Decimal, totalGross As Decimal, voucher As String, Optional itemNet As Decimal = 0D) As Factory3.FactoryInvoice
+                                       itemGross As Decimal, totalGross As Decimal, voucher As String, Optional itemNet As Decimal = 0D,
+                                       Optional quantity As Decimal = 1D, Optional compress As Boolean = False) As Factory3.FactoryInvoice
         Dim header As New Factory3.FactoryInvoice.HeaderInfo(no, New Date(2026, 6, 1), type, New Date(2026, 5, 31))
         Dim taxLine As New Factory3.FactoryInvoice.TaxLine(19D) With {.GrossAmount = totalGross}
         Dim total As New Factory3.FactoryInvoice.TotalAmount(New List(Of Factory3.FactoryInvoice.TaxLine) From {taxLine}, totalGross, "EUR")
         Dim footer As New Factory3.FactoryInvoice.FooterInfo(New List(Of Factory3.FactoryInvoice.TotalAmount) From {total})
         Dim supplier As New Factory3.FactoryInvoice.SupplierParty("Lieferant GmbH", "10115", "Berlin") With {.AccountNo = 70001, .VatID = "DE123456789"}
         Dim line As New Factory3.FactoryInvoice.PriceLineAmount(19D) With {.GrossAmount = itemGross, .NetAmount = itemNet}
-        Dim item As New Factory3.FactoryInvoice.InvoiceItem("Ware", 1D, New List(Of Factory3.FactoryInvoice.PriceLineAmount) From {line})
+        Dim item As New Factory3.FactoryInvoice.InvoiceItem("Ware", quantity, New List(Of Factory3.FactoryInvoice.PriceLineAmount) From {line})
         item.AccountingInfos = New List(Of Factory3.FactoryInvoice.AccountingInfo) From {
             New Factory3.FactoryInvoice.AccountingInfo("Wareneingang") With {.Account = 3400, .BUCode = 9}}
         Dim invoice As New Factory3.FactoryInvoice(Factory3.FactoryInvoice.InvoiceType.Beleginfo, header, footer,
                                                    New Factory3.FactoryInvoice.InvoiceParty("Filiale 1", "20095", "Hamburg"), supplier,
-                                                   New List(Of Factory3.FactoryInvoice.InvoiceItem) From {item}, False)
+                                                   New List(Of Factory3.FactoryInvoice.InvoiceItem) From {item}, compress)
         invoice.Files = New List(Of Factory3.FactoryFile) From {New Factory3.FactoryFile(voucher)}
         Return invoice
     End Function
@@ -148,6 +149,22 @@ Public Class DatevXmlFactory3Tests
                     NewInvoice("R5", Factory3.FactoryInvoice.HeaderInfo.InvoiceType.Bestellung, 119.01D, 119D, voucher)}
 
                 Xunit.Assert.Equal(119.01D, New Factory3.DatevXMLFactory(NewDocument(), invoices, work, target, "Paket.zip").CreateDatevDocumentPackage().InvoiceBookingSetSumAmount)
+            End Sub)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub HalfAUnitIsTakenAndWrittenWithItsLeadingZeroWhenCompressed()
+        InPackageFolders(
+            Sub(vouchers, work, target)
+                Dim voucher = IO.Path.Combine(vouchers, "R6.pdf") : IO.File.WriteAllText(voucher, "%PDF")
+                Dim invoices As New List(Of Factory3.FactoryInvoice) From {
+                    NewInvoice("R6", Factory3.FactoryInvoice.HeaderInfo.InvoiceType.Bestellung, 59.5D, 59.5D, voucher, quantity:=0.5D, compress:=True)}
+
+                Call New Factory3.DatevXMLFactory(NewDocument(), invoices, work, target, "Paket.zip").CreateDatevDocumentPackage()
+
+                Using zip = IO.Compression.ZipFile.OpenRead(IO.Path.Combine(target, "Paket.zip"))
+                    Xunit.Assert.Equal("0.50", XDocument.Load(zip.GetEntry("Rechnung_0.xml").Open()).Root.Element(InvNs + "invoice_item_list").@quantity)
+                End Using
             End Sub)
     End Sub
 
