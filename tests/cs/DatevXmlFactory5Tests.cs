@@ -38,8 +38,8 @@ namespace EM3.CS.Tests
 
         static FactoryDocument NewDocument() => new FactoryDocument(new FactoryDocument.GeneratingInfo("020150", "26.6.1"), 1234, 56);
 
-        /// <summary>Runs a test in its own folders (vouchers, work, target) under the German culture the factory
-        /// reads its own amount strings back with.</summary>
+        /// <summary>Runs a test in its own folders (vouchers, work, target) under the German culture the program
+        /// expects.</summary>
         static void InPackageFolders(Action<string, string, string> test)
         {
             string root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "em3-datev5-" + Guid.NewGuid().ToString("N"))).FullName;
@@ -181,6 +181,19 @@ namespace EM3.CS.Tests
                     Assert.Equal("0.85", (string)item.Element(InvNs + "accounting_info").Attribute("exchange_rate"));
                     Assert.Equal("12.5", (string)item.Element(InvNs + "accounting_info").Attribute("cost_amount"));
                 }
+            });
+        }
+
+        [Fact]
+        public void SumsAreCheckedAlikeUnderACultureWithDotDecimals()
+        {
+            InPackageFolders((vouchers, work, target) =>
+            {
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("en-US"); // InPackageFolders restores it
+                string voucher = Path.Combine(vouchers, "R5.pdf"); File.WriteAllText(voucher, "%PDF");
+                var invoices = new List<FactoryInvoice> { NewInvoice("R5", FactoryInvoice.HeaderInfo.InvoiceType.BUCHUNGSVORLAGE, 119.01m, 119m, voucher) };
+
+                Assert.Equal(119.01m, new DatevXMLFactory(NewDocument(), invoices, work, target, "Paket5.zip").CreateDatevDocumentPackage().InvoiceBookingSetSumAmount);
             });
         }
 

@@ -1256,8 +1256,8 @@ namespace Ixnovia.Company.Datev.UO.DatevXMLFactory_5_0
         }
         decimal CheckSum(List<DatevCore.DatevInvoice.invoice_item_list> invoiceItems, List<DatevCore.DatevInvoice.total_amount> totalAmounts)
         {
-            decimal sumInvoiceItemGrossPriceLineAmounts = invoiceItems.Sum(currentInvoiceItem => Convert.ToDecimal((currentInvoiceItem.price_line_amount.gross_price_line_amount ?? "0").Replace(".", ",")));
-            decimal sumInvoiceTotalGrossAmounts = totalAmounts.Sum(currentTotalAmount => Convert.ToDecimal(currentTotalAmount.total_gross_amount_excluding_thirdparty_collection.Replace(".", ",")));
+            decimal sumInvoiceItemGrossPriceLineAmounts = invoiceItems.Sum(currentInvoiceItem => Convert.ToDecimal(currentInvoiceItem.price_line_amount.gross_price_line_amount ?? "0", System.Globalization.CultureInfo.InvariantCulture));
+            decimal sumInvoiceTotalGrossAmounts = totalAmounts.Sum(currentTotalAmount => Convert.ToDecimal(currentTotalAmount.total_gross_amount_excluding_thirdparty_collection, System.Globalization.CultureInfo.InvariantCulture));
             if (Math.Abs(sumInvoiceTotalGrossAmounts - sumInvoiceItemGrossPriceLineAmounts) > 0.02m)
             {
                 throw new DatevXMLValidationFailedException(string.Format(Properties.Resources.InvoiceItemSumMessage, sumInvoiceItemGrossPriceLineAmounts.ToString(), sumInvoiceTotalGrossAmounts.ToString()));
