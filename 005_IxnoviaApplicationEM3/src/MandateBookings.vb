@@ -1037,8 +1037,10 @@ Friend Class MandateBookings
         Dim _SumOfBookingSets As Decimal = 0
         Dim _SortedBookingSEts As List(Of DataSession.tabDatevBookingSetsRow) = Nothing
         ' The list must not be empty; ValidateInvoiceBookingsLogical only calls this with at least
-        ' one row. The first row's currency decides which amount column is summed for all rows.
+        ' one row. The first row's currency decides which amount column is summed for all rows,
+        ' and the difference is spread onto and rechecked against that same column.
         Dim currentCurrency = bookingSets.Item(0).Currency
+        Dim _AmountColumn As DataColumn = Parent.DataSet.tabDatevBookingSets.BookingSetAmountEURColumn
 
         If currentCurrency = "EUR" Then
             'Soll- und Habenbetrag in EUR
@@ -1050,6 +1052,7 @@ Friend Class MandateBookings
             'Soll- und Habenbetrag in der Fremdwährung
             _SumOfBookingSets = bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount) - bookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) currentBookingSet.ForeignCurrencyAmount)
             _SortedBookingSEts = bookingSets.OrderByDescending(Function(CurrentBookingSet) System.Math.Abs(CurrentBookingSet.BookingSetAmountEUR)).ToList
+            _AmountColumn = Parent.DataSet.tabDatevBookingSets.ForeignCurrencyAmountColumn
         End If
 
         Dim _TotalAmount As Decimal = zusaRow.TotalInvoiceAmount
@@ -1113,12 +1116,12 @@ Friend Class MandateBookings
                         ' H rows raise the net sum and S rows lower it, so an S row is moved the
                         ' opposite way to reach the same net change.
                         If _SortedBookingSEts(i).DebitCredit.ToUpper = "H" Then
-                            _SortedBookingSEts(i).BookingSetAmountEUR = _SortedBookingSEts(i).BookingSetAmountEUR + _CacheDifference
+                            _SortedBookingSEts(i)(_AmountColumn) = CDec(_SortedBookingSEts(i)(_AmountColumn)) + _CacheDifference
                             ' AcceptChanges commits the adjustment, so RejectChanges no longer
                             ' undoes it.
                             _SortedBookingSEts(i).AcceptChanges()
                         Else
-                            _SortedBookingSEts(i).BookingSetAmountEUR = _SortedBookingSEts(i).BookingSetAmountEUR - _CacheDifference
+                            _SortedBookingSEts(i)(_AmountColumn) = CDec(_SortedBookingSEts(i)(_AmountColumn)) - _CacheDifference
                             _SortedBookingSEts(i).AcceptChanges()
                         End If
 
@@ -1129,9 +1132,9 @@ Friend Class MandateBookings
                 'Prüfen, ob die Differenz Z weischen Gesamtsumme und Einzelbuchungssumme nun 0 ist. Wenn nicht ein Fehler aufzeichnen.
                 Dim _RestBookingSets As List(Of DataSession.tabDatevBookingSetsRow) = _SortedBookingSEts
 
-                ' This is recomputed from the EUR amounts after spreading. Any difference still
-                ' left is logged as a sum error.
-                Dim _RestBookingSetsSum As Decimal = _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR) - _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) currentBookingSet.BookingSetAmountEUR)
+                ' This is recomputed from the summed amount column after spreading. Any difference
+                ' still left is logged as a sum error.
+                Dim _RestBookingSetsSum As Decimal = _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "H").Sum(Function(currentBookingSet) CDec(currentBookingSet(_AmountColumn))) - _RestBookingSets.Where(Function(currentBookingSet) currentBookingSet.DebitCredit.ToUpper = "S").Sum(Function(currentBookingSet) CDec(currentBookingSet(_AmountColumn)))
                 Dim _RestDifferenceAfterSplit As Decimal = System.Math.Round(_TotalAmount - _RestBookingSetsSum, 2, MidpointRounding.AwayFromZero)
 
                 If _RestDifferenceAfterSplit <> 0 Then 'System hat beim Splitten Restbeträge nicht aufgeteilt konnte => Fehler ausgeben.

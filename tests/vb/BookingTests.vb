@@ -3,7 +3,8 @@
 ''' BookingSetWriter) on a mandate with a global default rule and two mandate rules over the tax rate of a group sum and the
 ''' supplier name; the booking sets' accounts, amounts, tax keys and texts; a split booking, undo booking and
 ''' a booking run cancelled from the progress window; the counts of a booking run, the sum check over a lowercase
-''' debit/credit flag and the booking compressor's additional information. Each scenario runs in the program's AppDomain
+''' debit/credit flag and over a foreign-currency invoice with a cent of difference, and the booking compressor's additional
+''' information. Each scenario runs in the program's AppDomain
 ''' (ProgramScenarios) on a new data folder.
 ''' </summary>
 Public Class BookingTests
@@ -55,6 +56,11 @@ Public Class BookingTests
     <Xunit.Fact>
     Public Sub ALowercaseDebitCreditFlagCountsInTheBookingSum()
         Xunit.Assert.Equal("valid=True", RunScenario(NameOf(BookingScenarioRunner.LowercaseDebitCredit)))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub AForeignCurrencyDifferenceIsSpreadOntoTheForeignAmount()
+        Xunit.Assert.Equal("status=1;H 119,01 CHF;valid=True", RunScenario(NameOf(BookingScenarioRunner.ForeignCurrencyDifference)))
     End Sub
 
     <Xunit.Fact>
@@ -300,6 +306,21 @@ Public Class BookingScenarioRunner
         Sets(drinks)(0).DebitCredit = "h"
 
         Return $"valid={_session.MandateBookings.ValidateInvoice(drinks, False, True)}"
+    End Function
+
+    ''' <summary>A CHF invoice whose total is one cent above its group sum: the booking run spreads the cent onto the foreign
+    ''' amount that the sum check counts, so the check after the user enters the exchange rate finds no sum error.</summary>
+    Public Function ForeignCurrencyDifference() As String
+        Dim drinks = AddInvoice("G-1", "Getränke Nord", Global.EM3.V2.Base.VoucherTypeEnum.Rechnung, 19D, 119D)
+        Dim row = _session.InvoiceDataSet.tabZUSA.FindByInvoiceID(drinks)
+        row.CurrencyID = Global.EM3.V2.Base.Currency.IDByCode("CHF")
+        row.TotalInvoiceAmount = 119.01D
+        _session.InvoiceDataSet.AcceptChanges()
+        _session.MandateZusa.BookInvoices(New List(Of Integer) From {drinks})
+
+        Dim s = Sets(drinks).Single()
+        s.CurrencyExchangeRate = 1.08D
+        Return $"status={Status(drinks)};{s.DebitCredit} {s.ForeignCurrencyAmount:N2} {s.Currency};valid={_session.MandateBookings.ValidateInvoice(drinks, True, True)}"
     End Function
 
     ''' <summary>Five compressed bookings of 1.234,50 each: their amount list is too long for the booking text and goes into the
