@@ -81,7 +81,8 @@ Public Class ExchangeCommunicator
                             End If
                         End If
                     Catch ex As Exception
-                        'NOP
+                        ' An attachment that fails, e.g. a PDF that cannot be saved, sends the mail to pending.
+                        hasUnknownAttachement = True
                     End Try
                 Next
                 If hasUnknownAttachement Then

@@ -73,6 +73,24 @@ Public Class ExchangeStubTests
     End Sub
 
     <Xunit.Fact>
+    Public Sub Import_PdfThatCannotBeSaved_MailGoesToPendingNotCompleted()
+        Dim work As String = Nothing
+        Dim mailbox = NewMailbox(work)
+        Try
+            ' A folder of the PDF's name: writing the file fails.
+            IO.Directory.CreateDirectory(IO.Path.Combine(work, "R1.pdf"))
+
+            Dim found = Ixnovia.Application.EM3.ExchangeImport.Import(mailbox, 1, Address, "em3", "geheim", "Erledigt", "Ungeklärt", work)
+
+            Xunit.Assert.Equal(1, found)
+            Xunit.Assert.Equal({"Nur Text.eml"}, Names(IO.Path.Combine(mailbox, "Erledigt"), "*.eml"))
+            Xunit.Assert.Equal({"Rechnung 1.eml", "Rechnung 2.eml"}, Names(IO.Path.Combine(mailbox, "Ungeklärt"), "*.eml"))
+        Finally
+            IO.Directory.Delete(IO.Path.GetDirectoryName(mailbox), True)
+        End Try
+    End Sub
+
+    <Xunit.Fact>
     Public Sub Import_WrongPasswordOrMissingMailbox_FailsAndImportsNothing()
         Dim work As String = Nothing
         Dim mailbox = NewMailbox(work)
