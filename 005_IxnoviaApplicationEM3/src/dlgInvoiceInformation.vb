@@ -245,7 +245,9 @@ Public Class dlgInvoiceInformation
 
             Else
                 ' Copy-back is field by field. A field bound in SetDataBinding but missing from
-                ' this list is edited in the dialog and then dropped.
+                ' this list is edited in the dialog and then dropped. It is one edit of the row, so
+                ' a failure part way is cancelled below and leaves the row as it was.
+                _invoiceRow.BeginEdit()
                 _invoiceRow.InvoiceTypeIxnoviaID = _invoiceRowCopy.InvoiceTypeIxnoviaID
                 _invoiceRow.VoucherTypeID = _invoiceRowCopy.VoucherTypeID
                 _invoiceRow.InvoiceNo = _invoiceRowCopy.InvoiceNo
@@ -267,6 +269,9 @@ Public Class dlgInvoiceInformation
             End If
 
         Catch ex As Exception
+            ' The dialog stays open, with the original row as it was before OK.
+            _invoiceRow.CancelEdit()
+            e.Cancel = True
             Converter.Messenger.Message(MessageDlg.ErrorIdentifier.SaveInvoiceError).Show(ex.Message & vbNewLine & ex.StackTrace)
         End Try
     End Sub
