@@ -99,25 +99,11 @@ Public Class ExportTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub Datev2018_ZipHoldsBookingAndCreditorFiles()
-        Dim run = Export("Datev2018Zip")
-        Try
-            Assert.Equal("status=2,2", run.Outcome)
-            Dim folder = Path.Combine(run.Root, "Export")
-            Dim bookingFile = Path.GetFileName(Only(folder, "EXTF_4711_01032024_31032024_*.csv"))
-            Dim creditorFile = Path.GetFileName(Only(folder, "EXTF_Kreditorenstammdaten_*.csv"))
-            Assert.Equal({bookingFile, creditorFile}, ZipEntries(Path.Combine(folder, "4711_032024_032024.zip")))
-            Assert.StartsWith("119,00;""H"";""EUR"";;;"""";70001;3400;", File.ReadAllLines(Path.Combine(folder, bookingFile), Ansi)(2))
-        Finally
-            Directory.Delete(run.Root, True)
-        End Try
-    End Sub
-
     <Theory>
+    <InlineData("Datev2018Zip")>
     <InlineData("Datev2015ZipAgain")>
     <InlineData("Datev2018ZipAgain")>
-    Public Sub Datev_ZipReplacesTheZipOfAnEarlierExportOfTheSamePeriods(scenario As String)
+    Public Sub Datev_ZipHoldsBookingAndCreditorFilesAndReplacesTheZipOfAnEarlierExportOfTheSamePeriods(scenario As String)
         Dim run = Export(scenario)
         Try
             Assert.Equal("status=2,2", run.Outcome)
@@ -125,6 +111,7 @@ Public Class ExportTests
             Dim bookingFile = Path.GetFileName(Only(folder, "EXTF_4711_01032024_31032024_*.csv"))
             Dim creditorFile = Path.GetFileName(Only(folder, "EXTF_Kreditorenstammdaten_*.csv"))
             Assert.Equal({bookingFile, creditorFile}, ZipEntries(Path.Combine(folder, "4711_032024_032024.zip")))
+            Assert.StartsWith("119,00;""H"";""EUR"";;;"""";70001;3400;", File.ReadAllLines(Path.Combine(folder, bookingFile), Ansi)(2))
         Finally
             Directory.Delete(run.Root, True)
         End Try
