@@ -354,20 +354,24 @@ Public Class InvoiceListScenarioRunner
         Return "created=" & Row(created).CreditorName & ";same id=" & Row(sameId).CreditorName & ";typed with spaces=" & Row(typed).CreditorName
     End Function
 
+    ''' <summary>Completes an unknown invoice in its dialog: the given number, 99,90, 06.03.2024 and Frischdienst GmbH, then OK.</summary>
+    Private Function CompleteInItsDialog(invoiceNo As String) As Action(Of Windows.Forms.Form)
+        Return Sub(f)
+                   Dim dialog = DirectCast(f, EM3App.dlgInvoiceInformation)
+                   dialog.TextBoxInvoiceNo.Text = invoiceNo
+                   dialog.TextBoxTotalInvoiceAmount.Text = "99,90"
+                   dialog.TextBoxInvoiceDate.Text = "06.03.2024"
+                   dialog.ComboBoxCreditor.SelectedValue = CreditorID("Frischdienst GmbH")
+                   dialog.ValidateChildren()
+                   dialog.OK_Button.PerformClick()
+               End Sub
+    End Function
+
     Public Function CompleteUnknownInvoice() As String
         Dim id = AddInvoice("scan-1", New Date(2024, 3, 5), 0D, typeId:=0)
         ShowList(New Date(2024, 3, 1))
         SelectInvoices(id)
-        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) =
-            Sub(f)
-                Dim dialog = DirectCast(f, EM3App.dlgInvoiceInformation)
-                dialog.TextBoxInvoiceNo.Text = "U-77"
-                dialog.TextBoxTotalInvoiceAmount.Text = "99,90"
-                dialog.TextBoxInvoiceDate.Text = "06.03.2024"
-                dialog.ComboBoxCreditor.SelectedValue = CreditorID("Frischdienst GmbH")
-                dialog.ValidateChildren()
-                dialog.OK_Button.PerformClick()
-            End Sub
+        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) = CompleteInItsDialog("U-77")
         Click(_form.ToolStripButtonEditUnknownInvoice)
         Dim zusa = Row(id)
         Dim importFolder As String = IO.Path.Combine(_session.MandateSettings.ArchivePath, "Imports", zusa.ArchivePath.Split(":"c)(0))
@@ -391,16 +395,7 @@ Public Class InvoiceListScenarioRunner
             End Sub
         Click(_form.ToolStripButtonEditUnknownInvoice)
         Dim cancelled As String = "cancel=" & Row(id).CreditorName & "," & Row(id).CreditorID
-        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) =
-            Sub(f)
-                Dim dialog = DirectCast(f, EM3App.dlgInvoiceInformation)
-                dialog.TextBoxInvoiceNo.Text = "U-78"
-                dialog.TextBoxTotalInvoiceAmount.Text = "99,90"
-                dialog.TextBoxInvoiceDate.Text = "06.03.2024"
-                dialog.ComboBoxCreditor.SelectedValue = CreditorID("Frischdienst GmbH")
-                dialog.ValidateChildren()
-                dialog.OK_Button.PerformClick()
-            End Sub
+        _dialogs(NameOf(EM3App.dlgInvoiceInformation)) = CompleteInItsDialog("U-78")
         Click(_form.ToolStripButtonEditUnknownInvoice)
         Return cancelled & ";ok=" & Row(id).CreditorName & "," & Row(id).InvoiceTypeIxnoviaID
     End Function
